@@ -1,0 +1,4 @@
+Partial Public Class AjustesNuevo
+    Inherits System.Windows.Forms.Form
+
+End Class

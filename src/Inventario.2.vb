@@ -1,0 +1,4 @@
+Partial Public Class Inventario
+    Inherits System.Windows.Forms.Form
+
+End Class

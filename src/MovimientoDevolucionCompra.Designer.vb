@@ -1,0 +1,620 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class MovimientoDevolucionCompra
+    Inherits System.Windows.Forms.Form
+
+#Region "Código generado por el Diseñador de Windows Forms "
+
+    Public Sub New()
+        MyBase.New()
+
+        'El Diseñador de Windows Forms requiere esta llamada.
+        InitializeComponent()
+
+    End Sub
+
+    'Form reemplaza a Dispose para limpiar la lista de componentes.
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not components Is Nothing Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Requerido por el Diseñador de Windows Forms
+    Private components As System.ComponentModel.IContainer
+
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents TextBox3 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox4 As System.Windows.Forms.TextBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents FlatCheckBox1 As vbWindowsUI.FlatCheckBox
+    Friend WithEvents TxtMoneda1 As TxtMoneda.TxtMoneda
+    Friend WithEvents TextBox19 As System.Windows.Forms.TextBox
+    Friend WithEvents Label38 As System.Windows.Forms.Label
+    Friend WithEvents Label39 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Fecha2 As Fecha.Fecha
+    Friend WithEvents Fecha1 As Fecha.Fecha
+    Friend WithEvents cmdLimpiar As System.Windows.Forms.Button
+    Friend WithEvents cmdMostrar As System.Windows.Forms.Button
+    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox2 As System.Windows.Forms.TextBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents TextBox8 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox7 As System.Windows.Forms.TextBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label30 As System.Windows.Forms.Label
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents TopLeftColor As LaMarvin.Windows.Forms.ColorPicker
+    Friend WithEvents BottomRightColor As LaMarvin.Windows.Forms.ColorPicker
+    Friend WithEvents Tool1 As System.Windows.Forms.ToolTip
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents TextBox5 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox6 As System.Windows.Forms.TextBox
+    'NOTA: el Diseñador de Windows Forms requiere el siguiente procedimiento
+    'Se puede modificar usando el Diseñador de Windows Forms.  
+    'No lo modifique con el editor de código.
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container
+        Me.Label2 = New System.Windows.Forms.Label
+        Me.TextBox3 = New System.Windows.Forms.TextBox
+        Me.TextBox4 = New System.Windows.Forms.TextBox
+        Me.Label3 = New System.Windows.Forms.Label
+        Me.Label5 = New System.Windows.Forms.Label
+        Me.Label7 = New System.Windows.Forms.Label
+        Me.FlatCheckBox1 = New vbWindowsUI.FlatCheckBox
+        Me.TxtMoneda1 = New TxtMoneda.TxtMoneda(Me.components)
+        Me.TextBox19 = New System.Windows.Forms.TextBox
+        Me.Label38 = New System.Windows.Forms.Label
+        Me.Label39 = New System.Windows.Forms.Label
+        Me.Label12 = New System.Windows.Forms.Label
+        Me.Label11 = New System.Windows.Forms.Label
+        Me.Label10 = New System.Windows.Forms.Label
+        Me.Label6 = New System.Windows.Forms.Label
+        Me.Fecha2 = New Fecha.Fecha
+        Me.Fecha1 = New Fecha.Fecha
+        Me.cmdLimpiar = New System.Windows.Forms.Button
+        Me.cmdMostrar = New System.Windows.Forms.Button
+        Me.TextBox1 = New System.Windows.Forms.TextBox
+        Me.TextBox2 = New System.Windows.Forms.TextBox
+        Me.Label1 = New System.Windows.Forms.Label
+        Me.TextBox8 = New System.Windows.Forms.TextBox
+        Me.TextBox7 = New System.Windows.Forms.TextBox
+        Me.Label8 = New System.Windows.Forms.Label
+        Me.Label4 = New System.Windows.Forms.Label
+        Me.Label30 = New System.Windows.Forms.Label
+        Me.Label33 = New System.Windows.Forms.Label
+        Me.Label21 = New System.Windows.Forms.Label
+        Me.Label18 = New System.Windows.Forms.Label
+        Me.BottomRightColor = New LaMarvin.Windows.Forms.ColorPicker
+        Me.TopLeftColor = New LaMarvin.Windows.Forms.ColorPicker
+        Me.Tool1 = New System.Windows.Forms.ToolTip(Me.components)
+        Me.Label9 = New System.Windows.Forms.Label
+        Me.Label13 = New System.Windows.Forms.Label
+        Me.Label14 = New System.Windows.Forms.Label
+        Me.Label15 = New System.Windows.Forms.Label
+        Me.TextBox5 = New System.Windows.Forms.TextBox
+        Me.TextBox6 = New System.Windows.Forms.TextBox
+        Me.SuspendLayout()
+        '
+        'Label2
+        '
+        Me.Label2.BackColor = System.Drawing.Color.Transparent
+        Me.Label2.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label2.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.Label2.Location = New System.Drawing.Point(-24, 192)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(160, 20)
+        Me.Label2.TabIndex = 416
+        Me.Label2.Text = "Label2"
+        Me.Label2.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'TextBox3
+        '
+        Me.TextBox3.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox3.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox3.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.TextBox3.Location = New System.Drawing.Point(136, 168)
+        Me.TextBox3.MaxLength = 10
+        Me.TextBox3.Name = "TextBox3"
+        Me.TextBox3.Size = New System.Drawing.Size(168, 20)
+        Me.TextBox3.TabIndex = 393
+        Me.TextBox3.Text = "TEXTBOX3"
+        '
+        'TextBox4
+        '
+        Me.TextBox4.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox4.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox4.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.TextBox4.Location = New System.Drawing.Point(136, 192)
+        Me.TextBox4.MaxLength = 10
+        Me.TextBox4.Name = "TextBox4"
+        Me.TextBox4.Size = New System.Drawing.Size(168, 20)
+        Me.TextBox4.TabIndex = 394
+        Me.TextBox4.Text = "TEXTBOX4"
+        '
+        'Label3
+        '
+        Me.Label3.BackColor = System.Drawing.Color.Transparent
+        Me.Label3.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label3.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.Label3.Location = New System.Drawing.Point(-24, 168)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(160, 20)
+        Me.Label3.TabIndex = 413
+        Me.Label3.Text = "Label3"
+        Me.Label3.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label5
+        '
+        Me.Label5.BackColor = System.Drawing.Color.Transparent
+        Me.Label5.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label5.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.Label5.Location = New System.Drawing.Point(312, 192)
+        Me.Label5.Name = "Label5"
+        Me.Label5.Size = New System.Drawing.Size(400, 20)
+        Me.Label5.TabIndex = 414
+        Me.Label5.Text = "Label5"
+        Me.Label5.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label7
+        '
+        Me.Label7.BackColor = System.Drawing.Color.Transparent
+        Me.Label7.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label7.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.Label7.Location = New System.Drawing.Point(312, 168)
+        Me.Label7.Name = "Label7"
+        Me.Label7.Size = New System.Drawing.Size(400, 20)
+        Me.Label7.TabIndex = 415
+        Me.Label7.Text = "Label7"
+        Me.Label7.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'FlatCheckBox1
+        '
+        Me.FlatCheckBox1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.FlatCheckBox1.BackColor = System.Drawing.Color.Transparent
+        Me.FlatCheckBox1.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.FlatCheckBox1.Location = New System.Drawing.Point(400, 314)
+        Me.FlatCheckBox1.Name = "FlatCheckBox1"
+        Me.FlatCheckBox1.Size = New System.Drawing.Size(336, 16)
+        Me.FlatCheckBox1.TabIndex = 399
+        Me.FlatCheckBox1.Text = "FlatCheckBox1"
+        Me.FlatCheckBox1.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.FlatCheckBox1.UseVisualStyleBackColor = False
+        '
+        'TxtMoneda1
+        '
+        Me.TxtMoneda1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TxtMoneda1.Location = New System.Drawing.Point(136, 288)
+        Me.TxtMoneda1.MaxLength = 10
+        Me.TxtMoneda1.Name = "TxtMoneda1"
+        Me.TxtMoneda1.Size = New System.Drawing.Size(100, 20)
+        Me.TxtMoneda1.TabIndex = 398
+        Me.TxtMoneda1.Text = "TxtMoneda1"
+        Me.TxtMoneda1.TxtMonedaBase = "0"
+        Me.TxtMoneda1.TxtMonedaDecimales = Nothing
+        '
+        'TextBox19
+        '
+        Me.TextBox19.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox19.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox19.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.TextBox19.Location = New System.Drawing.Point(136, 264)
+        Me.TextBox19.MaxLength = 5
+        Me.TextBox19.Name = "TextBox19"
+        Me.TextBox19.Size = New System.Drawing.Size(70, 20)
+        Me.TextBox19.TabIndex = 397
+        Me.TextBox19.Text = "TEXTBOX19"
+        '
+        'Label38
+        '
+        Me.Label38.BackColor = System.Drawing.Color.Transparent
+        Me.Label38.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label38.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.Label38.Location = New System.Drawing.Point(-24, 264)
+        Me.Label38.Name = "Label38"
+        Me.Label38.Size = New System.Drawing.Size(160, 20)
+        Me.Label38.TabIndex = 410
+        Me.Label38.Text = "Label38"
+        Me.Label38.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label39
+        '
+        Me.Label39.BackColor = System.Drawing.Color.Transparent
+        Me.Label39.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label39.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.Label39.Location = New System.Drawing.Point(-24, 288)
+        Me.Label39.Name = "Label39"
+        Me.Label39.Size = New System.Drawing.Size(160, 20)
+        Me.Label39.TabIndex = 411
+        Me.Label39.Text = "Label39"
+        Me.Label39.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label12
+        '
+        Me.Label12.BackColor = System.Drawing.Color.Transparent
+        Me.Label12.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label12.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.Label12.Location = New System.Drawing.Point(208, 264)
+        Me.Label12.Name = "Label12"
+        Me.Label12.Size = New System.Drawing.Size(432, 20)
+        Me.Label12.TabIndex = 412
+        Me.Label12.Text = "Label12"
+        Me.Label12.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label11
+        '
+        Me.Label11.BackColor = System.Drawing.Color.Transparent
+        Me.Label11.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label11.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.Label11.Location = New System.Drawing.Point(-24, 240)
+        Me.Label11.Name = "Label11"
+        Me.Label11.Size = New System.Drawing.Size(160, 20)
+        Me.Label11.TabIndex = 409
+        Me.Label11.Text = "Label11"
+        Me.Label11.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label10
+        '
+        Me.Label10.BackColor = System.Drawing.Color.Transparent
+        Me.Label10.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label10.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.Label10.Location = New System.Drawing.Point(-24, 144)
+        Me.Label10.Name = "Label10"
+        Me.Label10.Size = New System.Drawing.Size(160, 20)
+        Me.Label10.TabIndex = 408
+        Me.Label10.Text = "Label10"
+        Me.Label10.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label6
+        '
+        Me.Label6.BackColor = System.Drawing.Color.Transparent
+        Me.Label6.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label6.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.Label6.Location = New System.Drawing.Point(-24, 48)
+        Me.Label6.Name = "Label6"
+        Me.Label6.Size = New System.Drawing.Size(160, 20)
+        Me.Label6.TabIndex = 407
+        Me.Label6.Text = "Label6"
+        Me.Label6.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Fecha2
+        '
+        Me.Fecha2.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.Fecha2.FechaDate = New Date(1900, 1, 1, 0, 0, 0, 0)
+        Me.Fecha2.Location = New System.Drawing.Point(136, 240)
+        Me.Fecha2.MaxLength = 10
+        Me.Fecha2.Name = "Fecha2"
+        Me.Fecha2.Size = New System.Drawing.Size(100, 20)
+        Me.Fecha2.TabIndex = 396
+        Me.Fecha2.Text = "Fecha2"
+        '
+        'Fecha1
+        '
+        Me.Fecha1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.Fecha1.FechaDate = New Date(1900, 1, 1, 0, 0, 0, 0)
+        Me.Fecha1.Location = New System.Drawing.Point(136, 216)
+        Me.Fecha1.MaxLength = 10
+        Me.Fecha1.Name = "Fecha1"
+        Me.Fecha1.Size = New System.Drawing.Size(100, 20)
+        Me.Fecha1.TabIndex = 395
+        Me.Fecha1.Text = "Fecha1"
+        '
+        'cmdLimpiar
+        '
+        Me.cmdLimpiar.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.cmdLimpiar.BackColor = System.Drawing.Color.Transparent
+        Me.cmdLimpiar.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.cmdLimpiar.ForeColor = System.Drawing.Color.SteelBlue
+        Me.cmdLimpiar.Location = New System.Drawing.Point(640, 40)
+        Me.cmdLimpiar.Name = "cmdLimpiar"
+        Me.cmdLimpiar.Size = New System.Drawing.Size(96, 23)
+        Me.cmdLimpiar.TabIndex = 388
+        Me.cmdLimpiar.Text = "&Limpiar"
+        Me.cmdLimpiar.UseVisualStyleBackColor = False
+        '
+        'cmdMostrar
+        '
+        Me.cmdMostrar.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.cmdMostrar.BackColor = System.Drawing.Color.Transparent
+        Me.cmdMostrar.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.cmdMostrar.ForeColor = System.Drawing.Color.SteelBlue
+        Me.cmdMostrar.Location = New System.Drawing.Point(640, 16)
+        Me.cmdMostrar.Name = "cmdMostrar"
+        Me.cmdMostrar.Size = New System.Drawing.Size(96, 23)
+        Me.cmdMostrar.TabIndex = 387
+        Me.cmdMostrar.Text = "&Mostrar"
+        Me.cmdMostrar.UseVisualStyleBackColor = False
+        '
+        'TextBox1
+        '
+        Me.TextBox1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox1.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox1.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.TextBox1.Location = New System.Drawing.Point(136, 24)
+        Me.TextBox1.MaxLength = 5
+        Me.TextBox1.Name = "TextBox1"
+        Me.TextBox1.Size = New System.Drawing.Size(70, 20)
+        Me.TextBox1.TabIndex = 389
+        Me.TextBox1.Text = "TEXTBOX1"
+        '
+        'TextBox2
+        '
+        Me.TextBox2.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox2.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox2.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.TextBox2.Location = New System.Drawing.Point(136, 48)
+        Me.TextBox2.MaxLength = 5
+        Me.TextBox2.Name = "TextBox2"
+        Me.TextBox2.Size = New System.Drawing.Size(70, 20)
+        Me.TextBox2.TabIndex = 390
+        Me.TextBox2.Text = "TEXTBOX2"
+        '
+        'Label1
+        '
+        Me.Label1.BackColor = System.Drawing.Color.Transparent
+        Me.Label1.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label1.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.Label1.Location = New System.Drawing.Point(-24, 24)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(160, 20)
+        Me.Label1.TabIndex = 400
+        Me.Label1.Text = "Label1"
+        Me.Label1.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'TextBox8
+        '
+        Me.TextBox8.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox8.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox8.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.TextBox8.Location = New System.Drawing.Point(136, 144)
+        Me.TextBox8.MaxLength = 25
+        Me.TextBox8.Name = "TextBox8"
+        Me.TextBox8.Size = New System.Drawing.Size(168, 20)
+        Me.TextBox8.TabIndex = 392
+        Me.TextBox8.Text = "TEXTBOX8"
+        '
+        'TextBox7
+        '
+        Me.TextBox7.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox7.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox7.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.TextBox7.Location = New System.Drawing.Point(136, 120)
+        Me.TextBox7.MaxLength = 25
+        Me.TextBox7.Name = "TextBox7"
+        Me.TextBox7.Size = New System.Drawing.Size(168, 20)
+        Me.TextBox7.TabIndex = 391
+        Me.TextBox7.Text = "TEXTBOX7"
+        '
+        'Label8
+        '
+        Me.Label8.BackColor = System.Drawing.Color.Transparent
+        Me.Label8.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label8.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.Label8.Location = New System.Drawing.Point(-24, 216)
+        Me.Label8.Name = "Label8"
+        Me.Label8.Size = New System.Drawing.Size(160, 20)
+        Me.Label8.TabIndex = 402
+        Me.Label8.Text = "Label8"
+        Me.Label8.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label4
+        '
+        Me.Label4.BackColor = System.Drawing.Color.Transparent
+        Me.Label4.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label4.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.Label4.Location = New System.Drawing.Point(-24, 120)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Size = New System.Drawing.Size(160, 20)
+        Me.Label4.TabIndex = 401
+        Me.Label4.Text = "Label4"
+        Me.Label4.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label30
+        '
+        Me.Label30.BackColor = System.Drawing.Color.Transparent
+        Me.Label30.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.Label30.Location = New System.Drawing.Point(208, 48)
+        Me.Label30.Name = "Label30"
+        Me.Label30.Size = New System.Drawing.Size(384, 20)
+        Me.Label30.TabIndex = 403
+        Me.Label30.Text = "Label30"
+        Me.Label30.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label33
+        '
+        Me.Label33.BackColor = System.Drawing.Color.Transparent
+        Me.Label33.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label33.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.Label33.Location = New System.Drawing.Point(312, 144)
+        Me.Label33.Name = "Label33"
+        Me.Label33.Size = New System.Drawing.Size(400, 20)
+        Me.Label33.TabIndex = 404
+        Me.Label33.Text = "Label33"
+        Me.Label33.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label21
+        '
+        Me.Label21.BackColor = System.Drawing.Color.Transparent
+        Me.Label21.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label21.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.Label21.Location = New System.Drawing.Point(312, 120)
+        Me.Label21.Name = "Label21"
+        Me.Label21.Size = New System.Drawing.Size(400, 20)
+        Me.Label21.TabIndex = 406
+        Me.Label21.Text = "Label21"
+        Me.Label21.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label18
+        '
+        Me.Label18.BackColor = System.Drawing.Color.Transparent
+        Me.Label18.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.Label18.Location = New System.Drawing.Point(208, 24)
+        Me.Label18.Name = "Label18"
+        Me.Label18.Size = New System.Drawing.Size(384, 20)
+        Me.Label18.TabIndex = 405
+        Me.Label18.Text = "Label18"
+        Me.Label18.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'BottomRightColor
+        '
+        Me.BottomRightColor.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.BottomRightColor.Color = System.Drawing.Color.LightCoral
+        Me.BottomRightColor.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
+        Me.BottomRightColor.ForeColor = System.Drawing.Color.Cyan
+        Me.BottomRightColor.Location = New System.Drawing.Point(732, 331)
+        Me.BottomRightColor.Name = "BottomRightColor"
+        Me.BottomRightColor.Size = New System.Drawing.Size(12, 12)
+        Me.BottomRightColor.TabIndex = 725
+        Me.BottomRightColor.Text = "ColorPicker1"
+        Me.BottomRightColor.TextDisplayed = False
+        '
+        'TopLeftColor
+        '
+        Me.TopLeftColor.Color = System.Drawing.Color.Moccasin
+        Me.TopLeftColor.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
+        Me.TopLeftColor.ForeColor = System.Drawing.Color.Cyan
+        Me.TopLeftColor.Location = New System.Drawing.Point(0, 0)
+        Me.TopLeftColor.Name = "TopLeftColor"
+        Me.TopLeftColor.Size = New System.Drawing.Size(12, 12)
+        Me.TopLeftColor.TabIndex = 726
+        Me.TopLeftColor.Text = "ColorPicker1"
+        Me.TopLeftColor.TextDisplayed = False
+        '
+        'Label9
+        '
+        Me.Label9.BackColor = System.Drawing.Color.Transparent
+        Me.Label9.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label9.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.Label9.Location = New System.Drawing.Point(-24, 70)
+        Me.Label9.Name = "Label9"
+        Me.Label9.Size = New System.Drawing.Size(160, 20)
+        Me.Label9.TabIndex = 727
+        Me.Label9.Text = "Label9"
+        Me.Label9.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label13
+        '
+        Me.Label13.BackColor = System.Drawing.Color.Transparent
+        Me.Label13.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Label13.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.Label13.Location = New System.Drawing.Point(-24, 94)
+        Me.Label13.Name = "Label13"
+        Me.Label13.Size = New System.Drawing.Size(160, 20)
+        Me.Label13.TabIndex = 728
+        Me.Label13.Text = "Label13"
+        Me.Label13.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'Label14
+        '
+        Me.Label14.BackColor = System.Drawing.Color.Transparent
+        Me.Label14.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.Label14.Location = New System.Drawing.Point(208, 70)
+        Me.Label14.Name = "Label14"
+        Me.Label14.Size = New System.Drawing.Size(384, 20)
+        Me.Label14.TabIndex = 729
+        Me.Label14.Text = "Label14"
+        Me.Label14.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label15
+        '
+        Me.Label15.BackColor = System.Drawing.Color.Transparent
+        Me.Label15.FlatStyle = System.Windows.Forms.FlatStyle.Popup
+        Me.Label15.Location = New System.Drawing.Point(208, 94)
+        Me.Label15.Name = "Label15"
+        Me.Label15.Size = New System.Drawing.Size(384, 20)
+        Me.Label15.TabIndex = 730
+        Me.Label15.Text = "Label15"
+        Me.Label15.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'TextBox5
+        '
+        Me.TextBox5.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox5.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox5.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.TextBox5.Location = New System.Drawing.Point(136, 72)
+        Me.TextBox5.MaxLength = 5
+        Me.TextBox5.Name = "TextBox5"
+        Me.TextBox5.Size = New System.Drawing.Size(70, 20)
+        Me.TextBox5.TabIndex = 731
+        Me.TextBox5.Text = "TEXTBOX5"
+        '
+        'TextBox6
+        '
+        Me.TextBox6.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.TextBox6.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
+        Me.TextBox6.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.TextBox6.Location = New System.Drawing.Point(136, 96)
+        Me.TextBox6.MaxLength = 5
+        Me.TextBox6.Name = "TextBox6"
+        Me.TextBox6.Size = New System.Drawing.Size(70, 20)
+        Me.TextBox6.TabIndex = 732
+        Me.TextBox6.Text = "TEXTBOX6"
+        '
+        'MovimientoDevolucionCompra
+        '
+        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
+        Me.ClientSize = New System.Drawing.Size(744, 343)
+        Me.Controls.Add(Me.TextBox6)
+        Me.Controls.Add(Me.TextBox5)
+        Me.Controls.Add(Me.Label15)
+        Me.Controls.Add(Me.Label14)
+        Me.Controls.Add(Me.Label13)
+        Me.Controls.Add(Me.Label9)
+        Me.Controls.Add(Me.TopLeftColor)
+        Me.Controls.Add(Me.BottomRightColor)
+        Me.Controls.Add(Me.Label2)
+        Me.Controls.Add(Me.TextBox3)
+        Me.Controls.Add(Me.TextBox4)
+        Me.Controls.Add(Me.Label3)
+        Me.Controls.Add(Me.Label5)
+        Me.Controls.Add(Me.Label7)
+        Me.Controls.Add(Me.FlatCheckBox1)
+        Me.Controls.Add(Me.TxtMoneda1)
+        Me.Controls.Add(Me.TextBox19)
+        Me.Controls.Add(Me.Label38)
+        Me.Controls.Add(Me.Label39)
+        Me.Controls.Add(Me.Label12)
+        Me.Controls.Add(Me.Label11)
+        Me.Controls.Add(Me.Label10)
+        Me.Controls.Add(Me.Label6)
+        Me.Controls.Add(Me.Fecha2)
+        Me.Controls.Add(Me.Fecha1)
+        Me.Controls.Add(Me.cmdLimpiar)
+        Me.Controls.Add(Me.cmdMostrar)
+        Me.Controls.Add(Me.TextBox1)
+        Me.Controls.Add(Me.TextBox2)
+        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.TextBox8)
+        Me.Controls.Add(Me.TextBox7)
+        Me.Controls.Add(Me.Label8)
+        Me.Controls.Add(Me.Label4)
+        Me.Controls.Add(Me.Label30)
+        Me.Controls.Add(Me.Label33)
+        Me.Controls.Add(Me.Label21)
+        Me.Controls.Add(Me.Label18)
+        Me.KeyPreview = True
+        Me.Name = "MovimientoDevolucionCompra"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "Movimiento de Devolución de Compras"
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+
+#End Region
+
+End Class

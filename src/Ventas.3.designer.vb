@@ -1,0 +1,51 @@
+Partial Class Ventas
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TextBox6 As System.Windows.Forms.TextBox
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents TxtMoneda16 As TxtMoneda.TxtMoneda
+    Friend WithEvents NumericUpDown1 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents TxtMoneda14 As TxtMoneda.TxtMoneda
+    Friend WithEvents TxtMoneda13 As TxtMoneda.TxtMoneda
+    Friend WithEvents btCancelar As System.Windows.Forms.Button
+    Friend WithEvents btAceptar As System.Windows.Forms.Button
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents TextBox25 As System.Windows.Forms.TextBox
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents TextBox22 As System.Windows.Forms.TextBox
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents textfocus2 As System.Windows.Forms.TextBox
+    Friend WithEvents DgCuotas As System.Windows.Forms.DataGrid
+    Friend WithEvents Label35 As System.Windows.Forms.Label
+    Friend WithEvents TxtMoneda25 As TxtMoneda.TxtMoneda
+    Friend WithEvents Label36 As System.Windows.Forms.Label
+    Friend WithEvents TxtMoneda27 As TxtMoneda.TxtMoneda
+    Friend WithEvents Label37 As System.Windows.Forms.Label
+    Friend WithEvents cmdCobro As System.Windows.Forms.Button
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents dgFormaCobro As System.Windows.Forms.DataGrid
+    Friend WithEvents TxtMoneda28 As TxtMoneda.TxtMoneda
+    Friend WithEvents Label42 As System.Windows.Forms.Label
+    Friend WithEvents TxtMoneda29 As TxtMoneda.TxtMoneda
+    Friend WithEvents TxtMoneda30 As TxtMoneda.TxtMoneda
+    Friend WithEvents Label43 As System.Windows.Forms.Label
+    Friend WithEvents Label44 As System.Windows.Forms.Label
+    Friend WithEvents Label45 As System.Windows.Forms.Label
+    Friend WithEvents cmdAceptaFormaCobro As System.Windows.Forms.Button
+    Friend WithEvents cmdEliminaFormaCobro As System.Windows.Forms.Button
+    Friend WithEvents Label46 As System.Windows.Forms.Label
+    Friend WithEvents TextBox23 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox24 As System.Windows.Forms.TextBox
+    Friend WithEvents Label47 As System.Windows.Forms.Label
+    Friend WithEvents Label48 As System.Windows.Forms.Label
+    Friend WithEvents tabIndex3 As System.Windows.Forms.TextBox
+    Friend WithEvents TabPage3 As System.Windows.Forms.TabPage
+    Friend WithEvents dgCheque As System.Windows.Forms.DataGrid
+    Friend WithEvents TextBox26 As System.Windows.Forms.TextBox
+End Class
