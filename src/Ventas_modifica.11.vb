@@ -4,8 +4,8 @@ Imports System.Data.SqlClient
 Partial Public Class Ventas_modifica
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents TextBox1, TextBox3 As System.Windows.Forms.TextBox
-    Friend WithEvents TextBox2, TextBox10 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox2 As System.Windows.Forms.TextBox
 
     Sub CargarDetalle()
         limpiarDetalle()

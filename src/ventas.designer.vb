@@ -123,7 +123,6 @@ Partial Public Class Ventas
     Dim PrimerTpyObtenido As String = ""
     Dim detVencimientos As New DataTable
 
-    Private Property TotalExentaHaberAux As Decimal
 
 
     Friend WithEvents TextBox1 As System.Windows.Forms.TextBox

@@ -1,0 +1,85 @@
+' The main window: an MDI parent whose menu opens every screen that no other screen opens.
+Public Class MDIStock
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents WinPopup1 As WinPopup.WinPopup
+    Friend WithEvents MenuPrincipal As System.Windows.Forms.MenuStrip
+
+    ' Each area of the menu with its screens: the title shown and the form class opened.
+    Private Shared ReadOnly Menus As String()() = {
+        New String() {"Catálogos: geografía, sucursales y monedas", "Pais|Pais", "Departamento|Departamento", "Ciudad|Ciudad", "Zona|Zona", "Segmento|SubzonaCliente", "Circuito|Circuito", "Sucursal|Sucursal", "Limite de Producto por Sucursal|SucursalLimiteProd", "Moneda|Monedas", "Cotización de Monedas|Cotizacion", "Rango de Monedas y Cotizaciones|RangoMonedaCotizacion"},
+        New String() {"Catálogos: personas y clasificación comercial", "Cobrador|Cobrador", "Ejecutivo de Cuenta|EjecutivoCta", "Supervisor|Supervisor", "Tipo de Vendedor|TipoVendedor", "HistoricoTipoVendedor|HistoricoVendedor", "Vendedores|Vendedor", "Tipo de Cliente|TipoCliente", "Segmento|Segmento", "Línea de negocio|LineaNegocio", "Línea de negocio de clientes y proveedores|LineaNegocioCliPro", "Choferes|Choferes", "Tipo de Transporte|TipoTransporte", "Responsable de Compra|ResponsableCompra", "Proveedores asignados a Vendedores|EscalaTarjetas", "Traspaso de Clientes|TraspasoDeClientes"},
+        New String() {"Catálogos contables y de comprobantes", "IVA|IVA", "Concepto de Ajuste|Concepto", "Tipo de Comprobante|TipoComprobante", "Centro de Costo|CentroCosto", "Gasto de Compra|GastoCompra", "Gasto Contable|TipoGasto", "Cuenta Contable - Tipo de Gasto|ComprasTipoGasto", "Formas de Pago|ComprasFormaPago", "Tipo de Lista de Precio|TipoListaPrecio", "Configuración de Stock|VentasConfig"},
+        New String() {"Catálogos de producto", "Categoria de Productos|categoria", "SubCategoria|SubCategoria", "Familia|Familia", "Línea|Linea", "Rubro|Rubro", "Marca|Marca", "Talle|Talle", "Colores|Colores", "Unidad de Medida|UnidadMedida", "Estado del Producto|EstadoProducto", "Tipo de Atributo 1|TipoAtributo1", "Tipo de Atributo 2|TipoAtributo2"},
+        New String() {"Producto", "Productos|Producto", "Imágenes|Imagenes", "Cargar Imagen|CargarImagen"},
+        New String() {"Precios, costos y promociones", "Lista de Precios|MantenimientoPrecio", "Lista de Precios|MantenimientoPrecioTelefonia", "Listado de Precios|ListaPreciosTelefonia", "Costos por Sucursal|MantenimientoCosto", "Costos por Sucursal|MantenimientoListaVendedor", "Productos en Promoción|MantenimientoPromocion", "Promociones|Promociones", "Prioridad de Precio|PrecioPrioridad", "Prioridad de Precio|PrecioPrioridadNuevo", "% Descuento|DescuentoProducto", "Descuento de Producto  por Cliente|DescuentoClienteProducto", "Proceso Actualización de Precio|ProcesoActualizacionPrecio", "Actualizar Costos y Stock|ActualizarStockValorizado", "Actualizar Límite Crédito|ActualizarLimiteCredito"},
+        New String() {"Ventas", "Ventas|Ventas", "Disponibilidades|VerificarVencimientos"},
+        New String() {"Modificación y anulación de ventas", "Modificación de Ventas|Ventas_modifica", "Anular|Anular", "Autorizar Reimpresión|AutorizarImpresión", "Facturas|CambiarDatosFactura"},
+        New String() {"Impresión de comprobantes y cierre de ticket", "Cierre de Ticket|CierreTicket", "ReImpresión de Ticket|ReImpresiónTicket", "Impresión de Facturas|RangoImpresionFacturas", "Impresión de Facturas|RangoImpresionTicket", "Transferencia con Impresión de Nota de Remisión|RangoImpresionTransferencia"},
+        New String() {"Devoluciones de venta", "Devolución|Devolucion", "Devolución|DevolucionTORVELIX", "Anular Devolución  por Venta|AnularDevolucionVenta"},
+        New String() {"Pedidos y acopio", "Cargar Pedido|Pedidos", "Planilla de Acopio|PlanillaAcopio", "Planilla de Acopio de Reparto|PlanillaAcopioReparto"},
+        New String() {"Compras", "Orden de Compra|OrdenCompra", "Devolución de Compras|DevolucionCompra", "Movimiento de Devolución de Compras|MovimientoDevolucionCompra"},
+        New String() {"Rangos de comprobantes y timbrado", "Proveedor Timbrado|ProveedorTimbrado", "Rango de Comprobantes|RangodeComprobantes", "Rangos Activos|RangosActivos", "Rango de Comprobantes para Vendedores|RangoVendedores"},
+        New String() {"Ajustes e inventario", "Ajustes|Ajustes", "Ajustes|AjustesNuevo", "Inventario|Inventario", "Toma de Inventario|TomaInventario", "Cierre de Inventario General|CierreInventarioGeneral", "Cierre de inventario parcial|CierreInventarioParcial"},
+        New String() {"Transferencias", "Transferencias|Transferencias", "Transferencias|TransferenciasModificacion", "Anular Transferencia|AnularTransferencias", "Generar Transferencias por Giros Tigo|AjustesGirosTigo"},
+        New String() {"Cobros a clientes", "Cobro Cliente|CobroCliente", "Cobro Automatico a Clientes|CobroAutomaticoCliente", "Rendición Diaria de Ingresos/Egresos|RendiciionDiariaIngresosEgresos"},
+        New String() {"Pagos a proveedores", "Paganzas|Paganzas", "Pago Automatico a Proveedor|PagoAutomaticoProveedor"},
+        New String() {"Informes de existencias y movimientos", "Stock valorizado|StockValorizado", "Existencia de Productos Detallado|RangoExistenciaProductosDetallado", "Existencia de Productos Detallado|RangoExistenciaProductosDetallado2", "Existencia de Productos Detallado Reconstruido a la fecha|RangoExistenciaProductosDetalladoReconstruido", "Existencia Total de Productos|RangoExistenciaTotalVendedores", "Diferencia de Inventario|RangoDiferenciaInventario", "Movimiento de Productos en Inventario|MovimientoInventario", "Movimiento de Productos en Venta|MovimientoVenta", "Control de Carga de Ajustes|ControlCargaAjustes", "Control de Carga de Compras|ControlCargaCompras", "Control de Carga de Inventario|ControlCargaInventario"},
+        New String() {"Informes de ventas, compras y clientes", "Estadístico de Compras por Cantidad|EstadisticoComprasCantidad", "Estadístico de Compras por Importe|EstadisticoComprasImporte", "Estadístico de Ventas por Cantidad|EstadisticoVentasCantidad", "Estadístico de Ventas por Importe|EstadisticoVentasImporte", "Estadístico de ventas por vendedor|EstadisticoVentasVendedor", "Ranking de Productos Vendidos|ProductosVendidos", "Ranking de Vendedores por Utilidad|VendedoresUtilidad", "Control de Rentabilidad|ControlRentabilidad", "Listado de Cliente|RangoCliente", "Listado de Proveedor|RangoProveedor", "Resumen de Compras Realizadas por Cliente|RangoResumenCompraCliente", "Facturas Anuladas|RangoFacturasAnuladas", "Facturas Emitidas|RangoFacturasEmitidas", "Cobranzas POS|RangoCobranzasPOS"},
+        New String() {"Comisiones y sub agentes", "Comisiones Sub Agentes|RangoComisionSubAgente", "Control de Comisiones Sub Agentes|RangoComisionSubAgente_control", "Comisiones Supervisor|RangoComisionSupervisor", "Comisiones Mostrador|RangoComisionVendedor", "Comisiones Desarrollador|RangoComisionVendedorDesarrollador", "Comisiones Tarjetas|RangoComisionVendedorTarjetas", "Control de Comisiones|controlcomisiones", "Generar Pago Adelanto a Sub Agentes|GenerarAdelantoSubAgente", "Generar Pago a Sub Agentes|GenerarPagoSubAgentes", "Adelantos de Comisiones Sub Agentes|RangoAdelantoSubAgente"},
+        New String() {"Telefonía: consultas e importaciones", "Consulta de ESN|ConsultaESN", "Consulta de Simcard|ConsultaSimcard", "Importar Planilla de Adelantos|PlanillaAdelantosExcel", "Importar Datos de Excel Productos|productosplanilla", "Importar Datos de Excel Precios|productosprecio", "Importar Datos de Excel Inventario|inventariomigr", "Control Hechauka|ControlHechauka"},
+        New String() {"Administración", "Usuarios|UsuariosContraseña", "Módulos|Modulos", "Copia de Seguridad de Elrivo|Backup", "Restaurar Copia de Seguridad|Restauracion", "Verificacion|Verificacion", "Acceso|AccesoCajero", "Texto|Texto"}}
+
+    Public Sub New()
+        MyBase.New()
+        Me.components = New System.ComponentModel.Container
+        Me.MenuPrincipal = New System.Windows.Forms.MenuStrip
+        Me.WinPopup1 = New WinPopup.WinPopup
+        Me.IsMdiContainer = True
+        Me.Text = "Stock"
+        Me.WindowState = FormWindowState.Maximized
+        Me.MainMenuStrip = Me.MenuPrincipal
+        For Each area As String() In Menus
+            Dim grupo As New ToolStripMenuItem(area(0))
+            For i As Integer = 1 To area.Length - 1
+                Dim partes As String() = area(i).Split("|"c)
+                Dim item As New ToolStripMenuItem(partes(0))
+                item.Tag = partes(1)
+                AddHandler item.Click, AddressOf AbrirPantalla
+                grupo.DropDownItems.Add(item)
+            Next
+            If area(0).StartsWith("Administraci") Then
+                Dim modulos As New ToolStripMenuItem("Verificar Módulos")
+                AddHandler modulos.Click, AddressOf VerificarModulos_Click
+                grupo.DropDownItems.Add(modulos)
+            End If
+            Me.MenuPrincipal.Items.Add(grupo)
+        Next
+        Me.WinPopup1.Anchor = AnchorStyles.Bottom Or AnchorStyles.Right
+        Me.WinPopup1.Size = New Size(250, 100)
+        Me.WinPopup1.Visible = False
+        Me.Controls.Add(Me.WinPopup1)
+        Me.Controls.Add(Me.MenuPrincipal)
+        Me.ClientSize = New Size(1024, 700)
+        Me.WinPopup1.Location = New Point(Me.ClientSize.Width - 260, Me.ClientSize.Height - 110)
+    End Sub
+
+    Private components As System.ComponentModel.IContainer
+
+    ' Creates the screen named by the item's Tag and shows it as a child of this window.
+    Private Sub AbrirPantalla(ByVal sender As Object, ByVal e As EventArgs)
+        Dim tipo As Type = Me.GetType().Assembly.GetType("Stock." & CStr(CType(sender, ToolStripMenuItem).Tag), False, True)
+        Dim pantalla As Form = CType(Activator.CreateInstance(tipo), Form)
+        pantalla.MdiParent = Me
+        pantalla.Show()
+    End Sub
+
+    Private Sub VerificarModulos_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Principal.VerificarModulos()
+    End Sub
+
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then components.Dispose()
+        MyBase.Dispose(disposing)
+    End Sub
+End Class

@@ -1,0 +1,4 @@
+Namespace Global.SenSubCategoria
+    Public Class Subcategoria
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.SentAcopio
+    Public Class Acopio
+    End Class
+End Namespace

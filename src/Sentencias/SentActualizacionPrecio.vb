@@ -1,0 +1,4 @@
+Namespace Global.SentActualizacionPrecio
+    Public Class ActualizacionPrecio
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.SentAjustes
+    Public Class Ajustes
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.SentAuditoria
+    Public Class Auditoria
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.SentCategoria
+    Public Class Categoria
+    End Class
+End Namespace

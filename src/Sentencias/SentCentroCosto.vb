@@ -1,0 +1,4 @@
+Namespace Global.SentCentroCosto
+    Public Class CentroCosto
+    End Class
+End Namespace

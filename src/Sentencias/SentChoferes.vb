@@ -1,0 +1,4 @@
+Namespace Global.SentChoferes
+    Public Class Chofer
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.SentCierreCaja
+    Public Class CierreCaja
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.SentCierreTicket
+    Public Class Cierre
+    End Class
+End Namespace

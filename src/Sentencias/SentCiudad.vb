@@ -1,0 +1,4 @@
+Namespace Global.SentCiudad
+    Public Class Ciudad
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.SentClientes
+    Public Class Clientes
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.SentCobrador
+    Public Class SentCobrador
+    End Class
+End Namespace

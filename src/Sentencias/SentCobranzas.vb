@@ -1,0 +1,4 @@
+Namespace Global.SentCobranzas
+    Public Class Cobranzas
+    End Class
+End Namespace

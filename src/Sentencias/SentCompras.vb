@@ -1,0 +1,4 @@
+Namespace Global.SentCompras
+    Public Class Compras
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.SentConcepto
+    Public Class Concepto
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.SentConfiguracion
+    Public Class Configuracion
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.SentDepartamento
+    Public Class Departamento
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.SentDevolucion
+    Public Class Devolucion
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.SentDevolucionCompra
+    Public Class DevolucionCompra
+    End Class
+End Namespace

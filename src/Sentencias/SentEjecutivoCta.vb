@@ -1,0 +1,4 @@
+Namespace Global.SentEjecutivoCta
+    Public Class EjecutivoCta
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.SentEscalaTarjeta
+    Public Class EscalaTarjeta
+    End Class
+End Namespace

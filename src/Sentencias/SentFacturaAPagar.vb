@@ -1,0 +1,4 @@
+Namespace Global.SentFacturaAPagar
+    Public Class FacturaAPagar
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.SentFamilia
+    Public Class Familia
+    End Class
+End Namespace

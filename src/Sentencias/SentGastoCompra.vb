@@ -1,0 +1,4 @@
+Namespace Global.SentGastoCompra
+    Public Class GastoCompra
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.SentHistoricoVendedor
+    Public Class HistoricoVendedor
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.SentInformes
+    Public Class Informes
+    End Class
+End Namespace

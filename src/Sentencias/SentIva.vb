@@ -1,0 +1,4 @@
+Namespace Global.SentIva
+    Public Class IVA
+    End Class
+End Namespace

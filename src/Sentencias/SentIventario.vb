@@ -1,0 +1,4 @@
+Namespace Global.SentIventario
+    Public Class Inventario
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.SentLinea
+    Public Class sentLinea
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.SentLineaNegocio
+    Public Class LineaNegocio
+    End Class
+End Namespace

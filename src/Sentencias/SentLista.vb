@@ -1,0 +1,4 @@
+Namespace Global.SentLista
+    Public Class sentLista
+    End Class
+End Namespace

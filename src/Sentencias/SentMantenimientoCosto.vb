@@ -1,0 +1,4 @@
+Namespace Global.SentMantenimientoCosto
+    Public Class sentMantenimientoCosto
+    End Class
+End Namespace

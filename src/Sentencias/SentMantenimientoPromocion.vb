@@ -1,0 +1,4 @@
+Namespace Global.SentMantenimientoPromocion
+    Public Class sentMantenimientoPromocion
+    End Class
+End Namespace

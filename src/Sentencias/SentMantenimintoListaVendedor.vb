@@ -1,0 +1,4 @@
+Namespace Global.SentMantenimintoListaVendedor
+    Public Class SentMantenimientoListaVendedor
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.SentMarca
+    Public Class Marca
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.SentModulos
+    Public Class Modulos
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.SentOTFennobex
+    Public Class Orden
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.SentOrdenCompra
+    Public Class OrdenCompra
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.SentPaganzas
+    Public Class Paganzas
+    End Class
+End Namespace

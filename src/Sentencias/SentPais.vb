@@ -1,0 +1,4 @@
+Namespace Global.SentPais
+    Public Class Pais
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.SentParametros
+    Public Class ConParametros
+    End Class
+End Namespace

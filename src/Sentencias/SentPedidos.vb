@@ -1,0 +1,4 @@
+Namespace Global.SentPedidos
+    Public Class Pedidos
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.SentPrecio
+    Public Class Precio
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.SentProducto
+    Public Class Producto
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.SentProductosucursal
+    Public Class Productosucursal
+    End Class
+End Namespace

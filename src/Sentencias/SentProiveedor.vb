@@ -1,0 +1,4 @@
+Namespace Global.SentProiveedor
+    Public Class Proveedor
+    End Class
+End Namespace

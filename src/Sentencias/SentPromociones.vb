@@ -1,0 +1,4 @@
+Namespace Global.SentPromociones
+    Public Class Promociones
+    End Class
+End Namespace

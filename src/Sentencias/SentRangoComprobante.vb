@@ -1,0 +1,4 @@
+Namespace Global.SentRangoComprobante
+    Public Class RangoComprobante
+    End Class
+End Namespace

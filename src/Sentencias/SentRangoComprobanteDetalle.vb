@@ -1,0 +1,4 @@
+Namespace Global.SentRangoComprobanteDetalle
+    Public Class SentRangoComprobanteDetalle
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.SentRangoVendedor
+    Public Class SentRangoVendedor
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.SentResponsableCompra
+    Public Class Responsable
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.SentRubro
+    Public Class Rubro
+    End Class
+End Namespace

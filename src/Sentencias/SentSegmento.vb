@@ -1,0 +1,4 @@
+Namespace Global.SentSegmento
+    Public Class Segmento
+    End Class
+End Namespace

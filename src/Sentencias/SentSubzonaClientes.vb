@@ -1,0 +1,4 @@
+Namespace Global.SentSubzonaClientes
+    Public Class SubzonaClientes
+    End Class
+End Namespace

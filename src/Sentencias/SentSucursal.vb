@@ -1,0 +1,4 @@
+Namespace Global.SentSucursal
+    Public Class Sucursal
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.SentTalle
+    Public Class Talle
+    End Class
+End Namespace

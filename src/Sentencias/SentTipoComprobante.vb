@@ -1,0 +1,4 @@
+Namespace Global.SentTipoComprobante
+    Public Class TipoComprobante
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.SentTipoTransporte
+    Public Class TipoTranporte
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.SentTransferencias
+    Public Class Transferencias
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.SentUnidadMedida
+    Public Class UnidadMedida
+    End Class
+End Namespace

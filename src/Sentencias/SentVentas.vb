@@ -1,0 +1,4 @@
+Namespace Global.SentVentas
+    Public Class Ventas
+    End Class
+End Namespace

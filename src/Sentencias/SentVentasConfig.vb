@@ -1,0 +1,4 @@
+Namespace Global.SentVentasConfig
+    Public Class SentVentasConfig
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.SentZona
+    Public Class Zona
+    End Class
+End Namespace

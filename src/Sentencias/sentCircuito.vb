@@ -1,0 +1,4 @@
+Namespace Global.sentCircuito
+    Public Class sentCircuito
+    End Class
+End Namespace

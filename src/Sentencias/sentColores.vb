@@ -1,0 +1,4 @@
+Namespace Global.sentColores
+    Public Class Colores
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.sentCotizaciones
+    Public Class Cotizaciones
+    End Class
+End Namespace

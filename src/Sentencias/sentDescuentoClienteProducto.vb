@@ -1,0 +1,4 @@
+Namespace Global.sentDescuentoClienteProducto
+    Public Class SentDescuentoClienteProducto
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.sentDescuentoProducto
+    Public Class DescuentoProducto
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.sentEstadoProducto
+    Public Class sentEstadoProducto
+    End Class
+End Namespace

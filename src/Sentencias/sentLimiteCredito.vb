@@ -1,0 +1,4 @@
+Namespace Global.sentLimiteCredito
+    Public Class LimiteCredito
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.sentMantenimientoPrecio
+    Public Class sentMantenimientoPrecio
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.sentMonedas
+    Public Class Monedas
+    End Class
+End Namespace

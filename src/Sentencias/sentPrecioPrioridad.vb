@@ -1,0 +1,4 @@
+Namespace Global.sentPrecioPrioridad
+    Public Class sentPrecioPrioridad
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.sentSucursalLimiteProd
+    Public Class sentSucursalLimiteProd
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.sentSupervisor
+    Public Class sentSupervisor
+    End Class
+End Namespace

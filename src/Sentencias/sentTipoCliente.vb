@@ -1,0 +1,4 @@
+Namespace Global.sentTipoCliente
+    Public Class TipoCliente
+    End Class
+End Namespace

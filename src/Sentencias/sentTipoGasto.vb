@@ -1,0 +1,4 @@
+Namespace Global.sentTipoGasto
+    Public Class TipoGasto
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.sentTipoListaPrecio
+    Public Class TipoListaPrecio
+    End Class
+End Namespace

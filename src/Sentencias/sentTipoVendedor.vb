@@ -1,0 +1,4 @@
+Namespace Global.sentTipoVendedor
+    Public Class SentTipoVendedor
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Namespace Global.sentUsuarios
+    Public Class sentUsuarios
+    End Class
+End Namespace

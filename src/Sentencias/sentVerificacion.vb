@@ -1,0 +1,4 @@
+Namespace Global.sentVerificacion
+    Public Class Verificacion
+    End Class
+End Namespace

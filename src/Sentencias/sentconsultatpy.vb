@@ -1,0 +1,4 @@
+Namespace Global.sentconsultatpy
+    Public Class ConsultaTPY
+    End Class
+End Namespace

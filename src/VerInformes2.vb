@@ -1,0 +1,3 @@
+Public Class VerInformes2
+    Inherits System.Windows.Forms.Form
+End Class
