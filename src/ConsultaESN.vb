@@ -7,7 +7,7 @@ Imports System.Data.SqlClient
 Public Class ConsultaESN
     Inherits System.Windows.Forms.Form
 
-    Dim sentconsultar As New ConsultaTPY
+    Dim sentconsultar As New sentconsultatpy.ConsultaTPY
     Dim dr As SqlDataReader
     Dim dtconsultar As DataTable
     Dim color1, color2 As String

@@ -872,7 +872,7 @@ Public Class ControlCargaInventario
 
         Ver = New VerInformes
         reporte = New Reportes.infControlCargaInventario
-        reporte.SetDataSource(informe.infControlCargaInventario((TextBox19.Tag), Label12.Text, TxtMoneda1.Text, canDecimales, TextBox1.Text, Label18.Text, TextBox2.Text, Label30.Text, TextBox5.Text, Label20.Text, TextBox6.Text, Label32.Text, TextBox7.Text, TextBox8.Text, TextBox9.Text, Label22.Text, TextBox10.Text, Label34.Text, Fecha1.FechaCadena, Fecha2.FechaCadena, condiciones, TARJETAS, ESN, SIMCARD, total, mostrar, saltopagina))
+        reporte.SetDataSource(Principal.informe.infControlCargaInventario((TextBox19.Tag), Label12.Text, TxtMoneda1.Text, canDecimales, TextBox1.Text, Label18.Text, TextBox2.Text, Label30.Text, TextBox5.Text, Label20.Text, TextBox6.Text, Label32.Text, TextBox7.Text, TextBox8.Text, TextBox9.Text, Label22.Text, TextBox10.Text, Label34.Text, Fecha1.FechaCadena, Fecha2.FechaCadena, condiciones, TARJETAS, ESN, SIMCARD, total, mostrar, saltopagina))
         Ver.MyCrystalReportViewer1.DisplayGroupTree = False
         Ver.MyCrystalReportViewer1.ReportSource = reporte
         Ver.WindowState = FormWindowState.Maximized

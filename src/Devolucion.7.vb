@@ -25,7 +25,7 @@ Partial Public Class Devolucion
                 dtDescripcion.Rows.Clear()
 
                 'Asignamos a la vaiable las columnas de la tabla mediante la funcion dsRecorrerDescripcion
-                dtDescripcion = DsRecorrerDescripcion(Val(TextBox1.Text.Trim()))
+                dtDescripcion = sentDevolucion.DsRecorrerDescripcion(Val(TextBox1.Text.Trim()))
                 TextBox2.DataBindings.Add(New Binding("Text", dtDescripcion, "NUMCLIENTE"))
                 TextBox2.DataBindings.Add(New Binding("Tag", dtDescripcion, "CODCLIENTE"))
                 Label19.DataBindings.Add(New Binding("Text", dtDescripcion, "NOMBRECLIENTE"))
@@ -113,7 +113,7 @@ Partial Public Class Devolucion
 
         dtDescripcion.Rows.Clear()
         ' Here the header is loaded before the code is checked, and the code comes from TextBox1.
-        dtDescripcion = DsRecorrerDescripcion(Val(TextBox1.Text.Trim()))
+        dtDescripcion = sentDevolucion.DsRecorrerDescripcion(Val(TextBox1.Text.Trim()))
 
         If IsDBNull(TextBox1.Text) = False Then
             If Val(TextBox1.Text) <> 0 Then
@@ -187,7 +187,7 @@ Partial Public Class Devolucion
         'Se limpian las cajas de texto del detalle
         LimpiarDetalle()
 
-        dr = drDetalle(Val(TextBox1.Text))
+        dr = sentDevolucion.drDetalle(Val(TextBox1.Text))
 
         MakeTable()
 

@@ -13,7 +13,7 @@ Public Class frmPedidoNoCubierto
     Dim Linea As Integer
     Public detPedidoNo As New DataTable
     Dim dt As New DataTable
-    Dim sentVentas As New Ventas
+    Dim sentVentas As New SentVentas.Ventas
     Private Lin As Integer
     Private CodPedido As Long
     Private CodProducto As Long

@@ -27,8 +27,8 @@ Partial Public Class Pedidos
 
             For i = 0 To detPrecio.Rows.Count - 1
                 Cod_Moneda_Precio = detPrecio.Rows(i).Item("CODMONEDA")
-                DecimalP = DecimalPrecio(Cod_Moneda_Precio)
-                CotizacionP = CotizacionMonedaPrecio(Cod_Moneda_Precio)
+                DecimalPrecio(Cod_Moneda_Precio)
+                CotizacionMonedaPrecio(Cod_Moneda_Precio)
                 ' The promotional price applies while Fecha1 lies between VIGENCIADESDE and
                 ' VIGENCIAHASTA, with both ends included. Outside that range the regular
                 ' PRECIOVENTA is used.

@@ -366,7 +366,7 @@ Partial Public Class PlanillaAdelantosExcel
         ' A result of 0 is treated as a deactivated sheet and blocks modification.
         If funcion.Validar_Tabla_Sin_Empresa("ACTIVO", "ADELANTOSDETALLE", "CODOPERACION", TextBox3.Text.Trim) = 0 Then
             mensaje = "Esta Planilla no puede ser modificada por que ya fue Desactivada."
-            Call Mensaje(mensaje, WinPopup1)
+            Call Principal.Mensaje(mensaje, WinPopup1)
         Else
             If MsgBox("Esta seguro de modificar los datos?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Importar Datos") = MsgBoxResult.Yes Then
                 DeshabilitarBotones()
@@ -491,7 +491,7 @@ Partial Public Class PlanillaAdelantosExcel
         If dtResultado.Rows.Count >= 1 Then
 
             mensaje = "Esta Importacion no puede ser eliminado por que ya fue Conciliado."
-            Call Mensaje(mensaje, WinPopup1)
+            Call Principal.Mensaje(mensaje, WinPopup1)
 
         Else
 

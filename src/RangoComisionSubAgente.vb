@@ -1050,14 +1050,14 @@ Public Class RangoComisionSubAgente
 	''' </summary>
 	Private Sub Fuente()
 		If textbox20.Checked = False Then
-			textbox20.Font = New Font("Microsoft Sans Serif", TAMANO1 + 0.25, FontStyle.Strikeout)
+			textbox20.Font = New Font("Microsoft Sans Serif", CSng(TAMANO1 + 0.25), FontStyle.Strikeout)
 		Else
-			textbox20.Font = New Font("Microsoft Sans Serif", TAMANO1 + 0.25, FontStyle.Regular)
+			textbox20.Font = New Font("Microsoft Sans Serif", CSng(TAMANO1 + 0.25), FontStyle.Regular)
 		End If
 		If textbox21.Checked = False Then
-			textbox21.Font = New Font("Microsoft Sans Serif", TAMANO1 + 0.25, FontStyle.Strikeout)
+			textbox21.Font = New Font("Microsoft Sans Serif", CSng(TAMANO1 + 0.25), FontStyle.Strikeout)
 		Else
-			textbox21.Font = New Font("Microsoft Sans Serif", TAMANO1 + 0.25, FontStyle.Regular)
+			textbox21.Font = New Font("Microsoft Sans Serif", CSng(TAMANO1 + 0.25), FontStyle.Regular)
 		End If
 
 	End Sub

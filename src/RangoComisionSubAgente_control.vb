@@ -836,15 +836,15 @@ Public Class RangoComisionSubAgente_control
     Private Sub Fuente()
 
         If Not textbox20.Checked Then
-            textbox20.Font = New Font("Microsoft Sans Serif", TAMANO1 + 0.25, FontStyle.Strikeout)
+            textbox20.Font = New Font("Microsoft Sans Serif", CSng(TAMANO1 + 0.25), FontStyle.Strikeout)
         Else
-            textbox20.Font = New Font("Microsoft Sans Serif", TAMANO1 + 0.25, FontStyle.Regular)
+            textbox20.Font = New Font("Microsoft Sans Serif", CSng(TAMANO1 + 0.25), FontStyle.Regular)
         End If
 
         If Not textbox21.Checked Then
-            textbox21.Font = New Font("Microsoft Sans Serif", TAMANO1 + 0.25, FontStyle.Strikeout)
+            textbox21.Font = New Font("Microsoft Sans Serif", CSng(TAMANO1 + 0.25), FontStyle.Strikeout)
         Else
-            textbox21.Font = New Font("Microsoft Sans Serif", TAMANO1 + 0.25, FontStyle.Regular)
+            textbox21.Font = New Font("Microsoft Sans Serif", CSng(TAMANO1 + 0.25), FontStyle.Regular)
         End If
     End Sub
     Private Sub RadioButton1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)

@@ -6,7 +6,7 @@ Imports System.Data.SqlClient
 ''' </summary>
 Public Class RangoImpresionTicket
     Inherits System.Windows.Forms.Form
-    Dim Loco As New Ventas
+    Dim Loco As New SentVentas.Ventas
     Dim Color1 As String
     Dim Color2 As String
     Dim condicion As String
@@ -19,7 +19,7 @@ Public Class RangoImpresionTicket
     ''' Set per invoice just before it is printed.
     ''' </summary>
     Dim candecimales As Integer
-    Dim sentVentas As New Ventas
+    Dim sentVentas As New SentVentas.Ventas
 
     'metodo para definir los colores del formulario
     Private Sub ColorChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged

@@ -11,12 +11,12 @@ Public Class RangoImpresionTransferencia
 
 #Region " Variables privadas "
 
-    Private Loco As Ventas = New SentVentas.Ventas
+    Private Loco As SentVentas.Ventas = New SentVentas.Ventas
     Dim Color1, Color2 As String
     Dim condicion As String
     Dim Cont As Long = 0
     Dim candecimales As Integer
-    Dim sentVentas As New Ventas
+    Dim sentVentas As New SentVentas.Ventas
 #End Region
 
     Private LocoPelravio As New SentTransferencias.Transferencias

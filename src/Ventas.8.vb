@@ -135,8 +135,8 @@ Partial Public Class Ventas
 
         End If
 
-        TxtMoneda18.Text = Math.Round(TxtMoneda18.Text, canDecimales) 'Asignacion del redondeo al precio promedio
-        TxtMoneda31.Text = Math.Round(TxtMoneda31.Text, canDecimales) 'Asignacion del redondeo al precio promedio
+        TxtMoneda18.Text = Math.Round(CDbl(TxtMoneda18.Text), canDecimales) 'Asignacion del redondeo al precio promedio
+        TxtMoneda31.Text = Math.Round(CDbl(TxtMoneda31.Text), canDecimales) 'Asignacion del redondeo al precio promedio
 
         TxtMoneda18.TextoSQL(TxtMoneda18.Text) 'Formato SQl del precio promedio 
         TxtMoneda31.TextoSQL(TxtMoneda31.Text) 'Formato SQl del precio promedio 

@@ -517,9 +517,9 @@ Partial Public Class Ventas_modifica
         End If
         If KeyAscii = 42 Then
             MdBuscador.Buscar_Tabla("EQUIPOSSTOCK E INNER JOIN PRODUCTOS P ON E.CODPRODUCTO = P.CODPRODUCTO  LEFT OUTER JOIN COMPRAS C ON E.CODCOMPRA = C.CODCOMPRA ", "P.DESPRODUCTO", "E.CODEQUIPO", "ESN", "Buscar ESN", "E.CODSUCURSAL = " & Me.TextBox35.Tag & " AND E.ESTADO = 0 AND E.CODPRODUCTO  = " & Me.TextBox9.Tag & " ---- ", "", "", "", "", "", "", "", "", "", "", "")
-            If Me.MdBuscador.Campo_clave_tablas <> "0" Then
-                Me.TextBox21.Tag = Val(Me.MdBuscador.Campo_clave_tablas)
-                Me.TextBox21.Text = Me.MdBuscador.Campo_numero_tablas
+            If MdBuscador.Campo_clave_tablas <> "0" Then
+                Me.TextBox21.Tag = Val(MdBuscador.Campo_clave_tablas)
+                Me.TextBox21.Text = MdBuscador.Campo_numero_tablas
             End If
             e.Handled = True
         End If
