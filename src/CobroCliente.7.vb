@@ -1,3 +1,4 @@
+Imports Funcion.Funcion
 Imports System.Data.SqlClient
 Imports StockFunciones.BD
 

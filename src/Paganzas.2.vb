@@ -1,3 +1,4 @@
+Imports Funcion.Funcion
 Imports System.IO
 Imports BD.Seguridad
 Imports System.Xml

@@ -1,3 +1,4 @@
+Imports Funcion.Funcion
 Imports System.Data.SqlTypes
 Imports System.Data.SqlClient
 Imports Stock.Funcion

@@ -1,4 +1,46 @@
 Namespace Global.SentDevolucion
     Public Class Devolucion
+        Public Function anular(ByVal p1 As Object, ByVal codSucursal As Long, ByVal dtDetalle As DataTable, ByVal p4 As Object, ByVal EmpCodigo As Long, ByVal p6 As String, ByVal p7 As Object, ByVal p8 As Object, ByVal p9 As Object, ByVal Fecha10 As Object, ByVal Importe11 As String, ByVal UsuCodigo As Long) As Boolean
+            Throw New NotImplementedException()
+        End Function
+        Public Function cantidad_devuelta(ByVal CODVENTA As Object, ByVal p2 As Object) As SqlClient.SqlDataReader
+            Throw New NotImplementedException()
+        End Function
+        Public Function CargarDsn(ByVal CODDEVOLUCION As Object) As DataTable
+            Throw New NotImplementedException()
+        End Function
+        Public Function CargarSimCard(ByVal CODDEVOLUCION As Object) As DataTable
+            Throw New NotImplementedException()
+        End Function
+        Public Function CargarTpy(ByVal CODDEVOLUCION As Object) As DataTable
+            Throw New NotImplementedException()
+        End Function
+        Public Function drDetalle(ByVal CODDEVOLUCION As Double) As SqlClient.SqlDataReader
+            Throw New NotImplementedException()
+        End Function
+        Public Function DsRecorrerCodigo(ByVal EmpCodigo As Long) As DataTable
+            Throw New NotImplementedException()
+        End Function
+        Public Function DsRecorrerDescripcion(ByVal CODDEVOLUCION As Double) As DataTable
+            Throw New NotImplementedException()
+        End Function
+        Public Function DsRecorrerDescripcionA(ByVal p1 As Long) As DataTable
+            Throw New NotImplementedException()
+        End Function
+        Public Function eliminar(ByVal CODDEVOLUCION As Double, ByVal CODSUCURSAL As Object, ByVal detDevolucion As DataTable, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long, ByVal CODMONEDA As Object, ByVal CODCOMPROBANTE As Object, ByVal Importe8 As String, ByVal Importe9 As String, ByVal Fecha10 As String, ByVal Importe11 As String, ByVal NUMDEVOLUCION As String) As Boolean
+            Throw New NotImplementedException()
+        End Function
+        Public Function insertar(ByVal CODMONEDA As Object, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long, ByVal CODSUCURSAL As Object, ByVal CODCLIENTE As Object, ByVal CODCOMPROBANTE As Integer, ByVal NUMDEVOLUCION As String, ByVal Fecha8 As String, ByVal Importe9 As String, ByVal Importe10 As String, ByVal Importe11 As String, ByVal Importe12 As String, ByVal Importe13 As String, ByVal Importe14 As String, ByVal Importe15 As String, ByVal CODVENTA As Object, ByVal Importe17 As String, ByVal detDevolucion As DataTable, ByVal IpMaquina As String, ByVal CODVENDEDOR As Object, ByVal detDsn As DataTable, ByVal detSimcard As DataTable, ByVal detTarjetas As DataTable, ByVal p24 As String, ByVal NumsucursalTimb As String, ByVal ipboleta As String, ByVal TimbradoVendedor As String) As Long
+            Throw New NotImplementedException()
+        End Function
+        Public Function Modificar(ByVal CODDEVOLUCION As Object, ByVal CODMONEDA As Object, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long, ByVal CODSUCURSAL As Object, ByVal CODCLIENTE As Object, ByVal CODCOMPROBANTE As Integer, ByVal NUMDEVOLUCION As String, ByVal Fecha9 As String, ByVal Importe10 As String, ByVal Importe11 As String, ByVal Importe12 As String, ByVal Importe13 As String, ByVal Importe14 As String, ByVal Importe15 As String, ByVal Importe16 As String, ByVal CODVENTA As Object, ByVal Importe18 As String, ByVal detDevolucion As DataTable, ByVal CODVENDEDOR As Object) As Boolean
+            Throw New NotImplementedException()
+        End Function
+        Public Function Productos_Datos(ByVal CodProd As Long, ByVal EmpCodigo As Long) As DataTable
+            Throw New NotImplementedException()
+        End Function
+        Public Function SaldoCliente(ByVal CODCLIENTE As Long, ByVal EmpCodigo As Long, ByVal Fecha3 As String) As SqlClient.SqlDataReader
+            Throw New NotImplementedException()
+        End Function
     End Class
 End Namespace

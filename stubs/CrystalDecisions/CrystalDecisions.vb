@@ -132,10 +132,10 @@ Namespace CrystalDecisions.CrystalReports.Engine
                 doc.PrinterSettings.Copies = CShort(Math.Max(1, nCopies))
                 doc.PrinterSettings.Collate = collated
                 Dim m = PrintOptions.PageMargins
-                doc.DefaultPageSettings.Margins = New Margins(m.leftMargin \ 14.4, m.rightMargin \ 14.4, m.topMargin \ 14.4, m.bottomMargin \ 14.4)
+                doc.DefaultPageSettings.Margins = New Margins(CInt(m.leftMargin / 14.4), CInt(m.rightMargin / 14.4), CInt(m.topMargin / 14.4), CInt(m.bottomMargin / 14.4))  ' twips to 1/100 in
                 doc.DefaultPageSettings.Landscape = (PrintOptions.PaperOrientation = CrystalDecisions.Shared.PaperOrientation.Landscape)
                 For Each p As System.Drawing.Printing.PaperSize In doc.PrinterSettings.PaperSizes
-                    If p.Kind = PrintOptions.PaperSize AndAlso p.Kind <> 0 Then doc.DefaultPageSettings.PaperSize = p
+                    If CInt(p.Kind) = CInt(PrintOptions.PaperSize) AndAlso p.Kind <> 0 Then doc.DefaultPageSettings.PaperSize = p
                 Next
                 AddHandler doc.PrintPage,
                     Sub(s As Object, e As PrintPageEventArgs)
