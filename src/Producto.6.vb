@@ -90,7 +90,7 @@ Partial Public Class Producto
         ' grid style is applied.
         If funcion.Validar_Tabla("CODPRODUCTO", "PRODUCTOS", "CODIGOBARRA", Me.TextBox1.Text, EmpCodigo) > 0 Then
             MakeTableListaPrecio()
-            dt = SentProducto.sentProducto.CargarPrecio(TextBox1.Tag, CANDECIMALESIMPORTE, EmpCodigo, 0)
+            dt = sentProducto.CargarPrecio(TextBox1.Tag, CANDECIMALESIMPORTE, EmpCodigo, 0)
             For i As Integer = 0 To dt.Rows.Count - 1
                 ' Sets canDecimalesLista from this row's currency, so it must run before the two
                 ' prices are rounded.

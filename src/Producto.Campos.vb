@@ -12,6 +12,7 @@ Partial Public Class Producto
     ''' dtCodigo is fetched again on the next VerificarDatos while CargarDatos is True.
     ''' </summary>
     Dim CargarDatos As Boolean = True
+    Dim sentProducto As New SentProducto.Producto
     Dim Color1 As String
     Dim Color2 As String
     Dim dtCodigo As DataTable

@@ -336,7 +336,7 @@ Partial Public Class TransferenciasModificacion
 
                 ' Exit Sub in the availability checks skips this reset and the totals, so a
                 ' refused delete leaves the detail state as it was.
-                EstadoDetalle = Estado.Sin_Estado
+                EstadoDetalle = 0
 
                 MakeTotales()
                 ' Currency and both rates become editable again only once the last line is gone.

@@ -1,5 +1,10 @@
 Namespace Global.SentAjustes
     Public Class Ajustes
+        ' State of the detail line being edited: Llenar while a new line is filled in, Modificar while a line is changed.
+        Public Enum ESt_Detalle
+            Llenar = 0
+            Modificar = 2
+        End Enum
         Public Function CargarDsn(ByVal CODAJUSTE As String) As DataTable
             Throw New NotImplementedException()
         End Function

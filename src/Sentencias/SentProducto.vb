@@ -4,6 +4,9 @@ Namespace Global.SentProducto
         Public Function ActualizarCostoStock(ByVal Fecha1 As String, ByVal p2 As String, ByVal p3 As String, ByVal p4 As String, ByVal p5 As String, ByVal p6 As String, ByVal p7 As String, ByVal p8 As String, ByVal p9 As String, ByVal p10 As String, ByVal p11 As String, ByVal p12 As String, ByVal Importe13 As String, ByVal p14 As Long, ByVal canDecimales As Integer, ByVal p16 As Boolean, ByVal p17 As Boolean, ByVal Importe18 As Decimal, ByVal PRODUCTO1 As String, ByVal PRODUCTO2 As String, ByVal PRODUCTO3 As String, ByVal condicion As String, ByVal condicionSucursal As String, ByVal p24 As String, ByVal p25 As Boolean, ByVal p26 As Boolean, ByVal p27 As Integer, ByVal EmpCodigo As Long) As Boolean
             Throw New NotImplementedException()
         End Function
+        Public Function CargarPrecio(ByVal CODPRODUCTO As Object, ByVal CANDECIMALESIMPORTE As String, ByVal EmpCodigo As Long, ByVal p4 As Integer) As DataTable
+            Throw New NotImplementedException()
+        End Function
         Public Function DsRecorrerCodigo(ByVal EmpCodigo As Long, ByVal p2 As Byte, ByVal filtro As String) As DataTable
             Throw New NotImplementedException()
         End Function
