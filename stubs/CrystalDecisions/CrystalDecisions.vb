@@ -127,8 +127,10 @@ Namespace CrystalDecisions.CrystalReports.Engine
             Dim lineas = Me.Lineas(), pos As Integer = 0, pag As Integer = 0
             Using doc As New PrintDocument, f As New Font(FontFamily.GenericMonospace, 8)
                 doc.DocumentName = Me.GetType.Name
-                If PrintOptions.PrinterName <> "" Then doc.PrinterSettings.PrinterName = PrintOptions.PrinterName
-                If Not doc.PrinterSettings.IsValid Then Throw New InvalidPrinterException(doc.PrinterSettings)
+                Dim nombre = PrintOptions.PrinterName, hay = False
+                For Each p As String In PrinterSettings.InstalledPrinters : hay = hay OrElse p = nombre : Next
+                If nombre <> "" AndAlso hay Then doc.PrinterSettings.PrinterName = nombre
+                If (nombre <> "" AndAlso Not hay) OrElse Not doc.PrinterSettings.IsValid Then Throw New Exception("Impresora no válida: " & nombre)
                 doc.PrinterSettings.Copies = CShort(Math.Max(1, nCopies))
                 doc.PrinterSettings.Collate = collated
                 Dim m = PrintOptions.PageMargins
@@ -238,7 +240,7 @@ Namespace CrystalDecisions.Windows.Forms
             If ds IsNot Nothing Then
                 For Each t As DataTable In ds.Tables
                     Dim p As New TabPage(t.TableName)
-                    p.Controls.Add(New DataGridView With {.Name = t.TableName, .Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False, .DataSource = t})
+                    p.Controls.Add(New DataGridView With {.Name = t.TableName, .Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False, .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.DisplayedCells, .DataSource = t})
                     Hojas.TabPages.Add(p) : n += t.Rows.Count
                 Next
             End If

@@ -74,24 +74,12 @@ Namespace Microsoft.Office.Interop.Excel
     End Class
 
     Public Class Workbooks
-        Implements IEnumerable
         Friend ReadOnly Lista As New List(Of Workbook)
         Private ReadOnly App As Application
         Private n As Integer
         Friend Sub New(ByVal app As Application)
             Me.App = app
         End Sub
-        Public ReadOnly Property Count As Integer
-            Get
-                Return Lista.Count
-            End Get
-        End Property
-        Default Public ReadOnly Property Item(ByVal Index As Object) As Workbook
-            Get
-                If TypeOf Index Is String Then Return Lista.Find(Function(w) String.Equals(w.Name, Index, StringComparison.OrdinalIgnoreCase))
-                Return Lista(CInt(Index) - 1)
-            End Get
-        End Property
         Public Function Add() As Workbook
             Dim x As New XSSFWorkbook
             x.CreateSheet("Hoja1")
@@ -104,9 +92,6 @@ Namespace Microsoft.Office.Interop.Excel
                 Lista.Add(New Workbook(App, WorkbookFactory.Create(f), Path.GetFileName(Filename), Path.GetFullPath(Filename)))
             End Using
             Return Lista(Lista.Count - 1)
-        End Function
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return Lista.GetEnumerator()
         End Function
     End Class
 
@@ -244,11 +229,6 @@ Namespace Microsoft.Office.Interop.Excel
                 Return Libro.Application
             End Get
         End Property
-        Public ReadOnly Property Parent As Workbook
-            Get
-                Return Libro
-            End Get
-        End Property
         Public Property Name As String
             Get
                 Return S.SheetName
@@ -299,9 +279,6 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
         Public Sub [Select]()
-            Activate()
-        End Sub
-        Public Sub Activate()
             Libro.W.SetActiveSheet(Libro.W.GetSheetIndex(S))
         End Sub
         Public Sub SaveAs(ByVal Filename As String)
@@ -323,7 +300,6 @@ Namespace Microsoft.Office.Interop.Excel
     ''' <summary>A block of cells R1..R2 x C1..C2 (1-based); Modo 1 = a set of rows, 2 = of columns
     ''' (what Item(n) and Count step through).</summary>
     Public Class Range
-        Implements IEnumerable
         Friend ReadOnly Hoja As Worksheet, R1, C1, R2, C2, Modo As Integer
         Friend Sub New(ByVal hoja As Worksheet, ByVal r1 As Integer, ByVal c1 As Integer, ByVal r2 As Integer, ByVal c2 As Integer, Optional ByVal modo As Integer = 0)
             Me.Hoja = hoja : Me.R1 = r1 : Me.C1 = c1 : Me.R2 = r2 : Me.C2 = c2 : Me.Modo = modo
@@ -374,11 +350,6 @@ Namespace Microsoft.Office.Interop.Excel
         Public ReadOnly Property Column As Integer
             Get
                 Return C1
-            End Get
-        End Property
-        Public ReadOnly Property Worksheet As Worksheet
-            Get
-                Return Hoja
             End Get
         End Property
         Public ReadOnly Property Application As Application
@@ -481,17 +452,13 @@ Namespace Microsoft.Office.Interop.Excel
                 If c.CellStyle.DataFormat = 0 AndAlso fecha IsNot Nothing Then c.CellStyle = fecha
             ElseIf TypeOf v Is String AndAlso CStr(v).StartsWith("=") Then
                 c.SetCellFormula(CStr(v).Substring(1))
-            ElseIf TypeOf v Is String AndAlso Not Double.TryParse(CStr(v), Globalization.NumberStyles.Float, Nothing, d) Then
-                c.SetCellValue(CStr(v))
-            Else
+            ElseIf TypeOf v Is IConvertible AndAlso Not TypeOf v Is String AndAlso Not TypeOf v Is Char Then
                 c.SetCellValue(Convert.ToDouble(v))
+            ElseIf Double.TryParse(Convert.ToString(v), Globalization.NumberStyles.Float, Nothing, d) Then
+                c.SetCellValue(d)
+            Else
+                c.SetCellValue(Convert.ToString(v))
             End If
         End Sub
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Dim l As New List(Of Range)
-            For i As Integer = 1 To Count : l.Add(Item(i)) : Next
-            Return l.GetEnumerator()
-        End Function
     End Class
 End Namespace

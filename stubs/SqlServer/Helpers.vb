@@ -1,6 +1,6 @@
 ' Stand-in for SQL Server: the functions and operators that each PostgreSQL database gets so that translated T-SQL runs.
 Public Module Helpers
-    Public Const Version As Integer = 3
+    Public Const Version As Integer = 4
 
     Public Function Script() As String
         Dim ops As New Text.StringBuilder(), cmp As New Text.StringBuilder()
@@ -54,6 +54,16 @@ CREATE OR REPLACE FUNCTION ts_addays(timestamp, integer) RETURNS timestamp LANGU
 CREATE OR REPLACE FUNCTION ts_subdays(timestamp, integer) RETURNS timestamp LANGUAGE sql IMMUTABLE STRICT AS $$ SELECT $1 - $2 * interval '1 day' $$;
 CREATE OR REPLACE FUNCTION ts_getdate() RETURNS timestamp(3) LANGUAGE sql VOLATILE AS $$ SELECT clock_timestamp()::timestamp(3) $$;
 CREATE OR REPLACE FUNCTION ts_len(anynonarray) RETURNS integer LANGUAGE sql IMMUTABLE STRICT AS $$ SELECT length(rtrim($1::text)) $$;
+CREATE OR REPLACE FUNCTION ts_len(text) RETURNS integer LANGUAGE sql IMMUTABLE STRICT AS $$ SELECT length(rtrim($1)) $$;
+CREATE OR REPLACE FUNCTION ts_ltrim(text) RETURNS citext LANGUAGE sql IMMUTABLE STRICT AS $$ SELECT ltrim($1)::citext $$;
+CREATE OR REPLACE FUNCTION ts_rtrim(text) RETURNS citext LANGUAGE sql IMMUTABLE STRICT AS $$ SELECT rtrim($1)::citext $$;
+CREATE OR REPLACE FUNCTION ts_upper(text) RETURNS text LANGUAGE sql IMMUTABLE STRICT AS $$ SELECT upper($1) $$;
+CREATE OR REPLACE FUNCTION ts_lower(text) RETURNS text LANGUAGE sql IMMUTABLE STRICT AS $$ SELECT lower($1) $$;
+CREATE OR REPLACE FUNCTION ts_reverse(text) RETURNS text LANGUAGE sql IMMUTABLE STRICT AS $$ SELECT reverse($1) $$;
+CREATE OR REPLACE FUNCTION ts_left(text, integer) RETURNS citext LANGUAGE sql IMMUTABLE STRICT AS $$ SELECT left($1, greatest($2, 0))::citext $$;
+CREATE OR REPLACE FUNCTION ts_right(text, integer) RETURNS citext LANGUAGE sql IMMUTABLE STRICT AS $$ SELECT right($1, greatest($2, 0))::citext $$;
+CREATE OR REPLACE FUNCTION ts_substring(text, integer, integer) RETURNS citext LANGUAGE sql IMMUTABLE STRICT AS $$ SELECT substring($1, $2, greatest($3, 0))::citext $$;
+CREATE OR REPLACE FUNCTION ts_replicate(text, integer) RETURNS text LANGUAGE sql IMMUTABLE STRICT AS $$ SELECT repeat($1, $2) $$;
 CREATE OR REPLACE FUNCTION ts_datalength(text) RETURNS integer LANGUAGE sql IMMUTABLE STRICT AS $$ SELECT octet_length($1) $$;
 CREATE OR REPLACE FUNCTION ts_datalength(bytea) RETURNS integer LANGUAGE sql IMMUTABLE STRICT AS $$ SELECT length($1) $$;
 CREATE OR REPLACE FUNCTION ts_ltrim(anynonarray) RETURNS citext LANGUAGE sql IMMUTABLE STRICT AS $$ SELECT ltrim($1::text)::citext $$;
@@ -138,7 +148,7 @@ CREATE OR REPLACE FUNCTION ts_datediff(text, timestamp, timestamp) RETURNS integ
     ELSE $3::date - $2::date END)::integer $$;
 CREATE OR REPLACE FUNCTION ts_datepart(text, timestamp) RETURNS integer LANGUAGE sql IMMUTABLE STRICT AS $$
   SELECT CASE $1 WHEN 'dow' THEN extract(dow FROM $2)::integer + 1 WHEN 'week' THEN extract(week FROM $2 + interval '1 day')::integer
-    WHEN 'millisecond' THEN (extract(milliseconds FROM $2)::integer % 1000) ELSE extract($1 FROM $2)::integer END $$;
+    WHEN 'millisecond' THEN (extract(milliseconds FROM $2)::integer % 1000) ELSE date_part($1, $2)::integer END $$;
 CREATE OR REPLACE FUNCTION ts_datename(text, timestamp) RETURNS text LANGUAGE sql IMMUTABLE STRICT AS $$
   SELECT CASE $1 WHEN 'month' THEN to_char($2, 'FMMonth') WHEN 'dow' THEN to_char($2, 'FMDay') ELSE ts_datepart($1, $2)::text END $$;
 CREATE OR REPLACE FUNCTION ts_identity() RETURNS numeric LANGUAGE plpgsql VOLATILE AS $$

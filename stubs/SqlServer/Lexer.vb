@@ -15,6 +15,7 @@ Public Class Tok
     Public Kind As TK
     Public Text As String
     Public U As String
+    Public Gen As Boolean   ' made by the translation: never quoted
 
     Public Sub New(kind As TK, text As String)
         Me.Kind = kind
@@ -24,8 +25,8 @@ Public Class Tok
 
     Public Function IsW(ParamArray words() As String) As Boolean
         If Kind <> TK.Word Then Return False
-        For Each w In words
-            If U = w Then Return True
+        For Each wd In words
+            If U = wd Then Return True
         Next
         Return False
     End Function
@@ -149,7 +150,7 @@ Public Module Lexer
             Select Case t.Kind
                 Case TK.Word
                     Dim nextParen = k + 1 < list.Count AndAlso list(k + 1).IsOp("(")
-                    s = If(PgReserved.Contains(t.U) AndAlso Not nextParen, QuoteId(t.Text), t.Text.ToLowerInvariant())
+                    s = If(PgReserved.Contains(t.U) AndAlso Not nextParen AndAlso Not t.Gen, QuoteId(t.Text), t.Text.ToLowerInvariant())
                 Case TK.QName : s = QuoteId(t.Text)
                 Case TK.Str : s = Lit(t.Text)
                 Case Else : s = t.Text

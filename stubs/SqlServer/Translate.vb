@@ -21,13 +21,13 @@ Public Module Translate
         {"LOG10", "log"}, {"RAND", "random"}, {"SUBSTRING", "ts_substring"}, {"UPPER", "ts_upper"}, {"LOWER", "ts_lower"},
         {"ISDATE", "ts_isdate"}, {"REVERSE", "ts_reverse"}, {"ATN2", "atan2"}, {"CEILING", "ceiling"}}
 
-    Public Function W(s As String) As Tok
-        Return New Tok(TK.Word, s)
+    Public Function Wt(s As String) As Tok
+        Return New Tok(TK.Word, s) With {.Gen = True}
     End Function
-    Public Function O(s As String) As Tok
+    Public Function Ot(s As String) As Tok
         Return New Tok(TK.Op, s)
     End Function
-    Public Function R(s As String) As Tok
+    Public Function Rt(s As String) As Tok
         Return New Tok(TK.Raw, s)
     End Function
 
@@ -62,7 +62,7 @@ Public Module Translate
     Private Function Joined(parts As List(Of List(Of Tok)), sep As String) As List(Of Tok)
         Dim r As New List(Of Tok)
         For k = 0 To parts.Count - 1
-            If k > 0 Then r.Add(O(sep))
+            If k > 0 Then r.Add(Ot(sep))
             r.AddRange(parts(k))
         Next
         Return r
@@ -104,7 +104,7 @@ Public Module Translate
                     keep = parts.Skip(1).ToList()
                 End If
                 For k = 0 To keep.Count - 1
-                    If k > 0 Then o.Add(O("."))
+                    If k > 0 Then o.Add(Ot("."))
                     o.Add(keep(k))
                 Next
                 i = j + 1
@@ -173,16 +173,19 @@ Public Module Translate
         Dim onTrue = 0
         Dim flush = Sub(beforeUnion As Boolean)
                         If limit Is Nothing Then Return
-                        If beforeUnion Then o.Insert(selAt, O("("))
-                        o.Add(W("LIMIT")) : o.AddRange(limit)
-                        If beforeUnion Then o.Add(O(")"))
+                        If beforeUnion Then o.Insert(selAt, Ot("("))
+                        o.Add(Rt("LIMIT")) : o.AddRange(limit)
+                        If beforeUnion Then o.Add(Ot(")"))
                         limit = Nothing
                     End Sub
         Dim i = 0
         While i < src.Count
             Dim t = src(i)
             Dim nx = If(i + 1 < src.Count, src(i + 1), Nothing)
-            If onTrue = 2 AndAlso Not t.IsName() AndAlso Not t.IsW("AS") Then o.Add(W("ON")) : o.Add(W("TRUE")) : onTrue = 0
+            If onTrue = 2 AndAlso Not t.IsName() AndAlso Not t.IsW("AS") Then o.Add(Wt("ON")) : o.Add(Wt("TRUE")) : onTrue = 0
+            If t.IsW("WITH") AndAlso nx IsNot Nothing AndAlso nx.IsOp("(") AndAlso i + 2 < src.Count AndAlso src(i + 2).Kind = TK.Word AndAlso Hints.Contains(src(i + 2).U) Then
+                i = MatchParen(src, i + 1) + 1 : Continue While
+            End If
             If t.IsOp("(") Then
                 Dim j = MatchParen(src, i)
                 Dim inner = src.GetRange(i + 1, j - i - 1)
@@ -198,7 +201,7 @@ Public Module Translate
                 Dim args = SplitTop(src.GetRange(i + 2, j - i - 2))
                 i = j + 1
                 If Func(t, args, o, src, i) Then Continue While
-                o.Add(t) : o.Add(O("(")) : o.AddRange(Tr(Joined(args, ","))) : o.Add(O(")"))
+                o.Add(t) : o.Add(Ot("(")) : o.AddRange(Tr(Joined(args, ","))) : o.Add(Ot(")"))
                 Continue While
             End If
             If t.IsW("SELECT") Then
@@ -221,7 +224,7 @@ Public Module Translate
                 Dim e = FindTop(src, i, Function(x) x.Kind = TK.Word AndAlso ListEnd.Contains(x.U))
                 Dim items = SplitTop(src.GetRange(i, e - i))
                 For k = 0 To items.Count - 1
-                    If k > 0 Then o.Add(O(","))
+                    If k > 0 Then o.Add(Ot(","))
                     o.AddRange(TrItem(items(k)))
                 Next
                 i = e : Continue While
@@ -236,24 +239,21 @@ Public Module Translate
                 Dim neg = o.Count > 0 AndAlso o(o.Count - 1).IsW("NOT")
                 If nx IsNot Nothing AndAlso nx.Kind = TK.Str AndAlso nx.Text.Contains("[") Then
                     If neg Then o.RemoveAt(o.Count - 1)
-                    o.Add(O(If(neg, "!~*", "~*"))) : o.Add(R(Lit(LikeRegex(nx.Text))))
+                    o.Add(Ot(If(neg, "!~*", "~*"))) : o.Add(Rt(Lit(LikeRegex(nx.Text))))
                     i += 2 : Continue While
                 End If
-                o.Add(W("ILIKE")) : i += 1 : Continue While
-            End If
-            If t.IsW("WITH") AndAlso nx IsNot Nothing AndAlso nx.IsOp("(") AndAlso i + 2 < src.Count AndAlso src(i + 2).Kind = TK.Word AndAlso Hints.Contains(src(i + 2).U) Then
-                i = MatchParen(src, i + 1) + 1 : Continue While
+                o.Add(Wt("ILIKE")) : i += 1 : Continue While
             End If
             If t.IsW("INTO") AndAlso nx IsNot Nothing AndAlso nx.Kind = TK.QName AndAlso nx.Text.StartsWith("#") AndAlso selAt >= 0 Then
-                o.Add(t) : o.Add(W("TEMP")) : o.Add(W("TABLE")) : o.Add(nx) : i += 2 : Continue While
+                o.Add(t) : o.Add(Wt("TEMP")) : o.Add(Wt("TABLE")) : o.Add(nx) : i += 2 : Continue While
             End If
             If t.IsW("COLLATE") Then i += 2 : Continue While
-            If t.IsW("CURRENT_TIMESTAMP") Then o.Add(R("ts_getdate()")) : i += 1 : Continue While
+            If t.IsW("CURRENT_TIMESTAMP") Then o.Add(Rt("ts_getdate()")) : i += 1 : Continue While
             If t.IsW("CROSS", "OUTER") AndAlso nx IsNot Nothing AndAlso nx.IsW("APPLY") Then
                 If t.IsW("CROSS") Then
-                    o.Add(W("CROSS")) : o.Add(W("JOIN")) : o.Add(W("LATERAL"))
+                    o.Add(Wt("CROSS")) : o.Add(Wt("JOIN")) : o.Add(Wt("LATERAL"))
                 Else
-                    o.Add(W("LEFT")) : o.Add(W("JOIN")) : o.Add(W("LATERAL")) : onTrue = 1
+                    o.Add(Wt("LEFT")) : o.Add(Wt("JOIN")) : o.Add(Wt("LATERAL")) : onTrue = 1
                 End If
                 i += 2 : Continue While
             End If
@@ -262,7 +262,7 @@ Public Module Translate
             End If
             o.Add(t) : i += 1
         End While
-        If onTrue = 2 Then o.Add(W("ON")) : o.Add(W("TRUE"))
+        If onTrue = 2 Then o.Add(Wt("ON")) : o.Add(Wt("TRUE"))
         flush(False)
         Return o
     End Function
@@ -270,7 +270,7 @@ Public Module Translate
     Private Function TrItem(item As List(Of Tok)) As List(Of Tok)
         If item.Count >= 3 AndAlso (item(0).IsName() OrElse item(0).Kind = TK.Str) AndAlso item(1).IsOp("=") Then
             Dim r = Tr(item.GetRange(2, item.Count - 2))
-            r.Add(W("AS")) : r.Add(New Tok(TK.QName, item(0).Text))
+            r.Add(Wt("AS")) : r.Add(New Tok(TK.QName, item(0).Text))
             Return r
         End If
         Return Tr(item)
@@ -301,14 +301,14 @@ Public Module Translate
     Private Function Part(t As List(Of Tok)) As Tok
         Dim p = If(t.Count > 0, t(0).Text.Trim("'"c), "day")
         Dim v As String = Nothing
-        Return R(Lit(If(DateParts.TryGetValue(p, v), v, p.ToLowerInvariant())))
+        Return Rt(Lit(If(DateParts.TryGetValue(p, v), v, p.ToLowerInvariant())))
     End Function
 
     ' Rewrites a call of a T-SQL function; False leaves it as it is.
     Private Function Func(name As Tok, a As List(Of List(Of Tok)), o As List(Of Tok), src As List(Of Tok), ByRef i As Integer) As Boolean
         Dim arg = Function(k As Integer) Tr(a(k))
         Dim call_ = Sub(fn As String, parts As List(Of List(Of Tok)))
-                        o.Add(R(fn)) : o.Add(O("(")) : o.AddRange(Joined(parts, ",")) : o.Add(O(")"))
+                        o.Add(Rt(fn)) : o.Add(Ot("(")) : o.AddRange(Joined(parts, ",")) : o.Add(Ot(")"))
                     End Sub
         Select Case name.U
             Case "ISNULL"
@@ -328,15 +328,15 @@ Public Module Translate
                 If k < 1 Then Return False
                 CastTo(a(0).GetRange(k + 1, a(0).Count - k - 1), Tr(a(0).GetRange(0, k)), New List(Of Tok) From {New Tok(TK.Num, "0")}, o)
             Case "COUNT"
-                o.Add(W("CAST")) : o.Add(O("(")) : o.Add(W("count")) : o.Add(O("(")) : o.AddRange(Tr(Joined(a, ","))) : o.Add(O(")"))
+                o.Add(Wt("CAST")) : o.Add(Ot("(")) : o.Add(Wt("count")) : o.Add(Ot("(")) : o.AddRange(Tr(Joined(a, ","))) : o.Add(Ot(")"))
                 If i + 1 < src.Count AndAlso src(i).IsW("OVER") AndAlso src(i + 1).IsOp("(") Then
                     Dim j = MatchParen(src, i + 1)
                     o.AddRange(Tr(src.GetRange(i, j - i + 1))) : i = j + 1
                 End If
-                o.Add(W("AS")) : o.Add(W("integer")) : o.Add(O(")"))
+                o.Add(Wt("AS")) : o.Add(Wt("integer")) : o.Add(Ot(")"))
             Case "COUNT_BIG" : call_("count", New List(Of List(Of Tok)) From {Tr(Joined(a, ","))})
             Case "GETDATE", "SYSDATETIME", "GETUTCDATE", "SYSUTCDATETIME"
-                o.Add(R(If(name.U.Contains("UTC"), "(now() at time zone 'utc')::timestamp(3)", "ts_getdate()")))
+                o.Add(Rt(If(name.U.Contains("UTC"), "(now() at time zone 'utc')::timestamp(3)", "ts_getdate()")))
             Case "DATEADD", "DATEDIFF"
                 If a.Count <> 3 Then Return False
                 call_("ts_" & name.U.ToLowerInvariant(), New List(Of List(Of Tok)) From {New List(Of Tok) From {Part(a(0))}, arg(1), arg(2)})
@@ -345,14 +345,14 @@ Public Module Translate
                 call_("ts_" & name.U.ToLowerInvariant(), New List(Of List(Of Tok)) From {New List(Of Tok) From {Part(a(0))}, arg(1)})
             Case "YEAR", "MONTH", "DAY"
                 If a.Count <> 1 Then Return False
-                call_("ts_datepart", New List(Of List(Of Tok)) From {New List(Of Tok) From {R(Lit(name.U.ToLowerInvariant()))}, arg(0)})
-            Case "SCOPE_IDENTITY", "IDENT_CURRENT" : o.Add(R("ts_identity()"))
+                call_("ts_datepart", New List(Of List(Of Tok)) From {New List(Of Tok) From {Rt(Lit(name.U.ToLowerInvariant()))}, arg(0)})
+            Case "SCOPE_IDENTITY", "IDENT_CURRENT" : o.Add(Rt("ts_identity()"))
             Case "IIF"
                 If a.Count <> 3 Then Return False
-                o.Add(W("CASE")) : o.Add(W("WHEN")) : o.AddRange(arg(0)) : o.Add(W("THEN")) : o.AddRange(arg(1))
-                o.Add(W("ELSE")) : o.AddRange(arg(2)) : o.Add(W("END"))
-            Case "USER_NAME", "SUSER_SNAME", "SUSER_NAME", "SYSTEM_USER" : o.Add(R("current_user::text"))
-            Case "HOST_NAME" : o.Add(R("'STOCK'"))
+                o.Add(Wt("CASE")) : o.Add(Wt("WHEN")) : o.AddRange(arg(0)) : o.Add(Wt("THEN")) : o.AddRange(arg(1))
+                o.Add(Wt("ELSE")) : o.AddRange(arg(2)) : o.Add(Wt("END"))
+            Case "USER_NAME", "SUSER_SNAME", "SUSER_NAME", "SYSTEM_USER" : o.Add(Rt("current_user::text"))
+            Case "HOST_NAME" : o.Add(Rt("'STOCK'"))
             Case Else
                 Dim fn As String = Nothing
                 If Not Renamed.TryGetValue(name.U, fn) Then Return False
@@ -365,17 +365,17 @@ Public Module Translate
         Dim args As List(Of String) = Nothing
         Dim n = TypeName(typeToks, args)
         Dim pg = PgType(typeToks, False)
-        o.Add(W("CAST")) : o.Add(O("("))
+        o.Add(Wt("CAST")) : o.Add(Ot("("))
         If StringTypes.Contains(n) Then
-            o.Add(R("ts_fmt")) : o.Add(O("(")) : o.AddRange(expr) : o.Add(O(",")) : o.AddRange(style) : o.Add(O(")"))
+            o.Add(Rt("ts_fmt")) : o.Add(Ot("(")) : o.AddRange(expr) : o.Add(Ot(",")) : o.AddRange(style) : o.Add(Ot(")"))
         ElseIf pg = "bytea" Then
-            o.Add(R("ts_tobin")) : o.Add(O("(")) : o.AddRange(expr) : o.Add(O(")"))
+            o.Add(Rt("ts_tobin")) : o.Add(Ot("(")) : o.AddRange(expr) : o.Add(Ot(")"))
         ElseIf pg = "integer" OrElse pg = "bigint" OrElse pg = "smallint" Then
-            o.Add(R("ts_trunc")) : o.Add(O("(")) : o.AddRange(expr) : o.Add(O(")"))
+            o.Add(Rt("ts_trunc")) : o.Add(Ot("(")) : o.AddRange(expr) : o.Add(Ot(")"))
         Else
             o.AddRange(expr)
         End If
-        o.Add(W("AS")) : o.Add(R(pg)) : o.Add(O(")"))
+        o.Add(Wt("AS")) : o.Add(Rt(pg)) : o.Add(Ot(")"))
     End Sub
 
     ' ---- result column names in the spelling the query used ----
