@@ -2,6 +2,7 @@ Partial Class Vendedor
     Inherits System.Windows.Forms.Form
 
     Dim sentVendedor As New SentVendedor.SentVendedor
+    Dim SentSucursal As New SentSucursal.Sucursal
     Dim CargarDatos As Boolean = True
     Dim dtCodigo As DataTable
     Dim dtDescripcion As DataTable

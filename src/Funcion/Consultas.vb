@@ -20,7 +20,7 @@ Namespace Global.Funcion
 
         ''' <summary>The first column of the first row found; 0 when there is none.</summary>
         Public Shared Function Validar_Tabla(ByVal campo As String, ByVal tabla As String, ByVal condicion As String, Optional ByVal valor As Object = "", Optional ByVal empresa As Object = "") As Object
-            Return Valor(Fila("SELECT " & campo & " FROM " & tabla & Donde(condicion, valor) & " AND CODEMPRESA = " & empresa))
+            Return PrimerValor(Fila("SELECT " & campo & " FROM " & tabla & Donde(condicion, valor) & " AND CODEMPRESA = " & empresa))
         End Function
 
         ''' <summary>True when a row exists.</summary>
@@ -29,12 +29,12 @@ Namespace Global.Funcion
         End Function
 
         Public Shared Function Validar_Tabla_Sin_Empresa(ByVal campo As String, ByVal tabla As String, ByVal condicion As String, ByVal valor As Object) As Object
-            Return Valor(Fila("SELECT " & campo & " FROM " & tabla & Donde(condicion, valor)))
+            Return PrimerValor(Fila("SELECT " & campo & " FROM " & tabla & Donde(condicion, valor)))
         End Function
 
         ''' <summary>The row whose condicion value lies in rango, e.g. "CANTIDADDESDE AND CANTIDADHASTA".</summary>
         Public Shared Function Validar_Tabla_Con_Rangos(ByVal campo As String, ByVal tabla As String, ByVal condicion As String, ByVal rango As String) As Object
-            Return Valor(Fila("SELECT " & campo & " FROM " & tabla & " WHERE " & condicion & " BETWEEN " & rango))
+            Return PrimerValor(Fila("SELECT " & campo & " FROM " & tabla & " WHERE " & condicion & " BETWEEN " & rango))
         End Function
 
         ''' <summary>
@@ -70,11 +70,11 @@ Namespace Global.Funcion
 
         ''' <summary>The highest campo in tabla, which may carry its own WHERE; 0 when there is none.</summary>
         Public Shared Function Maximo(ByVal campo As String, ByVal tabla As String) As Long
-            Return CLng(Valor(Fila("SELECT MAX(" & campo & ") FROM " & tabla)))
+            Return CLng(PrimerValor(Fila("SELECT MAX(" & campo & ") FROM " & tabla)))
         End Function
 
         Public Shared Function Cantidad_De_Registros(ByVal tabla As String) As Long
-            Return CLng(Valor(Fila("SELECT COUNT(*) FROM " & tabla)))
+            Return CLng(PrimerValor(Fila("SELECT COUNT(*) FROM " & tabla)))
         End Function
 
         ''' <summary>The first value a query returns, as text; "" when it returns none or NULL.</summary>
@@ -156,7 +156,7 @@ Namespace Global.Funcion
 
         ''' <summary>True when the main currency (MONEDA1) is kept with decimals.</summary>
         Public Shared Function DecimalPrincipal(ByVal empresa As Object) As Boolean
-            Return CInt(Valor(Fila("SELECT M.DECIMALES FROM MONEDA M INNER JOIN CONFIGURACION C ON C.MONEDA1 = M.NUMMONEDA AND C.CODEMPRESA = M.CODEMPRESA WHERE M.CODEMPRESA = " & empresa))) <> 0
+            Return CInt(PrimerValor(Fila("SELECT M.DECIMALES FROM MONEDA M INNER JOIN CONFIGURACION C ON C.MONEDA1 = M.NUMMONEDA AND C.CODEMPRESA = M.CODEMPRESA WHERE M.CODEMPRESA = " & empresa))) <> 0
         End Function
 
         Public Shared Function lista_moneda(ByVal empresa As Object) As SqlDataReader
@@ -198,7 +198,7 @@ Namespace Global.Funcion
         ''' NAVEGAR, ELIMINAR, BUSCAR, NUEVO and MODIFICAR flags then enable the form's buttons.
         ''' </summary>
         Public Shared Function Otorgarpermisos_sin_reporte(ByVal modulo As String, ByVal sistema As Object, ByVal usuario As Object, ByVal tablaModulos As String, ByVal tablaUsuario As String, ByVal tablaSistemas As String, ByVal tablaModuloUsuario As String, ByVal cmdAnterior As System.Windows.Forms.Control, ByVal cmdPrimero As System.Windows.Forms.Control, ByVal cmdSiguiente As System.Windows.Forms.Control, ByVal cmdUltimo As System.Windows.Forms.Control, ByVal cmdEliminar As System.Windows.Forms.Control, ByVal cmdBuscar As System.Windows.Forms.Control, ByVal cmdNuevo As System.Windows.Forms.Control, ByVal cmdModificar As System.Windows.Forms.Control, ByVal empresa As Object) As Boolean
-            If CInt(Valor(Fila("SELECT NIVELCUENTA FROM " & tablaUsuario & " WHERE CODUSUARIO = " & usuario & " AND CODEMPRESA = " & empresa))) = 1 Then Return True
+            If CInt(PrimerValor(Fila("SELECT NIVELCUENTA FROM " & tablaUsuario & " WHERE CODUSUARIO = " & usuario & " AND CODEMPRESA = " & empresa))) = 1 Then Return True
             Dim v As Object() = Fila("SELECT MU.ACCESO, MU.NAVEGAR, MU.ELIMINAR, MU.BUSCAR, MU.NUEVO, MU.MODIFICAR FROM " & tablaModuloUsuario & " MU" & _
                 " INNER JOIN " & tablaModulos & " M ON M.CODMODULO = MU.CODMODULO INNER JOIN " & tablaSistemas & " S ON S.CODSISTEMAS = M.CODSISTEMAS" & _
                 " WHERE M.DESMODULO = '" & modulo.Replace("'", "''") & "' AND S.NUMSISTEMAS = '" & sistema & "' AND MU.CODUSUARIO = " & usuario & " AND MU.CODEMPRESA = " & empresa)
@@ -222,7 +222,7 @@ Namespace Global.Funcion
         Public Shared Function TraeSaldoCliente(ByVal cliente As Object, ByVal empresa As Object, ByVal fecha As String) As Decimal
             Dim ventas As String = "FROM VENTAS V WHERE V.CODCLIENTE = " & Val(cliente & "") & " AND V.CODEMPRESA = " & empresa & _
                 " AND V.MODALIDADPAGO = 1 AND V.ESTADO NOT IN (5) AND V.FECHAVENTA <= CONVERT(DATETIME, '" & fecha & "', 103)"
-            Dim v As Object = Valor(Fila("SELECT ISNULL((SELECT SUM((V.TOTALEXENTA + V.TOTALGRAVADA + V.TOTALIVA - V.TOTALDESCUENTO) * V.COTIZACION1) " & ventas & "), 0)" & _
+            Dim v As Object = PrimerValor(Fila("SELECT ISNULL((SELECT SUM((V.TOTALEXENTA + V.TOTALGRAVADA + V.TOTALIVA - V.TOTALDESCUENTO) * V.COTIZACION1) " & ventas & "), 0)" & _
                 " - ISNULL((SELECT SUM(CF.IMPORTE * CI.COTIZACION1) FROM CAJAFACTURASCOBRADAS CF INNER JOIN CAJAINGRESOS CI ON CI.CODINGRESO = CF.CODINGRESO" & _
                 " WHERE CF.CODVENTA IN (SELECT V.CODVENTA " & ventas & ")), 0)"))
             Return CDec(v)
@@ -233,7 +233,7 @@ Namespace Global.Funcion
         ''' branch: the sale lines of producto bonificado for producto, in sales not annulled.
         ''' </summary>
         Public Shared Function TraeTotalBonificado(ByVal productoBonificado As Object, ByVal sucursal As Object, ByVal empresa As Object, ByVal desde As Object, ByVal hasta As Object, ByVal producto As Object) As Decimal
-            Return CDec(Valor(Fila("SELECT ISNULL(SUM(D.CANTIDADVENTA), 0) FROM VENTAS V INNER JOIN VENTASDETALLE D ON D.CODVENTA = V.CODVENTA" & _
+            Return CDec(PrimerValor(Fila("SELECT ISNULL(SUM(D.CANTIDADVENTA), 0) FROM VENTAS V INNER JOIN VENTASDETALLE D ON D.CODVENTA = V.CODVENTA" & _
                 " WHERE D.CODPRODUCTO = " & Val(productoBonificado & "") & " AND D.CODPRODUCTOPROMOCION = " & Val(producto & "") & _
                 " AND V.CODSUCURSAL = " & Val(sucursal & "") & " AND V.CODEMPRESA = " & empresa & " AND V.ESTADO NOT IN (5)" & _
                 " AND V.FECHAVENTA BETWEEN CONVERT(DATETIME, '" & Fecha103(desde) & "', 103) AND CONVERT(DATETIME, '" & Fecha103(hasta) & " 23:59:59', 103)")))

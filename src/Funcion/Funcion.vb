@@ -102,7 +102,7 @@ Namespace Global.Funcion
         End Function
 
         ' The first column of a row as a value: 0 for no row or NULL, 1/0 for a bit.
-        Private Shared Function Valor(ByVal v As Object()) As Object
+        Private Shared Function PrimerValor(ByVal v As Object()) As Object
             If v Is Nothing OrElse IsDBNull(v(0)) Then Return 0
             If TypeOf v(0) Is Boolean Then Return IIf(v(0), 1, 0)
             Return v(0)

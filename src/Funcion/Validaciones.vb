@@ -41,7 +41,7 @@ Namespace Global.Funcion
                 Return "0"
             End If
             Dim v As Object() = Fila("SELECT " & codigo & " FROM " & tabla & Donde(numero, texto) & " AND CODEMPRESA = " & empresa)
-            caja.Tag = Valor(v)
+            caja.Tag = PrimerValor(v)
             If v Is Nothing Then
                 caja.Text = ""
                 caja.Focus()

@@ -1,6 +1,6 @@
 ' Stand-in for SQL Server: the functions and operators that each PostgreSQL database gets so that translated T-SQL runs.
 Public Module Helpers
-    Public Const Version As Integer = 4
+    Public Const Version As Integer = 7
 
     Public Function Script() As String
         Dim ops As New Text.StringBuilder(), cmp As New Text.StringBuilder()
@@ -20,7 +20,7 @@ Public Module Helpers
             cmp.AppendLine($"CREATE OR REPLACE FUNCTION ts_nilike({nt}, text) RETURNS boolean LANGUAGE sql IMMUTABLE STRICT AS $$ SELECT $1::text NOT ILIKE $2 $$;")
         Next
         Return "CREATE EXTENSION IF NOT EXISTS citext;" & vbLf &
-            "CREATE TABLE IF NOT EXISTS ts_names(lname text PRIMARY KEY, spelling text NOT NULL);" & vbLf &
+            "CREATE TABLE IF NOT EXISTS ts_names(tname text NOT NULL, lname text NOT NULL, spelling text NOT NULL, PRIMARY KEY (tname, lname));" & vbLf &
             cmp.ToString() & Body & vbLf &
             "DO $do$ BEGIN" & vbLf & String.Join(vbLf, (Ops0 & ops.ToString()).Split(vbLf).Where(Function(l) l.Trim() <> "").Select(
                 Function(l) "BEGIN " & l & " EXCEPTION WHEN duplicate_function OR duplicate_object THEN NULL; END;")) & vbLf & "END $do$;" & vbLf &
@@ -154,7 +154,14 @@ CREATE OR REPLACE FUNCTION ts_datename(text, timestamp) RETURNS text LANGUAGE sq
 CREATE OR REPLACE FUNCTION ts_identity() RETURNS numeric LANGUAGE plpgsql VOLATILE AS $$
   BEGIN RETURN lastval(); EXCEPTION WHEN others THEN RETURN NULL; END $$;
 CREATE OR REPLACE FUNCTION ts_object_id(text) RETURNS integer LANGUAGE sql STABLE AS $$
-  SELECT to_regclass(lower(replace(replace(replace(replace($1, 'dbo.', ''), '[', ''), ']', ''), '""', '')))::oid::integer $$;
+  SELECT to_regclass(quote_ident(lower(replace(replace(replace(regexp_replace($1, '^.*\.', ''), '[', ''), ']', ''), '""', ''))))::oid::integer $$;
+CREATE SCHEMA IF NOT EXISTS sys;
+CREATE OR REPLACE VIEW sys.objects AS SELECT c.relname::citext AS name, c.oid::integer AS object_id,
+  CASE c.relkind WHEN 'r' THEN 'U' WHEN 'v' THEN 'V' WHEN 'i' THEN 'IX' ELSE 'S' END::citext AS type
+  FROM pg_class c JOIN pg_namespace n ON n.oid = c.relnamespace WHERE n.nspname = 'public'
+  UNION ALL SELECT p.proname::citext, p.oid::integer, 'FN'::citext FROM pg_proc p JOIN pg_namespace n ON n.oid = p.pronamespace WHERE n.nspname = 'public';
+CREATE OR REPLACE VIEW sys.tables AS SELECT name, object_id, type FROM sys.objects WHERE type = 'U';
+CREATE OR REPLACE VIEW sysobjects AS SELECT name, object_id AS id, type AS xtype FROM sys.objects;
 CREATE OR REPLACE FUNCTION ts_resync(regclass) RETURNS void LANGUAGE plpgsql AS $$
   DECLARE c text; m bigint;
   BEGIN

@@ -1,6 +1,8 @@
 ' Stand-in for SQL Server: listens on 127.0.0.1 for TDS clients and hands their T-SQL on to PostgreSQL.
 '   SqlServer [--port 1433]                       serve (PostgreSQL from PGHOST/PGPORT/PGUSER/PGPASSWORD or --pg* options)
 '   SqlServer --load FILE --database NAME         fresh database NAME from a T-SQL script (batches split at GO lines)
+'   SqlServer --print-helpers                     the PostgreSQL helpers each database gets
+' SQLSERVER_TRACE=1 in the environment logs every statement as sent to PostgreSQL (on stderr).
 Imports System.Net
 Imports System.Net.Sockets
 Imports System.Text
@@ -49,11 +51,12 @@ Module Program
             If b.Trim() <> "" Then
                 n += 1
                 If Not s.Batch(b, Nothing, False) Then
-                    Console.Error.WriteLine($"{file}: batch {n} near line {line + b.Length - b.TrimStart().Length - (b.Substring(0, b.Length - b.TrimStart().Length).Replace(vbLf, "").Length)}: {s.LastMessage}")
+                    Dim at = line + b.Substring(0, b.Length - b.TrimStart().Length).Count(Function(c) c = vbLf(0))
+                    Console.Error.WriteLine($"{file}: batch {n} (line {at}): {s.LastMessage}")
                     Return 1
                 End If
             End If
-            line += b.Count(Function(c) c = vbLf(0)) + 1
+            line += b.Count(Function(c) c = vbLf(0))
         Next
         s.Query("SELECT ts_resync_all()")
         s.Close()

@@ -139,6 +139,7 @@ Public Class Session
     Shared ReadOnly NameCache As New Dictionary(Of String, Dictionary(Of String, String))
     Shared NextDesc As Long = 0
     Shared ReadOnly InstallLock As New Object()
+    Shared ReadOnly Trace As Boolean = Environment.GetEnvironmentVariable("SQLSERVER_TRACE") <> ""
     Shared ReadOnly TypeOids As New Dictionary(Of String, Integer)
 
     Public Pg As NpgsqlConnection
@@ -370,6 +371,9 @@ Public Class Session
         Dim o As New List(Of Tok)
         For k = 0 To t.Count - 1
             Dim x = t(k)
+            If x.IsW("DB_NAME") AndAlso k + 2 < t.Count AndAlso t(k + 1).IsOp("(") AndAlso t(k + 2).IsOp(")") Then
+                o.Add(Rt(Lit(Db))) : k += 2 : Continue For
+            End If
             If x.IsW("ERROR_MESSAGE", "ERROR_NUMBER") AndAlso k + 2 < t.Count AndAlso t(k + 1).IsOp("(") AndAlso t(k + 2).IsOp(")") Then
                 o.Add(Rt(If(x.U = "ERROR_NUMBER", LastError.ToString(), Lit(LastMessage)))) : k += 2 : Continue For
             End If
@@ -462,7 +466,6 @@ Public Class Session
         If t.Count >= 3 AndAlso t(1).Kind = TK.Var Then
             Dim v As Var = Nothing
             If Not Vars.TryGetValue(t(1).Text, v) Then Throw New TsqlException(137, $"Must declare the scalar variable ""{t(1).Text}"".")
-            Dim k = 2
             Dim expr = t.Skip(3).ToList()
             If Not t(2).IsOp("=") Then ' SET @x += 1
                 expr = New List(Of Tok) From {t(1), t(2)} : expr.AddRange(t.Skip(4))
@@ -640,6 +643,7 @@ Public Class Session
 
     ' Runs one PostgreSQL statement; with emit, its results go to the client. Returns the rows of the last result.
     Public Function Query(sql As String, Optional names As List(Of String) = Nothing, Optional curCmd As Integer = 0, Optional emit As Boolean = False) As List(Of Object())
+        If Trace Then Console.Error.WriteLine("pg: " & sql)
         Dim spell = If(emit, Spellings(), Nothing)
         Dim sp = TranCount > 0
         If sp Then Exec0("SAVEPOINT ts_stmt")
@@ -691,10 +695,12 @@ Public Class Session
     Private Sub EmitRows(r As NpgsqlDataReader, rows As List(Of Object()), names As List(Of String), curCmd As Integer, spell As Dictionary(Of String, String))
         Dim cols As New List(Of Col)
         Dim pgNames As New List(Of String)
+        Dim schema = r.GetColumnSchema()
         For k = 0 To r.FieldCount - 1
             Dim n = r.GetName(k)
             Dim s As String = Nothing
-            pgNames.Add(If(n = "?column?", "", If(spell.TryGetValue(n, s), s, n)))
+            If Not spell.TryGetValue(schema(k).TableOID & ":" & schema(k).ColumnAttributeNumber, s) AndAlso Not spell.TryGetValue(n, s) Then s = n
+            pgNames.Add(If(n = "?column?", "", s))
         Next
         Dim final = ColumnNames(names, pgNames)
         For k = 0 To r.FieldCount - 1
@@ -756,6 +762,7 @@ Public Class Session
         Return c
     End Function
 
+    ' Declared spellings of names: "oid:attnum" for a table's column, the lower-case name alone for any.
     Private Function Spellings() As Dictionary(Of String, String)
         SyncLock NameCache
             Dim d As Dictionary(Of String, String) = Nothing
@@ -763,9 +770,13 @@ Public Class Session
         End SyncLock
         Dim m As New Dictionary(Of String, String)
         Try
-            Using cmd As New NpgsqlCommand("SELECT lname, spelling FROM ts_names", Pg)
+            Using cmd As New NpgsqlCommand("SELECT coalesce(a.attrelid::text || ':' || a.attnum, ''), n.lname, n.spelling FROM ts_names n " &
+                    "LEFT JOIN pg_class c ON c.relname = n.tname AND c.relnamespace = 'public'::regnamespace LEFT JOIN pg_attribute a ON a.attrelid = c.oid AND a.attname = n.lname ORDER BY n.tname", Pg)
                 Using r = cmd.ExecuteReader()
-                    While r.Read() : m(r.GetString(0)) = r.GetString(1) : End While
+                    While r.Read()
+                        If r.GetString(0) <> "" Then m(r.GetString(0)) = r.GetString(2)
+                        If Not m.ContainsKey(r.GetString(1)) Then m(r.GetString(1)) = r.GetString(2)
+                    End While
                 End Using
             End Using
         Catch ex As PostgresException
@@ -776,10 +787,11 @@ Public Class Session
         Return m
     End Function
 
-    Private Sub Remember(names As IEnumerable(Of String))
-        Dim l = names.Where(Function(x) Not String.IsNullOrEmpty(x)).ToList()
+    Private Sub Remember(table As String, names As IEnumerable(Of String))
+        Dim l = names.Where(Function(x) Not String.IsNullOrEmpty(x)).Distinct(StringComparer.OrdinalIgnoreCase).ToList()
         If l.Count = 0 Then Return
-        Query("INSERT INTO ts_names(lname, spelling) VALUES " & String.Join(", ", l.Select(Function(x) "(" & Lit(x.ToLowerInvariant()) & ", " & Lit(x) & ")")) & " ON CONFLICT DO NOTHING")
+        Query("INSERT INTO ts_names(tname, lname, spelling) VALUES " & String.Join(", ", l.Select(Function(x) "(" & Lit(table) & ", " & Lit(x.ToLowerInvariant()) & ", " & Lit(x) & ")")) &
+              " ON CONFLICT (tname, lname) DO UPDATE SET spelling = EXCLUDED.spelling")
         SyncLock NameCache
             NameCache.Remove(PgDb)
         End SyncLock
@@ -795,6 +807,7 @@ Public Class Session
             Case "42601" : Return 102
             Case "42883" : Return 195
             Case "42P07", "42710", "42723" : Return 2714
+            Case "42701" : Return 2705
             Case "22012" : Return 8134
             Case "22001" : Return 8152
             Case "22003" : Return 8115
@@ -951,10 +964,11 @@ Public Class Session
                 Dim asAt = t.FindIndex(Function(x) x.IsW("AS"))
                 Dim body = t.Skip(asAt + 1).ToList()
                 Dim names = SelectNames(body)
-                If names IsNot Nothing Then Remember(names)
+                If names IsNot Nothing Then Remember(Emit({t(k + 1)}).Trim(""""c), names)
                 sql = "CREATE OR REPLACE VIEW " & Emit({t(k + 1)}) & " AS " & Pg1(body)
             Case "ALTER TABLE" : sql = AlterTable(t)
             Case "CREATE DATABASE"
+                If Convert.ToInt32(Scalar("count(*)::int FROM pg_database WHERE datname = " & Lit(PgName(t(2).Text)))) > 0 Then Return
                 CreateDatabase(t(2).Text)
                 Using c As New NpgsqlConnection(ConnString(PgName(t(2).Text)))
                     c.Open() : EnsureHelpers(c)
@@ -997,7 +1011,7 @@ Public Class Session
             Dim s = ColumnDef(it, spell)
             If s IsNot Nothing Then parts.Add(s)
         Next
-        Remember(spell)
+        Remember(Emit({name}).Trim(""""c), spell)
         Return "CREATE " & If(temp, "TEMP ", "") & "TABLE " & Emit({name}) & " (" & String.Join(", ", parts) & ")"
     End Function
 
@@ -1018,6 +1032,7 @@ Public Class Session
             If it.Count > 3 AndAlso it(3).IsOp("(") Then te = MatchParen(it, 3) + 1
         End If
         Dim pg = PgType(it.GetRange(1, te - 1), True)
+        If pg.StartsWith("numeric(") AndAlso it.Any(Function(x) x.IsW("IDENTITY")) Then pg = "bigint"
         Return Emit({it(0)}) & " " & pg & " " & Emit(Tr(CleanDef(it.Skip(te).ToList())))
     End Function
 
@@ -1095,7 +1110,7 @@ Public Class Session
                     parts.Add("ADD COLUMN " & ColumnDef(it, spell))
                 End If
             Next
-            Remember(spell)
+            Remember(Emit({t(2)}).Trim(""""c), spell)
             Return head & String.Join(", ", parts)
         End If
         If r.Count > 2 AndAlso r(0).IsW("ALTER") AndAlso r(1).IsW("COLUMN") Then

@@ -226,7 +226,7 @@ Public Class TdsIn
                 If t = &H29 Then Return New TimeSpan(ticks)
                 Dim days = b(tl) + b(tl + 1) * 256 + b(tl + 2) * 65536
                 Dim d = New DateTime(1, 1, 1).AddDays(days).AddTicks(ticks)
-                If t = &H2B Then d = d.AddMinutes(BitConverter.ToInt16(b, tl + 3)).ToLocalTime()
+                If t = &H2B Then d = d.AddMinutes(BitConverter.ToInt16(b, tl + 3))
                 Return d
             Case &HA5, &HAD, &HA7, &HAF, &HE7, &HEF
                 Dim max = U16()

@@ -232,9 +232,6 @@ Public Module Translate
             If t.IsW("UNION", "EXCEPT", "INTERSECT") Then
                 flush(True) : o.Add(t) : i += 1 : Continue While
             End If
-            If t.IsW("ORDER") AndAlso limit IsNot Nothing AndAlso selAt >= 0 Then
-                ' ORDER BY then LIMIT: nothing to do, LIMIT goes at the end
-            End If
             If t.IsW("LIKE") Then
                 Dim neg = o.Count > 0 AndAlso o(o.Count - 1).IsW("NOT")
                 If nx IsNot Nothing AndAlso nx.Kind = TK.Str AndAlso nx.Text.Contains("[") Then

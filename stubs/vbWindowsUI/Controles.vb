@@ -19,6 +19,38 @@ Namespace vbWindowsUI
         Public Sub New()
             FlatStyle = FlatStyle.Flat
         End Sub
+
+        ''' <summary>
+        ''' A member written "Table.Column" over a DataSet follows the table, as Windows Forms does;
+        ''' Mono's ComboBox does not follow such paths, so the table itself becomes the source.
+        ''' </summary>
+        Public Shadows Property DisplayMember() As String
+            Get
+                Return MyBase.DisplayMember
+            End Get
+            Set(ByVal value As String)
+                MyBase.DisplayMember = Miembro(value)
+            End Set
+        End Property
+
+        Public Shadows Property ValueMember() As String
+            Get
+                Return MyBase.ValueMember
+            End Get
+            Set(ByVal value As String)
+                MyBase.ValueMember = Miembro(value)
+            End Set
+        End Property
+
+        Private Function Miembro(ByVal ruta As String) As String
+            If ruta Is Nothing OrElse ruta.IndexOf("."c) < 0 Then Return ruta
+            Dim tabla As String = ruta.Substring(0, ruta.IndexOf("."c))
+            Dim ds As System.Data.DataSet = TryCast(DataSource, System.Data.DataSet)
+            If ds IsNot Nothing AndAlso ds.Tables.Contains(tabla) Then DataSource = ds.Tables(tabla)
+            Dim dt As System.Data.DataTable = TryCast(DataSource, System.Data.DataTable)
+            If dt IsNot Nothing AndAlso String.Compare(dt.TableName, tabla, True) = 0 Then Return ruta.Substring(tabla.Length + 1)
+            Return ruta
+        End Function
     End Class
 
     Public Class FlatRadioButton
