@@ -1,6 +1,6 @@
 ' Stand-in for SQL Server: the functions and operators that each PostgreSQL database gets so that translated T-SQL runs.
 Public Module Helpers
-    Public Const Version As Integer = 7
+    Public Const Version As Integer = 8
 
     Public Function Script() As String
         Dim ops As New Text.StringBuilder(), cmp As New Text.StringBuilder()
@@ -39,6 +39,9 @@ Public Module Helpers
     End Function
 
     Private Const Ops0 As String = "
+CREATE CAST (bytea AS text) WITH FUNCTION ts_bytea_text(bytea) AS IMPLICIT;
+CREATE CAST (bytea AS citext) WITH FUNCTION ts_bytea_citext(bytea) AS IMPLICIT;
+CREATE CAST (bytea AS varchar) WITH FUNCTION ts_bytea_varchar(bytea) AS IMPLICIT;
 CREATE OPERATOR + (LEFTARG = text, RIGHTARG = text, FUNCTION = ts_cat);
 CREATE OPERATOR + (LEFTARG = timestamp, RIGHTARG = numeric, FUNCTION = ts_addays);
 CREATE OPERATOR - (LEFTARG = timestamp, RIGHTARG = numeric, FUNCTION = ts_subdays);
@@ -47,6 +50,9 @@ CREATE OPERATOR - (LEFTARG = timestamp, RIGHTARG = integer, FUNCTION = ts_subday
 "
 
     Private Const Body As String = "
+CREATE OR REPLACE FUNCTION ts_bytea_text(bytea) RETURNS text LANGUAGE sql IMMUTABLE STRICT AS $$ SELECT convert_from($1, 'UTF8') $$;
+CREATE OR REPLACE FUNCTION ts_bytea_varchar(bytea) RETURNS varchar LANGUAGE sql IMMUTABLE STRICT AS $$ SELECT convert_from($1, 'UTF8') $$;
+CREATE OR REPLACE FUNCTION ts_bytea_citext(bytea) RETURNS citext LANGUAGE sql IMMUTABLE STRICT AS $$ SELECT convert_from($1, 'UTF8')::citext $$;
 CREATE OR REPLACE FUNCTION ts_cat(text, text) RETURNS citext LANGUAGE sql IMMUTABLE STRICT AS $$ SELECT ($1 || $2)::citext $$;
 CREATE OR REPLACE FUNCTION ts_addays(timestamp, numeric) RETURNS timestamp LANGUAGE sql IMMUTABLE STRICT AS $$ SELECT $1 + $2 * interval '1 day' $$;
 CREATE OR REPLACE FUNCTION ts_subdays(timestamp, numeric) RETURNS timestamp LANGUAGE sql IMMUTABLE STRICT AS $$ SELECT $1 - $2 * interval '1 day' $$;

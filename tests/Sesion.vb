@@ -1,0 +1,78 @@
+Imports System.Windows.Forms
+
+''' <summary>
+''' What the tests share: the session that Principal.Main leaves after a login, and an answer to
+''' every message box a screen raises, so that a modal box does not stop the run.
+''' </summary>
+Public Module Sesion
+    Private iniciada As Boolean
+    ''' <summary>The text of every message box shown since the last Responder.</summary>
+    Public Mensajes As New List(Of String)
+    Private respuesta As DialogResult = DialogResult.OK
+    Private WithEvents reloj As Timer
+
+    ''' <summary>Company 1, branch 1, the seeded administrator, settings loaded, main window built.</summary>
+    Public Sub Iniciar()
+        If Not iniciada Then
+            Stock.Principal.EmpCodigo = 1
+            Stock.Principal.SucCodigo = 1
+            Stock.Principal.UsuCodigo = 1
+            Stock.Principal.UsuNivel = 1
+            Stock.Principal.NumSistemas = Stock.sistemas.Stock
+            Stock.Principal.funcion = New Funcion.Funcion
+            Stock.Principal.Configuraciones()
+            Stock.Principal.CargarConfiguraciones()
+            Stock.Principal.CargarVentasConfig()
+            Stock.Principal.CargarParametrosContables()
+            Stock.Principal.informe = New SentInformes.Informes
+            Stock.Principal.informe.empCodigo = 1
+            Stock.Principal.MDI = New Stock.MDIStock
+            iniciada = True
+        End If
+        Responder(DialogResult.OK)
+    End Sub
+
+    ''' <summary>From now on every message box is answered with this result.</summary>
+    Public Sub Responder(ByVal resultado As DialogResult)
+        respuesta = resultado
+        Mensajes.Clear()
+        If reloj Is Nothing Then
+            reloj = New Timer With {.Interval = 50}
+            reloj.Start()
+        End If
+    End Sub
+
+    Private Sub reloj_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles reloj.Tick
+        For Each f As Form In Application.OpenForms
+            If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
+                Dim campo = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                Mensajes.Add(If(campo Is Nothing, f.Text, CStr(campo.GetValue(f))))
+                f.DialogResult = respuesta
+                Exit For
+            End If
+        Next
+    End Sub
+
+    ''' <summary>Lets the screen handle what is pending (loads, timers, focus).</summary>
+    Public Sub Esperar(Optional ByVal ms As Integer = 100)
+        Dim fin As Date = Now.AddMilliseconds(ms)
+        Do
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop While Now < fin
+    End Sub
+
+    ''' <summary>Opens a screen as the main window's menu opens it.</summary>
+    Public Function Abrir(Of T As {Form, New})() As T
+        Iniciar()
+        Dim f As New T
+        f.Show()
+        Esperar()
+        Return f
+    End Function
+
+    ''' <summary>The first value of a query, run on the program's own connection.</summary>
+    Public Function Consultar(ByVal sql As String) As Object
+        Return BD.ABD.Consulta(sql).Tables(0).Rows(0)(0)
+    End Function
+End Module
