@@ -341,3 +341,1461 @@ GO
 INSERT INTO CAJA (NUMCAJA, NUMEROCAJA, DESCAJA, CODCOBRADOR, CODSUCURSAL, CODUSUARIO, FECGRA, CODEMPRESA)
 VALUES (1, '1', 'CAJA PRINCIPAL', NULL, 1, 1, GETDATE(), 1)
 GO
+
+-- ==== PRODUCTO ====
+-- ---------------------------------------------------------------------------------------------
+-- Producto (issue 11): the product file. CODPRODUCTO is the key the program numbers (MAX + 1);
+-- CODIGOBARRA the code users type; the COD* columns point at the catalogues (FAMILIA, LINEA,
+-- RUBRO, CATEGORIAPRODUCTO, SUBCATEGORIAPRODUCTO, MARCA, UNIDADMEDIDA, ESTADOPRODUCTO, IVA,
+-- MONEDA, DESCUENTOPRODUCTO, PROVEEDOR, ATRIBUTO1PRO/2PRO, SEGMENTO, LINEANEGOCIO, CENTROCOSTO);
+-- NUMCOLOR/NUMTALLE hold the typed numbers of COLOR and TALLE; CUENTA* are CODPLANCUENTA.
+-- Flags are 1/0. CANTIDAD and PORCENCANTIDAD: from CANTIDAD units on, PORCENCANTIDAD % off.
+-- IMAGEN is the product's picture (the bytes of the file chosen in Imagen).
+-- ---------------------------------------------------------------------------------------------
+CREATE TABLE PRODUCTOS (
+    CODPRODUCTO          INT           NOT NULL PRIMARY KEY,
+    CODIGOBARRA          VARCHAR(50)   NOT NULL,
+    CODIGOORIGINAL       VARCHAR(50)   NULL,
+    DESPRODUCTO          VARCHAR(150)  NOT NULL,
+    CODPROVEEDOR         INT           NULL,
+    CODFAMILIA           INT           NULL,
+    CODLINEA             INT           NULL,
+    CODRUBRO             INT           NULL,
+    CODCATEGORIA         INT           NULL,
+    CODSUBCATEGORIA      INT           NULL,
+    CODMARCA             INT           NULL,
+    NUMCOLOR             VARCHAR(10)   NULL,
+    NUMTALLE             VARCHAR(10)   NULL,
+    CODMEDIDA            INT           NULL,
+    CODESTADOPRODUCTO    INT           NULL,
+    CODIVA               INT           NULL,
+    CODMONEDA            INT           NULL,
+    CODDESCUENTO         INT           NULL,
+    CUENTAMERCADERIA     INT           NULL,
+    CUENTAVENTA          INT           NULL,
+    CUENTAVENTAPUBLICO   INT           NULL,
+    CUENTACOSTO          INT           NULL,
+    FECHAINGRESO         DATETIME      NULL,
+    PRODUCTOACTIVO       INT           NOT NULL DEFAULT 1,
+    ULTIMOCOSTO          NUMERIC(18,5) NOT NULL DEFAULT 0,
+    COSTOANTERIOR        NUMERIC(18,5) NOT NULL DEFAULT 0,
+    COSTOPROMEDIO        NUMERIC(18,5) NOT NULL DEFAULT 0,
+    PORCENCOMI           NUMERIC(18,2) NOT NULL DEFAULT 0,
+    STOCKMINIMO          NUMERIC(18,4) NOT NULL DEFAULT 0,
+    STOCKMAXIMO          NUMERIC(18,4) NOT NULL DEFAULT 0,
+    PESOMINIMO           NUMERIC(18,4) NOT NULL DEFAULT 0,
+    PESOMAXIMO           NUMERIC(18,4) NOT NULL DEFAULT 0,
+    CANTIDADMAYORISTA    NUMERIC(18,4) NOT NULL DEFAULT 0,
+    STOCKPAQUETE         NUMERIC(18,4) NOT NULL DEFAULT 0,
+    CANTIDAD             NUMERIC(18,4) NOT NULL DEFAULT 0,
+    PORCENCANTIDAD       NUMERIC(18,2) NOT NULL DEFAULT 0,
+    EMBALAJEESTADISTICO  NUMERIC(18,4) NOT NULL DEFAULT 0,
+    UNIDADESTADISTICA    NUMERIC(18,4) NOT NULL DEFAULT 0,
+    ACTUALIZARSTOCK      INT           NOT NULL DEFAULT 1,
+    CONTROLASTOCK        INT           NOT NULL DEFAULT 1,
+    MANEJAVENC           INT           NOT NULL DEFAULT 0,
+    GARANTIA             INT           NOT NULL DEFAULT 0,
+    OBSERVACION          VARCHAR(255)  NULL,
+    CODEMBALAJE          INT           NULL,
+    CODATRIBUTO1PRO      INT           NULL,
+    CODATRIBUTO2PRO      INT           NULL,
+    CODSEGMENTO          INT           NULL,
+    CODLINEANEGOCIO      INT           NULL,
+    CODCENTRO            INT           NULL,
+    IMAGEN               IMAGE         NULL,
+    CODUSUARIO           INT           NULL,
+    FECGRA               DATETIME      NULL,
+    CODEMPRESA           INT           NOT NULL
+)
+GO
+
+-- Stock of a product per branch, with the branch's last and average cost (MantenimientoCosto).
+-- Producto gives a new product a row (quantity 0) in every branch of its company.
+CREATE TABLE PRODUCTOSUCURSAL (
+    CODPRODUCTO          INT           NOT NULL,
+    CODSUCURSAL          INT           NOT NULL,
+    CANTIDAD             NUMERIC(18,4) NOT NULL DEFAULT 0,
+    ULTIMOCOSTO          NUMERIC(18,5) NOT NULL DEFAULT 0,
+    COSTOPROMEDIO        NUMERIC(18,5) NOT NULL DEFAULT 0,
+    CODUSUARIO           INT           NULL,
+    FECGRA               DATETIME      NULL,
+    CODEMPRESA           INT           NOT NULL,
+    PRIMARY KEY (CODPRODUCTO, CODSUCURSAL)
+)
+GO
+
+-- Scanned purchase documents (CargarImagen loads a folder of pictures here) and the purchase
+-- each is assigned to (DigCompra_Ultimo); an image without a MOVIIMAGENMOVI row is unassigned.
+CREATE TABLE MOVIIMAGENDET (
+    CODIMAGEN            INT           NOT NULL PRIMARY KEY,
+    NOMBRE               VARCHAR(255)  NOT NULL,
+    IMAGEN               IMAGE         NULL,
+    FECHACREACION        DATETIME      NULL,
+    FECHAMODIFICACION    DATETIME      NULL,
+    CODSUCURSAL          INT           NULL,
+    CODUSUARIO           INT           NULL,
+    FECGRA               DATETIME      NULL,
+    CODEMPRESA           INT           NOT NULL
+)
+GO
+
+CREATE TABLE MOVIIMAGENMOVI (
+    CODIMAGEN            INT           NOT NULL PRIMARY KEY,
+    CODCOMPRA            INT           NOT NULL,
+    CODSUCURSAL          INT           NULL,
+    CODUSUARIO           INT           NULL,
+    FECGRA               DATETIME      NULL,
+    CODEMPRESA           INT           NOT NULL
+)
+GO
+
+-- Suppliers (a master table: Producto, Compras, Paganzas and the reports read it). NUMPROVEEDOR
+-- is the number users type; NUMEROTOL the agent number of telephony suppliers.
+CREATE TABLE PROVEEDOR (
+    CODPROVEEDOR         INT           NOT NULL PRIMARY KEY,
+    NUMPROVEEDOR         VARCHAR(20)   NOT NULL,
+    APELLIDO             VARCHAR(100)  NOT NULL,
+    NOMBRE               VARCHAR(100)  NULL,
+    RUC                  VARCHAR(20)   NULL,
+    NUMCEDULA            VARCHAR(20)   NULL,
+    DIRECCION            VARCHAR(150)  NULL,
+    TELEFONO             VARCHAR(50)   NULL,
+    CODPLANCUENTA        INT           NULL,
+    CODTIPOPAGO          INT           NULL,
+    NUMEROTOL            VARCHAR(20)   NULL,
+    CELGIRO              VARCHAR(30)   NULL,
+    CELMINI              VARCHAR(30)   NULL,
+    ACTIVO               INT           NOT NULL DEFAULT 1,
+    CODUSUARIO           INT           NULL,
+    FECGRA               DATETIME      NULL,
+    CODEMPRESA           INT           NOT NULL
+)
+GO
+-- ==== end PRODUCTO ====
+
+-- ==== RANGOS ====
+-- Rangos de comprobantes y timbrado: machines and their voucher ranges, suppliers' stamps,
+-- branch ranges in force and sellers' ranges. RANGO1..RANGO2 is a range of voucher numbers,
+-- ULTIMO the last one used; PUNTOEXPEDICION/PUNTOEXPEDISION the point of issue ("001001");
+-- NROTIMBRADO/NUMTIMBRADO the stamp (8 digits); FECHAVALIDEZ its end of validity.
+
+-- A machine (its IP or number) of a branch that prints vouchers.
+CREATE TABLE PC (
+    IP              VARCHAR(50)   NOT NULL,
+    NOMBRE          VARCHAR(100)  NOT NULL,
+    DESCRIPCION     VARCHAR(150)  NULL,
+    CODSUCURSAL     INT           NOT NULL,
+    CODUSUARIO      INT           NULL,
+    FECGRA          DATETIME      NULL,
+    CODEMPRESA      INT           NOT NULL,
+    PRIMARY KEY (IP, CODSUCURSAL, CODEMPRESA)
+)
+GO
+
+-- A machine's range of each voucher type (CODCOMPROBANTE of TIPOCOMPROBANTE) and its printer.
+CREATE TABLE DETPC (
+    CODEMPRESA      INT           NOT NULL,
+    CODSUCURSAL     INT           NOT NULL,
+    IP              VARCHAR(50)   NOT NULL,
+    CODCOMPROBANTE  INT           NOT NULL,
+    RANGO1          NUMERIC(18,0) NOT NULL DEFAULT 0,
+    RANGO2          NUMERIC(18,0) NOT NULL DEFAULT 0,
+    ULTIMO          NUMERIC(18,0) NOT NULL DEFAULT 0,
+    IMPRESORA       VARCHAR(150)  NULL,
+    PUNTOEXPEDICION VARCHAR(20)   NULL,
+    NROTIMBRADO     VARCHAR(20)   NULL,
+    FECHAVALIDEZ    DATETIME      NULL,
+    CODUSUARIO      INT           NULL,
+    FECGRA          DATETIME      NULL,
+    PRIMARY KEY (CODEMPRESA, CODSUCURSAL, IP, CODCOMPROBANTE)
+)
+GO
+
+-- A supplier's stamp (one row per supplier and stamp); ESTADOTIMBRADO 1 active.
+CREATE TABLE PROVEEDORTIMBRADO (
+    CODPROVEEDOR    INT           NOT NULL,
+    NUMTIMBRADO     VARCHAR(20)   NOT NULL,
+    DESDENUMERO     NUMERIC(18,0) NOT NULL DEFAULT 0,
+    HASTANUMERO     NUMERIC(18,0) NOT NULL DEFAULT 0,
+    PUNTOEXPEDICION VARCHAR(20)   NULL,
+    FECHAVALIDEZ    DATETIME      NULL,
+    ESTADOTIMBRADO  INT           NOT NULL DEFAULT 1,
+    CODUSUARIO      INT           NULL,
+    FECGRA          DATETIME      NULL,
+    CODEMPRESA      INT           NOT NULL,
+    PRIMARY KEY (CODPROVEEDOR, NUMTIMBRADO, CODEMPRESA)
+)
+GO
+
+-- The ranges of a branch per voucher type; ACTIVO 1 in force.
+CREATE TABLE RANGOSACTIVOS (
+    CODRANGO           INT           NOT NULL PRIMARY KEY,
+    CODSUCURSAL        INT           NOT NULL,
+    CODCOMPROBANTE     INT           NOT NULL,
+    RANGO1             NUMERIC(18,0) NOT NULL DEFAULT 0,
+    RANGO2             NUMERIC(18,0) NOT NULL DEFAULT 0,
+    ULTIMO             NUMERIC(18,0) NOT NULL DEFAULT 0,
+    IMPRESORA          VARCHAR(150)  NULL,
+    PUNTOEXPEDICION    VARCHAR(20)   NULL,
+    NROTIMBRADO        VARCHAR(20)   NULL,
+    FECHAINICIOVALIDEZ DATETIME      NULL,
+    FECHAVALIDEZ       DATETIME      NULL,
+    ACTIVO             INT           NOT NULL DEFAULT 1,
+    CODUSUARIO         INT           NULL,
+    FECGRA             DATETIME      NULL,
+    CODEMPRESA         INT           NOT NULL
+)
+GO
+
+-- A seller's own range per voucher type (CODSUCURSAL: the branch it was given in).
+CREATE TABLE RANGOVENDEDOR (
+    CODVENDEDOR        INT           NOT NULL,
+    CODCOMPROBANTE     INT           NOT NULL,
+    RANGO1             NUMERIC(18,0) NOT NULL DEFAULT 0,
+    RANGO2             NUMERIC(18,0) NOT NULL DEFAULT 0,
+    ULTIMO             NUMERIC(18,0) NOT NULL DEFAULT 0,
+    PUNTOEXPEDISION    VARCHAR(20)   NULL,
+    NROTIMBRADO        VARCHAR(20)   NULL,
+    FECHAINICIOVALIDEZ DATETIME      NULL,
+    FECHAVALIDEZ       DATETIME      NULL,
+    CODSUCURSAL        INT           NULL,
+    CODUSUARIO         INT           NULL,
+    FECGRA             DATETIME      NULL,
+    CODEMPRESA         INT           NOT NULL,
+    PRIMARY KEY (CODVENDEDOR, CODCOMPROBANTE, CODEMPRESA)
+)
+GO
+-- ==== end RANGOS ====
+
+-- ==== PERSONAS ====
+-- Catálogos: personas y clasificación comercial (collectors, sellers and their types, supervisors,
+-- customer types, segments, lines of business, drivers, transport types, buyers, card scales).
+-- Codes are numbered MAX + 1 by the data classes; NUM* are unique per company.
+
+-- Collectors (COBRADOR, created with the start): which business they collect for.
+ALTER TABLE COBRADOR ADD TIPO_TELEFONIA BIT NOT NULL DEFAULT 1
+GO
+ALTER TABLE COBRADOR ADD TIPO_MASIVO BIT NOT NULL DEFAULT 1
+GO
+
+CREATE TABLE EJECUTIVOCTA (
+    CODEJECUTIVOCTA INT          NOT NULL PRIMARY KEY,
+    NUMEJECUTIVO    VARCHAR(20)  NOT NULL,
+    DESEJECUTIVO    VARCHAR(100) NOT NULL,
+    CODUSUARIO      INT          NULL,
+    FECGRA          DATETIME     NULL,
+    CODEMPRESA      INT          NOT NULL
+)
+GO
+
+-- Sales supervisors; the description column is DESCRIPCION, as the searches name it.
+CREATE TABLE SUPERVISORVENTA (
+    CODSUPERVISOR   INT           NOT NULL PRIMARY KEY,
+    NUMSUPERVISOR   VARCHAR(20)   NOT NULL,
+    DESCRIPCION     VARCHAR(100)  NOT NULL,
+    CODZONA         INT           NULL,
+    TELEFONO        VARCHAR(50)   NULL,
+    CELULAR         VARCHAR(50)   NULL,
+    CODSUCURSAL     INT           NULL,
+    MAXIMO          NUMERIC(18,4) NOT NULL DEFAULT 0,
+    MINIMO          NUMERIC(18,4) NOT NULL DEFAULT 0,
+    CODUSUARIO      INT           NULL,
+    FECGRA          DATETIME      NULL,
+    CODEMPRESA      INT           NOT NULL
+)
+GO
+
+CREATE TABLE TIPOVENDEDOR (
+    CODTIPOVENDEDOR INT          NOT NULL PRIMARY KEY,
+    NUMTIPOVENDEDOR VARCHAR(20)  NOT NULL,
+    DESTIPOVENDEDOR VARCHAR(100) NOT NULL,
+    CODUSUARIO      INT          NULL,
+    FECGRA          DATETIME     NULL,
+    CODEMPRESA      INT          NOT NULL
+)
+GO
+
+-- The seller types a seller had, by period (HistoricoVendedor); TIPO 1 is the current one.
+CREATE TABLE HISTORICOVENDEDOR (
+    CODIGO             INT      NOT NULL PRIMARY KEY,
+    CODVENDEDOR        INT      NOT NULL,
+    CODTIPOVENDEDOR    INT      NOT NULL,
+    FECHAVIGENCIADESDE DATETIME NOT NULL,
+    FECHAVIGENCIAHASTA DATETIME NULL,
+    TIPO               BIT      NOT NULL DEFAULT 0,
+    CODUSUARIO         INT      NULL,
+    FECGRA             DATETIME NULL,
+    CODEMPRESA         INT      NOT NULL
+)
+GO
+
+-- Card commission scales (EscalaTarjetas): a percentage up to each amount cap.
+CREATE TABLE ESCALATARJETAS (
+    CODESCALA       INT           NOT NULL PRIMARY KEY,
+    NUMESCALA       VARCHAR(20)   NOT NULL,
+    DESESCALA       VARCHAR(100)  NOT NULL,
+    PORCENTAJE      NUMERIC(18,4) NOT NULL DEFAULT 0,
+    TOPEIMPORTE     NUMERIC(18,4) NOT NULL DEFAULT 0,
+    PORCENTAJE2     NUMERIC(18,4) NOT NULL DEFAULT 0,
+    TOPEIMPORTE2    NUMERIC(18,4) NOT NULL DEFAULT 0,
+    PORCENTAJE3     NUMERIC(18,4) NOT NULL DEFAULT 0,
+    TOPEIMPORTE3    NUMERIC(18,4) NOT NULL DEFAULT 0,
+    PORCENTAJE4     NUMERIC(18,4) NOT NULL DEFAULT 0,
+    TOPEIMPORTE4    NUMERIC(18,4) NOT NULL DEFAULT 0,
+    PORCENTAJE5     NUMERIC(18,4) NOT NULL DEFAULT 0,
+    TOPEIMPORTE5    NUMERIC(18,4) NOT NULL DEFAULT 0,
+    PORCENTAJE6     NUMERIC(18,4) NOT NULL DEFAULT 0,
+    TOPEIMPORTE6    NUMERIC(18,4) NOT NULL DEFAULT 0,
+    CODUSUARIO      INT           NULL,
+    FECGRA          DATETIME      NULL,
+    CODEMPRESA      INT           NOT NULL
+)
+GO
+
+-- Sellers. CODSUCURSALPERTENECE is the branch the seller belongs to, CODSUCURSALPRODUCTO the
+-- depot the seller's goods are in; USUARIO the CODUSUARIO that logs in as the seller; CODCIRCUITO
+-- to CODCIRCUITO8 the circuits covered; ESTADO 1 active.
+CREATE TABLE VENDEDOR (
+    CODVENDEDOR          INT           NOT NULL PRIMARY KEY,
+    NUMVENDEDOR          VARCHAR(20)   NOT NULL,
+    DESVENDEDOR          VARCHAR(100)  NOT NULL,
+    DIRECCION            VARCHAR(150)  NULL,
+    TELEFONO             VARCHAR(50)   NULL,
+    CELULAR              VARCHAR(50)   NULL,
+    CODTIPOVENDEDOR      INT           NULL,
+    CODSUCURSALPERTENECE INT           NULL,
+    CODSUCURSALPRODUCTO  INT           NULL,
+    USUARIO              INT           NULL,
+    CODSUPERVISOR        INT           NULL,
+    CODCOBRADOR          INT           NULL,
+    MAXIMO               NUMERIC(18,4) NOT NULL DEFAULT 0,
+    MINIMO               NUMERIC(18,4) NOT NULL DEFAULT 0,
+    CODZONA              INT           NULL,
+    PUNTOEXPEDISION      VARCHAR(20)   NULL,
+    NROCELULAR           VARCHAR(50)   NULL,
+    CODCIRCUITO          INT           NULL,
+    CODCIRCUITO2         INT           NULL,
+    CODCIRCUITO3         INT           NULL,
+    CODCIRCUITO4         INT           NULL,
+    CODCIRCUITO5         INT           NULL,
+    CODCIRCUITO6         INT           NULL,
+    CODCIRCUITO7         INT           NULL,
+    CODCIRCUITO8         INT           NULL,
+    ESTADO               BIT           NOT NULL DEFAULT 1,
+    CODESCALA            INT           NULL,
+    CODCENTRO            INT           NULL,
+    CODUSUARIO           INT           NULL,
+    FECGRA               DATETIME      NULL,
+    CODEMPRESA           INT           NOT NULL
+)
+GO
+
+CREATE TABLE TIPOCLIENTE (
+    CODTIPOCLIENTE  INT          NOT NULL PRIMARY KEY,
+    NUMTIPOCLIENTE  VARCHAR(20)  NOT NULL,
+    DESTIPOCLIENTE  VARCHAR(100) NOT NULL,
+    CODUSUARIO      INT          NULL,
+    FECGRA          DATETIME     NULL,
+    CODEMPRESA      INT          NOT NULL
+)
+GO
+
+CREATE TABLE SEGMENTO (
+    CODSEGMENTO     INT          NOT NULL PRIMARY KEY,
+    NUMSEGMENTO     VARCHAR(20)  NOT NULL,
+    DESSEGMENTO     VARCHAR(100) NOT NULL,
+    CODUSUARIO      INT          NULL,
+    FECGRA          DATETIME     NULL,
+    CODEMPRESA      INT          NOT NULL
+)
+GO
+
+-- Lines of business of customers and suppliers (LineaNegocio, LineaNegocioCliPro).
+CREATE TABLE LINEANEGOCIO (
+    CODLINEANEGOCIO INT          NOT NULL PRIMARY KEY,
+    NUMLINEANEGOCIO VARCHAR(20)  NOT NULL,
+    DESLINEANEGOCIO VARCHAR(100) NOT NULL,
+    CODUSUARIO      INT          NULL,
+    FECGRA          DATETIME     NULL,
+    CODEMPRESA      INT          NOT NULL
+)
+GO
+
+CREATE TABLE CHOFERES (
+    CODCHOFER       INT          NOT NULL PRIMARY KEY,
+    NUMCHOFER       VARCHAR(20)  NOT NULL,
+    DESCHOFER       VARCHAR(100) NOT NULL,
+    NUMCEDULA       VARCHAR(20)  NULL,
+    CODUSUARIO      INT          NULL,
+    FECGRA          DATETIME     NULL,
+    CODEMPRESA      INT          NOT NULL
+)
+GO
+
+CREATE TABLE TIPOTRANSPORTE (
+    CODTRANSPORTE   INT          NOT NULL PRIMARY KEY,
+    NUMTRANSPORTE   VARCHAR(20)  NOT NULL,
+    DESTRANSPORTE   VARCHAR(100) NOT NULL,
+    CODUSUARIO      INT          NULL,
+    FECGRA          DATETIME     NULL,
+    CODEMPRESA      INT          NOT NULL
+)
+GO
+
+-- Buyers (ResponsableCompra, OrdenCompra): the screens key them by NUMRESPONSABLE; CODRESPONSABLE
+-- only keeps the order they were entered in.
+CREATE TABLE RESPONSABLE (
+    CODRESPONSABLE  INT          NOT NULL PRIMARY KEY,
+    NUMRESPONSABLE  VARCHAR(20)  NOT NULL,
+    DESRESPONSABLE  VARCHAR(100) NOT NULL,
+    CODUSUARIO      INT          NULL,
+    FECGRA          DATETIME     NULL,
+    CODEMPRESA      INT          NOT NULL
+)
+GO
+GO
+-- ==== end PERSONAS ====
+
+-- ==== CONTABLES ====
+-- ---------------------------------------------------------------------------------------------
+-- Catálogos contables y de comprobantes (issue 9). Codes (COD*) are numbered by the program
+-- (MAX + 1); the number a user types (NUM*) is unique per company.
+-- ---------------------------------------------------------------------------------------------
+
+-- The chart of accounts, kept by the accounting system: NUMPLANCUENTA is the account number
+-- without points ("1010101001"), ASENTABLE 1 for an account that takes entries, SUBCUENTA the
+-- name of the account it belongs to.
+CREATE TABLE PLANCUENTAS (
+    CODPLANCUENTA   INT          NOT NULL PRIMARY KEY,
+    NUMPLANCUENTA   VARCHAR(30)  NOT NULL,
+    DESPLANCUENTA   VARCHAR(100) NOT NULL,
+    SUBCUENTA       VARCHAR(100) NOT NULL DEFAULT '',
+    ASENTABLE       INT          NOT NULL DEFAULT 1,
+    CODUSUARIO      INT          NULL,
+    FECGRA          DATETIME     NULL,
+    CODEMPRESA      INT          NOT NULL,
+    UNIQUE (NUMPLANCUENTA, CODEMPRESA)
+)
+GO
+
+-- VAT rates: COHEFICIENTE is (100 + PORCENTAJEIVA) / 100; PRIORIDAD 1 marks the default rate;
+-- CUENTADEBE/CUENTAHABER are CODPLANCUENTA (NULL: none).
+CREATE TABLE IVA (
+    CODIVA          INT           NOT NULL PRIMARY KEY,
+    NUMIVA          VARCHAR(10)   NOT NULL,
+    DESIVA          VARCHAR(100)  NULL,
+    PORCENTAJEIVA   NUMERIC(18,2) NOT NULL DEFAULT 0,
+    COHEFICIENTE    NUMERIC(18,4) NOT NULL DEFAULT 1,
+    PRIORIDAD       INT           NOT NULL DEFAULT 0,
+    CUENTADEBE      INT           NULL,
+    CUENTAHABER     INT           NULL,
+    CODUSUARIO      INT           NULL,
+    FECGRA          DATETIME      NULL,
+    CODEMPRESA      INT           NOT NULL,
+    UNIQUE (NUMIVA, CODEMPRESA)
+)
+GO
+
+-- Adjustment concepts (Ajustes).
+CREATE TABLE CONCEPTO (
+    CODCONCEPTO     INT          NOT NULL PRIMARY KEY,
+    NUMCONCEPTO     VARCHAR(10)  NOT NULL,
+    DESCONCEPTO     VARCHAR(100) NOT NULL,
+    CODUSUARIO      INT          NULL,
+    FECGRA          DATETIME     NULL,
+    CODEMPRESA      INT          NOT NULL,
+    UNIQUE (NUMCONCEPTO, CODEMPRESA)
+)
+GO
+
+-- Voucher types. The flags (BIT) say where a type is used; CODPLANCUENTA its account;
+-- CONTROLTIMBRADO 1: the stamp (timbrado) is checked; RANGOPORSUCURSAL 1: ranges per branch.
+CREATE TABLE TIPOCOMPROBANTE (
+    CODCOMPROBANTE    INT          NOT NULL PRIMARY KEY,
+    NUMTIPOCOMPRO     VARCHAR(10)  NOT NULL,
+    DESCOMPROBANTE    VARCHAR(100) NOT NULL,
+    COMPRAS           BIT          NOT NULL DEFAULT 0,
+    VENTAS            BIT          NOT NULL DEFAULT 0,
+    COBROS            BIT          NOT NULL DEFAULT 0,
+    PAGOS             BIT          NOT NULL DEFAULT 0,
+    INVENTARIO        BIT          NOT NULL DEFAULT 0,
+    NCREDITO          BIT          NOT NULL DEFAULT 0,
+    NDEBITO           BIT          NOT NULL DEFAULT 0,
+    OTROS             BIT          NOT NULL DEFAULT 0,
+    CONTROLTIMBRADO   BIT          NOT NULL DEFAULT 0,
+    RANGOPORSUCURSAL  BIT          NOT NULL DEFAULT 0,
+    CODPLANCUENTA     INT          NULL,
+    CODUSUARIO        INT          NULL,
+    FECGRA            DATETIME     NULL,
+    CODEMPRESA        INT          NOT NULL,
+    UNIQUE (NUMTIPOCOMPRO, CODEMPRESA)
+)
+GO
+
+-- Cost centres, each of a branch (CODSUCURSAL, NULL: none).
+CREATE TABLE CENTROCOSTO (
+    CODCENTRO       INT          NOT NULL PRIMARY KEY,
+    NUMCENTRO       VARCHAR(10)  NOT NULL,
+    DESCENTRO       VARCHAR(100) NOT NULL,
+    CODSUCURSAL     INT          NULL,
+    CODUSUARIO      INT          NULL,
+    FECGRA          DATETIME     NULL,
+    CODEMPRESA      INT          NOT NULL,
+    UNIQUE (NUMCENTRO, CODEMPRESA)
+)
+GO
+
+-- Purchase expenses (freight, insurance ...).
+CREATE TABLE GASTOCOMPRA (
+    CODGASTO        INT          NOT NULL PRIMARY KEY,
+    NUMGASTO        VARCHAR(10)  NOT NULL,
+    DESGASTO        VARCHAR(100) NOT NULL,
+    CODUSUARIO      INT          NULL,
+    FECGRA          DATETIME     NULL,
+    CODEMPRESA      INT          NOT NULL,
+    UNIQUE (NUMGASTO, CODEMPRESA)
+)
+GO
+
+-- Expense (and income) groups and their types: each TIPOGASTODET row is a type with its account
+-- (CODPLANCUENTA); PREDETERMINADO marks the default type, ESTADO 1 an active one. PRIORIDAD 1
+-- marks the default group.
+CREATE TABLE TIPOGASTO (
+    CODTIPOGASTO    INT          NOT NULL PRIMARY KEY,
+    NUMTIPOGASTO    VARCHAR(10)  NOT NULL,
+    DESTIPOGASTO    VARCHAR(100) NULL,
+    PRIORIDAD       INT          NOT NULL DEFAULT 0,
+    CODUSUARIO      INT          NULL,
+    FECGRA          DATETIME     NULL,
+    CODEMPRESA      INT          NOT NULL,
+    UNIQUE (NUMTIPOGASTO, CODEMPRESA)
+)
+GO
+
+CREATE TABLE TIPOGASTODET (
+    CODTIPOGASTODET  INT          NOT NULL PRIMARY KEY,
+    CODTIPOGASTO     INT          NOT NULL,
+    NUMTIPOGASTODET  VARCHAR(10)  NOT NULL,
+    DESTIPOGASTODET  VARCHAR(100) NOT NULL,
+    CODPLANCUENTA    INT          NULL,
+    PREDETERMINADO   BIT          NOT NULL DEFAULT 0,
+    ESTADO           BIT          NOT NULL DEFAULT 1,
+    CODUSUARIO       INT          NULL,
+    FECGRA           DATETIME     NULL,
+    CODEMPRESA       INT          NOT NULL,
+    UNIQUE (NUMTIPOGASTODET, CODEMPRESA)
+)
+GO
+
+-- Price list types: CODMONEDA its currency, CODLISTABASE the list it derives from (NULL: none)
+-- by PORCENTAJE %, rounded to REDONDEO.
+CREATE TABLE TIPOLISTA (
+    CODLISTA        INT           NOT NULL PRIMARY KEY,
+    NUMLISTA        VARCHAR(10)   NOT NULL,
+    DESLISTA        VARCHAR(100)  NOT NULL,
+    CODMONEDA       INT           NULL,
+    CODLISTABASE    INT           NULL,
+    REDONDEO        NUMERIC(18,2) NOT NULL DEFAULT 0,
+    PORCENTAJE      NUMERIC(18,2) NOT NULL DEFAULT 0,
+    CODUSUARIO      INT           NULL,
+    FECGRA          DATETIME      NULL,
+    CODEMPRESA      INT           NOT NULL,
+    UNIQUE (NUMLISTA, CODEMPRESA)
+)
+GO
+
+-- A starting chart of accounts (the program has no screen that writes it).
+INSERT INTO PLANCUENTAS (CODPLANCUENTA, NUMPLANCUENTA, DESPLANCUENTA, SUBCUENTA, ASENTABLE, CODUSUARIO, FECGRA, CODEMPRESA) VALUES (1, '1', 'ACTIVO', '', 0, 1, GETDATE(), 1)
+GO
+INSERT INTO PLANCUENTAS (CODPLANCUENTA, NUMPLANCUENTA, DESPLANCUENTA, SUBCUENTA, ASENTABLE, CODUSUARIO, FECGRA, CODEMPRESA) VALUES (2, '1010101001', 'CAJA', 'ACTIVO', 1, 1, GETDATE(), 1)
+GO
+INSERT INTO PLANCUENTAS (CODPLANCUENTA, NUMPLANCUENTA, DESPLANCUENTA, SUBCUENTA, ASENTABLE, CODUSUARIO, FECGRA, CODEMPRESA) VALUES (3, '1010301001', 'DEUDORES POR VENTAS', 'ACTIVO', 1, 1, GETDATE(), 1)
+GO
+INSERT INTO PLANCUENTAS (CODPLANCUENTA, NUMPLANCUENTA, DESPLANCUENTA, SUBCUENTA, ASENTABLE, CODUSUARIO, FECGRA, CODEMPRESA) VALUES (4, '2010101001', 'PROVEEDORES LOCALES', 'PASIVO', 1, 1, GETDATE(), 1)
+GO
+INSERT INTO PLANCUENTAS (CODPLANCUENTA, NUMPLANCUENTA, DESPLANCUENTA, SUBCUENTA, ASENTABLE, CODUSUARIO, FECGRA, CODEMPRESA) VALUES (5, '4010101001', 'VENTAS DE MERCADERIAS', 'INGRESOS', 1, 1, GETDATE(), 1)
+GO
+INSERT INTO PLANCUENTAS (CODPLANCUENTA, NUMPLANCUENTA, DESPLANCUENTA, SUBCUENTA, ASENTABLE, CODUSUARIO, FECGRA, CODEMPRESA) VALUES (6, '5010101001', 'GASTOS GENERALES', 'EGRESOS', 1, 1, GETDATE(), 1)
+GO
+
+-- Forms of payment (ComprasFormaPago, cobros): the program treats NUMTIPOPAGO EFE (cash), CHE
+-- and CHRH (cheques), TAR (cards), NC (credit notes) and RET (withholdings) specially; ESTADO 1
+-- for a form in use.
+CREATE TABLE TIPOPAGO (
+    CODTIPOPAGO     INT          NOT NULL PRIMARY KEY,
+    NUMTIPOPAGO     VARCHAR(10)  NOT NULL,
+    DESTIPOPAGO     VARCHAR(100) NOT NULL,
+    ESTADO          INT          NOT NULL DEFAULT 1,
+    CODUSUARIO      INT          NULL,
+    FECGRA          DATETIME     NULL,
+    CODEMPRESA      INT          NOT NULL,
+    UNIQUE (NUMTIPOPAGO, CODEMPRESA)
+)
+GO
+
+-- Cash-out concepts of a cash desk (the Concepto of a cash payment).
+CREATE TABLE TIPOEGRESO (
+    CODTIPOEGRESO   INT          NOT NULL PRIMARY KEY,
+    NUMTIPOEGRESO   VARCHAR(10)  NOT NULL,
+    DESTIPOEGRESO   VARCHAR(100) NOT NULL,
+    CODUSUARIO      INT          NULL,
+    FECGRA          DATETIME     NULL,
+    CODEMPRESA      INT          NOT NULL,
+    UNIQUE (NUMTIPOEGRESO, CODEMPRESA)
+)
+GO
+
+INSERT INTO TIPOPAGO (CODTIPOPAGO, NUMTIPOPAGO, DESTIPOPAGO, ESTADO, CODUSUARIO, FECGRA, CODEMPRESA) VALUES (1, 'EFE', 'EFECTIVO', 1, 1, GETDATE(), 1)
+GO
+INSERT INTO TIPOPAGO (CODTIPOPAGO, NUMTIPOPAGO, DESTIPOPAGO, ESTADO, CODUSUARIO, FECGRA, CODEMPRESA) VALUES (2, 'CHE', 'CHEQUE', 1, 1, GETDATE(), 1)
+GO
+INSERT INTO TIPOPAGO (CODTIPOPAGO, NUMTIPOPAGO, DESTIPOPAGO, ESTADO, CODUSUARIO, FECGRA, CODEMPRESA) VALUES (3, 'TAR', 'TARJETA', 1, 1, GETDATE(), 1)
+GO
+INSERT INTO TIPOPAGO (CODTIPOPAGO, NUMTIPOPAGO, DESTIPOPAGO, ESTADO, CODUSUARIO, FECGRA, CODEMPRESA) VALUES (4, 'NC', 'NOTA DE CREDITO', 1, 1, GETDATE(), 1)
+GO
+INSERT INTO TIPOPAGO (CODTIPOPAGO, NUMTIPOPAGO, DESTIPOPAGO, ESTADO, CODUSUARIO, FECGRA, CODEMPRESA) VALUES (5, 'RET', 'RETENCION', 1, 1, GETDATE(), 1)
+GO
+INSERT INTO TIPOEGRESO (CODTIPOEGRESO, NUMTIPOEGRESO, DESTIPOEGRESO, CODUSUARIO, FECGRA, CODEMPRESA) VALUES (1, '1', 'PAGO A PROVEEDORES', 1, GETDATE(), 1)
+GO
+-- ==== end CONTABLES ====
+
+-- ==== CATPRODUCTO ====
+-- ---------------------------------------------------------------------------------------------
+-- Catálogos de producto (issue 10). Codes (COD*) are numbered by the program (MAX + 1); the
+-- number a user types (NUM*) is unique per company. COLOR and TALLE are keyed by their number.
+-- ---------------------------------------------------------------------------------------------
+
+CREATE TABLE CATEGORIAPRODUCTO (
+    CODCATEGORIA    INT          NOT NULL PRIMARY KEY,
+    NUMCATEGORIA    VARCHAR(10)  NOT NULL,
+    DESCATEGORIA    VARCHAR(100) NOT NULL,
+    CODUSUARIO      INT          NULL,
+    FECGRA          DATETIME     NULL,
+    CODEMPRESA      INT          NOT NULL,
+    UNIQUE (NUMCATEGORIA, CODEMPRESA)
+)
+GO
+
+CREATE TABLE SUBCATEGORIAPRODUCTO (
+    CODSUBCATEGORIA INT          NOT NULL PRIMARY KEY,
+    NUMSUBCATEGORIA VARCHAR(10)  NOT NULL,
+    DESSUBCATEGORIA VARCHAR(100) NOT NULL,
+    CODUSUARIO      INT          NULL,
+    FECGRA          DATETIME     NULL,
+    CODEMPRESA      INT          NOT NULL,
+    UNIQUE (NUMSUBCATEGORIA, CODEMPRESA)
+)
+GO
+
+-- COMPRA/VENTA 1: the family is bought / sold; PORCENTAJECOMISION the sellers' commission.
+CREATE TABLE FAMILIA (
+    CODFAMILIA          INT           NOT NULL PRIMARY KEY,
+    NUMFAMILIA          VARCHAR(10)   NOT NULL,
+    DESFAMILIA          VARCHAR(100)  NOT NULL,
+    COMPRA              BIT           NOT NULL DEFAULT 0,
+    VENTA               BIT           NOT NULL DEFAULT 0,
+    PORCENTAJECOMISION  NUMERIC(18,2) NOT NULL DEFAULT 0,
+    CODUSUARIO          INT           NULL,
+    FECGRA              DATETIME      NULL,
+    CODEMPRESA          INT           NOT NULL,
+    UNIQUE (NUMFAMILIA, CODEMPRESA)
+)
+GO
+
+CREATE TABLE LINEA (
+    CODLINEA        INT          NOT NULL PRIMARY KEY,
+    NUMLINEA        VARCHAR(10)  NOT NULL,
+    DESLINEA        VARCHAR(100) NOT NULL,
+    CODUSUARIO      INT          NULL,
+    FECGRA          DATETIME     NULL,
+    CODEMPRESA      INT          NOT NULL,
+    UNIQUE (NUMLINEA, CODEMPRESA)
+)
+GO
+
+CREATE TABLE RUBRO (
+    CODRUBRO        INT          NOT NULL PRIMARY KEY,
+    NUMRUBRO        VARCHAR(10)  NOT NULL,
+    DESRUBRO        VARCHAR(100) NOT NULL,
+    CODUSUARIO      INT          NULL,
+    FECGRA          DATETIME     NULL,
+    CODEMPRESA      INT          NOT NULL,
+    UNIQUE (NUMRUBRO, CODEMPRESA)
+)
+GO
+
+CREATE TABLE MARCA (
+    CODMARCA        INT          NOT NULL PRIMARY KEY,
+    NUMMARCA        VARCHAR(10)  NOT NULL,
+    DESMARCA        VARCHAR(100) NOT NULL,
+    CODUSUARIO      INT          NULL,
+    FECGRA          DATETIME     NULL,
+    CODEMPRESA      INT          NOT NULL,
+    UNIQUE (NUMMARCA, CODEMPRESA)
+)
+GO
+
+CREATE TABLE TALLE (
+    NUMTALLE        VARCHAR(10)  NOT NULL,
+    DESTALLE        VARCHAR(100) NOT NULL,
+    CODUSUARIO      INT          NULL,
+    FECGRA          DATETIME     NULL,
+    CODEMPRESA      INT          NOT NULL,
+    PRIMARY KEY (NUMTALLE, CODEMPRESA)
+)
+GO
+
+CREATE TABLE COLOR (
+    NUMCOLOR        VARCHAR(10)  NOT NULL,
+    DESCOLOR        VARCHAR(100) NOT NULL,
+    CODUSUARIO      INT          NULL,
+    FECGRA          DATETIME     NULL,
+    CODEMPRESA      INT          NOT NULL,
+    PRIMARY KEY (NUMCOLOR, CODEMPRESA)
+)
+GO
+
+CREATE TABLE UNIDADMEDIDA (
+    CODMEDIDA       INT          NOT NULL PRIMARY KEY,
+    NUMMEDIDA       VARCHAR(10)  NOT NULL,
+    DESMEDIDA       VARCHAR(100) NOT NULL,
+    CODUSUARIO      INT          NULL,
+    FECGRA          DATETIME     NULL,
+    CODEMPRESA      INT          NOT NULL,
+    UNIQUE (NUMMEDIDA, CODEMPRESA)
+)
+GO
+
+CREATE TABLE ESTADOPRODUCTO (
+    CODESTADOPRODUCTO  INT          NOT NULL PRIMARY KEY,
+    NUMESTADOPRODUCTO  VARCHAR(10)  NOT NULL,
+    DESESTADOPRODUCTO  VARCHAR(100) NOT NULL,
+    CODUSUARIO         INT          NULL,
+    FECGRA             DATETIME     NULL,
+    CODEMPRESA         INT          NOT NULL,
+    UNIQUE (NUMESTADOPRODUCTO, CODEMPRESA)
+)
+GO
+
+CREATE TABLE ATRIBUTO1PRO (
+    CODATRIBUTO1PRO  INT          NOT NULL PRIMARY KEY,
+    NUMATRIBUTO1PRO  VARCHAR(10)  NOT NULL,
+    DESATRIBUTO1PRO  VARCHAR(100) NOT NULL,
+    CODUSUARIO       INT          NULL,
+    FECGRA           DATETIME     NULL,
+    CODEMPRESA       INT          NOT NULL,
+    UNIQUE (NUMATRIBUTO1PRO, CODEMPRESA)
+)
+GO
+
+CREATE TABLE ATRIBUTO2PRO (
+    CODATRIBUTO2PRO  INT          NOT NULL PRIMARY KEY,
+    NUMATRIBUTO2PRO  VARCHAR(10)  NOT NULL,
+    DESATRIBUTO2PRO  VARCHAR(100) NOT NULL,
+    CODUSUARIO       INT          NULL,
+    FECGRA           DATETIME     NULL,
+    CODEMPRESA       INT          NOT NULL,
+    UNIQUE (NUMATRIBUTO2PRO, CODEMPRESA)
+)
+GO
+-- ==== end CATPRODUCTO ====
+
+-- ==== PRECIOS ====
+-- ---------------------------------------------------------------------------------------------
+-- Precios, costos y promociones (issue 12)
+-- ---------------------------------------------------------------------------------------------
+
+-- Order in which price priorities are tried (1 first). ESTADO 1 with FECHADESDE/FECHAHASTA: a
+-- priority that only holds between those dates (PrecioPrioridadNuevo).
+CREATE TABLE PRECIOPRIORIDAD (
+    CODPRIORIDAD    INT          NOT NULL PRIMARY KEY,
+    NUMPRIORIDAD    VARCHAR(10)  NOT NULL,
+    DESPRIORIDAD    VARCHAR(100) NOT NULL,
+    ORDEN           INT          NOT NULL,
+    ESTADO          INT          NOT NULL DEFAULT 0,
+    FECHADESDE      DATETIME     NULL,
+    FECHAHASTA      DATETIME     NULL,
+    CODUSUARIO      INT          NULL,
+    FECGRA          DATETIME     NULL,
+    CODEMPRESA      INT          NOT NULL
+)
+GO
+
+-- Price of a product per list (TIPOLISTA), currency, priority, branch and customer type.
+-- PRECIOVENTA and PRECIOPROMOCION are net of IVA; CANTIDADDESDE/HASTA the quantities it holds
+-- for (0 = any); CODLISTABASE/PORCENTAJE/REDONDEO copy the list's rule when the price was set.
+CREATE TABLE PRECIO (
+    CODPRECIO        INT           NOT NULL PRIMARY KEY,
+    CODPRODUCTO      INT           NOT NULL,
+    CODLISTA         INT           NOT NULL,
+    CODMONEDA        INT           NOT NULL,
+    CODPRIORIDAD     INT           NOT NULL,
+    CODSUCURSAL      INT           NOT NULL,
+    CODTIPOCLIENTE   INT           NOT NULL DEFAULT 0,
+    PRECIOVENTA      NUMERIC(18,5) NOT NULL DEFAULT 0,
+    PRECIOPROMOCION  NUMERIC(18,5) NOT NULL DEFAULT 0,
+    VIGENCIADESDE    DATETIME      NULL,
+    VIGENCIAHASTA    DATETIME      NULL,
+    CANTIDADDESDE    NUMERIC(18,4) NOT NULL DEFAULT 0,
+    CANTIDADHASTA    NUMERIC(18,4) NOT NULL DEFAULT 0,
+    CODLISTABASE     INT           NULL,
+    PORCENTAJE       NUMERIC(18,4) NULL,
+    REDONDEO         INT           NULL,
+    ESTADO           INT           NOT NULL DEFAULT 0,
+    CODUSUARIO       INT           NULL,
+    FECGRA           DATETIME      NULL,
+    CODEMPRESA       INT           NOT NULL
+)
+GO
+
+-- Price lists a seller may sell with (MantenimientoListaVendedor; Pedidos reads it).
+CREATE TABLE VENDEDORLISTAPRECIO (
+    CODVENDEDOR     INT          NOT NULL,
+    CODLISTA        INT          NOT NULL,
+    CODUSUARIO      INT          NULL,
+    FECGRA          DATETIME     NULL,
+    CODEMPRESA      INT          NOT NULL,
+    PRIMARY KEY (CODVENDEDOR, CODLISTA)
+)
+GO
+
+CREATE TABLE DESCUENTOPRODUCTO (
+    CODDESCUENTO         INT           NOT NULL PRIMARY KEY,
+    NUMDESCUENTO         VARCHAR(10)   NOT NULL,
+    PORCENTAJEDESCUENTO  NUMERIC(18,2) NOT NULL DEFAULT 0,
+    CODUSUARIO           INT           NULL,
+    FECGRA               DATETIME      NULL,
+    CODEMPRESA           INT           NOT NULL
+)
+GO
+
+CREATE TABLE DESCUENTOCLIENTEPRODUCTO (
+    CODCLIENTE      INT          NOT NULL,
+    CODPRODUCTO     INT          NOT NULL,
+    CODDESCUENTO    INT          NOT NULL,
+    CODUSUARIO      INT          NULL,
+    FECGRA          DATETIME     NULL,
+    CODEMPRESA      INT          NOT NULL,
+    PRIMARY KEY (CODCLIENTE, CODPRODUCTO)
+)
+GO
+
+-- Products on promotion per branch between two dates (MantenimientoPromocion): on those days
+-- the price lists' PRECIOPROMOCION applies.
+CREATE TABLE PRODUCTOPROMOCION (
+    CODPRODUCTO     INT          NOT NULL,
+    CODSUCURSAL     INT          NOT NULL,
+    FECHADESDE      DATETIME     NOT NULL,
+    FECHAHASTA      DATETIME     NOT NULL,
+    CODUSUARIO      INT          NULL,
+    FECGRA          DATETIME     NULL,
+    CODEMPRESA      INT          NOT NULL
+)
+GO
+
+-- Promotions (Promociones): for a product (CODPRODUCTO) or a sub-category (CODSUBCATEGORIA),
+-- branch, customer type and period: buying CANTIDADPRO gives PORCENTAJEDESCUENTO % off and/or
+-- CANTIDADBON units (up to CANTIDADLIMITE) of the product CODPRODUCTOREF or of the
+-- sub-category CODSUBCATEGORIAREF, at IMPORTE in CODMONEDA.
+CREATE TABLE PROMOCIONES (
+    CODPROMOCION         INT           NOT NULL PRIMARY KEY,
+    CODPRODUCTO          INT           NOT NULL DEFAULT 0,
+    CODSUBCATEGORIA      INT           NOT NULL DEFAULT 0,
+    CODSUCURSAL          INT           NOT NULL,
+    CODTIPOCLIENTE       INT           NOT NULL DEFAULT 0,
+    FECHADESDE           DATETIME      NOT NULL,
+    FECHAHASTA           DATETIME      NOT NULL,
+    CODMONEDA            INT           NULL,
+    IMPORTE              NUMERIC(18,5) NOT NULL DEFAULT 0,
+    CODPRODUCTOREF       INT           NOT NULL DEFAULT 0,
+    CODSUBCATEGORIAREF   INT           NOT NULL DEFAULT 0,
+    CANTIDADPRO          NUMERIC(18,4) NOT NULL DEFAULT 0,
+    PORCENTAJEDESCUENTO  NUMERIC(18,2) NOT NULL DEFAULT 0,
+    CANTIDADBON          NUMERIC(18,4) NOT NULL DEFAULT 0,
+    CANTIDADLIMITE       NUMERIC(18,4) NOT NULL DEFAULT 0,
+    CODUSUARIO           INT           NULL,
+    FECGRA               DATETIME      NULL,
+    CODEMPRESA           INT           NOT NULL
+)
+GO
+-- ==== end PRECIOS ====
+
+-- ==== VENTAS ====
+-- ---------------------------------------------------------------------------------------------
+-- Ventas (issues 13, 14, 15): customers, the sale and its lines, the receivable (instalments),
+-- the cash income of a cash sale with its forms of payment, reprint authorisations and closes.
+-- Amounts NUMERIC(18,5) in the sale's currency (CODMONEDA); COTIZACION1/2 its rates in the main
+-- and second currency. VENTAS.ESTADO: 0 valid, 1 void (Anular). MODALIDADPAGO: 0 cash, 1 credit.
+-- NUMVENTA is the printed number (branch + point of issue + number, "0010010000123"),
+-- NUMVENTATIMBRADO the plain number typed/proposed; TIMBRADO the stamp it was issued under.
+-- TOTALGRAVADA is net of IVA: the total is TOTALEXENTA + TOTALGRAVADA + TOTALIVA - TOTALDESCUENTO.
+-- ---------------------------------------------------------------------------------------------
+
+CREATE TABLE CLIENTES (
+    CODCLIENTE        INT           NOT NULL PRIMARY KEY,
+    NUMCLIENTE        VARCHAR(20)   NOT NULL,
+    APELLIDO          VARCHAR(100)  NOT NULL,
+    NOMBRE            VARCHAR(100)  NULL,
+    RUC               VARCHAR(20)   NULL,
+    NUMCEDULA         VARCHAR(20)   NULL,
+    DIRECCION         VARCHAR(150)  NULL,
+    TELEFONO          VARCHAR(50)   NULL,
+    DIRENVIO          VARCHAR(150)  NULL,
+    CODLISTA          INT           NOT NULL DEFAULT 0,
+    CODTIPOCLIENTE    INT           NOT NULL DEFAULT 0,
+    CODTIPOATRIBUTO1  INT           NULL,
+    CODVENDEDOR       INT           NULL,
+    CODCOBRADOR       INT           NULL,
+    CODZONA           INT           NULL,
+    CODCIUDAD         INT           NULL,
+    CODPLANCUENTA     INT           NULL,
+    CODCONDICIONPAGO  INT           NULL,
+    CODPROVEEDOR      INT           NULL,
+    LIMCREDITO        NUMERIC(18,2) NOT NULL DEFAULT 0,
+    DIASVENCIMIENTO   INT           NOT NULL DEFAULT 0,
+    CLIENTEEXENTO     INT           NOT NULL DEFAULT 0,
+    HABILITADOCHEDIF  INT           NOT NULL DEFAULT 0,
+    CODSUCURSAL       INT           NULL,
+    ESTADO            INT           NOT NULL DEFAULT 1,
+    CODUSUARIO        INT           NULL,
+    FECGRA            DATETIME      NULL,
+    CODEMPRESA        INT           NOT NULL
+)
+GO
+
+CREATE TABLE VENTAS (
+    CODVENTA             INT           NOT NULL PRIMARY KEY,
+    NUMVENTA             VARCHAR(20)   NOT NULL,
+    NUMVENTATIMBRADO     VARCHAR(20)   NULL,
+    TIMBRADO             VARCHAR(20)   NULL,
+    SUCURSALTIMBRADO     VARCHAR(10)   NULL,
+    PUNTOEXPEDICION      VARCHAR(10)   NULL,
+    CODCOMPROBANTE       INT           NOT NULL,
+    CODSUCURSAL          INT           NOT NULL,
+    CODCLIENTE           INT           NOT NULL,
+    CODVENDEDOR          INT           NULL,
+    CODVENDEDORPREVENTA  INT           NULL,
+    CODMONEDA            INT           NOT NULL,
+    FECHAVENTA           DATETIME      NOT NULL,
+    COTIZACION1          NUMERIC(18,5) NOT NULL DEFAULT 1,
+    COTIZACION2          NUMERIC(18,5) NOT NULL DEFAULT 1,
+    TOTALEXENTA          NUMERIC(18,5) NOT NULL DEFAULT 0,
+    TOTALGRAVADA         NUMERIC(18,5) NOT NULL DEFAULT 0,
+    TOTALIVA             NUMERIC(18,5) NOT NULL DEFAULT 0,
+    TOTALDESCUENTO       NUMERIC(18,5) NOT NULL DEFAULT 0,
+    TOTALVENTA           NUMERIC(18,5) NOT NULL DEFAULT 0,
+    PORCENTAJEDESCUENTO  NUMERIC(18,2) NOT NULL DEFAULT 0,
+    IMPORTECOBRO         NUMERIC(18,5) NOT NULL DEFAULT 0,
+    VUELTO               NUMERIC(18,5) NOT NULL DEFAULT 0,
+    TIPOVENTA            VARCHAR(20)   NULL,
+    MODALIDADPAGO        INT           NOT NULL DEFAULT 0,
+    DIRENVIO             VARCHAR(150)  NULL,
+    NROCELULAR           VARCHAR(50)   NULL,
+    ESTADO               INT           NOT NULL DEFAULT 0,
+    ESTADOIMPRESION      INT           NOT NULL DEFAULT 0,
+    CODPEDIDO            INT           NULL,
+    CODOT                INT           NULL,
+    CODTRANSFERENCIA     INT           NULL,
+    CODCENTRO            INT           NULL,
+    NUMCAJA              INT           NULL,
+    IPMAQUINA            VARCHAR(50)   NULL,
+    CODCONVENTAS         INT           NULL,
+    FECHAANULACION       DATETIME      NULL,
+    CODUSUARIOANULA      INT           NULL,
+    CODUSUARIO           INT           NULL,
+    FECGRA               DATETIME      NULL,
+    CODEMPRESA           INT           NOT NULL
+)
+GO
+
+-- The lines. CODSUCURSAL is the branch the goods leave from; CODLISTA/NUMLISTA the price list;
+-- PORIVA and COHEFICIENTE the product's IVA (10 and 1.1); PORDESC the % discount and DESCUENTO
+-- its amount; EXENTA/GRAVADA the line amounts with IVA, IMPORTEIVA the IVA inside GRAVADA.
+CREATE TABLE VENTASDETALLE (
+    CODVENTA              INT           NOT NULL,
+    LINEA                 INT           NOT NULL,
+    CODPRODUCTO           INT           NOT NULL,
+    CODLINEA              INT           NULL,
+    CODSUCURSAL           INT           NOT NULL,
+    CODLISTA              INT           NULL,
+    NUMLISTA              VARCHAR(20)   NULL,
+    CODMONEDA             INT           NULL,
+    CANTIDADVENTA         NUMERIC(18,4) NOT NULL DEFAULT 0,
+    PRECIOVENTABRUTO      NUMERIC(18,5) NOT NULL DEFAULT 0,
+    PRECIOVENTANETO       NUMERIC(18,5) NOT NULL DEFAULT 0,
+    PRECIOVENTALISTA      NUMERIC(18,5) NOT NULL DEFAULT 0,
+    COSTOPROMEDIO         NUMERIC(18,5) NOT NULL DEFAULT 0,
+    COSTOULTIMO           NUMERIC(18,5) NOT NULL DEFAULT 0,
+    PORIVA                NUMERIC(18,2) NOT NULL DEFAULT 0,
+    COHEFICIENTE          NUMERIC(18,5) NOT NULL DEFAULT 1,
+    PORDESC               NUMERIC(18,2) NOT NULL DEFAULT 0,
+    PORCENCOMI            NUMERIC(18,2) NOT NULL DEFAULT 0,
+    DESCUENTO             NUMERIC(18,5) NOT NULL DEFAULT 0,
+    EXENTA                NUMERIC(18,5) NOT NULL DEFAULT 0,
+    GRAVADA               NUMERIC(18,5) NOT NULL DEFAULT 0,
+    IMPORTEIVA            NUMERIC(18,5) NOT NULL DEFAULT 0,
+    NUMCELULAR            VARCHAR(50)   NULL,
+    CODPRODUCTOPROMOCION  INT           NULL,
+    FECHAVCTO             DATETIME      NULL,
+    LOTE                  VARCHAR(50)   NULL,
+    CODEMPRESA            INT           NOT NULL,
+    PRIMARY KEY (CODVENTA, LINEA)
+)
+GO
+
+-- The receivable of a credit sale: one row per instalment; SALDOCUOTA what is still owed.
+CREATE TABLE FACTURACOBRAR (
+    CODVENTA           INT           NOT NULL,
+    NUMEROCUOTA        INT           NOT NULL,
+    CODCLIENTE         INT           NOT NULL,
+    CODMONEDA          INT           NOT NULL,
+    IMPORTECUOTA       NUMERIC(18,5) NOT NULL DEFAULT 0,
+    SALDOCUOTA         NUMERIC(18,5) NOT NULL DEFAULT 0,
+    FECHAVENCIMIENTO   DATETIME      NOT NULL,
+    ESTADO             INT           NOT NULL DEFAULT 0,
+    CODEMPRESA         INT           NOT NULL,
+    PRIMARY KEY (CODVENTA, NUMEROCUOTA)
+)
+GO
+
+-- Forms of payment the till takes (NUMFORCOBRO: EFE cash, CHE cheque, TAR card, NC credit
+-- note; the first three letters choose the detail asked). PRIORIDAD 1 is proposed first.
+CREATE TABLE TIPOFORMACOBRO (
+    CODFORCOBRO     INT          NOT NULL PRIMARY KEY,
+    NUMFORCOBRO     VARCHAR(10)  NOT NULL,
+    DESFORCOBRO     VARCHAR(100) NOT NULL,
+    PRIORIDAD       INT          NOT NULL DEFAULT 0,
+    CAJA            INT          NOT NULL DEFAULT 1,
+    ESTADO          INT          NOT NULL DEFAULT 1,
+    CODUSUARIO      INT          NULL,
+    FECGRA          DATETIME     NULL,
+    CODEMPRESA      INT          NOT NULL
+)
+GO
+
+-- A cash income at a till (NUMCAJA of CAJA): a cash sale's payment.
+CREATE TABLE CAJAINGRESOS (
+    CODINGRESO      INT           NOT NULL PRIMARY KEY,
+    NUMCAJA         INT           NOT NULL,
+    CODCOBRADOR     INT           NULL,
+    CODSUCURSAL     INT           NULL,
+    FECINGRESO      DATETIME      NOT NULL,
+    CODMONEDA       INT           NOT NULL,
+    COTIZACION1     NUMERIC(18,5) NOT NULL DEFAULT 1,
+    COTIZACION2     NUMERIC(18,5) NOT NULL DEFAULT 1,
+    IMPORTE         NUMERIC(18,5) NOT NULL DEFAULT 0,
+    VUELTO          NUMERIC(18,5) NOT NULL DEFAULT 0,
+    ESTADO          INT           NOT NULL DEFAULT 0,
+    CODUSUARIO      INT           NULL,
+    FECGRA          DATETIME      NULL,
+    CODEMPRESA      INT           NOT NULL
+)
+GO
+
+CREATE TABLE CAJAFACTURASCOBRADAS (
+    CODINGRESO      INT           NOT NULL,
+    CODVENTA        INT           NOT NULL,
+    IMPORTE         NUMERIC(18,5) NOT NULL DEFAULT 0,
+    CODEMPRESA      INT           NOT NULL,
+    PRIMARY KEY (CODINGRESO, CODVENTA)
+)
+GO
+
+-- The forms of payment of an income (CODFORMACOBRO numbers them), in their own currency.
+CREATE TABLE CAJAFORMACOBRO (
+    CODINGRESO      INT           NOT NULL,
+    CODFORMACOBRO   INT           NOT NULL,
+    CODFORCOBRO     INT           NOT NULL,
+    CODMONEDA       INT           NOT NULL,
+    COTIZACION1     NUMERIC(18,5) NOT NULL DEFAULT 1,
+    COTIZACION2     NUMERIC(18,5) NOT NULL DEFAULT 1,
+    IMPORTE         NUMERIC(18,5) NOT NULL DEFAULT 0,
+    CODEMPRESA      INT           NOT NULL,
+    PRIMARY KEY (CODINGRESO, CODFORMACOBRO)
+)
+GO
+
+CREATE TABLE CAJACHEQUESRECIBIDOS (
+    CODINGRESO      INT           NOT NULL,
+    CODFORMACOBRO   INT           NOT NULL,
+    CODBANCO        INT           NOT NULL,
+    NUMCHEQUE       VARCHAR(30)   NOT NULL,
+    CODESTADO       INT           NULL,
+    LIBRADOR        VARCHAR(100)  NULL,
+    FECHAVENCIMIENTO DATETIME     NULL,
+    IMPORTE         NUMERIC(18,5) NOT NULL DEFAULT 0,
+    CODEMPRESA      INT           NOT NULL
+)
+GO
+
+CREATE TABLE CAJATARJETA (
+    CODINGRESO      INT           NOT NULL,
+    CODFORMACOBRO   INT           NOT NULL,
+    CODTARJETA      INT           NOT NULL,
+    NUMTARJETA      VARCHAR(30)   NULL,
+    IMPORTE         NUMERIC(18,5) NOT NULL DEFAULT 0,
+    CODEMPRESA      INT           NOT NULL
+)
+GO
+
+CREATE TABLE CAJANOTACREDITO (
+    CODINGRESO      INT           NOT NULL,
+    CODFORMACOBRO   INT           NOT NULL,
+    CODFORCOBRO     INT           NOT NULL,
+    NUMNOTACREDITO  VARCHAR(30)   NOT NULL,
+    IMPORTE         NUMERIC(18,5) NOT NULL DEFAULT 0,
+    CODEMPRESA      INT           NOT NULL
+)
+GO
+
+-- A till closed for a day (SentCierreCaja.VerificarCierre, the sale's and Anular's checks).
+CREATE TABLE CIERRECAJA (
+    CODCIERRE       INT           NOT NULL PRIMARY KEY,
+    NUMCAJA         INT           NOT NULL,
+    FECHACIERRE     DATETIME      NOT NULL,
+    CODUSUARIO      INT           NULL,
+    FECGRA          DATETIME      NULL,
+    CODEMPRESA      INT           NOT NULL
+)
+GO
+
+-- The income account a sale's amount goes to (VentasTipoIngreso), per line of the split.
+CREATE TABLE VENTASTIPOINGRESO (
+    CODVENTA         INT           NOT NULL,
+    LINEA            INT           NOT NULL,
+    CODTIPOGASTODET  INT           NULL,
+    CODPLANCUENTA    INT           NULL,
+    CODCENTRO        INT           NULL,
+    CODSUCURSAL      INT           NULL,
+    IMPORTE          NUMERIC(18,5) NOT NULL DEFAULT 0,
+    CODEMPRESA       INT           NOT NULL
+)
+GO
+
+-- Reprints: each reprint of a voucher, and the authorisation (AUTORIZADO 1) that allows one.
+CREATE TABLE REIMPRESIONVENTA (
+    CODREIMPRESION  INT           NOT NULL PRIMARY KEY,
+    CODVENTA        INT           NOT NULL,
+    CODSUCURSAL     INT           NULL,
+    CODCOMPROBANTE  INT           NULL,
+    NUMVENTA        VARCHAR(20)   NULL,
+    AUTORIZADO      INT           NOT NULL DEFAULT 0,
+    CODUSUARIO      INT           NULL,
+    FECGRA          DATETIME      NULL,
+    CODEMPRESA      INT           NOT NULL
+)
+GO
+
+-- The day's close of the tickets of a till (CierreTicket): the range of tickets it covers.
+CREATE TABLE CIERRETICKET (
+    CODIGO          INT           NOT NULL PRIMARY KEY,
+    CODSUCURSAL     INT           NOT NULL,
+    NUMCAJA         INT           NOT NULL,
+    CODCOMPROBANTE  INT           NOT NULL,
+    IP              VARCHAR(50)   NULL,
+    FECHAPROCESO    DATETIME      NOT NULL,
+    NUMERO          VARCHAR(20)   NULL,
+    DESDE           VARCHAR(20)   NULL,
+    HASTA           VARCHAR(20)   NULL,
+    CANTIDAD        INT           NOT NULL DEFAULT 0,
+    TOTALEXENTA     NUMERIC(18,5) NOT NULL DEFAULT 0,
+    TOTALGRAVADA    NUMERIC(18,5) NOT NULL DEFAULT 0,
+    TOTALIVA        NUMERIC(18,5) NOT NULL DEFAULT 0,
+    TOTAL           NUMERIC(18,5) NOT NULL DEFAULT 0,
+    CODUSUARIO      INT           NULL,
+    FECGRA          DATETIME      NULL,
+    CODEMPRESA      INT           NOT NULL
+)
+GO
+
+INSERT INTO TIPOFORMACOBRO (CODFORCOBRO, NUMFORCOBRO, DESFORCOBRO, PRIORIDAD, CAJA, ESTADO, CODUSUARIO, FECGRA, CODEMPRESA)
+VALUES (1, 'EFE', 'EFECTIVO', 1, 1, 1, 1, GETDATE(), 1)
+GO
+
+INSERT INTO TIPOFORMACOBRO (CODFORCOBRO, NUMFORCOBRO, DESFORCOBRO, PRIORIDAD, CAJA, ESTADO, CODUSUARIO, FECGRA, CODEMPRESA)
+VALUES (2, 'CHE', 'CHEQUE', 0, 1, 1, 1, GETDATE(), 1)
+GO
+
+INSERT INTO TIPOFORMACOBRO (CODFORCOBRO, NUMFORCOBRO, DESFORCOBRO, PRIORIDAD, CAJA, ESTADO, CODUSUARIO, FECGRA, CODEMPRESA)
+VALUES (3, 'TAR', 'TARJETA', 0, 1, 1, 1, GETDATE(), 1)
+GO
+-- ==== end VENTAS ====
+
+-- ==== GEOGRAFIA ====
+-- ---------------------------------------------------------------------------------------------
+-- Catálogos: geografía, sucursales y monedas (issue 7). A country has departments, a department
+-- cities, a city zones, a zone branches (SUCURSAL.CODZONA); a row that another refers to is not
+-- deleted. SUBZONACLIENTE are the customers' segments; CIRCUITO the sellers' circuits, each on a
+-- route of CIRCUITORUTA (seeded: no screen keeps routes). SUCURSALLIMITEPROD: the most of a
+-- product a branch may hold. MONEDA, COTIZACION and SUCURSAL are created at the start.
+-- ---------------------------------------------------------------------------------------------
+CREATE TABLE PAIS (
+    CODPAIS          INT          NOT NULL PRIMARY KEY,
+    NUMPAIS          VARCHAR(10)  NOT NULL,
+    DESPAIS          VARCHAR(100) NOT NULL,
+    CODUSUARIO       INT          NULL,
+    FECGRA           DATETIME     NULL,
+    CODEMPRESA       INT          NOT NULL
+)
+GO
+
+CREATE TABLE DEPARTAMENTO (
+    CODDEPARTAMENTO  INT          NOT NULL PRIMARY KEY,
+    NUMDEPARTAMENTO  VARCHAR(10)  NOT NULL,
+    DESDEPARTAMENTO  VARCHAR(100) NOT NULL,
+    CODPAIS          INT          NULL,
+    CODUSUARIO       INT          NULL,
+    FECGRA           DATETIME     NULL,
+    CODEMPRESA       INT          NOT NULL
+)
+GO
+
+CREATE TABLE CIUDAD (
+    CODCIUDAD        INT          NOT NULL PRIMARY KEY,
+    NUMCIUDAD        VARCHAR(10)  NOT NULL,
+    DESCIUDAD        VARCHAR(100) NOT NULL,
+    CODDEPARTAMENTO  INT          NULL,
+    CODUSUARIO       INT          NULL,
+    FECGRA           DATETIME     NULL,
+    CODEMPRESA       INT          NOT NULL
+)
+GO
+
+CREATE TABLE ZONA (
+    CODZONA          INT          NOT NULL PRIMARY KEY,
+    NUMZONA          VARCHAR(10)  NOT NULL,
+    DESZONA          VARCHAR(100) NOT NULL,
+    CODCIUDAD        INT          NULL,
+    CODUSUARIO       INT          NULL,
+    FECGRA           DATETIME     NULL,
+    CODEMPRESA       INT          NOT NULL
+)
+GO
+
+CREATE TABLE SUBZONACLIENTE (
+    CODSUBZONA       INT          NOT NULL PRIMARY KEY,
+    NUMSUBZONA       VARCHAR(10)  NOT NULL,
+    DESSUBZONA       VARCHAR(100) NOT NULL,
+    CODUSUARIO       INT          NULL,
+    FECGRA           DATETIME     NULL,
+    CODEMPRESA       INT          NOT NULL
+)
+GO
+
+CREATE TABLE CIRCUITORUTA (
+    CODRUTA          INT          NOT NULL PRIMARY KEY,
+    NUMRUTA          VARCHAR(10)  NOT NULL,
+    DESRUTA          VARCHAR(100) NOT NULL,
+    CODUSUARIO       INT          NULL,
+    FECGRA           DATETIME     NULL,
+    CODEMPRESA       INT          NOT NULL
+)
+GO
+
+CREATE TABLE CIRCUITO (
+    CODCIRCUITO      INT          NOT NULL PRIMARY KEY,
+    NUMCIRCUITO      VARCHAR(10)  NOT NULL,
+    DESCIRCUITO      VARCHAR(100) NOT NULL,
+    CODRUTA          INT          NULL,
+    CODUSUARIO       INT          NULL,
+    FECGRA           DATETIME     NULL,
+    CODEMPRESA       INT          NOT NULL
+)
+GO
+
+CREATE TABLE SUCURSALLIMITEPROD (
+    CODSUCURSAL      INT           NOT NULL,
+    CODPRODUCTO      INT           NOT NULL,
+    CANTIDADMAXIMA   NUMERIC(18,4) NOT NULL DEFAULT 0,
+    CODUSUARIO       INT           NULL,
+    FECGRA           DATETIME      NULL,
+    CODEMPRESA       INT           NOT NULL,
+    PRIMARY KEY (CODSUCURSAL, CODPRODUCTO)
+)
+GO
+
+INSERT INTO CIRCUITORUTA (CODRUTA, NUMRUTA, DESRUTA, CODUSUARIO, FECGRA, CODEMPRESA) VALUES (1, '1', 'RUTA 1 - CENTRO', 1, GETDATE(), 1)
+GO
+INSERT INTO CIRCUITORUTA (CODRUTA, NUMRUTA, DESRUTA, CODUSUARIO, FECGRA, CODEMPRESA) VALUES (2, '2', 'RUTA 2 - NORTE', 1, GETDATE(), 1)
+GO
+INSERT INTO CIRCUITORUTA (CODRUTA, NUMRUTA, DESRUTA, CODUSUARIO, FECGRA, CODEMPRESA) VALUES (3, '3', 'RUTA 3 - SUR', 1, GETDATE(), 1)
+GO
+-- ==== end GEOGRAFIA ====
+
+-- ==== TELEFONIA ====
+-- Telephony items kept one by one: equipment by ESN, SIM cards, TPYs. ESTADO 0 while in stock
+-- at CODSUCURSAL, 1 once out (sold, adjusted down); the COD* of the movements that touched the
+-- item (purchase, sale, last transfer, adjustment, inventory) tell its history (ConsultaESN).
+CREATE TABLE EQUIPOSSTOCK (
+    CODEQUIPO         INT          NOT NULL PRIMARY KEY,
+    ESN               VARCHAR(30)  NOT NULL,
+    CODPRODUCTO       INT          NOT NULL,
+    CODSUCURSAL       INT          NOT NULL,
+    ESTADO            INT          NOT NULL DEFAULT 0,
+    CODCOMPRA         INT          NULL,
+    CODVENTA          INT          NULL,
+    CODTRANSFERENCIA  INT          NULL,
+    CODAJUSTE         INT          NULL,
+    CODINVENTARIO     INT          NULL,
+    FECHACONFORMIDAD  DATETIME     NULL,
+    NUMSERVICIO       VARCHAR(30)  NULL,
+    CODUSUARIO        INT          NULL,
+    FECGRA            DATETIME     NULL,
+    CODEMPRESA        INT          NOT NULL
+)
+GO
+
+CREATE TABLE SIMCCARDSTOCK (
+    CODSIMCARD        INT          NOT NULL PRIMARY KEY,
+    NUMSINCARD        VARCHAR(30)  NOT NULL,
+    NUMTELEFONO       VARCHAR(30)  NULL,
+    CODPRODUCTO       INT          NOT NULL,
+    CODSUCURSAL       INT          NOT NULL,
+    ESTADO            INT          NOT NULL DEFAULT 0,
+    CODCOMPRA         INT          NULL,
+    CODVENTA          INT          NULL,
+    CODTRANSFERENCIA  INT          NULL,
+    CODAJUSTE         INT          NULL,
+    CODINVENTARIO     INT          NULL,
+    FECHACONFORMIDAD  DATETIME     NULL,
+    NUMSERVICIO       VARCHAR(30)  NULL,
+    CODUSUARIO        INT          NULL,
+    FECGRA            DATETIME     NULL,
+    CODEMPRESA        INT          NOT NULL
+)
+GO
+
+CREATE TABLE TPYSTOCK (
+    CODTPY            INT          NOT NULL PRIMARY KEY,
+    NUMPTY            VARCHAR(30)  NOT NULL,
+    CODPRODUCTO       INT          NOT NULL,
+    CODSUCURSAL       INT          NOT NULL,
+    ESTADO            INT          NOT NULL DEFAULT 0,
+    CODCOMPRA         INT          NULL,
+    CODVENTA          INT          NULL,
+    CODTRANSFERENCIA  INT          NULL,
+    CODAJUSTE         INT          NULL,
+    CODINVENTARIO     INT          NULL,
+    FECHACONFORMIDAD  DATETIME     NULL,
+    NUMSERVICIO       VARCHAR(30)  NULL,
+    CODUSUARIO        INT          NULL,
+    FECGRA            DATETIME     NULL,
+    CODEMPRESA        INT          NOT NULL
+)
+GO
+
+-- Advances paid to agents (PlanillaAdelantosExcel): one operation per imported sheet, its lines
+-- one per agent (AGECOD = PROVEEDOR.NUMEROTOL). ESTADO/ESTADOMINI/ESTADOGIRO (1/0): payment
+-- authorized by bank debit, mini-load or remittance; ACTIVO 1 until the sheet is deactivated.
+CREATE TABLE ADELANTOS (
+    CODOPERACION      INT          NOT NULL PRIMARY KEY,
+    MES               INT          NOT NULL,
+    ANHO              INT          NOT NULL,
+    FECHAADELANTO     DATETIME     NULL,
+    FECHADESDE        DATETIME     NULL,
+    FECHAHASTA        DATETIME     NULL,
+    CODUSUARIO        INT          NULL,
+    FECGRA            DATETIME     NULL,
+    CODEMPRESA        INT          NOT NULL
+)
+GO
+
+CREATE TABLE ADELANTOSDETALLE (
+    CODOPERACION      INT           NOT NULL,
+    CODSECUENCIA      INT           NOT NULL,
+    AGECOD            VARCHAR(20)   NOT NULL,
+    CEDULA            VARCHAR(20)   NULL,
+    INTERB            VARCHAR(30)   NULL,
+    NROZONA           VARCHAR(10)   NULL,
+    DESZONA           VARCHAR(100)  NULL,
+    AGENTE            VARCHAR(150)  NULL,
+    ADELANTO          NUMERIC(18,2) NOT NULL DEFAULT 0,
+    FECHAADELANTO     DATETIME      NULL,
+    ANHO              INT           NOT NULL,
+    MES               INT           NOT NULL,
+    ACTIVO            INT           NOT NULL DEFAULT 1,
+    ESTADO            INT           NOT NULL DEFAULT 0,
+    ESTADOMINI        INT           NOT NULL DEFAULT 0,
+    ESTADOGIRO        INT           NOT NULL DEFAULT 0,
+    CODUSUARIO        INT           NULL,
+    FECGRA            DATETIME      NULL,
+    CODEMPRESA        INT           NOT NULL,
+    PRIMARY KEY (CODOPERACION, CODSECUENCIA)
+)
+GO
+-- ==== end TELEFONIA ====
+
+-- ==== AJUSTES ====
+-- Stock adjustments (Ajustes, AjustesNuevo): TIPOAJUSTE 1 in more (en más), 0 in less.
+CREATE TABLE AJUSTE (
+    CODAJUSTE         INT           NOT NULL PRIMARY KEY,
+    NUMAJUSTE         VARCHAR(20)   NOT NULL,
+    CODSUCURSAL       INT           NOT NULL,
+    CODCOMPROBANTE    INT           NULL,
+    CODCONCEPTO       INT           NULL,
+    CODMONEDA         INT           NULL,
+    COTIZACION1       NUMERIC(18,5) NOT NULL DEFAULT 1,
+    COTIZACION2       NUMERIC(18,5) NOT NULL DEFAULT 1,
+    FECHAAJUSTE       DATETIME      NOT NULL,
+    FECHAVENCIMIENTO  DATETIME      NULL,
+    TIPOAJUSTE        INT           NOT NULL DEFAULT 1,
+    TOTALCOSTOAJUSTE  NUMERIC(18,5) NOT NULL DEFAULT 0,
+    IPMAQUINA         VARCHAR(50)   NULL,
+    CODUSUARIO        INT           NULL,
+    FECGRA            DATETIME      NULL,
+    CODEMPRESA        INT           NOT NULL
+)
+GO
+
+CREATE TABLE AJUSTEDETALLE (
+    CODAJUSTE         INT           NOT NULL,
+    LINEA             INT           NOT NULL,
+    CODPRODUCTO       INT           NOT NULL,
+    CANTIDADAJUSTE    NUMERIC(18,4) NOT NULL DEFAULT 0,
+    COSTOULTIMO       NUMERIC(18,5) NOT NULL DEFAULT 0,
+    COSTOPROMEDIO     NUMERIC(18,5) NOT NULL DEFAULT 0,
+    FECHAVCTO         DATETIME      NULL,
+    LOTE              VARCHAR(30)   NULL,
+    CODUSUARIO        INT           NULL,
+    FECGRA            DATETIME      NULL,
+    CODEMPRESA        INT           NOT NULL,
+    PRIMARY KEY (CODAJUSTE, LINEA)
+)
+GO
+
+-- Inventory counts (Inventario, inventariomigr): the counted CANTIDAD of each product at the
+-- branch; the closes (CierreInventario*) set the branch stock from them.
+CREATE TABLE INVENTARIO (
+    CODINVENTARIO     INT           NOT NULL PRIMARY KEY,
+    NUMINVENTARIO     VARCHAR(20)   NOT NULL,
+    CODSUCURSAL       INT           NOT NULL,
+    CODCOMPROBANTE    INT           NULL,
+    CODMONEDA         INT           NULL,
+    COTIZACION1       NUMERIC(18,5) NOT NULL DEFAULT 1,
+    COTIZACION2       NUMERIC(18,5) NOT NULL DEFAULT 1,
+    FECHAINVENTARIO   DATETIME      NOT NULL,
+    ESTADO            INT           NOT NULL DEFAULT 0,
+    TIPOINVENTARIO    INT           NOT NULL DEFAULT 0,
+    IPMAQUINA         VARCHAR(50)   NULL,
+    CODUSUARIO        INT           NULL,
+    FECGRA            DATETIME      NULL,
+    CODEMPRESA        INT           NOT NULL
+)
+GO
+
+CREATE TABLE INVENTARIODETALLE (
+    CODINVENTARIO     INT           NOT NULL,
+    LINEA             INT           NOT NULL,
+    CODPRODUCTO       INT           NOT NULL,
+    CANTIDAD          NUMERIC(18,4) NOT NULL DEFAULT 0,
+    COSTOULTIMO       NUMERIC(18,5) NOT NULL DEFAULT 0,
+    COSTOPROMEDIO     NUMERIC(18,5) NOT NULL DEFAULT 0,
+    VENCIMIENTO       DATETIME      NULL,
+    LOTE              VARCHAR(30)   NULL,
+    CODUSUARIO        INT           NULL,
+    FECGRA            DATETIME      NULL,
+    CODEMPRESA        INT           NOT NULL,
+    PRIMARY KEY (CODINVENTARIO, LINEA)
+)
+GO
+-- ==== end AJUSTES ====

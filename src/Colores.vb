@@ -612,7 +612,7 @@ Public Class Colores
     End Sub
 
     Private Sub TextBox1_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.Validated
-        Mensaje(funcion.crear_validated_codigo(Me.cmdGrabar, Me.TextBox1, Me.TextBox2, "NUMCOLOR", "COLOR", "DESCOLOR", EmpCodigo))
+        Mensaje(funcion.crear_validated_codigo(Me.cmdGrabar, Me.TextBox1, Me.TextBox2, "NUMCOLOR", "COLOR", "NUMCOLOR", EmpCodigo))
     End Sub
 
 #End Region

@@ -487,7 +487,7 @@ Public Class IVA
         Label8.DataBindings.Add(New Binding("Text", dtDescripcion, "DESCUENTADEBE"))
         TxtConta2.DataBindings.Add(New Binding("Tag", dtDescripcion, "CUENTAHABER"))
         TxtConta2.DataBindings.Add(New Binding("Text", dtDescripcion, "NUMCUENTAHABER"))
-        Label9.DataBindings.Add(New Binding("Text", dtDescripcion, "DESCUENTADEBE"))
+        Label9.DataBindings.Add(New Binding("Text", dtDescripcion, "DESCUENTAHABER"))
         ' PRIORIDAD 0 selects No and any other value selects Yes. Grabar writes back 1 or 0.
         If GroupBox1.Tag = 0 Then
             RadioButton2.Checked = True
@@ -530,7 +530,7 @@ Public Class IVA
         Label8.DataBindings.Add(New Binding("Text", dtDescripcion, "DESCUENTADEBE"))
         TxtConta2.DataBindings.Add(New Binding("Tag", dtDescripcion, "CUENTAHABER"))
         TxtConta2.DataBindings.Add(New Binding("Text", dtDescripcion, "NUMCUENTAHABER"))
-        Label9.DataBindings.Add(New Binding("Text", dtDescripcion, "DESCUENTADEBE"))
+        Label9.DataBindings.Add(New Binding("Text", dtDescripcion, "DESCUENTAHABER"))
         If GroupBox1.Tag = 0 Then
             RadioButton2.Checked = True
         Else

@@ -45,7 +45,7 @@ Module Imagenes
         largo = x.Width
         alto = x.Height
         ReDim mColor(alto, largo)
-        barra.max = largo
+        barra.Maximum = largo
         barra.Visible = True
         For columna = 0 To largo - 1
             For a = 0 To alto - 1
@@ -76,7 +76,7 @@ Module Imagenes
         largo = x.Width
         alto = x.Height
         ReDim mContorno(largo, alto)
-        barra.max = largo
+        barra.Maximum = largo
         barra.Visible = True
         For fila = 0 To alto - 1
             For a = 0 To largo - 1

@@ -514,7 +514,7 @@ Public Class RangodeComprobantes
         TextBox4.DataBindings.Clear()
         Label5.DataBindings.Clear()
         dtDescripcion.Rows.Clear()
-        dtDescripcion = SentRangoComprobante.DsRecorrerDescripcion(TextBox4.Tag, Val(TextBox1.Text), Principal.EmpCodigo)
+        dtDescripcion = SentRangoComprobante.DsRecorrerDescripcion(TextBox4.Tag, TextBox1.Text, Principal.EmpCodigo)
         TextBox2.DataBindings.Add(New Binding("Text", dtDescripcion, "NOMBRE"))
         TextBox3.DataBindings.Add(New Binding("Text", dtDescripcion, "DESCRIPCION"))
         TextBox4.DataBindings.Add(New Binding("Text", dtDescripcion, "NUMSUCURSAL"))

@@ -478,7 +478,7 @@ Partial Public Class Talle
 #Region "Validated"
     Private Sub TextBox1_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.Validated
         ' This runs whenever TextBox1 loses focus, including on buttons and navigation.
-        Dim msg As String = funcion.crear_validated_codigo(cmdGrabar, TextBox1, TextBox2, "NUMTALLE", "TALLE", "DESTALLE", EmpCodigo)
+        Dim msg As String = funcion.crear_validated_codigo(cmdGrabar, TextBox1, TextBox2, "NUMTALLE", "TALLE", "NUMTALLE", EmpCodigo)
         Mensaje(msg)
     End Sub
 #End Region

@@ -410,7 +410,7 @@ Partial Public Class TipoAtributo2
     End Sub
 
     Private Sub Buscar()
-        Call MdBuscador.Buscar_Tabla("TIPOATRIBUTO2", "DESTIPOATRIBUTO2", "CODTIPOATRIBUTO2", "NUMTIPOATRIBUTO2", "Buscar Tipo de Atributo 2", "", "", "", "", "", "", "", "", "", "", "", "")
+        Call MdBuscador.Buscar_Tabla("ATRIBUTO2PRO", "DESATRIBUTO2PRO", "CODATRIBUTO2PRO", "NUMATRIBUTO2PRO", "Buscar Tipo de Atributo 2", "", "", "", "", "", "", "", "", "", "", "", "")
         ' A key of 0 means the search returned nothing, and the form is left unchanged.
         If CDbl(Campo_clave_tablas) <> 0 Then
             TextBox1.Tag = Campo_clave_tablas 'Asignar valor buscado

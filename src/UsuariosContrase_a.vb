@@ -490,7 +490,7 @@ Public Class UsuariosContraseña
     Private Const VK_NUMLOCK As Integer = &H90
     Private Const VK_SCROLL As Integer = &H91
     Public Function EstaEncendidaBloqMayus() As Boolean
-        Return (GetKeyState(VK_CAPITAL) <> 0)
+        Return Control.IsKeyLocked(Keys.CapsLock)
     End Function
 
     Public Function EstaEncendidoBloqueNumerico() As Boolean

@@ -98,8 +98,8 @@ Partial Public Class Ventas
             TextBox12.DataBindings.Add(New Binding("Text", Datos, "Table.CODIVA"))
 
             dat = sentIva.DsRecorrerDescripcion(Val(TextBox12.Text))
-            TxtMoneda22.DataBindings.Add(New Binding("Text", dat, "Table.PORCENTAJEIVA"))
-            TxtMoneda23.DataBindings.Add(New Binding("Text", dat, "Table.COHEFICIENTE"))
+            TxtMoneda22.DataBindings.Add(New Binding("Text", dat, "PORCENTAJEIVA"))
+            TxtMoneda23.DataBindings.Add(New Binding("Text", dat, "COHEFICIENTE"))
             ' Binding copies the first row's value into Text. Clearing the binding keeps that text
             ' but detaches the control from the table.
             TxtMoneda22.DataBindings.Clear()

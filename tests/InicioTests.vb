@@ -34,3 +34,46 @@ Public Class InicioTests
         acceso.Close()
     End Sub
 End Class
+
+Public Class BuscadorTests
+    ' The search opens its grid, the user types part of a name and takes the row with Enter.
+    <Fact>
+    Public Sub BuscarTabla_DevuelveLaFilaElegida()
+        Sesion.Iniciar()
+        Sesion.AlAbrir("BuscadoresGrilla",
+            Sub(f)
+                Dim buscador = CType(f, Stock.BuscadoresGrilla)
+                buscador.opDescripcion.Checked = True
+                buscador.TxtBuscar.Text = "DOL"
+                Sesion.Esperar(1500)
+                ' A click on the row and a double click take it, as the user does.
+                Dim celda = buscador.dgResultado.GetCellBounds(0, 1)
+                Dim privado = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+                buscador.GetType().GetMethod("dgResultado_MouseUp", privado).Invoke(buscador, New Object() {buscador.dgResultado, New MouseEventArgs(MouseButtons.Left, 1, celda.X + 2, celda.Y + 2, 0)})
+                buscador.GetType().GetMethod("dgResultado_DoubleClick", privado).Invoke(buscador, New Object() {buscador.dgResultado, EventArgs.Empty})
+            End Sub)
+        Stock.MdBuscador.Buscar_Tabla("MONEDA", "DESMONEDA", "CODMONEDA", "NUMMONEDA", "Moneda")
+        Assert.Equal("2", Stock.MdBuscador.Campo_clave_tablas)
+        Assert.Contains("DOLAR", Stock.MdBuscador.Campo_descripcion_tablas.ToUpper())
+    End Sub
+
+    <Fact>
+    Public Sub BuscarTabla_EscapeNoDevuelveNada()
+        Sesion.Iniciar()
+        Sesion.AlAbrir("BuscadoresGrilla", Sub(f) f.Close())
+        Stock.MdBuscador.Buscar_Tabla("MONEDA", "DESMONEDA", "CODMONEDA", "NUMMONEDA", "Moneda")
+        Assert.Equal("0", Stock.MdBuscador.Campo_clave_tablas)
+    End Sub
+End Class
+
+Public Class ModulosTests
+    ' Each module of OndaNet.xml ends in MODULOS once, with every right for the user.
+    <Fact>
+    Public Sub VerificarModulos_RegistraLosModulosDelArchivo()
+        Sesion.Iniciar()
+        Stock.Principal.VerificarModulos()
+        Stock.Principal.VerificarModulos()
+        Assert.Equal(1, CInt(Sesion.Consultar("SELECT COUNT(*) FROM MODULOS WHERE DESMODULO = 'MODIFICAR LISTA DE PRECIO EN PEDIDO'")))
+        Assert.Equal(1, CInt(Sesion.Consultar("SELECT COUNT(*) FROM MODULOUSUARIO MU INNER JOIN MODULOS M ON M.CODMODULO = MU.CODMODULO WHERE M.DESMODULO = 'INGRESO DE CHEQUES DIFERIDOS' AND MU.CODUSUARIO = 1")))
+    End Sub
+End Class

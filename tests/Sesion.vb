@@ -42,7 +42,28 @@ Public Module Sesion
         End If
     End Sub
 
+    Private ReadOnly acciones As New Dictionary(Of String, Action(Of Form))
+
+    ''' <summary>When a window of this class shows (e.g. a modal search), runs the action on it once.</summary>
+    Public Sub AlAbrir(ByVal clase As String, ByVal accion As Action(Of Form))
+        Responder(respuesta)
+        acciones(clase) = accion
+    End Sub
+
     Private Sub reloj_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles reloj.Tick
+        For Each f As Form In Application.OpenForms
+            If f.Visible AndAlso acciones.ContainsKey(f.GetType().Name) Then
+                Dim accion As Action(Of Form) = acciones(f.GetType().Name)
+                acciones.Remove(f.GetType().Name)
+                reloj.Stop()
+                Try
+                    accion(f)
+                Finally
+                    reloj.Start()
+                End Try
+                Exit Sub
+            End If
+        Next
         For Each f As Form In Application.OpenForms
             If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
                 Dim campo = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)

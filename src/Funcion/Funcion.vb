@@ -115,6 +115,7 @@ Namespace Global.Funcion
             Dim x As Object = v(v.Length - 1)
             If IsDBNull(x) Then Return "0"
             If TypeOf x Is Boolean Then Return IIf(x, "1", "0")
+            If TypeOf x Is TimeSpan Then Return x.ToString()
             Return CStr(x).TrimEnd
         End Function
 #End Region

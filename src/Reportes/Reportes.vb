@@ -308,15 +308,9 @@ Namespace Reportes
     End Class
 End Namespace
 Namespace Global.ReportesGraficos
-    Public Class Graficos
+    Partial Public Class Graficos
         Public empCodigo As Long
         Public empDescripcion As String
-        Public Function infRankingProductosVendidos(ByVal p1 As String, ByVal p2 As String, ByVal PRODUCTO1 As String, ByVal p4 As String, ByVal p5 As String, ByVal PRODUCTO2 As String, ByVal p7 As String, ByVal p8 As String, ByVal PRODUCTO3 As String, ByVal p10 As String, ByVal p11 As String, ByVal p12 As String, ByVal p13 As String, ByVal Fecha14 As String, ByVal Fecha15 As String, ByVal p16 As Integer, ByVal condicion As String, ByVal PaginaNro As Byte, ByVal p19 As Integer, ByVal SinMov As Byte, ByVal Grafico As Byte, ByVal Tipo As Byte) As DataSet
-            Throw New NotImplementedException()
-        End Function
-        Public Function infRankingVendedoresUtilidad(ByVal p1 As String, ByVal p2 As String, ByVal PRODUCTO1 As String, ByVal p4 As String, ByVal p5 As String, ByVal PRODUCTO2 As String, ByVal p7 As String, ByVal p8 As String, ByVal PRODUCTO3 As String, ByVal p10 As String, ByVal p11 As String, ByVal p12 As String, ByVal p13 As String, ByVal Fecha14 As String, ByVal Fecha15 As String, ByVal p16 As String, ByVal p17 As String, ByVal p18 As Integer, ByVal condicion As String, ByVal flag As Byte, ByVal p21 As Object, ByVal tipo As Byte, ByVal criterio As Byte) As DataSet
-            Throw New NotImplementedException()
-        End Function
     End Class
     Public Class infProductosVendidos
         Inherits CrystalDecisions.CrystalReports.Engine.ReportClass

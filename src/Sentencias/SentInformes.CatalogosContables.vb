@@ -1,26 +1,43 @@
-' Report data for the screens of "Catálogos contables y de comprobantes".
+Imports SentCatalogo
+
+' Report data for the screens of "Catálogos contables y de comprobantes": the company's rows,
+' tipo 1 in order of number and any other in order of description.
 Namespace Global.SentInformes
     Partial Public Class Informes
         Public Function infCentroCosto(ByVal tipo As Integer, ByVal p2 As String) As DataSet
-            Throw New NotImplementedException()
+            Return Listado("CENTROCOSTO", "SELECT " & Q(p2) & " AS TITULO, C.NUMCENTRO, C.DESCENTRO, S.NUMSUCURSAL, S.DESSUCURSAL FROM CENTROCOSTO C LEFT JOIN SUCURSAL S ON S.CODSUCURSAL = C.CODSUCURSAL" & _
+                " WHERE C.CODEMPRESA = " & empCodigo, "C.NUMCENTRO", "C.DESCENTRO", tipo)
         End Function
         Public Function infConcepto(ByVal tipo As Integer) As DataSet
-            Throw New NotImplementedException()
+            Return Listado("CONCEPTO", "SELECT NUMCONCEPTO, DESCONCEPTO FROM CONCEPTO WHERE CODEMPRESA = " & empCodigo, "NUMCONCEPTO", "DESCONCEPTO", tipo)
         End Function
         Public Function infGastoCompra(ByVal tipo As Integer) As DataSet
-            Throw New NotImplementedException()
+            Return Listado("GASTOCOMPRA", "SELECT NUMGASTO, DESGASTO FROM GASTOCOMPRA WHERE CODEMPRESA = " & empCodigo, "NUMGASTO", "DESGASTO", tipo)
         End Function
         Public Function infIVA(ByVal tipo As Integer) As DataSet
-            Throw New NotImplementedException()
+            Return Listado("IVA", "SELECT I.NUMIVA, I.DESIVA, I.PORCENTAJEIVA, I.COHEFICIENTE, I.PRIORIDAD, D.NUMPLANCUENTA AS NUMCUENTADEBE, D.DESPLANCUENTA AS DESCUENTADEBE," & _
+                " H.NUMPLANCUENTA AS NUMCUENTAHABER, H.DESPLANCUENTA AS DESCUENTAHABER FROM IVA I LEFT JOIN PLANCUENTAS D ON D.CODPLANCUENTA = I.CUENTADEBE" & _
+                " LEFT JOIN PLANCUENTAS H ON H.CODPLANCUENTA = I.CUENTAHABER WHERE I.CODEMPRESA = " & empCodigo, "I.NUMIVA", "I.DESIVA", tipo)
         End Function
         Public Function infTipoComprobante(ByVal tipo As Integer) As DataSet
-            Throw New NotImplementedException()
+            Return Listado("TIPOCOMPROBANTE", "SELECT T.NUMTIPOCOMPRO, T.DESCOMPROBANTE, T.COMPRAS, T.VENTAS, T.COBROS, T.PAGOS, T.INVENTARIO, T.NCREDITO, T.NDEBITO, T.OTROS, T.CONTROLTIMBRADO," & _
+                " T.RANGOPORSUCURSAL, P.NUMPLANCUENTA, P.DESPLANCUENTA FROM TIPOCOMPROBANTE T LEFT JOIN PLANCUENTAS P ON P.CODPLANCUENTA = T.CODPLANCUENTA WHERE T.CODEMPRESA = " & empCodigo, _
+                "T.NUMTIPOCOMPRO", "T.DESCOMPROBANTE", tipo)
         End Function
         Public Function InfTIpoListaPrecio(ByVal tipo As Integer, ByVal p2 As String) As DataSet
-            Throw New NotImplementedException()
+            Return Listado("TIPOLISTA", "SELECT " & Q(p2) & " AS TITULO, T.NUMLISTA, T.DESLISTA, M.NUMMONEDA, M.DESMONEDA, B.NUMLISTA AS NUMLISTABASE, B.DESLISTA AS DESLISTABASE, T.PORCENTAJE, T.REDONDEO" & _
+                " FROM TIPOLISTA T LEFT JOIN MONEDA M ON M.CODMONEDA = T.CODMONEDA LEFT JOIN TIPOLISTA B ON B.CODLISTA = T.CODLISTABASE WHERE T.CODEMPRESA = " & empCodigo, "T.NUMLISTA", "T.DESLISTA", tipo)
         End Function
+        ''' <summary>The stock configuration with the numbers and names of what it points at.</summary>
         Public Function infVentasConfig() As DataSet
-            Throw New NotImplementedException()
+            Return Listado("VENTASCONFIG", "SELECT V.VENCIMIENTOFACTURA, V.PORCIENTODESCUENTO, V.CONTROLLIMITE, V.MODIFICAPRECIO, V.STOCKNEGATIVO, LS.NUMLINEA AS NUMSIMCARD, LS.DESLINEA AS DESSIMCARD," & _
+                " LT.NUMLINEA AS NUMTARJETAS, LT.DESLINEA AS DESTARJETAS, LE.NUMLINEA AS NUMESN, LE.DESLINEA AS DESESN, PC.CODIGOBARRA AS CODIGOCARGA, PC.DESPRODUCTO AS DESCARGA," & _
+                " PM.CODIGOBARRA AS CODIGOMANOOBRA, PM.DESPRODUCTO AS DESMANOOBRA, C.NUMCLIENTE, RTRIM(C.APELLIDO) + ' ' + RTRIM(ISNULL(C.NOMBRE, '')) AS DESCLIENTE," & _
+                " TC.NUMTIPOCOMPRO AS NUMRANGOCOMPROBANTE, TC.DESCOMPROBANTE AS DESRANGOCOMPROBANTE, TT.NUMTIPOCOMPRO AS NUMRANGOTICKET, TT.DESCOMPROBANTE AS DESRANGOTICKET," & _
+                " V.NROTIMBRADO, V.FECHAVALIDEZ, V.FECHADESDE, V.FECHAHASTA FROM VENTASCONFIG V LEFT JOIN LINEA LS ON LS.CODLINEA = V.SIMCARD LEFT JOIN LINEA LT ON LT.CODLINEA = V.TARJETAS" & _
+                " LEFT JOIN LINEA LE ON LE.CODLINEA = V.ESN LEFT JOIN PRODUCTOS PC ON PC.CODPRODUCTO = V.CARGA LEFT JOIN PRODUCTOS PM ON PM.CODPRODUCTO = V.MANOOBRA" & _
+                " LEFT JOIN CLIENTES C ON C.CODCLIENTE = V.CLIENTES LEFT JOIN TIPOCOMPROBANTE TC ON TC.CODCOMPROBANTE = V.RANGOCOMPROBANTE" & _
+                " LEFT JOIN TIPOCOMPROBANTE TT ON TT.CODCOMPROBANTE = V.RANGOTICKET WHERE V.CODEMPRESA = " & empCodigo, "V.CODCONFIG", "V.CODCONFIG", 0)
         End Function
     End Class
 End Namespace

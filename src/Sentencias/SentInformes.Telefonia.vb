@@ -1,8 +1,11 @@
 ' Report data for the screens of "Telefonía: consultas e importaciones".
 Namespace Global.SentInformes
     Partial Public Class Informes
+        ''' <summary>The history of one item (tconsulta 1: ESN, 2: SIM card, 3: TPY), table "ConsultaESN".</summary>
         Public Function infConsultaESN(ByVal p1 As Long, ByVal tconsulta As Integer) As DataSet
-            Throw New NotImplementedException()
+            Dim ds = BD.ABD.Consulta(sentconsultatpy.ConsultaTPY.Historia(tconsulta, p1))
+            ds.Tables(0).TableName = "ConsultaESN"
+            Return ds
         End Function
     End Class
 End Namespace

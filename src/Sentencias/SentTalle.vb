@@ -1,19 +1,25 @@
+Imports SentCatalogo
+
 Namespace Global.SentTalle
+    ''' <summary>Sizes (TALLE), known by their number alone; listed by number.</summary>
     Public Class Talle
         Public Function DsRecorrerCodigo(ByVal EmpCodigo As Long) As DataTable
-            Throw New NotImplementedException()
+            Return Tabla("SELECT NUMTALLE FROM TALLE WHERE CODEMPRESA = " & EmpCodigo & " ORDER BY LEN(NUMTALLE), NUMTALLE")
         End Function
         Public Function DsRecorrerDescripcion(ByVal NUMTALLE As String, ByVal EmpCodigo As Long) As DataTable
-            Throw New NotImplementedException()
+            Return Tabla("SELECT DESTALLE FROM TALLE WHERE NUMTALLE = " & Q(NUMTALLE) & " AND CODEMPRESA = " & EmpCodigo)
         End Function
+        ''' <summary>A size that a product has is kept.</summary>
         Public Function Eliminar(ByVal NUMTALLE As String, ByVal DESTALLE As String, ByVal PRODUCTO5 As String, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
-            Throw New NotImplementedException()
+            Return Baja("TALLE", "NUMTALLE = " & Q(NUMTALLE) & " AND CODEMPRESA = " & EmpCodigo, "PRODUCTOS P WHERE P.NUMTALLE = " & Q(NUMTALLE) & " AND P.CODEMPRESA = " & EmpCodigo)
         End Function
         Public Function Insertar(ByVal NUMTALLE As String, ByVal DESTALLE As String, ByVal PRODUCTO5 As String, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
-            Throw New NotImplementedException()
+            If NUMTALLE.Trim = "" Then Return False
+            Return Cambiar("INSERT INTO TALLE (NUMTALLE, DESTALLE, CODUSUARIO, FECGRA, CODEMPRESA) SELECT " & Q(NUMTALLE) & ", " & Q(DESTALLE) & ", " & UsuCodigo & ", GETDATE(), " & EmpCodigo & _
+                " WHERE NOT EXISTS (SELECT 1 FROM TALLE WHERE NUMTALLE = " & Q(NUMTALLE) & " AND CODEMPRESA = " & EmpCodigo & ")")
         End Function
         Public Function Modificar(ByVal NUMTALLE As String, ByVal DESTALLE As String, ByVal PRODUCTO5 As String, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
-            Throw New NotImplementedException()
+            Return Cambio("TALLE", "DESTALLE = " & Q(DESTALLE), "NUMTALLE = " & Q(NUMTALLE) & " AND CODEMPRESA = " & EmpCodigo, UsuCodigo)
         End Function
     End Class
 End Namespace

@@ -1,19 +1,21 @@
+Imports SentCatalogo
+
 Namespace Global.SentTipoTransporte
     Public Class TipoTranporte
         Public Function DsRecorrerCodigo(ByVal EmpCodigo As Long) As DataTable
-            Throw New NotImplementedException()
+            Return Codigos("TIPOTRANSPORTE", "CODTRANSPORTE", EmpCodigo)
         End Function
         Public Function DsRecorrerDescripcion(ByVal CODTRANSPORTE As Long) As DataTable
-            Throw New NotImplementedException()
+            Return Tabla("SELECT NUMTRANSPORTE, DESTRANSPORTE FROM TIPOTRANSPORTE WHERE CODTRANSPORTE = " & CODTRANSPORTE)
         End Function
         Public Function Eliminar(ByVal CODTRANSPORTE As Long, ByVal NUMTRANSPORTE As String, ByVal DESTRANSPORTE As String, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
-            Throw New NotImplementedException()
+            Return Baja("TIPOTRANSPORTE", "CODTRANSPORTE = " & CODTRANSPORTE)
         End Function
         Public Function Insertar(ByVal NUMTRANSPORTE As String, ByVal DESTRANSPORTE As String, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
-            Throw New NotImplementedException()
+            Return Alta("TIPOTRANSPORTE", "CODTRANSPORTE", "NUMTRANSPORTE", NUMTRANSPORTE, "DESTRANSPORTE", Q(DESTRANSPORTE), UsuCodigo, EmpCodigo)
         End Function
         Public Function Modificar(ByVal CODTRANSPORTE As Long, ByVal NUMTRANSPORTE As String, ByVal DESTRANSPORTE As String, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
-            Throw New NotImplementedException()
+            Return Cambio("TIPOTRANSPORTE", "DESTRANSPORTE = " & Q(DESTRANSPORTE), "CODTRANSPORTE = " & CODTRANSPORTE, UsuCodigo)
         End Function
     End Class
 End Namespace

@@ -1,19 +1,25 @@
+Imports SentCatalogo
+
 Namespace Global.sentColores
+    ''' <summary>Colours (COLOR), known by their number alone; listed by number.</summary>
     Public Class Colores
         Public Function DsRecorrerCodigo(ByVal EmpCodigo As Long) As DataTable
-            Throw New NotImplementedException()
+            Return Tabla("SELECT NUMCOLOR FROM COLOR WHERE CODEMPRESA = " & EmpCodigo & " ORDER BY LEN(NUMCOLOR), NUMCOLOR")
         End Function
         Public Function DsRecorrerDescripcion(ByVal NUMCOLOR As String, ByVal EmpCodigo As Long) As DataTable
-            Throw New NotImplementedException()
+            Return Tabla("SELECT DESCOLOR FROM COLOR WHERE NUMCOLOR = " & Q(NUMCOLOR) & " AND CODEMPRESA = " & EmpCodigo)
         End Function
+        ''' <summary>A colour that a product has is kept.</summary>
         Public Function Eliminar(ByVal NUMCOLOR As String, ByVal DESCOLOR As String, ByVal PRODUCTO4 As String, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
-            Throw New NotImplementedException()
+            Return Baja("COLOR", "NUMCOLOR = " & Q(NUMCOLOR) & " AND CODEMPRESA = " & EmpCodigo, "PRODUCTOS P WHERE P.NUMCOLOR = " & Q(NUMCOLOR) & " AND P.CODEMPRESA = " & EmpCodigo)
         End Function
         Public Function Insertar(ByVal NUMCOLOR As String, ByVal DESCOLOR As String, ByVal PRODUCTO4 As String, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
-            Throw New NotImplementedException()
+            If NUMCOLOR.Trim = "" Then Return False
+            Return Cambiar("INSERT INTO COLOR (NUMCOLOR, DESCOLOR, CODUSUARIO, FECGRA, CODEMPRESA) SELECT " & Q(NUMCOLOR) & ", " & Q(DESCOLOR) & ", " & UsuCodigo & ", GETDATE(), " & EmpCodigo & _
+                " WHERE NOT EXISTS (SELECT 1 FROM COLOR WHERE NUMCOLOR = " & Q(NUMCOLOR) & " AND CODEMPRESA = " & EmpCodigo & ")")
         End Function
         Public Function Modificar(ByVal NUMCOLOR As String, ByVal DESCOLOR As String, ByVal PRODUCTO4 As String, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
-            Throw New NotImplementedException()
+            Return Cambio("COLOR", "DESCOLOR = " & Q(DESCOLOR), "NUMCOLOR = " & Q(NUMCOLOR) & " AND CODEMPRESA = " & EmpCodigo, UsuCodigo)
         End Function
     End Class
 End Namespace

@@ -1,13 +1,19 @@
 Namespace Global.sentUsuarios
     Public Class sentUsuarios
         Public Function DsRecorrerCodigo(ByVal EmpCodigo As Long) As DataTable
-            Throw New NotImplementedException()
+            Return BD.ABD.Consulta("SELECT CODUSUARIO FROM USUARIO WHERE CODEMPRESA = " & EmpCodigo & " ORDER BY CODUSUARIO").Tables(0)
         End Function
+        ' The new-password box is bound to PASSUSUARIO: it comes empty, the stored password is never shown.
         Public Function DsRecorrerDescripcion(ByVal CODUSUARIO As Long) As DataTable
-            Throw New NotImplementedException()
+            Return BD.ABD.Consulta("SELECT CODUSUARIO, DESUSUARIO, '' AS PASSUSUARIO, NIVELCUENTA FROM USUARIO WHERE CODUSUARIO = " & CODUSUARIO).Tables(0)
         End Function
         Public Function Eliminar(ByVal CODUSUARIO As Long, ByVal EmpCodigo As Long) As Boolean
-            Throw New NotImplementedException()
+            Try
+                BD.ABD.Ejecutar("DELETE FROM MODULOUSUARIO WHERE CODUSUARIO = " & CODUSUARIO & " AND CODEMPRESA = " & EmpCodigo)
+                Return BD.ABD.Ejecutar("DELETE FROM USUARIO WHERE CODUSUARIO = " & CODUSUARIO & " AND CODEMPRESA = " & EmpCodigo) > 0
+            Catch ex As SqlClient.SqlException
+                Return False
+            End Try
         End Function
         Public Function InsertarModulos(ByVal EmpCodigo As Long, ByVal UsuCodigo As Long, ByVal codSistemaModulo As Long, ByVal sistema As String) As Boolean
             ' The module is created once per system and company, and the user gets every right on it.
@@ -26,8 +32,17 @@ Namespace Global.sentUsuarios
                 Return False
             End Try
         End Function
+        ' The password of the user named DESUSUARIO (the one whose current password the screen has
+        ' just checked), stored as dbo.fnLeeClave reads it back: in capitals, reversed. The level is
+        ' left as it is.
         Public Function ModificarContraseña(ByVal CODUSUARIO As Long, ByVal DESUSUARIO As String, ByVal PASSUSUARIO As String, ByVal NIVELCUENTA As Long, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
-            Throw New NotImplementedException()
+            If PASSUSUARIO.Trim = "" Then Return False
+            Try
+                Return BD.ABD.Ejecutar("UPDATE USUARIO SET CONTRASEÑA = REVERSE(UPPER('" & PASSUSUARIO.Trim.Replace("'", "''") & "')), FECGRA = GETDATE()" & _
+                    " WHERE DESUSUARIO = '" & DESUSUARIO.Trim.ToUpper.Replace("'", "''") & "' AND CODEMPRESA = " & EmpCodigo) = 1
+            Catch ex As SqlClient.SqlException
+                Return False
+            End Try
         End Function
     End Class
 End Namespace

@@ -1,0 +1,241 @@
+Imports Xunit
+Imports System.Windows.Forms
+
+Public Class InformesExistenciasTests
+    Inherits InformesBase
+
+    ''' <summary>A branch (deposito 0) or a central depot of the branch perteneceA.</summary>
+    Private Shared Sub Sucursal(ByVal cod As Integer, ByVal nombre As String, Optional ByVal perteneceA As Integer = 0)
+        Sql("INSERT INTO SUCURSAL (CODSUCURSAL, NUMSUCURSAL, DESSUCURSAL, CODSUCURSALPERTENECE, ESTADO2, CODEMPRESA) VALUES (" & _
+            cod & ", '" & cod & "', '" & nombre & "', " & If(perteneceA = 0, "NULL", CStr(perteneceA)) & ", " & If(perteneceA = 0, 0, 1) & ", 1)")
+    End Sub
+    Private Shared Sub Existencia(ByVal producto As Integer, ByVal deposito As Integer, ByVal cantidad As Decimal, Optional ByVal costo As Decimal = 0)
+        Sql("INSERT INTO PRODUCTOSUCURSAL (CODPRODUCTO, CODSUCURSAL, CANTIDAD, ULTIMOCOSTO, COSTOPROMEDIO, CODEMPRESA) VALUES (" & _
+            producto & ", " & deposito & ", " & N(cantidad) & ", " & N(costo) & ", " & N(costo) & ", 1)")
+    End Sub
+
+    ' Two products in two depots valued at their last cost, by branch, with the totals.
+    <Fact>
+    Public Sub StockValorizado_CantidadPorCostoYResumen()
+        Sesion.Iniciar()
+        Dim n As Integer = Unico() * 10
+        Sucursal(n, "CENTRAL") : Sucursal(n + 1, "DEPOSITO NORTE", n)
+        Producto(n + 1, "ALFA") : Producto(n + 2, "BETA")
+        Existencia(n + 1, n, 4, 1000) : Existencia(n + 1, n + 1, 2, 1500) : Existencia(n + 2, n + 1, 0, 700)
+        Dim f = Sesion.Abrir(Of Stock.StockValorizado)()
+        f.TextBox1.Text = CStr(n + 1) : f.TextBox2.Text = CStr(n + 2)
+        f.TxtMoneda1.Text = "1"
+        f.RadioButton3.Checked = True : f.FlatCheckBox2.Checked = False : f.FlatCheckBox3.Checked = True
+        f.FlatRadioButton2.Checked = True
+        f.cmdMostrar.PerformClick()
+        Dim d = Detalle()
+        Assert.Equal(2, d.Rows.Count)
+        Assert.Equal("CENTRAL", d.Rows(0)("Campo13"))
+        Assert.Equal(4000D, CDec(d.Rows(0)("Numero2")))
+        Assert.Equal(1500D, CDec(d.Rows(1)("Numero4")))
+        Dim r = Datos().Tables("Resumen")
+        Assert.Equal(1, r.Rows.Count)
+        Assert.Equal(7000D, CDec(r.Rows(0)("Numero2")))
+        Cerrar(f)
+    End Sub
+
+    <Fact>
+    Public Sub ExistenciaDetallado_StockPorDeposito()
+        Sesion.Iniciar()
+        Dim n As Integer = Unico() * 10
+        Sucursal(n, "CENTRAL") : Sucursal(n + 1, "DEPOSITO", n)
+        Producto(n + 1, "ALFA") : Producto(n + 2, "BETA")
+        Existencia(n + 1, n + 1, 5) : Existencia(n + 2, n + 1, -1) : Existencia(n + 2, n, 3)
+        Dim f = Sesion.Abrir(Of Stock.RangoExistenciaProductosDetallado)()
+        f.TextBox1.Text = CStr(n + 1) : f.TextBox2.Text = CStr(n + 2)
+        f.Fecha1.Text = "" : f.Fecha2.Text = ""
+        f.FlatComboBox1.SelectedItem = "POSITIVO"
+        f.cmdMostrar.PerformClick()
+        Dim d = Detalle()
+        Assert.Equal(2, d.Rows.Count)
+        Assert.Equal(CStr(n), d.Rows(0)("Campo9"))
+        Assert.Equal("BETA", d.Rows(0)("Campo2"))
+        Assert.Equal(5D, CDec(d.Rows(1)("Numero1")))
+        Cerrar(f)
+    End Sub
+
+    ' Per branch: the stock of its central depots added up; a product without stock shows 0.
+    <Fact>
+    Public Sub ExistenciaDetallado2_SumaLosDepositosDeLaSucursal()
+        Sesion.Iniciar()
+        Dim n As Integer = Unico() * 10
+        Sucursal(n, "CENTRAL") : Sucursal(n + 1, "DEPOSITO A", n) : Sucursal(n + 2, "DEPOSITO B", n)
+        Producto(n + 1, "ALFA") : Producto(n + 2, "BETA")
+        Existencia(n + 1, n + 1, 5) : Existencia(n + 1, n + 2, 2)
+        Dim f = Sesion.Abrir(Of Stock.RangoExistenciaProductosDetallado2)()
+        f.TextBox1.Text = CStr(n + 1) : f.TextBox2.Text = CStr(n + 2)
+        f.TextBox9.Text = CStr(n) : f.TextBox10.Text = CStr(n)
+        f.Fecha1.Text = "" : f.Fecha2.Text = ""
+        f.FlatComboBox1.SelectedItem = "TODOS"
+        f.cmdMostrar.PerformClick()
+        Dim d = Detalle()
+        Assert.Equal(2, d.Rows.Count)
+        Assert.Equal(7D, CDec(d.Rows(0)("Numero1")))
+        Assert.Equal(0D, CDec(d.Rows(1)("Numero1")))
+        Cerrar(f)
+    End Sub
+
+    ' Handsets at a depot on a past day: the one sold after that day still counts, the one sold
+    ' before does not, and one is still there.
+    <Fact>
+    Public Sub ExistenciaReconstruida_EquiposALaFecha()
+        Sesion.Iniciar()
+        Dim n As Integer = Unico() * 10
+        Sucursal(n, "CENTRAL")
+        Producto(n + 1, "CELULAR") : Cliente(n, "CLIENTE") : Vendedor(n, "VENDEDOR")
+        Venta(n + 1, "10/01/2024", n, n, {n + 1, 1, 1100, 0})
+        Venta(n + 2, "20/03/2024", n, n, {n + 1, 1, 1100, 0})
+        For Each e In New Object() {New Object() {1, 0, "NULL"}, New Object() {2, 1, CStr(n + 1)}, New Object() {3, 1, CStr(n + 2)}}
+            Sql("INSERT INTO EQUIPOSSTOCK (CODEQUIPO, ESN, CODPRODUCTO, CODSUCURSAL, ESTADO, CODVENTA, FECGRA, CODEMPRESA) VALUES (" & _
+                n + e(0) & ", 'ESN" & n + e(0) & "', " & n + 1 & ", " & n & ", " & e(1) & ", " & e(2) & ", CONVERT(DATETIME, '02/01/2024', 103), 1)")
+        Next
+        Dim f = Sesion.Abrir(Of Stock.RangoExistenciaProductosDetalladoReconstruido)()
+        f.TextBox1.Text = CStr(n + 1) : f.TextBox2.Text = CStr(n + 1)
+        f.Fecha1.Text = "" : f.Fecha2.Text = "" : f.Fecha3.Text = "15/02/2024"
+        f.RadioButton4.Checked = True : f.FlatCheckBox5.Checked = True
+        f.cmdMostrar.PerformClick()
+        Dim d = Detalle()
+        Assert.Equal(2, d.Rows.Count)
+        Assert.Equal("ESN" & n + 1, d.Rows(0)("Campo16"))
+        Assert.Equal("ESN" & n + 3, d.Rows(1)("Campo16"))
+        f.FlatCheckBox5.Checked = False
+        f.cmdMostrar.PerformClick()
+        Assert.Equal(2D, CDec(Detalle().Rows(0)("Numero1")))
+        Cerrar(f)
+    End Sub
+
+    <Fact>
+    Public Sub ExistenciaTotalVendedores_StockDeCadaVendedor()
+        Sesion.Iniciar()
+        Dim n As Integer = Unico() * 10
+        Sucursal(n + 1, "MOVIL ANA") : Sucursal(n + 2, "MOVIL BETO")
+        Vendedor(n + 1, "ANA", n + 1) : Vendedor(n + 2, "BETO", n + 2)
+        Producto(n + 1, "ALFA")
+        Existencia(n + 1, n + 1, 3) : Existencia(n + 1, n + 2, 4)
+        Dim f = Sesion.Abrir(Of Stock.RangoExistenciaTotalVendedores)()
+        f.TextBox1.Text = CStr(n + 1) : f.TextBox2.Text = CStr(n + 1)
+        f.TextBox9.Text = CStr(n + 1) : f.TextBox10.Text = CStr(n + 2)
+        f.Fecha1.Text = "" : f.Fecha2.Text = ""
+        f.FlatComboBox1.SelectedItem = "TODOS"
+        f.cmdMostrar.PerformClick()
+        Dim d = Detalle()
+        Assert.Equal(2, d.Rows.Count)
+        Assert.Equal("ANA", d.Rows(0)("VENDEDOR"))
+        Assert.Equal(4D, CDec(d.Rows(1)("CANTIDAD")))
+        Assert.Equal(7D, CDec(Datos().Tables("Total").Rows(0)("CANTIDAD")))
+        Cerrar(f)
+    End Sub
+
+    <Fact>
+    Public Sub MovimientoVenta_LineasVendidasDelProducto()
+        Sesion.Iniciar()
+        Dim n As Integer = Unico() * 10
+        Producto(n + 1, "ALFA") : Producto(n + 2, "BETA") : Cliente(n, "CLIENTE") : Vendedor(n, "VENDEDOR")
+        Venta(n, "05/02/2024", n, n, {n + 1, 2, 22000, 0}, {n + 2, 1, 5000, 0})
+        Venta(n + 1, "06/02/2024", n, n, {n + 1, 1, 11000, 0})
+        Dim f = Sesion.Abrir(Of Stock.MovimientoVenta)()
+        f.TextBox7.Text = CStr(n + 1) : f.TextBox8.Text = CStr(n + 1)
+        f.Fecha1.Text = "01/02/2024" : f.Fecha2.Text = "29/02/2024" : f.TxtMoneda1.Text = "1"
+        f.cmdMostrar.PerformClick()
+        Dim d = Detalle()
+        Assert.Equal(2, d.Rows.Count)
+        Assert.Equal("05/02/2024", d.Rows(0)("FECHA"))
+        Assert.Equal(11000D, CDec(d.Rows(0)("PRECIO")))
+        Assert.Equal(11000D, CDec(d.Rows(1)("IMPORTE")))
+        Cerrar(f)
+    End Sub
+
+    <Fact>
+    Public Sub MovimientoInventario_LineasContadas()
+        Sesion.Iniciar()
+        Dim n As Integer = Unico() * 10
+        Sucursal(n, "CENTRAL") : Producto(n + 1, "ALFA") : Producto(n + 2, "BETA")
+        Sql("INSERT INTO INVENTARIO (CODINVENTARIO, NUMINVENTARIO, CODSUCURSAL, FECHAINVENTARIO, TIPOINVENTARIO, CODEMPRESA) VALUES (" & n & ", '" & n & "', " & n & ", CONVERT(DATETIME, '03/04/2024', 103), 1, 1)", _
+            "INSERT INTO INVENTARIODETALLE (CODINVENTARIO, LINEA, CODPRODUCTO, CANTIDAD, COSTOPROMEDIO, CODEMPRESA) VALUES (" & n & ", 1, " & n + 1 & ", 6, 100, 1)", _
+            "INSERT INTO INVENTARIODETALLE (CODINVENTARIO, LINEA, CODPRODUCTO, CANTIDAD, COSTOPROMEDIO, CODEMPRESA) VALUES (" & n & ", 2, " & n + 2 & ", 2, 50, 1)")
+        Dim f = Sesion.Abrir(Of Stock.MovimientoInventario)()
+        f.TextBox1.Text = CStr(n) : f.TextBox2.Text = CStr(n)
+        f.Fecha1.Text = "01/04/2024" : f.Fecha2.Text = "30/04/2024" : f.TxtMoneda1.Text = "1"
+        f.cmdMostrar.PerformClick()
+        Dim d = Detalle()
+        Assert.Equal(2, d.Rows.Count)
+        Assert.Equal("GENERAL", d.Rows(0)("TIPO"))
+        Assert.Equal(600D, CDec(d.Rows(0)("IMPORTE")))
+        Assert.Equal(100D, CDec(d.Rows(1)("IMPORTE")))
+        Cerrar(f)
+    End Sub
+
+    <Fact>
+    Public Sub ControlCargaAjustes_TotalesYDetalle()
+        Sesion.Iniciar()
+        Dim n As Integer = Unico() * 10
+        Sucursal(n, "CENTRAL") : Producto(n + 1, "ALFA") : Producto(n + 2, "BETA")
+        Sql("INSERT INTO AJUSTE (CODAJUSTE, NUMAJUSTE, CODSUCURSAL, CODMONEDA, FECHAAJUSTE, TIPOAJUSTE, CODEMPRESA) VALUES (" & n & ", '" & n & "', " & n & ", 1, CONVERT(DATETIME, '03/05/2024', 103), 0, 1)", _
+            "INSERT INTO AJUSTEDETALLE (CODAJUSTE, LINEA, CODPRODUCTO, CANTIDADAJUSTE, COSTOPROMEDIO, COSTOULTIMO, CODEMPRESA) VALUES (" & n & ", 1, " & n + 1 & ", 2, 100, 120, 1)", _
+            "INSERT INTO AJUSTEDETALLE (CODAJUSTE, LINEA, CODPRODUCTO, CANTIDADAJUSTE, COSTOPROMEDIO, COSTOULTIMO, CODEMPRESA) VALUES (" & n & ", 2, " & n + 2 & ", 1, 50, 60, 1)")
+        Dim f = Sesion.Abrir(Of Stock.ControlCargaAjustes)()
+        f.TextBox1.Text = CStr(n) : f.TextBox2.Text = CStr(n)
+        f.Fecha1.Text = "01/05/2024" : f.Fecha2.Text = "31/05/2024" : f.TxtMoneda1.Text = "1"
+        f.CheckBox2.Checked = False : f.RadioButton3.Checked = True
+        f.cmdMostrar.PerformClick()
+        Dim d = Detalle()
+        Assert.Equal(1, d.Rows.Count)
+        Assert.Equal("EN MENOS", d.Rows(0)("TIPO"))
+        Assert.Equal(250D, CDec(d.Rows(0)("IMPORTE")))
+        f.CheckBox2.Checked = True : f.RadioButton4.Checked = True
+        f.cmdMostrar.PerformClick()
+        d = Detalle()
+        Assert.Equal(2, d.Rows.Count)
+        Assert.Equal(240D, CDec(d.Rows(0)("IMPORTE")))
+        Cerrar(f)
+    End Sub
+
+    <Fact>
+    Public Sub ControlCargaInventario_SoloElTipoElegido()
+        Sesion.Iniciar()
+        Dim n As Integer = Unico() * 10
+        Sucursal(n, "CENTRAL") : Producto(n + 1, "ALFA")
+        For Each i In New Integer() {0, 1}
+            Sql("INSERT INTO INVENTARIO (CODINVENTARIO, NUMINVENTARIO, CODSUCURSAL, FECHAINVENTARIO, TIPOINVENTARIO, CODEMPRESA) VALUES (" & n + i & ", '" & n + i & "', " & n & ", CONVERT(DATETIME, '03/06/2024', 103), " & i & ", 1)", _
+                "INSERT INTO INVENTARIODETALLE (CODINVENTARIO, LINEA, CODPRODUCTO, CANTIDAD, COSTOPROMEDIO, CODEMPRESA) VALUES (" & n + i & ", 1, " & n + 1 & ", " & 3 + i & ", 10, 1)")
+        Next
+        Dim f = Sesion.Abrir(Of Stock.ControlCargaInventario)()
+        f.TextBox1.Text = CStr(n) : f.TextBox2.Text = CStr(n)
+        f.Fecha1.Text = "01/06/2024" : f.Fecha2.Text = "30/06/2024" : f.TxtMoneda1.Text = "1"
+        f.RadioButton1.Checked = True
+        f.cmdMostrar.PerformClick()
+        Assert.Equal(2, Detalle().Rows.Count)
+        f.RadioButton4.Checked = True
+        f.cmdMostrar.PerformClick()
+        Dim d = Detalle()
+        Assert.Equal(1, d.Rows.Count)
+        Assert.Equal(40D, CDec(d.Rows(0)("IMPORTE")))
+        Cerrar(f)
+    End Sub
+    ' The Excel button writes the detail to the workbook the user names.
+    <Fact>
+    Public Sub StockValorizado_ExcelConElDetalle()
+        Sesion.Iniciar()
+        Dim n As Integer = Unico() * 10
+        Sucursal(n, "CENTRAL") : Producto(n + 1, "ALFA") : Existencia(n + 1, n, 3, 200)
+        Dim archivo As String = IO.Path.Combine(IO.Path.GetTempPath(), "StockValorizado" & n & ".xlsx")
+        Dim f = Sesion.Abrir(Of Stock.StockValorizado)()
+        f.TextBox1.Text = CStr(n + 1) : f.TextBox2.Text = CStr(n + 1) : f.TxtMoneda1.Text = "1"
+        f.RadioButton3.Checked = True
+        f.dlExportar.FileName = archivo
+        GuardarComo()
+        f.cmdExcel.PerformClick()
+        Sesion.Esperar()
+        Assert.Contains(Sesion.Mensajes, Function(m) m.Contains("El libro de Excel se guardó"))
+        Dim hoja = New Microsoft.Office.Interop.Excel.Application().Workbooks.Open(archivo).Worksheets(1)
+        Assert.Equal("Articulo", CStr(hoja.Cells(1, 4).Value))
+        Assert.Equal(CStr(n + 1), CStr(hoja.Cells(2, 4).Value))
+        Assert.Equal(600D, CDec(hoja.Cells(2, 10).Value))
+        f.Close()
+    End Sub
+End Class

@@ -1,0 +1,320 @@
+Imports Xunit
+Imports System.Windows.Forms
+Imports NPOI.SS.UserModel
+
+' Telefonía: the item lookups and the Excel imports. The imports read a real workbook made here
+' with NPOI; the file is chosen as a user typing its path does (the screen lists the sheets when
+' the path box is left), then Aceptar is pressed.
+Public Class TelefoniaTests
+    Private Shared ReadOnly Marca As String = Now.ToString("HHmmssfff")
+    Private Const Sucursal As String = "CASA CENTRAL"
+
+    ''' <summary>A workbook with one sheet; Nothing leaves a cell empty, a Date gets a date format.</summary>
+    Friend Shared Function Libro(ByVal hoja As String, ByVal xls As Boolean, ByVal ParamArray filas()() As Object) As String
+        Dim w As IWorkbook = If(xls, CType(New NPOI.HSSF.UserModel.HSSFWorkbook, IWorkbook), New NPOI.XSSF.UserModel.XSSFWorkbook)
+        Dim s = w.CreateSheet(hoja), fecha = w.CreateCellStyle()
+        fecha.DataFormat = w.CreateDataFormat().GetFormat("dd/mm/yyyy")
+        For r As Integer = 0 To filas.Length - 1
+            Dim fila = s.CreateRow(r)
+            For c As Integer = 0 To filas(r).Length - 1
+                Dim v = filas(r)(c)
+                If v Is Nothing Then Continue For
+                Dim celda = fila.CreateCell(c)
+                If TypeOf v Is String Then
+                    celda.SetCellValue(CStr(v))
+                ElseIf TypeOf v Is Date Then
+                    celda.SetCellValue(CDate(v)) : celda.CellStyle = fecha
+                Else
+                    celda.SetCellValue(CDbl(v))
+                End If
+            Next
+        Next
+        Dim ruta = IO.Path.Combine(IO.Path.GetTempPath(), "planilla_" & Guid.NewGuid.ToString("N") & If(xls, ".xls", ".xlsx"))
+        Using f = IO.File.Create(ruta)
+            w.Write(f)
+        End Using
+        Return ruta
+    End Function
+
+    ''' <summary>A row of n cells, the given ones first (titles "C0".."Cn-1" when none is given).</summary>
+    Friend Shared Function Fila(ByVal n As Integer, ByVal ParamArray valores() As Object) As Object()
+        Dim f(n - 1) As Object
+        For i As Integer = 0 To n - 1
+            f(i) = If(i < valores.Length, valores(i), If(valores.Length = 0, "C" & i, Nothing))
+        Next
+        Return f
+    End Function
+
+    ''' <summary>Types the path into the screen's path box and leaves it: the screen lists the sheets.</summary>
+    Friend Shared Sub Elegir(ByVal f As Form, ByVal ruta As String)
+        CObj(f).TextBox1.Text = ruta
+        f.GetType().GetMethod("TextBox1_Validated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, New Object() {CObj(f).TextBox1, EventArgs.Empty})
+        Sesion.Esperar()
+    End Sub
+
+    ''' <summary>A control the screen keeps private, e.g. its buttons.</summary>
+    Friend Shared Function Ctl(ByVal f As Form, ByVal nombre As String) As Object
+        Return f.GetType().GetProperty(nombre, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).GetValue(f)
+    End Function
+
+    Friend Shared Sub Ejecutar(ByVal sql As String)
+        BD.ABD.Ejecutar(sql)
+    End Sub
+
+    ''' <summary>A product with its barcode, at IVA 10 (coefficient 1), and its code.</summary>
+    Friend Shared Function Producto(ByVal barra As String, Optional ByVal descripcion As String = "PRODUCTO DE PRUEBA") As Integer
+        Dim iva = Sesion.Consultar("SELECT ISNULL(MAX(CODIVA), 0) FROM IVA WHERE NUMIVA = 'T1'")
+        If iva = 0 Then
+            iva = Sesion.Consultar("SELECT ISNULL(MAX(CODIVA), 0) + 1 FROM IVA")
+            Ejecutar("INSERT INTO IVA (CODIVA, NUMIVA, DESIVA, PORCENTAJEIVA, COHEFICIENTE, PRIORIDAD, CODEMPRESA) VALUES (" & iva & ", 'T1', 'PRUEBA', 10, 1, 0, 1)")
+        End If
+        Dim cod = Sesion.Consultar("SELECT ISNULL(MAX(CODPRODUCTO), 0) + 1 FROM PRODUCTOS")
+        Ejecutar("INSERT INTO PRODUCTOS (CODPRODUCTO, CODIGOBARRA, CODIGOORIGINAL, DESPRODUCTO, CODIVA, CODEMPRESA) VALUES (" & cod & ", '" & barra & "', '" & barra & "', '" & descripcion & "', " & iva & ", 1)")
+        Return cod
+    End Function
+
+    ' productosplanilla: the sheet's name is the branch; each row with an article number and a
+    ' description becomes a product, with its cost at that branch.
+    <Fact>
+    Public Sub ImportarProductos_CreaLosProductosYSuCostoEnLaSucursal()
+        Sesion.Iniciar()
+        Dim a = "A" & Marca, b = "B" & Marca
+        Dim ruta = Libro(Sucursal, False, Fila(30),
+            Fila(30, a & "1", b & "1", "TELEFONO UNO", Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, 1500, 1650, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, "A"),
+            Fila(30, a & "2", b & "2", "TELEFONO DOS", Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, 2500.5, 2750))
+        Dim f = Sesion.Abrir(Of Stock.productosplanilla)()
+        Elegir(f, ruta)
+        Assert.Equal(Sucursal, f.FlatComboBox1.Text)
+        Sesion.Responder(DialogResult.Yes)
+        f.cmdAceptar.PerformClick()
+        Sesion.Esperar()
+        Assert.Contains(Sesion.Mensajes, Function(m) m.Contains("Fueron cargados 2 registros"))
+        Assert.Equal("TELEFONO UNO", Sesion.Consultar("SELECT DESPRODUCTO FROM PRODUCTOS WHERE CODIGOBARRA = '" & b & "1' AND CODIGOORIGINAL = '" & a & "1'"))
+        Assert.Equal(1, CInt(Sesion.Consultar("SELECT PRODUCTOACTIVO FROM PRODUCTOS WHERE CODIGOBARRA = '" & b & "1'")))
+        Assert.Equal(2500.5D, CDec(Sesion.Consultar("SELECT S.ULTIMOCOSTO FROM PRODUCTOSUCURSAL S INNER JOIN PRODUCTOS P ON P.CODPRODUCTO = S.CODPRODUCTO WHERE P.CODIGOBARRA = '" & b & "2' AND S.CODSUCURSAL = 1")))
+    End Sub
+
+    ' A sheet whose name is no branch is refused before any row is read.
+    <Fact>
+    Public Sub ImportarProductos_HojaQueNoEsSucursalNoCargaNada()
+        Sesion.Iniciar()
+        Dim b = "X" & Marca
+        Dim ruta = Libro("NO ES SUCURSAL", True, Fila(30), Fila(30, b, b, "NO DEBE ENTRAR"))
+        Dim f = Sesion.Abrir(Of Stock.productosplanilla)()
+        Elegir(f, ruta)
+        Sesion.Responder(DialogResult.Yes)
+        f.cmdAceptar.PerformClick()
+        Sesion.Esperar()
+        Assert.Contains(Sesion.Mensajes, Function(m) m.Contains("No se reconoce la sucursal 'NO ES SUCURSAL'"))
+        Assert.Equal(0, CInt(Sesion.Consultar("SELECT COUNT(*) FROM PRODUCTOS WHERE CODIGOBARRA = '" & b & "'")))
+    End Sub
+
+    ' productosprecio: the first row names the price lists (a new one is created), from the third
+    ' row on each product's base and promotion price per list.
+    <Fact>
+    Public Sub ImportarPrecios_CreaLaListaYLosPrecios()
+        Sesion.Iniciar()
+        Dim lista = "LISTA " & Marca, b = "P" & Marca
+        Dim p1 = Producto(b & "1"), p2 = Producto(b & "2")
+        Dim ruta = Libro(Sucursal, False,
+            Fila(6, Nothing, Nothing, Nothing, lista),
+            Fila(6, "CODIGO", "DESCRIPCION", "PRECIO", "PROMOCION", "DESDE", "HASTA"),
+            Fila(6, b & "1", "UNO", 10000),
+            Fila(6, b & "2", "DOS", 20000, 18000))
+        Dim f = Sesion.Abrir(Of Stock.productosprecio)()
+        Elegir(f, ruta)
+        Sesion.Responder(DialogResult.Yes)
+        f.cmdAceptar.PerformClick()
+        Sesion.Esperar()
+        Assert.Contains(Sesion.Mensajes, Function(m) m.Contains("Insertados  : 2"))
+        Dim codlista = Sesion.Consultar("SELECT CODLISTA FROM TIPOLISTA WHERE DESLISTA = '" & lista & "'")
+        Assert.Equal(10000D, CDec(Sesion.Consultar("SELECT PRECIOVENTA FROM PRECIO WHERE CODPRODUCTO = " & p1 & " AND CODLISTA = " & codlista & " AND CODSUCURSAL = 1")))
+        Assert.Equal(18000D, CDec(Sesion.Consultar("SELECT PRECIOPROMOCION FROM PRECIO WHERE CODPRODUCTO = " & p2 & " AND CODLISTA = " & codlista & " AND CODSUCURSAL = 1")))
+    End Sub
+
+    ' inventariomigr: each row with a known barcode becomes a counted line of a new inventory of
+    ' the branch; an unknown barcode is left out.
+    <Fact>
+    Public Sub ImportarInventario_CargaLasLineasDeLosProductosConocidos()
+        Sesion.Iniciar()
+        If CInt(Sesion.Consultar("SELECT COUNT(*) FROM TIPOCOMPROBANTE WHERE NUMTIPOCOMPRO = 'INV'")) = 0 Then
+            Ejecutar("INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, NUMTIPOCOMPRO, DESCOMPROBANTE, INVENTARIO, CODEMPRESA) SELECT ISNULL(MAX(CODCOMPROBANTE), 0) + 1, 'INV', 'INVENTARIO', 1, 1 FROM TIPOCOMPROBANTE")
+        End If
+        Dim b = "I" & Marca
+        Dim p1 = Producto(b & "1"), p2 = Producto(b & "2")
+        Dim ruta = Libro(Sucursal, True, Fila(5, "BARRA", "DESCRIPCION", "CANTIDAD", "LOTE", "COSTO"),
+            Fila(5, b & "1", "UNO", 7, Nothing, 1200),
+            Fila(5, b & "2", "DOS", 3, 45, 800.25),
+            Fila(5, b & "NO", "NO EXISTE", 1, Nothing, 1))
+        Dim f = Sesion.Abrir(Of Stock.inventariomigr)()
+        Elegir(f, ruta)
+        Sesion.Responder(DialogResult.Yes)
+        f.cmdAceptar.PerformClick()
+        Sesion.Esperar()
+        Assert.Contains(Sesion.Mensajes, Function(m) m.Contains("Fueron cargados 2 registros.. y  1 No fueron ingresados"))
+        Dim inv = Sesion.Consultar("SELECT CODINVENTARIO FROM INVENTARIODETALLE WHERE CODPRODUCTO = " & p1)
+        Assert.Equal(1, CInt(Sesion.Consultar("SELECT CODSUCURSAL FROM INVENTARIO WHERE CODINVENTARIO = " & inv)))
+        Assert.Equal(7D, CDec(Sesion.Consultar("SELECT CANTIDAD FROM INVENTARIODETALLE WHERE CODPRODUCTO = " & p1)))
+        Assert.Equal(800.25D, CDec(Sesion.Consultar("SELECT COSTOULTIMO FROM INVENTARIODETALLE WHERE CODINVENTARIO = " & inv & " AND CODPRODUCTO = " & p2)))
+    End Sub
+
+    ' PlanillaOrdenTrabajo (from controlcomisiones): the account statement's 30 columns become the
+    ' rows of dtExtractoCuenta, which controlcomisiones then records.
+    <Fact>
+    Public Sub ImportarExtractoCuenta_LeeLasFilasDeLaPlanilla()
+        Sesion.Iniciar()
+        Dim ruta = Libro("EXTRACTO", False, Fila(30),
+            Fila(30, 11, "SUPERVISOR A", "AG1", "1234567", "CTA1", "0981", "AGENTE UNO"),
+            Fila(30, Nothing, "SUPERVISOR B", "AG2", "7654321", "CTA2", "0982", "AGENTE DOS"))
+        Dim f As New Stock.PlanillaOrdenTrabajo
+        f.Show()
+        Sesion.Esperar()
+        Elegir(f, ruta)
+        Sesion.Responder(DialogResult.Yes)
+        f.cmdAceptar.PerformClick()
+        Sesion.Esperar()
+        Dim dt = f.dtExtractoCuenta
+        Assert.Equal(2, dt.Rows.Count)
+        Assert.Equal("11", dt.Rows(0)("Codoperacion"))
+        Assert.Equal("AG2", dt.Rows(1)("agecod"))
+        Assert.Equal("AGENTE DOS", dt.Rows(1)("agente"))
+    End Sub
+
+    ' PlanillaAdelantos: the advances sheet (zone, zone name, agent code, agent, id, account,
+    ' amount, date) is read into dtExtractoCuenta; blank rows are skipped.
+    <Fact>
+    Public Sub ImportarAdelantos_LeeLaPlanilla()
+        Sesion.Iniciar()
+        Dim ruta = Libro("ADELANTOS", True, Fila(8, "ZONA", "DESZONA", "AGECOD", "AGENTE", "CEDULA", "INTERB", "ADELANTO", "FECHA"),
+            Fila(8, "01", "CENTRO", "AG" & Marca, "AGENTE UNO", "111", "CTA1", 150000, New Date(2024, 5, 15)),
+            Fila(8, Nothing, Nothing),
+            Fila(8, "02", "NORTE", "AH" & Marca, "AGENTE DOS", "222", "CTA2", 90000, "16/05/2024"))
+        Dim f As New Stock.PlanillaAdelantos
+        f.Show()
+        Sesion.Esperar()
+        Elegir(f, ruta)
+        Sesion.Responder(DialogResult.Yes)
+        f.cmdAceptar.PerformClick()
+        Sesion.Esperar()
+        Dim dt = f.dtExtractoCuenta
+        Assert.Equal(2, dt.Rows.Count)
+        Assert.Equal("AG" & Marca, dt.Rows(0)("agecod"))
+        Assert.Equal("15/05/2024", dt.Rows(0)("fechaAdelanto"))
+        Assert.Equal("NORTE", dt.Rows(1)("deszona"))
+        Assert.Equal(90000D, CDec(dt.Rows(1)("adelanto")))
+    End Sub
+
+    Private Shared Function Adelantos(ByVal agente As String) As String
+        Return Libro("ADELANTOS", False, Fila(8, "ZONA", "DESZONA", "AGECOD", "AGENTE", "CEDULA", "INTERB", "ADELANTO", "FECHA"),
+            Fila(8, "01", "CENTRO", agente & "1", "AGENTE UNO", "111", "CTA1", 150000, New Date(2024, 5, 15)),
+            Fila(8, "02", "NORTE", agente & "2", "AGENTE DOS", "222", "CTA2", 90000, New Date(2024, 5, 15)))
+    End Function
+
+    ''' <summary>New operation of month 5/2024, its sheet picked in the PlanillaAdelantos dialog.</summary>
+    Private Shared Function NuevaPlanilla(ByVal ruta As String) As Stock.PlanillaAdelantosExcel
+        Sesion.Iniciar()
+        Dim f = Sesion.Abrir(Of Stock.PlanillaAdelantosExcel)()
+        Ctl(f, "cmdNuevo").PerformClick()
+        f.TextBox1.Text = "5"
+        f.TextBox2.Text = "2024"
+        Sesion.Responder(DialogResult.Yes)
+        Sesion.AlAbrir("PlanillaAdelantos", Sub(d)
+                                                Elegir(d, ruta)
+                                                CObj(d).cmdAceptar.PerformClick()
+                                            End Sub)
+        f.GetType().GetMethod("LinkLabel1_LinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, New Object() {f.LinkLabel1, New LinkLabelLinkClickedEventArgs(Nothing)})
+        Sesion.Esperar()
+        Return f
+    End Function
+
+    ' PlanillaAdelantosExcel: New, month and year, the sheet imported through PlanillaAdelantos,
+    ' Grabar: a new operation with one line per agent.
+    <Fact>
+    Public Sub PlanillaAdelantos_GrabaLaOperacionConSusLineas()
+        Dim agente = "G" & Marca
+        Dim f = NuevaPlanilla(Adelantos(agente))
+        Dim cod = CLng(f.TextBox3.Text)
+        Assert.Equal("15/05/2024", f.Fecha4.Text)
+        Ctl(f, "cmdGrabar").PerformClick()
+        Sesion.Esperar()
+        Assert.Equal("Registro guardado correctamente", f.WinPopup1.WinPopupMensaje)
+        Assert.Equal(5, CInt(Sesion.Consultar("SELECT MES FROM ADELANTOS WHERE CODOPERACION = " & cod)))
+        Assert.Equal(2, CInt(Sesion.Consultar("SELECT COUNT(*) FROM ADELANTOSDETALLE WHERE CODOPERACION = " & cod & " AND ACTIVO = 1")))
+        Assert.Equal(90000D, CDec(Sesion.Consultar("SELECT ADELANTO FROM ADELANTOSDETALLE WHERE CODOPERACION = " & cod & " AND AGECOD = '" & agente & "2'")))
+        Assert.Equal("CTA1", Sesion.Consultar("SELECT INTERB FROM ADELANTOSDETALLE WHERE CODOPERACION = " & cod & " AND AGECOD = '" & agente & "1'"))
+    End Sub
+
+    ' The lines of a sheet already recorded for the month are not imported again.
+    <Fact>
+    Public Sub PlanillaAdelantos_NoImportaLoYaRegistrado()
+        Dim agente = "R" & Marca
+        Dim ruta = Adelantos(agente)
+        Dim f = NuevaPlanilla(ruta)
+        Ctl(f, "cmdGrabar").PerformClick()
+        Sesion.Esperar()
+        f.Close()
+        Ejecutar("UPDATE ADELANTOSDETALLE SET AGECOD = '" & agente & "X' WHERE AGECOD = '" & agente & "2'")
+        Dim g = NuevaPlanilla(ruta)
+        Ctl(g, "cmdGrabar").PerformClick()
+        Sesion.Esperar()
+        Assert.Equal(1, CInt(Sesion.Consultar("SELECT COUNT(*) FROM ADELANTOSDETALLE WHERE AGECOD = '" & agente & "1'")))
+        Assert.Equal(1, CInt(Sesion.Consultar("SELECT COUNT(*) FROM ADELANTOSDETALLE WHERE AGECOD = '" & agente & "2' AND CODOPERACION = " & g.TextBox3.Text)))
+    End Sub
+
+    ' An operation with a payment already authorized can't be deleted; one without can.
+    <Fact>
+    Public Sub PlanillaAdelantos_EliminarSoloSinPagosAutorizados()
+        Dim agente = "E" & Marca
+        Dim f = NuevaPlanilla(Adelantos(agente))
+        Dim cod = CLng(f.TextBox3.Text)
+        Ctl(f, "cmdGrabar").PerformClick()
+        Sesion.Esperar()
+        Ejecutar("UPDATE ADELANTOSDETALLE SET ESTADO = 1 WHERE CODOPERACION = " & cod & " AND CODSECUENCIA = 1")
+        f.TextBox3.Text = cod.ToString
+        Sesion.Responder(DialogResult.Yes)
+        Ctl(f, "cmdEliminar").PerformClick()
+        Assert.Contains("ya fue Conciliado", f.WinPopup1.WinPopupMensaje)
+        Assert.Equal(2, CInt(Sesion.Consultar("SELECT COUNT(*) FROM ADELANTOSDETALLE WHERE CODOPERACION = " & cod)))
+        Ejecutar("UPDATE ADELANTOSDETALLE SET ESTADO = 0 WHERE CODOPERACION = " & cod)
+        f.TextBox3.Text = cod.ToString
+        Ctl(f, "cmdEliminar").PerformClick()
+        Sesion.Esperar()
+        Assert.Equal(0, CInt(Sesion.Consultar("SELECT COUNT(*) FROM ADELANTOS WHERE CODOPERACION = " & cod)))
+        Assert.Equal(0, CInt(Sesion.Consultar("SELECT COUNT(*) FROM ADELANTOSDETALLE WHERE CODOPERACION = " & cod)))
+    End Sub
+
+    ' ControlHechauka: the Hechauka sheet's sales are matched with the sales book of the period;
+    ' the file written lists those found on one side only.
+    <Fact>
+    Public Sub ControlHechauka_InformaLasVentasQueNoCoinciden()
+        Sesion.Iniciar()
+        Dim n = "H" & Marca
+        Dim cli = Sesion.Consultar("SELECT ISNULL(MAX(CODCLIENTE), 0) + 1 FROM CLIENTES")
+        Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, NUMCLIENTE, APELLIDO, NOMBRE, RUC, CODEMPRESA) VALUES (" & cli & ", '" & n & "', 'CLIENTE', 'HECHAUKA', '80012345-6', 1)")
+        Dim v = CInt(Sesion.Consultar("SELECT ISNULL(MAX(CODVENTA), 0) FROM VENTAS"))
+        For i As Integer = 1 To 2
+            Ejecutar("INSERT INTO VENTAS (CODVENTA, NUMVENTA, TIMBRADO, CODCOMPROBANTE, CODSUCURSAL, CODCLIENTE, CODMONEDA, FECHAVENTA, CODEMPRESA) VALUES (" & v + i & ", '" & n & i & "', '12345678', 1, 1, " & cli & ", 1, CONVERT(DATETIME, '03/03/2077', 103), 1)")
+            Ejecutar("INSERT INTO VENTASDETALLE (CODVENTA, LINEA, CODPRODUCTO, CODSUCURSAL, PORIVA, GRAVADA, IMPORTEIVA, CODEMPRESA) VALUES (" & v + i & ", 1, 1, 1, 10, 100000, 10000, 1)")
+        Next
+        Dim ruta = Libro("HECHAUKA", False, Fila(16, "TIPO", "RUC", "DV", "DENOM", "TIPODOC", "NRODOC", "FECHA", "MONTO10", "IVA10", "MONTO5", "IVA5", "EXENTA", "TOTAL", "CONDICION", "CUOTAS", "NROTIMBRADO"),
+            Fila(16, 1, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, 220000),
+            Fila(16, 2, "80012345", "6", "CLIENTE HECHAUKA", 1, n & "1", "03/03/2077", 100000, 10000, 0, 0, 0, 110000, 1, 0, 12345678),
+            Fila(16, 2, "80012345", "6", "CLIENTE HECHAUKA", 1, n & "9", "03/03/2077", 100000, 10000, 0, 0, 0, 110000, 1, 0, 12345678))
+        Dim f = Sesion.Abrir(Of Stock.ControlHechauka)()
+        Elegir(f, ruta)
+        f.Fecha1.Text = "03/03/2077"
+        f.Fecha2.Text = "03/03/2077"
+        Dim antes = Now.AddSeconds(-1)
+        Sesion.Responder(DialogResult.Yes)
+        f.cmdAceptar.PerformClick()
+        Sesion.Esperar()
+        Assert.Contains(Sesion.Mensajes, Function(m) m.Contains("Verificación terminada"))
+        Dim informe = IO.Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory, "control_hechauka_ventass_*.txt").Select(Function(x) New IO.FileInfo(x)).
+            Where(Function(x) x.LastWriteTime >= antes).OrderBy(Function(x) x.LastWriteTime).Last()
+        Dim texto = IO.File.ReadAllText(informe.FullName).Split(New String() {"No se encontraron en el TXT"}, StringSplitOptions.None)
+        Assert.Contains(n & "9", texto(0))
+        Assert.DoesNotContain(n & "1", texto(0))
+        Assert.Contains(n & "2", texto(1))
+        Assert.DoesNotContain(n & "1 ", texto(1))
+    End Sub
+End Class
