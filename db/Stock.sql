@@ -1448,6 +1448,50 @@ CREATE TABLE CAJANOTACREDITO (
 )
 GO
 
+-- Banks, card types and cheque states that the forms of payment name.
+CREATE TABLE BANCO (
+    CODBANCO        INT          NOT NULL PRIMARY KEY,
+    NUMBANCO        VARCHAR(10)  NOT NULL,
+    DESBANCO        VARCHAR(100) NOT NULL,
+    CODUSUARIO      INT          NULL,
+    FECGRA          DATETIME     NULL,
+    CODEMPRESA      INT          NOT NULL
+)
+GO
+
+CREATE TABLE TIPOTARJETA (
+    CODTARJETA      INT          NOT NULL PRIMARY KEY,
+    NUMTIPOTARJE    VARCHAR(10)  NOT NULL,
+    DESTARJETA      VARCHAR(100) NOT NULL,
+    CODUSUARIO      INT          NULL,
+    FECGRA          DATETIME     NULL,
+    CODEMPRESA      INT          NOT NULL
+)
+GO
+
+CREATE TABLE ESTADOCHEQUE (
+    CODESTADO       INT          NOT NULL PRIMARY KEY,
+    NUMESTADO       VARCHAR(10)  NOT NULL,
+    DESESTADO       VARCHAR(100) NOT NULL,
+    CODUSUARIO      INT          NULL,
+    FECGRA          DATETIME     NULL,
+    CODEMPRESA      INT          NOT NULL
+)
+GO
+
+-- The TPY ranges sold in a sale (the stock items themselves get the sale's CODVENTA).
+CREATE TABLE VENTASTARJETAS (
+    CODVENTA        INT          NOT NULL,
+    LIN             INT          NOT NULL,
+    CODPRODUCTO     INT          NOT NULL,
+    CODSUCURSAL     INT          NULL,
+    RANGO1          VARCHAR(30)  NOT NULL,
+    RANGO2          VARCHAR(30)  NOT NULL,
+    CANTIDAD        INT          NOT NULL DEFAULT 0,
+    CODEMPRESA      INT          NOT NULL
+)
+GO
+
 -- A till closed for a day (SentCierreCaja.VerificarCierre, the sale's and Anular's checks).
 CREATE TABLE CIERRECAJA (
     CODCIERRE       INT           NOT NULL PRIMARY KEY,
@@ -1459,15 +1503,17 @@ CREATE TABLE CIERRECAJA (
 )
 GO
 
--- The income account a sale's amount goes to (VentasTipoIngreso), per line of the split.
+-- The income accounts a sale's amount goes to (VentasTipoIngreso): one row per account, centre
+-- and income type; MOVIMIENTO 1 debit, 0 credit.
 CREATE TABLE VENTASTIPOINGRESO (
     CODVENTA         INT           NOT NULL,
-    LINEA            INT           NOT NULL,
-    CODTIPOGASTODET  INT           NULL,
+    LIN              INT           NOT NULL,
     CODPLANCUENTA    INT           NULL,
     CODCENTRO        INT           NULL,
-    CODSUCURSAL      INT           NULL,
-    IMPORTE          NUMERIC(18,5) NOT NULL DEFAULT 0,
+    CODTIPOGASTO     INT           NULL,
+    IMPORTEEXENTA    NUMERIC(18,5) NOT NULL DEFAULT 0,
+    IMPORTEGRAVADA   NUMERIC(18,5) NOT NULL DEFAULT 0,
+    MOVIMIENTO       INT           NOT NULL DEFAULT 0,
     CODEMPRESA       INT           NOT NULL
 )
 GO
@@ -1799,3 +1845,141 @@ CREATE TABLE INVENTARIODETALLE (
 )
 GO
 -- ==== end AJUSTES ====
+
+-- ==== INFORMES ====
+-- ---------------------------------------------------------------------------------------------
+-- Informes (issues 24, 25): what the report screens read that no other area keeps.
+-- ---------------------------------------------------------------------------------------------
+
+-- The listings' ranges: customers by date of entry, suppliers by zone.
+ALTER TABLE CLIENTES ADD FECHAINGRESO DATETIME NULL
+GO
+ALTER TABLE PROVEEDOR ADD CODZONA INT NULL
+GO
+
+-- POS collections (RangoCobranzasPOS): the card terminals (EQUIPOSPOS), the cashiers that
+-- charge through them (FACTURADOR), and each charge as the terminal's day file reports it
+-- (COBRANZASPOS: FECHAPROCESO the day processed, IMPORTE in the main currency).
+CREATE TABLE EQUIPOSPOS (
+    CODEQUIPO       INT          NOT NULL PRIMARY KEY,
+    NUMEQUIPO       VARCHAR(10)  NOT NULL,
+    DESEQUIPO       VARCHAR(100) NOT NULL,
+    CODSUCURSAL     INT          NULL,
+    CODUSUARIO      INT          NULL,
+    FECGRA          DATETIME     NULL,
+    CODEMPRESA      INT          NOT NULL
+)
+GO
+CREATE TABLE FACTURADOR (
+    CODFACTURADOR   INT          NOT NULL PRIMARY KEY,
+    NUMFACTURADOR   VARCHAR(10)  NOT NULL,
+    DESFACTURADOR   VARCHAR(100) NOT NULL,
+    CODUSUARIO      INT          NULL,
+    FECGRA          DATETIME     NULL,
+    CODEMPRESA      INT          NOT NULL
+)
+GO
+CREATE TABLE COBRANZASPOS (
+    CODCOBRANZA     INT           NOT NULL PRIMARY KEY,
+    CODEQUIPO       INT           NOT NULL,
+    CODFACTURADOR   INT           NOT NULL,
+    FECHAPROCESO    DATETIME      NOT NULL,
+    NUMCOMPROBANTE  VARCHAR(20)   NULL,
+    TARJETA         VARCHAR(50)   NULL,
+    IMPORTE         NUMERIC(18,5) NOT NULL DEFAULT 0,
+    CODUSUARIO      INT           NULL,
+    FECGRA          DATETIME      NULL,
+    CODEMPRESA      INT           NOT NULL
+)
+GO
+
+-- Purchases (the purchase reports; no screen of the jobs enters them: the Compras area's
+-- returns, payments and telephony imports read them). Amounts in the purchase's currency
+-- (CODMONEDA; COTIZACION1 its rate in the main one). A line's cost COSTOBRUTO includes its IVA
+-- (IVA, the percentage). VERIFICADO 1 once checked against the goods; PDA 1 when loaded from a
+-- handheld; CODCENTRO the cost centre an expense is charged to.
+CREATE TABLE COMPRAS (
+    CODCOMPRA        INT           NOT NULL PRIMARY KEY,
+    NUMCOMPRA        VARCHAR(20)   NOT NULL,
+    NROTIMBRADO      VARCHAR(20)   NULL,
+    NROORDEN         VARCHAR(20)   NULL,
+    CODCOMPROBANTE   INT           NOT NULL,
+    CODSUCURSAL      INT           NOT NULL,
+    CODPROVEEDOR     INT           NOT NULL,
+    CODMONEDA        INT           NOT NULL,
+    FECHACOMPRA      DATETIME      NOT NULL,
+    COTIZACION1      NUMERIC(18,5) NOT NULL DEFAULT 1,
+    COTIZACION2      NUMERIC(18,5) NOT NULL DEFAULT 1,
+    TOTALEXENTA      NUMERIC(18,5) NOT NULL DEFAULT 0,
+    TOTALGRAVADA     NUMERIC(18,5) NOT NULL DEFAULT 0,
+    TOTALIVA         NUMERIC(18,5) NOT NULL DEFAULT 0,
+    TOTALCOMPRA      NUMERIC(18,5) NOT NULL DEFAULT 0,
+    MODALIDADPAGO    INT           NOT NULL DEFAULT 0,
+    VERIFICADO       INT           NOT NULL DEFAULT 0,
+    PDA              INT           NOT NULL DEFAULT 0,
+    CODCENTRO        INT           NULL,
+    ESTADO           INT           NOT NULL DEFAULT 0,
+    CODUSUARIO       INT           NULL,
+    FECGRA           DATETIME      NULL,
+    CODEMPRESA       INT           NOT NULL
+)
+GO
+CREATE TABLE COMPRASDETALLE (
+    CODCOMPRA        INT           NOT NULL,
+    LINEA            INT           NOT NULL,
+    CODPRODUCTO      INT           NOT NULL,
+    CODSUCURSAL      INT           NULL,
+    CANTIDADCOMPRA   NUMERIC(18,4) NOT NULL DEFAULT 0,
+    COSTOBRUTO       NUMERIC(18,5) NOT NULL DEFAULT 0,
+    IVA              NUMERIC(18,2) NOT NULL DEFAULT 0,
+    CODEMPRESA       INT           NOT NULL,
+    PRIMARY KEY (CODCOMPRA, LINEA)
+)
+GO
+
+-- Control de Rentabilidad's saved runs (Guardar Datos): per user, the summary rows (DWRENTA)
+-- and the movements behind them (DWRENTADETALLE), replaced on each save.
+CREATE TABLE DWRENTA (
+    CODUSUARIO       INT           NOT NULL,
+    LINEA            INT           NOT NULL,
+    GRUPO            VARCHAR(30)   NULL,
+    NUMPLAN          VARCHAR(30)   NULL,
+    DESPLAN          VARCHAR(100)  NULL,
+    NUMSUCURSAL      VARCHAR(10)   NULL,
+    DESSUCURSAL      VARCHAR(100)  NULL,
+    NUMCENTRO        VARCHAR(10)   NULL,
+    DESCENTRO        VARCHAR(100)  NULL,
+    DIVISION         VARCHAR(100)  NULL,
+    IMPORTE          NUMERIC(18,5) NOT NULL DEFAULT 0,
+    IMPORTE2         NUMERIC(18,5) NOT NULL DEFAULT 0,
+    FECGRA           DATETIME      NULL,
+    CODEMPRESA       INT           NOT NULL,
+    PRIMARY KEY (CODUSUARIO, LINEA, CODEMPRESA)
+)
+GO
+CREATE TABLE DWRENTADETALLE (
+    CODUSUARIO       INT           NOT NULL,
+    LINEA            INT           NOT NULL,
+    FECHA            DATETIME      NULL,
+    COMPROBANTE      VARCHAR(30)   NULL,
+    DETALLE          VARCHAR(150)  NULL,
+    GRUPO            VARCHAR(30)   NULL,
+    NUMPLAN          VARCHAR(30)   NULL,
+    DESPLAN          VARCHAR(100)  NULL,
+    NUMSUCURSAL      VARCHAR(10)   NULL,
+    DESSUCURSAL      VARCHAR(100)  NULL,
+    NUMCENTRO        VARCHAR(10)   NULL,
+    DESCENTRO        VARCHAR(100)  NULL,
+    DIVISION         VARCHAR(100)  NULL,
+    IMPORTE          NUMERIC(18,5) NOT NULL DEFAULT 0,
+    FECGRA           DATETIME      NULL,
+    CODEMPRESA       INT           NOT NULL,
+    PRIMARY KEY (CODUSUARIO, LINEA, CODEMPRESA)
+)
+GO
+
+-- Diferencia de Inventario (after the close): the depot's stock that closing a count replaced,
+-- which the inventory close records on each counted line (NULL: not recorded).
+ALTER TABLE INVENTARIODETALLE ADD STOCKANTERIOR NUMERIC(18,4) NULL
+GO
+-- ==== end INFORMES ====

@@ -42,7 +42,7 @@ Partial Class Imagen
     Friend WithEvents LinkLabel1 As System.Windows.Forms.LinkLabel
     Friend WithEvents HScrollBar1 As System.Windows.Forms.HScrollBar
     Friend WithEvents LinkLabel2 As System.Windows.Forms.LinkLabel
-    Friend WithEvents AxProgressBar1 As System.Windows.Forms.ProgressBar
+    Friend WithEvents AxProgressBar1 As New System.Windows.Forms.ProgressBar
     Friend WithEvents Label7 As System.Windows.Forms.Label
 
     <System.Diagnostics.DebuggerStepThrough()> _

@@ -122,6 +122,7 @@ Partial Public Class StockValorizado
 #End Region
 
     Private Sub cmdExcel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdExcel.Click
+        ArmarCondicion()
         InformeExcel()
     End Sub
 

@@ -155,6 +155,65 @@ Public Class AdministracionTests
         b.Close()
     End Sub
 
+    ' A new branch holding a product kept by serial (two items in, one sold, its stock wrong) and a
+    ' product with no stock row there yet.
+    Private Shared Function SucursalConStock(ByRef conSerie As Long, ByRef sinSerie As Long) As String
+        Sesion.Iniciar()
+        Dim suc = CLng(Sesion.Consultar("SELECT ISNULL(MAX(CODSUCURSAL), 0) + 1 FROM SUCURSAL"))
+        Dim num = Unico("S").Substring(0, 8)
+        BD.ABD.Ejecutar("INSERT INTO SUCURSAL (CODSUCURSAL, NUMSUCURSAL, DESSUCURSAL, CODEMPRESA) VALUES (" & suc & ", '" & num & "', 'DEPOSITO " & num & "', 1)")
+        For Each p In New Long() {0, 1}
+            Dim cod = CLng(Sesion.Consultar("SELECT ISNULL(MAX(CODPRODUCTO), 0) + 1 FROM PRODUCTOS"))
+            BD.ABD.Ejecutar("INSERT INTO PRODUCTOS (CODPRODUCTO, CODIGOBARRA, DESPRODUCTO, CODEMPRESA) VALUES (" & cod & ", '" & num & p & "', 'PRODUCTO " & num & p & "', 1)")
+            If p = 0 Then conSerie = cod Else sinSerie = cod
+        Next
+        BD.ABD.Ejecutar("INSERT INTO PRODUCTOSUCURSAL (CODPRODUCTO, CODSUCURSAL, CANTIDAD, CODEMPRESA) VALUES (" & conSerie & ", " & suc & ", 7, 1)")
+        For Each estado In New Integer() {0, 0, 1}
+            BD.ABD.Ejecutar("INSERT INTO EQUIPOSSTOCK (CODEQUIPO, ESN, CODPRODUCTO, CODSUCURSAL, ESTADO, CODEMPRESA) SELECT ISNULL(MAX(CODEQUIPO), 0) + 1, '" & _
+                Unico("E") & "', " & conSerie & ", " & suc & ", " & estado & ", 1 FROM EQUIPOSSTOCK")
+        Next
+        Return num
+    End Function
+
+    Private Shared Function Verificar(ByVal sucursal As String, ByVal respuesta As DialogResult) As Stock.Verificacion
+        Dim f = Sesion.Abrir(Of Stock.Verificacion)()
+        f.TextBox2.Text = sucursal
+        Sesion.Responder(respuesta)
+        f.cmdVerificar.PerformClick()
+        Sesion.Esperar()
+        Return f
+    End Function
+
+    Private Shared Function Existencia(ByVal producto As Long, ByVal sucursal As String) As Object
+        Dim t = BD.ABD.Consulta("SELECT PS.CANTIDAD FROM PRODUCTOSUCURSAL PS INNER JOIN SUCURSAL S ON S.CODSUCURSAL = PS.CODSUCURSAL WHERE PS.CODPRODUCTO = " & producto & " AND S.NUMSUCURSAL = '" & sucursal & "'").Tables(0)
+        If t.Rows.Count = 0 Then Return Nothing
+        Return CDec(t.Rows(0)(0))
+    End Function
+
+    <Fact>
+    Public Sub Verificacion_RehaceLaExistenciaDeLaSucursal()
+        Dim conSerie, sinSerie As Long
+        Dim suc = SucursalConStock(conSerie, sinSerie)
+        Dim f = Verificar(suc, DialogResult.Yes)
+        Assert.Equal("La verificación se ha realizado correctamente", f.WinPopup1.WinPopupMensaje)
+        Assert.Equal(2D, CDec(Existencia(conSerie, suc)))
+        Assert.Equal(0D, CDec(Existencia(sinSerie, suc)))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Verificacion_SucursalInexistenteOSinConfirmarNoCambiaNada()
+        Dim conSerie, sinSerie As Long
+        Dim suc = SucursalConStock(conSerie, sinSerie)
+        Dim f = Verificar("NOEXISTE", DialogResult.Yes)
+        Assert.Equal("No existen registros de disponibles para la verificación", f.WinPopup1.WinPopupMensaje)
+        f.Close()
+        f = Verificar(suc, DialogResult.No)
+        Assert.Equal(7D, CDec(Existencia(conSerie, suc)))
+        Assert.Null(Existencia(sinSerie, suc))
+        f.Close()
+    End Sub
+
     Private Shared Function EntrarAdministrador(ByVal nombre As String, ByVal clave As String) As Stock.AccesoAdministrador
         Sesion.Iniciar()
         Dim f As New Stock.AccesoAdministrador

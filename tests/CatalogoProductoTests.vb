@@ -51,7 +51,10 @@ Public Class CatalogoProductoTests
         Pulsar(f, "cmdEliminar")
     End Sub
 
-    ''' <summary>The search: the row whose description is typed, taken with Enter.</summary>
+    ''' <summary>
+    ''' The search: the description typed, the first row found taken as Enter takes it (Enter
+    ''' itself closes Form.ActiveForm, which Xvfb without a window manager leaves unset).
+    ''' </summary>
     Friend Shared Sub Buscar(ByVal f As Form, ByVal descripcion As String, Optional ByVal boton As String = "cmdBuscar")
         Sesion.AlAbrir("BuscadoresGrilla",
             Sub(b)
@@ -59,10 +62,19 @@ Public Class CatalogoProductoTests
                 buscador.opDescripcion.Checked = True
                 buscador.TxtBuscar.Text = descripcion
                 Sesion.Esperar(1200)
-                buscador.GetType().GetMethod("TxtBuscar_KeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
-                    .Invoke(buscador, New Object() {buscador.TxtBuscar, New KeyEventArgs(Keys.Enter)})
+                Dim fila As Integer = buscador.dgResultado.CurrentRowIndex
+                Dim campos() As String = {"Codigo", "NumCodigo", "Descripcion"}
+                For i As Integer = 0 To 2
+                    Campo(buscador, campos(i), buscador.dgResultado.Item(fila, i).ToString.Trim)
+                Next
+                Campo(buscador, "encontrado", True)
+                buscador.Close()
             End Sub)
         Pulsar(f, boton)
+    End Sub
+
+    Private Shared Sub Campo(ByVal o As Object, ByVal nombre As String, ByVal valor As Object)
+        o.GetType().GetField(nombre, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(o, valor)
     End Sub
 
     ''' <summary>The report button's data (first table) in the order asked with a right click (0 alphabetical, 1 by number).</summary>

@@ -238,4 +238,78 @@ Public Class InformesExistenciasTests
         Assert.Equal(600D, CDec(hoja.Cells(2, 10).Value))
         f.Close()
     End Sub
+    <Fact>
+    Public Sub ControlCargaCompras_VerificadasYDetalle()
+        Sesion.Iniciar()
+        Dim n As Integer = Unico() * 10
+        Producto(n + 1, "ALFA") : Producto(n + 2, "BETA")
+        Compra(n, "05/07/2024", n, 1, {n + 1, 2, 1100, 10}, {n + 2, 1, 500, 0})
+        Compra(n + 1, "06/07/2024", n, 0, {n + 1, 1, 1100, 10})
+        Dim f = Sesion.Abrir(Of Stock.ControlCargaCompras)()
+        f.TextBox3.Text = CStr(n) : f.TextBox4.Text = CStr(n)
+        f.Fecha1.Text = "01/07/2024" : f.Fecha2.Text = "31/07/2024" : f.TxtMoneda1.Text = "1"
+        f.RadioButton2.Checked = True : f.RadioButton4.Checked = True : f.CheckBox2.Checked = False
+        f.cmdMostrar.PerformClick()
+        Dim d = Detalle()
+        Assert.Equal(1, d.Rows.Count)
+        Assert.Equal(CStr(n), d.Rows(0)("NUMCOMPRA"))
+        Assert.Equal(2700D, CDec(d.Rows(0)("IMPORTE")))
+        f.RadioButton5.Checked = True : f.CheckBox2.Checked = True
+        f.cmdMostrar.PerformClick()
+        Assert.Equal(3, Detalle().Rows.Count)
+        Cerrar(f)
+    End Sub
+    ' Before closing, an open count against the stock now; after, a closed count against the stock
+    ' its close replaced.
+    <Fact>
+    Public Sub DiferenciaInventario_PreYPostCierre()
+        Sesion.Iniciar()
+        Dim n As Integer = Unico() * 10
+        Sucursal(n, "CENTRAL") : Producto(n + 1, "ALFA") : Existencia(n + 1, n, 5)
+        For Each i In New Object() {New Object() {0, 0, 8, "NULL"}, New Object() {1, 1, 7, "10"}}
+            Sql("INSERT INTO INVENTARIO (CODINVENTARIO, NUMINVENTARIO, CODSUCURSAL, FECHAINVENTARIO, ESTADO, CODEMPRESA) VALUES (" & n + i(0) & ", '" & n + i(0) & "', " & n & ", CONVERT(DATETIME, '03/08/2024', 103), " & i(1) & ", 1)", _
+                "INSERT INTO INVENTARIODETALLE (CODINVENTARIO, LINEA, CODPRODUCTO, CANTIDAD, COSTOPROMEDIO, STOCKANTERIOR, CODEMPRESA) VALUES (" & n + i(0) & ", 1, " & n + 1 & ", " & i(2) & ", 100, " & i(3) & ", 1)")
+        Next
+        Dim f = Sesion.Abrir(Of Stock.RangoDiferenciaInventario)()
+        f.TextBox1.Text = CStr(n) : f.TextBox2.Text = CStr(n)
+        f.Fecha1.Text = "01/08/2024" : f.Fecha2.Text = "31/08/2024"
+        f.RadioButton3.Checked = True
+        f.cmdMostrar.PerformClick()
+        Dim d = Detalle()
+        Assert.Equal(1, d.Rows.Count)
+        Assert.Equal(3D, CDec(d.Rows(0)("DIFERENCIA")))
+        Assert.Equal(300D, CDec(d.Rows(0)("IMPORTE")))
+        f.RadioButton4.Checked = True
+        f.cmdMostrar.PerformClick()
+        d = Detalle()
+        Assert.Equal(1, d.Rows.Count)
+        Assert.Equal(-3D, CDec(d.Rows(0)("DIFERENCIA")))
+        Cerrar(f)
+    End Sub
+    ' Only the serialized items: one row per SIM card in stock, each with its number, to Excel.
+    <Fact>
+    Public Sub ExistenciaDetallado_SoloConSerieAExcel()
+        Sesion.Iniciar()
+        Dim n As Integer = Unico() * 10
+        Sucursal(n, "CENTRAL") : Producto(n + 1, "CHIP") : Existencia(n + 1, n, 2)
+        For i As Integer = 1 To 3
+            Sql("INSERT INTO SIMCCARDSTOCK (CODSIMCARD, NUMSINCARD, CODPRODUCTO, CODSUCURSAL, ESTADO, CODEMPRESA) VALUES (" & n + i & ", 'SIM" & n + i & "', " & n + 1 & ", " & n & ", " & If(i = 3, 1, 0) & ", 1)")
+        Next
+        Dim archivo As String = IO.Path.Combine(IO.Path.GetTempPath(), "Existencia" & n & ".xlsx")
+        Dim f = Sesion.Abrir(Of Stock.RangoExistenciaProductosDetallado)()
+        f.TextBox1.Text = CStr(n + 1) : f.TextBox2.Text = CStr(n + 1)
+        f.Fecha1.Text = "" : f.Fecha2.Text = ""
+        f.FlatComboBox1.SelectedItem = "TODOS" : f.FlatCheckBox5.Checked = True
+        f.dlExportar.FileName = archivo
+        GuardarComo()
+        f.cmdExcel.PerformClick()
+        Sesion.Esperar()
+        Dim hoja = New Microsoft.Office.Interop.Excel.Application().Workbooks.Open(archivo).Worksheets(1)
+        Assert.Equal("SERIE", CStr(hoja.Cells(1, 6).Value))
+        Assert.Equal("SIM" & n + 1, CStr(hoja.Cells(2, 6).Value))
+        Assert.Equal("SIM" & n + 2, CStr(hoja.Cells(3, 6).Value))
+        Assert.Equal("", CStr(hoja.Cells(4, 6).Value))
+        Assert.Equal(1D, CDec(hoja.Cells(2, 7).Value))
+        f.Close()
+    End Sub
 End Class

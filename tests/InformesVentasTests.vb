@@ -36,9 +36,29 @@ Public MustInherit Class InformesBase
         Sql("INSERT INTO VENTAS (CODVENTA, NUMVENTA, CODCOMPROBANTE, CODSUCURSAL, CODCLIENTE, CODVENDEDOR, CODMONEDA, FECHAVENTA, TOTALGRAVADA, TOTALIVA, TOTALVENTA, CODEMPRESA) VALUES (" & _
             cod & ", '001001" & cod & "', 1, 1, " & cliente & ", " & vendedor & ", 1, CONVERT(DATETIME, '" & fecha & "', 103), " & N(total * 10 / 11) & ", " & N(total / 11) & ", " & N(total) & ", 1)")
     End Sub
+    ''' <summary>A supplier and a purchase from it at branch 1 in guaraníes; each line is {product, units, cost with IVA, IVA %}.</summary>
+    Protected Shared Sub Compra(ByVal cod As Integer, ByVal fecha As String, ByVal proveedor As Integer, ByVal verificado As Integer, ByVal ParamArray lineas()() As Decimal)
+        If CInt(Consultar("SELECT COUNT(*) FROM PROVEEDOR WHERE CODPROVEEDOR = " & proveedor)) = 0 Then
+            Sql("INSERT INTO PROVEEDOR (CODPROVEEDOR, NUMPROVEEDOR, APELLIDO, CODEMPRESA) VALUES (" & proveedor & ", '" & proveedor & "', 'PROVEEDOR " & proveedor & "', 1)")
+        End If
+        Sql("INSERT INTO COMPRAS (CODCOMPRA, NUMCOMPRA, CODCOMPROBANTE, CODSUCURSAL, CODPROVEEDOR, CODMONEDA, FECHACOMPRA, VERIFICADO, CODEMPRESA) VALUES (" & _
+            cod & ", '" & cod & "', 1, 1, " & proveedor & ", 1, CONVERT(DATETIME, '" & fecha & "', 103), " & verificado & ", 1)")
+        For i As Integer = 0 To lineas.Length - 1
+            Sql("INSERT INTO COMPRASDETALLE (CODCOMPRA, LINEA, CODPRODUCTO, CANTIDADCOMPRA, COSTOBRUTO, IVA, CODEMPRESA) VALUES (" & _
+                cod & ", " & i + 1 & ", " & lineas(i)(0) & ", " & N(lineas(i)(1)) & ", " & N(lineas(i)(2)) & ", " & N(lineas(i)(3)) & ", 1)")
+        Next
+    End Sub
+    Protected Shared Function Consultar(ByVal sql As String) As Object
+        Return Sesion.Consultar(sql)
+    End Function
     ''' <summary>A number as SQL writes it.</summary>
     Protected Shared Function N(ByVal valor As Decimal) As String
         Return Math.Round(valor, 5).ToString(Globalization.CultureInfo.InvariantCulture)
+    End Function
+    ''' <summary>The data of the report in the report window opened last (for screens that keep their report to themselves).</summary>
+    Protected Shared Function Visor() As DataSet
+        Dim v = Application.OpenForms.OfType(Of Stock.VerInformes)().Last()
+        Return CType(v.MyCrystalReportViewer1.ReportSource, CrystalDecisions.CrystalReports.Engine.ReportDocument).DataSource
     End Function
     ''' <summary>The data the last report shown was given.</summary>
     Protected Shared Function Datos() As DataSet
@@ -295,6 +315,74 @@ Public Class InformesVentasTests
         Assert.Equal(2, d.Rows.Count)
         Assert.Equal("GAMA SA", d.Rows(0)("DESPROVEEDOR"))
         Assert.Equal("800-2", d.Rows(1)("RUC"))
+        Cerrar(f)
+    End Sub
+    <Fact>
+    Public Sub EstadisticoComprasCantidad_UnidadesPorMes()
+        Sesion.Iniciar()
+        Dim n As Integer = Unico() * 10
+        Producto(n + 1, "ALFA") : Producto(n + 2, "BETA")
+        Compra(n, "05/01/2024", n, 1, {n + 1, 10, 1100, 10}, {n + 2, 4, 500, 0})
+        Compra(n + 1, "05/02/2024", n, 1, {n + 1, 6, 1100, 10})
+        Dim f = Sesion.Abrir(Of Stock.EstadisticoComprasCantidad)()
+        f.TextBox1.Text = CStr(n + 1) : f.TextBox2.Text = CStr(n + 2)
+        f.Fecha1.Text = "01/01/2024" : f.Fecha2.Text = "31/12/2024"
+        f.cmdMostrar.PerformClick()
+        Dim d = Detalle()
+        Assert.Equal(2, d.Rows.Count)
+        Assert.Equal(10D, CDec(d.Rows(0)("Numero1")))
+        Assert.Equal(6D, CDec(d.Rows(0)("Numero2")))
+        Assert.Equal(16D, CDec(d.Rows(0)("Numero13")))
+        Assert.Equal(4D, CDec(d.Rows(1)("Numero13")))
+        Cerrar(f)
+    End Sub
+
+    <Fact>
+    Public Sub EstadisticoComprasImporte_NetoYBruto()
+        Sesion.Iniciar()
+        Dim n As Integer = Unico() * 10
+        Producto(n + 1, "ALFA")
+        Compra(n, "05/03/2024", n, 1, {n + 1, 10, 1100, 10})
+        Dim f = Sesion.Abrir(Of Stock.EstadisticoComprasImporte)()
+        f.TextBox1.Text = CStr(n + 1) : f.TextBox2.Text = CStr(n + 1)
+        f.Fecha1.Text = "01/01/2024" : f.Fecha2.Text = "31/12/2024" : f.TxtMoneda1.Text = "1"
+        f.RadioButton3.Checked = True
+        f.cmdMostrar.PerformClick()
+        Assert.Equal(10000D, CDec(Detalle().Rows(0)("Numero3")))
+        f.RadioButton4.Checked = True
+        f.cmdMostrar.PerformClick()
+        Assert.Equal(11000D, CDec(Detalle().Rows(0)("Numero13")))
+        Cerrar(f)
+    End Sub
+
+    ' Sales, their cost and an expense (a product that keeps no stock) at a branch of its own:
+    ' the profit by group, then saved with Guardar Datos.
+    <Fact>
+    Public Sub ControlRentabilidad_VentasCostoYGastosYGuardar()
+        Sesion.Iniciar()
+        Dim n As Integer = Unico() * 10
+        Sql("INSERT INTO SUCURSAL (CODSUCURSAL, NUMSUCURSAL, DESSUCURSAL, CODEMPRESA) VALUES (" & n & ", '" & n & "', 'RENTA', 1)")
+        Producto(n + 1, "ALFA") : Producto(n + 2, "LUZ") : Cliente(n, "CLIENTE") : Vendedor(n, "VENDEDOR")
+        Sql("UPDATE PRODUCTOS SET ACTUALIZARSTOCK = 0 WHERE CODPRODUCTO = " & n + 2)
+        Venta(n, "10/05/2024", n, n, {n + 1, 2, 22000, 6000})
+        Compra(n, "11/05/2024", n, 1, {n + 2, 1, 3300, 10})
+        Sql("UPDATE VENTAS SET CODSUCURSAL = " & n & " WHERE CODVENTA = " & n, "UPDATE COMPRAS SET CODSUCURSAL = " & n & " WHERE CODCOMPRA = " & n)
+        Dim f = Sesion.Abrir(Of Stock.ControlRentabilidad)()
+        f.TextBox1.Text = CStr(n) : f.TextBox2.Text = CStr(n)
+        f.Fecha1.Text = "01/05/2024" : f.Fecha2.Text = "31/05/2024" : f.TxtMoneda1.Text = "1"
+        f.RadioButton9.Checked = True : f.RadioButton21.Checked = True : f.FlatCheckBox2.Checked = True
+        f.cmdMostrar.PerformClick()
+        Dim d = Visor().Tables("Detalle")
+        Assert.Equal(3, d.Rows.Count)
+        Assert.Equal(20000D, CDec(d.Rows(0)("IMPORTE")))
+        Assert.Equal(-12000D, CDec(d.Rows(1)("IMPORTE")))
+        Assert.Equal(-3000D, CDec(d.Rows(2)("IMPORTE")))
+        Sesion.Responder(DialogResult.OK)
+        f.Button2.PerformClick()
+        Sesion.Esperar()
+        Assert.Contains(Sesion.Mensajes, Function(m) m.Contains("Datos guardados"))
+        Assert.Equal(3, CInt(Consultar("SELECT COUNT(*) FROM DWRENTA WHERE CODUSUARIO = 1")))
+        Assert.Equal(3, CInt(Consultar("SELECT COUNT(*) FROM DWRENTADETALLE WHERE CODUSUARIO = 1")))
         Cerrar(f)
     End Sub
 End Class

@@ -11,13 +11,47 @@ Public Class ProductoTests
         Return Stock.Principal.MDI.WinPopup1.WinPopupMensaje
     End Function
 
-    ' Fills every required box of a new product as the lookups would (number in Text, key in Tag).
+    ''' <summary>A catalogue row numbered MAX + 1 with a unique number; returns its key and number.</summary>
+    Friend Shared Function Fila(ByVal tabla As String, ByVal codigo As String, ByVal numero As String, ByVal descripcion As String, Optional ByVal columnas As String = "", Optional ByVal valores As String = "") As Object()
+        Dim cod = CLng(Sesion.Consultar("SELECT ISNULL(MAX(" & codigo & "), 0) + 1 FROM " & tabla))
+        Dim num = "T" & cod & Unico("").Substring(7)
+        BD.ABD.Ejecutar("INSERT INTO " & tabla & " (" & codigo & ", " & numero & ", " & descripcion & columnas & ", CODEMPRESA) VALUES (" & cod & ", '" & num & "', 'PRUEBA " & num & "'" & valores & ", 1)")
+        Return New Object() {cod, num}
+    End Function
+
+    Private Shared catalogos As Dictionary(Of String, Object())
+
+    ' The rows a product points at: supplier, family, line, rubro, unit, state, IVA (10%),
+    ' business line and discount.
+    Friend Shared Function Catalogo(ByVal tabla As String) As Object()
+        If catalogos Is Nothing Then
+            Sesion.Iniciar()
+            catalogos = New Dictionary(Of String, Object()) From {
+                {"PROVEEDOR", Fila("PROVEEDOR", "CODPROVEEDOR", "NUMPROVEEDOR", "APELLIDO")},
+                {"FAMILIA", Fila("FAMILIA", "CODFAMILIA", "NUMFAMILIA", "DESFAMILIA")},
+                {"LINEA", Fila("LINEA", "CODLINEA", "NUMLINEA", "DESLINEA")},
+                {"RUBRO", Fila("RUBRO", "CODRUBRO", "NUMRUBRO", "DESRUBRO")},
+                {"UNIDADMEDIDA", Fila("UNIDADMEDIDA", "CODMEDIDA", "NUMMEDIDA", "DESMEDIDA")},
+                {"ESTADOPRODUCTO", Fila("ESTADOPRODUCTO", "CODESTADOPRODUCTO", "NUMESTADOPRODUCTO", "DESESTADOPRODUCTO")},
+                {"IVA", Fila("IVA", "CODIVA", "NUMIVA", "DESIVA", ", PORCENTAJEIVA, COHEFICIENTE", ", 10, 1.1")},
+                {"LINEANEGOCIO", Fila("LINEANEGOCIO", "CODLINEANEGOCIO", "NUMLINEANEGOCIO", "DESLINEANEGOCIO")},
+                {"DESCUENTOPRODUCTO", Fila("DESCUENTOPRODUCTO", "CODDESCUENTO", "NUMDESCUENTO", "NUMDESCUENTO", ", PORCENTAJEDESCUENTO", ", 5")}}
+        End If
+        Return catalogos(tabla)
+    End Function
+
+    Private Shared Sub Poner(ByVal t As TextBox, ByVal tabla As String)
+        t.Text = CStr(Catalogo(tabla)(1)) : t.Tag = Catalogo(tabla)(0)
+    End Sub
+
+    ' Fills every required box of a new product as the lookups do (number in Text, key in Tag).
     Private Shared Sub Llenar(ByVal f As Stock.Producto, ByVal codigo As String, ByVal descripcion As String)
         f.TextBox1.Text = codigo
         f.TextBox2.Text = descripcion
-        For Each t As TextBox In New TextBox() {f.TextBox19, f.TextBox4, f.TextBox5, f.TextBox6, f.TextBox8, f.TextBox9, f.TextBox10, f.TextBox22, f.TextBox17, f.TextBox12}
-            t.Text = "1" : t.Tag = 1
-        Next
+        Poner(f.TextBox19, "PROVEEDOR") : Poner(f.TextBox4, "FAMILIA") : Poner(f.TextBox5, "LINEA") : Poner(f.TextBox6, "RUBRO")
+        Poner(f.TextBox8, "UNIDADMEDIDA") : Poner(f.TextBox9, "ESTADOPRODUCTO") : Poner(f.TextBox10, "IVA") : Poner(f.TextBox22, "LINEANEGOCIO")
+        Poner(f.TextBox17, "DESCUENTOPRODUCTO")
+        f.TextBox12.Text = "1" : f.TextBox12.Tag = 1
         f.Fecha1.Text = "15/03/2024"
         f.TxtMoneda4.Text = "1500"
     End Sub
@@ -214,12 +248,12 @@ Public Class ProductoTests
         Stock.Principal.NumCodigoBus = "NUMMONEDA"
         Stock.Principal.NombretablaBus = "MONEDA"
         Dim b As New Stock.BuscarCodigo
-        b.Show()
-        Sesion.Esperar()
-        b.txtBuscar.Text = "DOL"
-        b.Close()
-        Assert.Equal(DialogResult.OK, b.DialogResult)
-        Assert.Equal("2", b.ResultadoBusqueda.CodBuscar)
+        Sesion.AlAbrir("BuscarCodigo", Sub(v)
+                                           b.txtBuscar.Text = "GUA"
+                                           v.Close()
+                                       End Sub)
+        Assert.Equal(DialogResult.OK, b.ShowDialog())
+        Assert.Equal("1", b.ResultadoBusqueda.CodBuscar)
     End Sub
 
     ' BuscarCuenta (as TipoGasto opens it): an account found by its description.
@@ -232,11 +266,11 @@ Public Class ProductoTests
         Dim b As New Stock.BuscarCuenta
         b.CargarConoSinAsentables("  and asentable = 1")
         b.Cargar_Datos(Funcion.Funcion.BuscarCuenta(1, 1, "CODPLANCUENTA", "NUMPLANCUENTA", "DESPLANCUENTA", "SUBCUENTA", "PLANCUENTAS", "CODEMPRESA"))
-        b.Show()
-        Sesion.Esperar()
-        b.txtBuscarCodigo.Text = desc
-        b.Close()
-        Assert.Equal(DialogResult.OK, b.DialogResult)
+        Sesion.AlAbrir("BuscarCuenta", Sub(v)
+                                           b.txtBuscarCodigo.Text = desc
+                                           v.Close()
+                                       End Sub)
+        Assert.Equal(DialogResult.OK, b.ShowDialog())
         Assert.Equal(cod, b.ResultadoBusqueda.CodBuscarCuenta)
         Assert.Equal(900000 + cod, b.ResultadoBusqueda.NumBuscarCuenta)
     End Sub

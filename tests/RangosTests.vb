@@ -7,6 +7,12 @@ Public Class RangosTests
         Sesion.Esperar()
     End Sub
 
+    ' Enter typed in a box: the screen's KeyPress handler gets it.
+    Private Shared Sub Enter(ByVal f As Object, ByVal metodo As String)
+        f.GetType().GetMethod(metodo, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, New Object() {f, New KeyPressEventArgs(ChrW(13))})
+        Sesion.Esperar()
+    End Sub
+
     Private Shared Function Popup() As String
         Return Stock.Principal.MDI.WinPopup1.WinPopupMensaje
     End Function
@@ -69,7 +75,7 @@ Public Class RangosTests
         Dim fac = NuevoComprobante(), tic = NuevoComprobante()
         GrabarDetalle(f, fac, "1", "500", "10")
         Assert.Equal("Se ha guardado correctamente el Comprobante", Popup())
-        GrabarDetalle(f, tic, "1", "9000", "0")
+        GrabarDetalle(f, tic, "1", "9000", "1")
         GrabarDetalle(f, fac, "1", "800", "20")
         Assert.Equal("Se ha modificado correctamente", Popup())
         Dim grilla = CType(f.dGCotizacion.DataSource, DataTable)
@@ -138,8 +144,8 @@ Public Class RangosTests
         f.Close()
     End Sub
 
+    ' The save buttons of this screen are hidden: Enter in the last box (Fecha1) saves.
     Private Shared Sub GrabarRango(ByVal f As Stock.RangosActivos, ByVal comprobante As String, ByVal desde As String, ByVal hasta As String)
-        f.cmdNuevoCoti.PerformClick()
         f.TextBox4.Text = "1"
         Llamar(f, "TextBox4_Validated")
         f.TextBox5.Text = comprobante
@@ -153,8 +159,7 @@ Public Class RangosTests
         f.Fecha2.Text = "01/01/2024"
         f.Fecha1.Text = "31/12/2030"
         f.CheckBox1.Checked = True
-        f.cmdGrabarCoti.PerformClick()
-        Sesion.Esperar()
+        Enter(f, "Fecha1_KeyPress")
     End Sub
 
     <Fact>

@@ -115,7 +115,7 @@ Namespace Global.Funcion
             Dim x As Object = v(v.Length - 1)
             If IsDBNull(x) Then Return "0"
             If TypeOf x Is Boolean Then Return IIf(x, "1", "0")
-            If TypeOf x Is TimeSpan Then Return x.ToString()
+            If TypeOf x Is TimeSpan Then Return Date.MinValue.Add(x).ToLongTimeString()
             Return CStr(x).TrimEnd
         End Function
 #End Region

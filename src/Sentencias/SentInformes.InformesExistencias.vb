@@ -68,9 +68,9 @@ Namespace Global.SentInformes
 
         ' The telephony items kept one by one, with their serial number (SERIE): handsets by ESN,
         ' SIM cards and TPYs; ESTADO 0 while in stock at CODSUCURSAL.
-        Private Const Equipos As String = "SELECT CODPRODUCTO, CODSUCURSAL, ESN AS SERIE, ESTADO, CODVENTA, CODAJUSTE, CODINVENTARIO, FECGRA FROM EQUIPOSSTOCK"
-        Private Const Tpys As String = "SELECT CODPRODUCTO, CODSUCURSAL, NUMPTY AS SERIE, ESTADO, CODVENTA, CODAJUSTE, CODINVENTARIO, FECGRA FROM TPYSTOCK"
-        Private Const Series As String = "(" & Equipos & " UNION ALL SELECT CODPRODUCTO, CODSUCURSAL, NUMSINCARD, ESTADO, CODVENTA, CODAJUSTE, CODINVENTARIO, FECGRA" & _
+        Private Const Equipos As String = "SELECT CODPRODUCTO, CODSUCURSAL, ESN AS SERIE, ESTADO, CODVENTA, CODAJUSTE, CODINVENTARIO, CODCOMPRA, FECGRA FROM EQUIPOSSTOCK"
+        Private Const Tpys As String = "SELECT CODPRODUCTO, CODSUCURSAL, NUMPTY AS SERIE, ESTADO, CODVENTA, CODAJUSTE, CODINVENTARIO, CODCOMPRA, FECGRA FROM TPYSTOCK"
+        Private Const Series As String = "(" & Equipos & " UNION ALL SELECT CODPRODUCTO, CODSUCURSAL, NUMSINCARD, ESTADO, CODVENTA, CODAJUSTE, CODINVENTARIO, CODCOMPRA, FECGRA" & _
             " FROM SIMCCARDSTOCK UNION ALL " & Tpys & ") SE INNER JOIN PRODUCTOS P ON P.CODPRODUCTO = SE.CODPRODUCTO"
 
         ' The items of SE in stock at S, with the depot's stock row (PS) the screens' conditions name.
@@ -183,6 +183,25 @@ Namespace Global.SentInformes
                 "Sucursal", InfRango(p6, p8), "Comprobante", InfRango(p10, p12), "Numero", InfRango(p13, p14), "Moneda", InfRango(p16, p18), _
                 "Fecha", InfRango(Fecha19, Fecha20), "MonedaInforme", p2, "Cotizacion", Importe3, "TituloTodasPaginas", mostrar)
         End Function
+        ' The purchases of the ranges (C COMPRAS, PRO PROVEEDOR, T TIPOCOMPROBANTE, M MONEDA; the
+        ' screen filters verified ones and in-house goods, f FAMILIA): one row each with its units and
+        ' cost, or one per line with Opcion27. The cost is the product's average (costo 0) or the
+        ' line's, in the report's currency; pda keeps the purchases loaded from a handheld.
+        Public Function infControlCargaCompras(ByVal p1 As Object, ByVal p2 As String, ByVal Importe3 As String, ByVal canDecimales As Integer, ByVal p5 As String, ByVal p6 As String, ByVal p7 As String, ByVal p8 As String, ByVal p9 As String, ByVal p10 As String, ByVal p11 As String, ByVal p12 As String, ByVal p13 As String, ByVal p14 As String, ByVal p15 As String, ByVal p16 As String, ByVal p17 As String, ByVal p18 As String, ByVal p19 As String, ByVal p20 As String, ByVal Fecha21 As String, ByVal Fecha22 As String, ByVal condiciones As String, ByVal TARJETAS As Long, ByVal ESN As Long, ByVal SIMCARD As Long, ByVal Opcion27 As Boolean, ByVal grupo As Byte, ByVal costo As Byte, ByVal pda As Byte, ByVal compras As Byte) As DataSet
+            Dim c As String = "ROUND(" & If(costo = 0, "P.COSTOPROMEDIO", "CD.COSTOBRUTO * C.COTIZACION1") & " / " & InfTasa(Importe3) & ", " & canDecimales & ")"
+            Dim columnas As String = "C.NUMCOMPRA, CONVERT(VARCHAR(10), C.FECHACOMPRA, 103) AS FECHA, S.DESSUCURSAL AS SUCURSAL, T.DESCOMPROBANTE AS COMPROBANTE," & _
+                " PRO.NUMPROVEEDOR, RTRIM(PRO.APELLIDO) + ISNULL(' ' + RTRIM(PRO.NOMBRE), '') AS PROVEEDOR, M.DESMONEDA AS MONEDA, CASE C.VERIFICADO WHEN 1 THEN 'SI' ELSE 'NO' END AS VERIFICADO"
+            Return InfDatos("SELECT " & columnas & If(Opcion27, ", P.CODIGOBARRA AS CODIGO, P.DESPRODUCTO AS DESCRIPCION, CD.CANTIDADCOMPRA AS CANTIDAD, " & c & " AS COSTO, CD.CANTIDADCOMPRA * " & c & " AS IMPORTE", _
+                ", SUM(CD.CANTIDADCOMPRA) AS CANTIDAD, SUM(CD.CANTIDADCOMPRA * " & c & ") AS IMPORTE") & _
+                " FROM COMPRAS C INNER JOIN COMPRASDETALLE CD ON CD.CODCOMPRA = C.CODCOMPRA INNER JOIN PRODUCTOS P ON P.CODPRODUCTO = CD.CODPRODUCTO" & _
+                " LEFT JOIN FAMILIA F ON F.CODFAMILIA = P.CODFAMILIA INNER JOIN SUCURSAL S ON S.CODSUCURSAL = C.CODSUCURSAL INNER JOIN PROVEEDOR PRO ON PRO.CODPROVEEDOR = C.CODPROVEEDOR" & _
+                " LEFT JOIN TIPOCOMPROBANTE T ON T.CODCOMPROBANTE = C.CODCOMPROBANTE LEFT JOIN MONEDA M ON M.CODMONEDA = C.CODMONEDA" & _
+                " WHERE C.CODEMPRESA = " & empCodigo & If(pda = 1, " AND C.PDA = 1 ", " ") & condiciones & _
+                If(Opcion27, " ORDER BY C.FECHACOMPRA, C.NUMCOMPRA, CD.LINEA", " GROUP BY C.NUMCOMPRA, C.FECHACOMPRA, S.DESSUCURSAL, T.DESCOMPROBANTE, PRO.NUMPROVEEDOR, PRO.APELLIDO, PRO.NOMBRE, M.DESMONEDA, C.VERIFICADO ORDER BY C.FECHACOMPRA, C.NUMCOMPRA"), _
+                "Sucursal", InfRango(p6, p8), "Proveedor", InfRango(p10, p12), "Comprobante", InfRango(p14, p16), "Moneda", InfRango(p18, p20), _
+                "Fecha", InfRango(Fecha21, Fecha22), "MonedaInforme", p2, "Cotizacion", Importe3, "Costo", If(costo = 0, "Promedio", "Unitario"), _
+                "Compras", Choose(compras + 1, "No Verificadas", "Verificadas", "Todas"), "SoloConPDA", pda = 1, "TituloTodasPaginas", grupo)
+        End Function
 #End Region
 
 #Region "Existencias"
@@ -214,14 +233,15 @@ Namespace Global.SentInformes
         End Function
 
         ' The stock of each depot rebuilt to the day Fecha26 from the items kept one by one: TPYs
-        ' (corte 0) or handsets (1) that had come in by then (their inventory count, else the day
-        ' they were recorded) and had not gone out (sold or adjusted) before its end. One row per
+        ' (corte 0) or handsets (1) that had come in by then (their purchase or inventory count, else
+        ' the day they were recorded) and had not gone out (sold or adjusted) before its end. One row per
         ' item with Opcion25, else the count per depot and product.
         Public Function infRangoExistenciaDetalladoReconstruido(ByVal p1 As String, ByVal p2 As String, ByVal p3 As String, ByVal p4 As String, ByVal PRODUCTO1 As String, ByVal p6 As String, ByVal p7 As String, ByVal p8 As String, ByVal p9 As String, ByVal PRODUCTO2 As String, ByVal p11 As String, ByVal p12 As String, ByVal PRODUCTO3 As String, ByVal p14 As String, ByVal p15 As String, ByVal Fecha16 As String, ByVal Fecha17 As String, ByVal sum As Byte, ByVal condicion As String, ByVal orden As String, ByVal tipo As Integer, ByVal cat As Byte, ByVal linn As Byte, ByVal fecCorte As Byte, ByVal Opcion25 As Boolean, ByVal Fecha26 As String, ByVal corte As Integer) As DataSet
             Dim fin As String = "CAST('" & Fecha26.Replace("'", "''") & " 23:59:59' AS DATETIME)"
             Dim sql As String = "SELECT " & CamposExistencia("SE.SERIE") & ", 1 AS Numero1 FROM (" & If(corte = 0, Tpys, Equipos) & ") SE INNER JOIN PRODUCTOS P ON P.CODPRODUCTO = SE.CODPRODUCTO" & _
                 DesdeSeries & " LEFT JOIN VENTAS VV ON VV.CODVENTA = SE.CODVENTA AND VV.ESTADO = 0 LEFT JOIN AJUSTE AA ON AA.CODAJUSTE = SE.CODAJUSTE" & _
-                " LEFT JOIN INVENTARIO II ON II.CODINVENTARIO = SE.CODINVENTARIO WHERE P.CODEMPRESA = " & empCodigo & " AND ISNULL(II.FECHAINVENTARIO, SE.FECGRA) <= " & fin & _
+                " LEFT JOIN INVENTARIO II ON II.CODINVENTARIO = SE.CODINVENTARIO LEFT JOIN COMPRAS CC ON CC.CODCOMPRA = SE.CODCOMPRA" & _
+                " WHERE P.CODEMPRESA = " & empCodigo & " AND ISNULL(CC.FECHACOMPRA, ISNULL(II.FECHAINVENTARIO, SE.FECGRA)) <= " & fin & _
                 " AND (SE.ESTADO = 0 OR ISNULL(VV.FECHAVENTA, AA.FECHAAJUSTE) > " & fin & ") " & condicion
             Return InfDatos(If(Opcion25, sql, Sumar(sql)) & " ORDER BY Campo15, Campo12" & Cortes(cat, linn, fecCorte, orden) & ", Campo16", _
                 "Sucursal", InfRango(p1, p2), "Producto", InfRango(p3, p4), "Familia", InfRango(p6, p7), "LineaNegocio", InfRango(p8, p9), _
@@ -243,13 +263,24 @@ Namespace Global.SentInformes
             ds.Tables.Add(t)
             Return ds
         End Function
+        ' The differences between the counts (C INVENTARIO, FECHACIERRE its date) and the stock:
+        ' before closing (p16 0: open counts against the depot's stock now) or after (1: closed
+        ' counts against the stock the close replaced, STOCKANTERIOR; none recorded, no difference).
+        ' Valued at the count's average cost; Orden 0 by code, 1 by description.
+        Public Function infRangoDiferenciaInventario(ByVal p1 As String, ByVal p2 As String, ByVal p3 As String, ByVal p4 As String, ByVal p5 As String, ByVal p6 As String, ByVal p7 As String, ByVal p8 As String, ByVal Fecha9 As String, ByVal Fecha10 As String, ByVal p11 As String, ByVal p12 As String, ByVal condiciones As String, ByVal checkTitulo As Byte, ByVal Orden As Byte, ByVal p16 As Integer, ByVal Pre As Byte) As DataSet
+            Dim sistema As String = If(p16 = 0, "ISNULL(PS.CANTIDAD, 0)", "ISNULL(D.STOCKANTERIOR, D.CANTIDAD)")
+            Return InfDatos("SELECT S.NUMSUCURSAL, S.DESSUCURSAL AS SUCURSAL, CONVERT(VARCHAR(10), C.FECHACIERRE, 103) AS FECHA, C.NUMINVENTARIO, P.CODIGOBARRA AS CODIGO," & _
+                " P.DESPRODUCTO AS DESCRIPCION, F.DESFAMILIA AS FAMILIA, D.CANTIDAD AS CONTADO, " & sistema & " AS SISTEMA, D.CANTIDAD - " & sistema & " AS DIFERENCIA," & _
+                " D.COSTOPROMEDIO AS COSTO, (D.CANTIDAD - " & sistema & ") * D.COSTOPROMEDIO AS IMPORTE" & _
+                " FROM (SELECT I.*, I.FECHAINVENTARIO AS FECHACIERRE FROM INVENTARIO I) C INNER JOIN INVENTARIODETALLE D ON D.CODINVENTARIO = C.CODINVENTARIO" & _
+                " INNER JOIN PRODUCTOS P ON P.CODPRODUCTO = D.CODPRODUCTO INNER JOIN SUCURSAL S ON S.CODSUCURSAL = C.CODSUCURSAL" & _
+                " LEFT JOIN PRODUCTOSUCURSAL PS ON PS.CODPRODUCTO = D.CODPRODUCTO AND PS.CODSUCURSAL = C.CODSUCURSAL" & InfJoinProducto & _
+                " WHERE C.CODEMPRESA = " & empCodigo & " AND C.ESTADO = " & If(p16 = 0, 0, 1) & " " & condiciones & _
+                " ORDER BY S.NUMSUCURSAL, " & If(Orden = 0, "5", "6") & ", C.FECHACIERRE", _
+                "Sucursal", InfRango(p1, p2), "Familia", InfRango(p3, p4), "Linea", InfRango(p5, p6), "Producto", InfRango(p7, p8), _
+                "Rubro", InfRango(p11, p12), "Fecha", InfRango(Fecha9, Fecha10), "Cierre", If(p16 = 0, "Pre", "Post"), "TituloTodasPaginas", checkTitulo)
+        End Function
 #End Region
 
-        Public Function infRangoDiferenciaInventario(ByVal p1 As String, ByVal p2 As String, ByVal p3 As String, ByVal p4 As String, ByVal p5 As String, ByVal p6 As String, ByVal p7 As String, ByVal p8 As String, ByVal Fecha9 As String, ByVal Fecha10 As String, ByVal p11 As String, ByVal p12 As String, ByVal condiciones As String, ByVal checkTitulo As Byte, ByVal Orden As Byte, ByVal p16 As Integer, ByVal Pre As Byte) As DataSet
-            Throw New NotImplementedException()
-        End Function
-        Public Function infControlCargaCompras(ByVal p1 As Object, ByVal p2 As String, ByVal Importe3 As String, ByVal canDecimales As Integer, ByVal p5 As String, ByVal p6 As String, ByVal p7 As String, ByVal p8 As String, ByVal p9 As String, ByVal p10 As String, ByVal p11 As String, ByVal p12 As String, ByVal p13 As String, ByVal p14 As String, ByVal p15 As String, ByVal p16 As String, ByVal p17 As String, ByVal p18 As String, ByVal p19 As String, ByVal p20 As String, ByVal Fecha21 As String, ByVal Fecha22 As String, ByVal condiciones As String, ByVal TARJETAS As Long, ByVal ESN As Long, ByVal SIMCARD As Long, ByVal Opcion27 As Boolean, ByVal grupo As Byte, ByVal costo As Byte, ByVal pda As Byte, ByVal compras As Byte) As DataSet
-            Throw New NotImplementedException()
-        End Function
     End Class
 End Namespace

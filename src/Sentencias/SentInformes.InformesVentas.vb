@@ -2,6 +2,8 @@
 ' SentInformes.InformesExistencias.vb). Sales: V VENTAS (ESTADO 0 valid, 1 void), VD VENTASDETALLE,
 ' TC TIPOCOMPROBANTE, CL CLIENTES, VE VENDEDOR; a line's amount with IVA is EXENTA + GRAVADA, net of
 ' IVA without IMPORTEIVA, in the sale's currency (COTIZACION1 takes it to the main one).
+Imports System.Globalization
+
 Namespace Global.SentInformes
     Partial Public Class Informes
 
@@ -121,12 +123,130 @@ Namespace Global.SentInformes
                 "Proveedor", InfRango(p1, p2), "Fecha", InfRango(Fecha3, Fecha4), "Zona", InfRango(desZona1, desZona2), "TituloTodasPaginas", titulo)
         End Function
 #End Region
+
+#Region "Estadísticos de compras"
+        ' Purchases: C COMPRAS, CD COMPRASDETALLE; a line's amount with IVA is CANTIDADCOMPRA *
+        ' COSTOBRUTO, net of it divided by (100 + IVA) / 100, in the purchase's currency.
+        Friend Const InfDesdeCompras As String = " FROM COMPRAS C INNER JOIN COMPRASDETALLE CD ON CD.CODCOMPRA = C.CODCOMPRA" & _
+            " INNER JOIN PRODUCTOS P ON P.CODPRODUCTO = CD.CODPRODUCTO INNER JOIN SUCURSAL S ON S.CODSUCURSAL = C.CODSUCURSAL" & InfJoinProducto
+
+        Friend Shared Function InfImporteCompra(ByVal bruto As Boolean, ByVal cotizacion As String) As String
+            Return "CD.CANTIDADCOMPRA * CD.COSTOBRUTO" & If(bruto, "", " * 100 / (100 + CD.IVA)") & " * C.COTIZACION1 / " & InfTasa(cotizacion)
+        End Function
+
+        ' Purchases per product and month; alfabetico sorts by description, otherwise by code.
+        Private Function EstadisticoCompras(ByVal valor As String, ByVal decimales As Object, ByVal condicion As String, ByVal alfabetico As Boolean, ByVal ParamArray criterios() As Object) As DataSet
+            Return InfDatos("SELECT P.CODIGOBARRA AS Campo1, P.DESPRODUCTO AS Campo2, F.DESFAMILIA AS Campo3, L.DESLINEA AS Campo4, R.DESRUBRO AS Campo5" & _
+                InfPorMes("C.FECHACOMPRA", valor, decimales) & InfDesdeCompras & " WHERE C.CODEMPRESA = " & empCodigo & " AND C.ESTADO = 0 " & condicion & _
+                " GROUP BY P.CODIGOBARRA, P.DESPRODUCTO, F.DESFAMILIA, L.DESLINEA, R.DESRUBRO ORDER BY " & If(alfabetico, "2, 1", "1"), criterios)
+        End Function
+
         Public Function infEstadisticoComprasCantidad(ByVal p1 As String, ByVal p2 As String, ByVal PRODUCTO1 As String, ByVal p4 As String, ByVal p5 As String, ByVal p6 As String, ByVal p7 As String, ByVal PRODUCTO2 As String, ByVal p9 As String, ByVal p10 As String, ByVal PRODUCTO3 As String, ByVal p12 As String, ByVal p13 As String, ByVal p14 As String, ByVal p15 As String, ByVal Fecha16 As String, ByVal Fecha17 As String, ByVal CANDECIMALESCANTIDAD As Integer, ByVal condicion As String, ByVal vtitulo As Byte, ByVal vorden As Byte) As DataSet
-            Throw New NotImplementedException()
+            Return EstadisticoCompras("CD.CANTIDADCOMPRA", CANDECIMALESCANTIDAD, condicion, vorden = 0, "Sucursal", InfRango(p1, p2), "Familia", InfRango(p4, p5), _
+                "LineaNegocio", InfRango(p6, p7), "Linea", InfRango(p9, p10), "Rubro", InfRango(p12, p13), "Producto", InfRango(p14, p15), _
+                "Fecha", InfRango(Fecha16, Fecha17), "TituloTodasPaginas", vtitulo)
         End Function
+
         Public Function infEstadisticoComprasImporte(ByVal p1 As String, ByVal p2 As String, ByVal p3 As String, ByVal p4 As String, ByVal PRODUCTO1 As String, ByVal p6 As String, ByVal p7 As String, ByVal PRODUCTO2 As String, ByVal p9 As String, ByVal p10 As String, ByVal PRODUCTO3 As String, ByVal p12 As String, ByVal p13 As String, ByVal p14 As String, ByVal p15 As String, ByVal Fecha16 As String, ByVal Fecha17 As String, ByVal p18 As String, ByVal Importe19 As String, ByVal CANDECIMALESCANTIDAD As String, ByVal condicion As String, ByVal ckBox As Byte, ByVal RdOrden As Byte, ByVal RdImporte As Byte) As DataSet
-            Throw New NotImplementedException()
+            Return EstadisticoCompras(InfImporteCompra(RdImporte = 1, Importe19), CANDECIMALESCANTIDAD, condicion, RdOrden = 0, "Sucursal", InfRango(p1, p2), _
+                "LineaNegocio", InfRango(p3, p4), "Familia", InfRango(p6, p7), "Linea", InfRango(p9, p10), "Rubro", InfRango(p12, p13), "Producto", InfRango(p14, p15), _
+                "Fecha", InfRango(Fecha16, Fecha17), "Moneda", p18, "Cotizacion", Importe19, "Importe", If(RdImporte = 1, "Bruto", "Neto"), "TituloTodasPaginas", ckBox)
         End Function
+#End Region
+
+#Region "Control de rentabilidad"
+        ' The movements behind the profit, in the main currency, one query over VENTAS and COMPRAS
+        ' whose columns (NUMSUCURSAL, NUMPLAN, NUMCENTRO ...) the screen's conditions name: the sales
+        ' net of IVA on the product's sales account, their cost (units by average cost) on its cost
+        ' account, and the expenses (purchases of goods that keep no stock, net of IVA) on its cost
+        ' account and the purchase's cost centre. condVentas applies to the first two, condGastos to
+        ' the expenses.
+        Private Shared Function MovimientosRenta(ByVal empresa As Long, ByVal condVentas As String, ByVal condGastos As String) As String
+            Dim comunes As String = "S.NUMSUCURSAL, S.DESSUCURSAL, ISNULL(CC.NUMCENTRO, '') AS NUMCENTRO, ISNULL(CC.DESCENTRO, '') AS DESCENTRO, ISNULL(LN.DESLINEANEGOCIO, '') AS DIVISION, "
+            Dim ventas As String = " FROM VENTAS V INNER JOIN VENTASDETALLE VD ON VD.CODVENTA = V.CODVENTA INNER JOIN PRODUCTOS P ON P.CODPRODUCTO = VD.CODPRODUCTO" & _
+                " INNER JOIN SUCURSAL S ON S.CODSUCURSAL = V.CODSUCURSAL LEFT JOIN CENTROCOSTO CC ON CC.CODCENTRO = ISNULL(V.CODCENTRO, P.CODCENTRO)" & _
+                " LEFT JOIN LINEANEGOCIO LN ON LN.CODLINEANEGOCIO = P.CODLINEANEGOCIO LEFT JOIN PLANCUENTAS PC ON PC.CODPLANCUENTA = P."
+            Dim plan As String = "ISNULL(PC.NUMPLANCUENTA, '') AS NUMPLAN, ISNULL(PC.DESPLANCUENTA, '') AS DESPLAN, "
+            Return "(SELECT * FROM (SELECT V.FECHAVENTA AS FECHA, V.NUMVENTA AS COMPROBANTE, P.DESPRODUCTO AS DETALLE, '1 VENTAS' AS GRUPO, " & plan & comunes & _
+                "(VD.EXENTA + VD.GRAVADA - VD.IMPORTEIVA) * V.COTIZACION1 AS IMPORTE" & ventas & "CUENTAVENTA WHERE V.ESTADO = 0 AND V.CODEMPRESA = " & empresa & _
+                ") X WHERE 1 = 1 " & condVentas & " UNION ALL SELECT * FROM (SELECT V.FECHAVENTA, V.NUMVENTA, P.DESPRODUCTO, '2 COSTO DE VENTAS', " & plan & comunes & _
+                "-VD.CANTIDADVENTA * VD.COSTOPROMEDIO" & ventas & "CUENTACOSTO WHERE V.ESTADO = 0 AND V.CODEMPRESA = " & empresa & _
+                ") X WHERE 1 = 1 " & condVentas & " UNION ALL SELECT * FROM (SELECT C.FECHACOMPRA, C.NUMCOMPRA, P.DESPRODUCTO, '3 GASTOS', " & plan & comunes & _
+                "-CD.CANTIDADCOMPRA * CD.COSTOBRUTO * 100 / (100 + CD.IVA) * C.COTIZACION1 FROM COMPRAS C INNER JOIN COMPRASDETALLE CD ON CD.CODCOMPRA = C.CODCOMPRA" & _
+                " INNER JOIN PRODUCTOS P ON P.CODPRODUCTO = CD.CODPRODUCTO INNER JOIN SUCURSAL S ON S.CODSUCURSAL = C.CODSUCURSAL" & _
+                " LEFT JOIN CENTROCOSTO CC ON CC.CODCENTRO = C.CODCENTRO LEFT JOIN LINEANEGOCIO LN ON LN.CODLINEANEGOCIO = P.CODLINEANEGOCIO" & _
+                " LEFT JOIN PLANCUENTAS PC ON PC.CODPLANCUENTA = P.CUENTACOSTO WHERE C.ESTADO = 0 AND P.ACTUALIZARSTOCK = 0 AND C.CODEMPRESA = " & empresa & _
+                ") X WHERE 1 = 1 " & condGastos & ") M"
+        End Function
+
+        ' The profit of the period Fecha14..Fecha15. Summarised (detalle False) by TipoFormato: 0
+        ' simple (group, account, cost centre), 1 the same with the year to date beside it (IMPORTE2),
+        ' 2 beside the period Fecha23..Fecha24, 3 by account, 4 by group, 5 by division; Total 1 splits
+        ' it by branch. With detalle, every movement. TipoDiv 1..5 keeps one division (DIVISION, the
+        ' product's line of business). Amounts in the report's currency.
+        Private Function Rentabilidad(ByVal detalle As Boolean, ByVal EmpCodigo As Long, ByVal EmpDescripcion As String, ByVal moneda As String, ByVal cotizacion As String, ByVal decimales As Integer, ByVal sucursal1 As String, ByVal sucursal2 As String, ByVal centro1 As String, ByVal centro2 As String, ByVal fecha1 As String, ByVal fecha2 As String, ByVal condiciones As String, ByVal condicionesVentas As String, ByVal titulo As Byte, ByVal formato As Byte, ByVal fecha3 As String, ByVal fecha4 As String, ByVal division As Byte, ByVal porSucursal As Byte) As DataSet
+            Dim hasta As Date = If(IsDate(fecha2), CDate(fecha2), Today)
+            Dim periodo As String = EntreFechas(If(fecha1 = "", "01/01/1900", fecha1), hasta.ToString("dd/MM/yyyy"))
+            Dim otro As String = If(formato = 1, EntreFechas("01/01/" & hasta.Year, hasta.ToString("dd/MM/yyyy")), If(formato = 2 AndAlso fecha3 <> "" AndAlso fecha4 <> "", EntreFechas(fecha3, fecha4), "1 = 0"))
+            Dim divisiones() As String = {"", "TELEFONIA", "MASIVO", "OPERACIONES TECNICAS", "DTH", "RED"}
+            Dim donde As String = " WHERE (" & periodo & " OR " & otro & ")" & If(division > 0 AndAlso division < 6, " AND DIVISION LIKE '%" & divisiones(division) & "%'", "")
+            Dim tasa As String = " / " & InfTasa(cotizacion) & ", " & decimales & ")"
+            Dim sql As String
+            If detalle Then
+                sql = "SELECT FECHA, COMPROBANTE, DETALLE, GRUPO, NUMPLAN, DESPLAN, NUMSUCURSAL, DESSUCURSAL, NUMCENTRO, DESCENTRO, DIVISION, ROUND(IMPORTE" & tasa & " AS IMPORTE" & _
+                    " FROM " & MovimientosRenta(EmpCodigo, condicionesVentas, condiciones) & donde.Replace(" OR " & otro, "") & " ORDER BY GRUPO, NUMPLAN, FECHA, COMPROBANTE"
+            Else
+                Dim usadas As New List(Of String)
+                Dim columnas As String = ""
+                For Each c As String In New String() {"GRUPO", "NUMPLAN", "DESPLAN", "NUMSUCURSAL", "DESSUCURSAL", "NUMCENTRO", "DESCENTRO", "DIVISION"}
+                    Dim va As Boolean = Choose(formato + 1, True, True, True, Not c.Contains("CENTRO"), c = "GRUPO", c = "GRUPO" OrElse c = "DIVISION", True) _
+                        AndAlso (porSucursal = 1 OrElse Not c.Contains("SUCURSAL"))
+                    If va Then usadas.Add(c)
+                    columnas &= If(va, c, "'' AS " & c) & ", "
+                Next
+                Dim importe As String = "ROUND(SUM(CASE WHEN " & periodo & " THEN IMPORTE ELSE 0 END)" & tasa
+                Dim importe2 As String = "ROUND(SUM(CASE WHEN " & otro & " THEN IMPORTE ELSE 0 END)" & tasa
+                sql = "SELECT " & columnas & importe & " AS IMPORTE, " & importe2 & " AS IMPORTE2, " & importe & " - " & importe2 & " AS DIFERENCIA FROM " & _
+                    MovimientosRenta(EmpCodigo, condicionesVentas, condiciones) & donde & " GROUP BY " & String.Join(", ", usadas) & " ORDER BY " & String.Join(", ", usadas)
+            End If
+            Return InfArmar(BD.ABD.Consulta(sql), EmpCodigo, EmpDescripcion, New Object() {"Sucursal", InfRango(sucursal1, sucursal2), "CentroCosto", InfRango(centro1, centro2), _
+                "Fecha", InfRango(fecha1, fecha2), "FechaComparativa", If(formato = 2, InfRango(fecha3, fecha4), ""), "Moneda", moneda, "Cotizacion", cotizacion, _
+                "Formato", If(detalle, "Detallado", Choose(formato + 1, "Simple", "Acumulativo", "Comparativo", "Resumido por Cuenta", "Resumido General", "Resumido por Division")), _
+                "Division", If(division > 0 AndAlso division < 6, divisiones(division), "Todos"), "TituloTodasPaginas", titulo})
+        End Function
+
+        Private Shared Function EntreFechas(ByVal desde As String, ByVal hasta As String) As String
+            Return "FECHA BETWEEN CAST('" & desde.Replace("'", "''") & " 00:00:00' AS DATETIME) AND CAST('" & hasta.Replace("'", "''") & " 23:59:59' AS DATETIME)"
+        End Function
+
+        ' Guardar Datos: the rows of the report's Detalle replace the user's saved ones in tabla
+        ' (DWRENTA: the summary; DWRENTADETALLE: the movements), numbered by LINEA.
+        Private Function GuardarRenta(ByVal tabla As String, ByVal ds As DataSet, ByVal usuario As Long, ByVal empresa As Long) As Boolean
+            Dim columnas() As String = If(tabla = "DWRENTA", New String() {"GRUPO", "NUMPLAN", "DESPLAN", "NUMSUCURSAL", "DESSUCURSAL", "NUMCENTRO", "DESCENTRO", "DIVISION", "IMPORTE", "IMPORTE2"}, _
+                New String() {"FECHA", "COMPROBANTE", "DETALLE", "GRUPO", "NUMPLAN", "DESPLAN", "NUMSUCURSAL", "DESSUCURSAL", "NUMCENTRO", "DESCENTRO", "DIVISION", "IMPORTE"})
+            Try
+                Dim t As DataTable = ds.Tables("Detalle")
+                Dim sql As New System.Text.StringBuilder("DELETE FROM " & tabla & " WHERE CODUSUARIO = " & usuario & " AND CODEMPRESA = " & empresa & vbCrLf)
+                For i As Integer = 0 To t.Rows.Count - 1
+                    Dim nombres As String = "", valores As String = ""
+                    For Each c As String In columnas
+                        If t.Columns.Contains(c) Then
+                            Dim v As Object = t.Rows(i)(c)
+                            nombres &= ", " & c
+                            valores &= ", " & If(IsDBNull(v), "NULL", If(TypeOf v Is Date, "CONVERT(DATETIME, '" & CDate(v).ToString("dd/MM/yyyy HH:mm:ss") & "', 103)", _
+                                If(TypeOf v Is String, "'" & CStr(v).Replace("'", "''") & "'", Convert.ToString(v, CultureInfo.InvariantCulture))))
+                        End If
+                    Next
+                    sql.AppendLine("INSERT INTO " & tabla & " (CODUSUARIO, LINEA" & nombres & ", FECGRA, CODEMPRESA) VALUES (" & usuario & ", " & i + 1 & valores & ", GETDATE(), " & empresa & ")")
+                Next
+                BD.ABD.Ejecutar(sql.ToString)
+                Return True
+            Catch ex As Exception
+                Console.Error.WriteLine("GuardarRenta: " & ex.Message)
+                Return False
+            End Try
+        End Function
+#End Region
 
     End Class
 End Namespace

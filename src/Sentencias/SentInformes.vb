@@ -29,10 +29,10 @@ Namespace Global.SentInformes
             Return ConEmpresa(ds)
         End Function
         Public Function infControlRentabilidadDetalladisimo(ByVal AppPath As String, ByVal EmpCodigo As Long, ByVal EmpDescripcion As String, ByVal p4 As Object, ByVal p5 As String, ByVal Importe6 As String, ByVal canDecimales As Integer, ByVal p8 As String, ByVal p9 As String, ByVal p10 As String, ByVal p11 As String, ByVal p12 As String, ByVal p13 As String, ByVal Fecha14 As String, ByVal Fecha15 As String, ByVal condiciones As String, ByVal condicionesVentas As String, ByVal ckFechaTitulo As Byte, ByVal IVentas As Byte, ByVal TipoFormato As Byte, ByVal TipoDetalleGasto As Byte, ByVal condicionesDebitos As String, ByVal Fecha23 As String, ByVal Fecha24 As String, ByVal TipoDiv As Byte, ByVal Total As Byte) As DataSet
-            Throw New NotImplementedException()
+            Return Rentabilidad(True, EmpCodigo, EmpDescripcion, p5, Importe6, canDecimales, p9, p11, p12, p13, Fecha14, Fecha15, condiciones, condicionesVentas, ckFechaTitulo, TipoFormato, Fecha23, Fecha24, TipoDiv, Total)
         End Function
         Public Function infControlRentabilidadUltimoComparativo_unico(ByVal AppPath As String, ByVal EmpCodigo As Long, ByVal EmpDescripcion As String, ByVal p4 As Object, ByVal p5 As String, ByVal Importe6 As String, ByVal canDecimales As Integer, ByVal p8 As String, ByVal p9 As String, ByVal p10 As String, ByVal p11 As String, ByVal p12 As String, ByVal p13 As String, ByVal Fecha14 As String, ByVal Fecha15 As String, ByVal condiciones As String, ByVal condicionesVentas As String, ByVal ckFechaTitulo As Byte, ByVal IVentas As Byte, ByVal TipoFormato As Byte, ByVal TipoDetalleGasto As Byte, ByVal condicionesDebitos As String, ByVal Fecha23 As String, ByVal Fecha24 As String, ByVal TipoDiv As Byte, ByVal Total As Byte) As DataSet
-            Throw New NotImplementedException()
+            Return Rentabilidad(False, EmpCodigo, EmpDescripcion, p5, Importe6, canDecimales, p9, p11, p12, p13, Fecha14, Fecha15, condiciones, condicionesVentas, ckFechaTitulo, TipoFormato, Fecha23, Fecha24, TipoDiv, Total)
         End Function
         Public Function infResumenCobranzasPOSCaja(ByVal rutaInforme As String, ByVal EmpCodigo As Long, ByVal EmpDescripcion As String, ByVal p4 As String, ByVal p5 As String, ByVal p6 As String, ByVal p7 As String, ByVal p8 As String, ByVal p9 As String, ByVal condiciones As String, ByVal p11 As Integer) As DataSet
             Return CobranzasPOS(EmpCodigo, EmpDescripcion, p4, p5, p6, p7, p8, p9, condiciones, If(p11 = 0, "F.NUMFACTURADOR, F.DESFACTURADOR, ", ""))
@@ -51,10 +51,10 @@ Namespace Global.SentInformes
                 EmpCodigo, EmpDescripcion, New Object() {"Facturador", InfRango(facturador1, facturador2), "Equipo", InfRango(equipo1, equipo2), "Fecha", InfRango(fecha1, fecha2)})
         End Function
         Public Function InsertaDwRenta(ByVal dsPrincipal As DataSet, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
-            Throw New NotImplementedException()
+            Return GuardarRenta("DWRENTA", dsPrincipal, UsuCodigo, EmpCodigo)
         End Function
         Public Function InsertaDwRentaDetalles(ByVal dsPrincipal As DataSet, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
-            Throw New NotImplementedException()
+            Return GuardarRenta("DWRENTADETALLE", dsPrincipal, UsuCodigo, EmpCodigo)
         End Function
     End Class
 End Namespace
