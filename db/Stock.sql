@@ -1448,6 +1448,67 @@ CREATE TABLE CAJANOTACREDITO (
 )
 GO
 
+-- Stock of a product per branch and lot (products sold by expiry date, PRODUCTOS.MANEJAVENC 1).
+CREATE TABLE PRODUCTOSUCURSALVENCIMIENTO (
+    CODPRODUCTO     INT           NOT NULL,
+    CODSUCURSAL     INT           NOT NULL,
+    FECHAVCTO       DATETIME      NOT NULL,
+    LOTE            VARCHAR(50)   NOT NULL DEFAULT '',
+    CANTIDAD        NUMERIC(18,4) NOT NULL DEFAULT 0,
+    CODUSUARIO      INT           NULL,
+    FECGRA          DATETIME      NULL,
+    CODEMPRESA      INT           NOT NULL
+)
+GO
+
+-- A customer's state (CLIENTES.CODTIPOATRIBUTO1): "INACTIVO" bars sales and orders.
+CREATE TABLE TIPOATRIBUTO1 (
+    CODTIPOATRIBUTO1  INT          NOT NULL PRIMARY KEY,
+    NUMTIPOATRIBUTO1  VARCHAR(10)  NOT NULL,
+    DESTIPOATRIBUTO1  VARCHAR(100) NOT NULL,
+    CODUSUARIO        INT          NULL,
+    FECGRA            DATETIME     NULL,
+    CODEMPRESA        INT          NOT NULL
+)
+GO
+
+-- What else may hold a sale, so that it can no longer be changed, voided or deleted: payments
+-- applied to it (FACTURAAFECTADA, from payroll FACTURAAFECTADARRHH), the sales ledger
+-- (CONVENTAS; VENTAS.CODCONVENTAS) and accounting entries (MOVIASIENTOMOVI).
+CREATE TABLE FACTURAAFECTADA (
+    CODCOBRANZA     INT           NOT NULL,
+    CODVENTA        INT           NOT NULL,
+    NUMEROCUOTA     INT           NOT NULL DEFAULT 0,
+    IMPORTE         NUMERIC(18,5) NOT NULL DEFAULT 0,
+    CODEMPRESA      INT           NOT NULL
+)
+GO
+
+CREATE TABLE FACTURAAFECTADARRHH (
+    CODLIQUIDACION  INT           NOT NULL,
+    CODVENTA        INT           NOT NULL,
+    IMPORTE         NUMERIC(18,5) NOT NULL DEFAULT 0,
+    CODEMPRESA      INT           NOT NULL
+)
+GO
+
+CREATE TABLE CONVENTAS (
+    CODCONVENTAS    INT           NOT NULL,
+    CODVENTA        INT           NOT NULL,
+    FECHA           DATETIME      NULL,
+    CODEMPRESA      INT           NOT NULL
+)
+GO
+
+CREATE TABLE MOVIASIENTOMOVI (
+    CODASIENTO       INT          NOT NULL,
+    CODVENTA         INT          NULL,
+    CODTRANSFERENCIA INT          NULL,
+    CODPAGANZAS      INT          NULL,
+    CODEMPRESA       INT          NOT NULL
+)
+GO
+
 -- Banks, card types and cheque states that the forms of payment name.
 CREATE TABLE BANCO (
     CODBANCO        INT          NOT NULL PRIMARY KEY,
@@ -1540,7 +1601,7 @@ CREATE TABLE CIERRETICKET (
     CODCOMPROBANTE  INT           NOT NULL,
     IP              VARCHAR(50)   NULL,
     FECHAPROCESO    DATETIME      NOT NULL,
-    NUMERO          VARCHAR(20)   NULL,
+    NROTICKET       VARCHAR(20)   NULL,
     DESDE           VARCHAR(20)   NULL,
     HASTA           VARCHAR(20)   NULL,
     CANTIDAD        INT           NOT NULL DEFAULT 0,
@@ -1551,6 +1612,15 @@ CREATE TABLE CIERRETICKET (
     CODUSUARIO      INT           NULL,
     FECGRA          DATETIME      NULL,
     CODEMPRESA      INT           NOT NULL
+)
+GO
+
+-- The tickets a close (CIERRETICKET.CODIGO) covered.
+CREATE TABLE VENTASCIERRE (
+    CODIGO          INT           NOT NULL,
+    CODVENTA        INT           NOT NULL,
+    CODEMPRESA      INT           NOT NULL,
+    PRIMARY KEY (CODIGO, CODVENTA)
 )
 GO
 

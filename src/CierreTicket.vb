@@ -133,7 +133,7 @@ Public Class CierreTicket
         Dim textoMensaje As String = ""
         If Validaciones() Then
             condicion = ArmarCondicion()
-            Me.Tag = SentTicket.Cerrar(CLng(TextBox1.Tag), UsuCodigo, condicion, CLng(TextBox4.Tag), CLng(IpMaquina), EmpCodigo, Fecha3.FechaCadena, _
+            Me.Tag = SentTicket.Cerrar(CLng(TextBox1.Tag), UsuCodigo, condicion, CLng(TextBox4.Tag), Val(IpMaquina), EmpCodigo, Fecha3.FechaCadena, _
                                                TextBox2.Text, CStr(TextBox3.Tag))
             Select Case Me.Tag
                 Case -1

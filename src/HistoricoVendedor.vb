@@ -238,7 +238,7 @@ Partial Class HistoricoVendedor
             Dim Formmensaje As frmMensaje = New frmMensaje
             Formmensaje.lblMensaje.Text = "¿Está seguro de eliminar el/los registro/s ... Recuerde que son necesarios?"
             Formmensaje.ShowDialog()
-            If Formmensaje.DialogResult = DialogResult.Cancel Then
+            If Formmensaje.DialogResult = DialogResult.Yes Then
                 If SentHistoricoVendedor.Eliminar(CType(Fecha1.Tag, Long), Val(TextBox1.Tag), Fecha1.FechaCadena, Fecha3.FechaCadena, UsuCodigo, EmpCodigo) = True Then
                     Mensaje("Registros Eliminados")
                     CargarSalarios()

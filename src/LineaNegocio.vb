@@ -386,7 +386,7 @@ Public Class LineaNegocio
     End Sub
 
     Private Sub Buscar()
-        Buscar_Tabla("LINEA", "DESLINEA", "CODLINEA", "NUMLINEA", "Buscar " & PRODUCTO2, "", "", "", "", "", "", "", "", "", "", "", "")
+        Buscar_Tabla("LINEANEGOCIO", "DESLINEANEGOCIO", "CODLINEANEGOCIO", "NUMLINEANEGOCIO", "Buscar " & PRODUCTO2, "", "", "", "", "", "", "", "", "", "", "", "")
         ' A value of 0 means no record was chosen in the search window.
         If Not Campo_clave_tablas = 0 Then
             TextBox1.Tag = Campo_clave_tablas

@@ -339,7 +339,7 @@ Public Class LineaNegocioCliPro
         AsignarDataBinds()
     End Sub
     Private Sub Buscar()
-        Buscar_Tabla("LINEA", "DESLINEA", "CODLINEA", "NUMLINEA", "Buscar " + PRODUCTO2, "", "", "", "", "", "", "", "", "", "", "", "")
+        Buscar_Tabla("LINEANEGOCIO", "DESLINEANEGOCIO", "CODLINEANEGOCIO", "NUMLINEANEGOCIO", "Buscar " + PRODUCTO2, "", "", "", "", "", "", "", "", "", "", "", "")
         ' Campo_clave_tablas is 0 when the search returned no choice. The key is stored in the Tag
         ' so Modificar and Eliminar act on the found record.
         If Campo_clave_tablas <> 0 Then

@@ -281,6 +281,8 @@ Partial Public Class Ventas
         If e.KeyCode = Keys.F5 Then
             consultaproductos()
         End If
+        If e.KeyCode = Keys.F7 Then verexistencias(Val(TextBox9.Tag))
+        If e.KeyCode = Keys.F11 And cmdGrabar.Enabled Then CargarVencimiento()
     End Sub
     Private Sub consultaproductos()
 

@@ -689,6 +689,7 @@ Partial Public Class Ventas
         ' Same late-bound Tag test as in Texto: untagged forms hide cmdimpgiros too.
         If Me.Tag <> 3 Then cmdimpgiros.Visible = False
         OrdenPrioridad()
+        If CALCIVA = 1 Then IvaPredeterminado()
         Me.cmdNuevo.Focus()
 
     End Sub

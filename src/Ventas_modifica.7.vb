@@ -625,6 +625,7 @@ Partial Public Class Ventas_modifica
         MoverLinea(Me, False)
         Configuraciones()
         OrdenPrioridad()
+        If CALCIVA = 1 Then IvaPredeterminado()
         cmdModificar.Focus()
     End Sub
 

@@ -63,6 +63,8 @@ Public Class PersonasTests
 
     ''' <summary>The report button's data (first table), its viewer closed again.</summary>
     Private Shared Function Informe(ByVal f As Form) As DataTable
+        ' The viewer answers a mouse move with a message box ("hola"): the pointer is kept off it.
+        Cursor.Position = New Drawing.Point(1279, 1023)
         Pulsar(f, "cmdReporte")
         Stock.Principal.Ver.Close()
         Return CType(Stock.Principal.reporte, CrystalDecisions.CrystalReports.Engine.ReportDocument).DataSource.Tables(0)
@@ -103,6 +105,16 @@ Public Class PersonasTests
         Assert.Equal(0, Contar(tabla & " WHERE " & numero & " = '" & b & "'"))
         Assert.Equal(1, Contar(tabla & " WHERE " & numero & " = '" & a & "'"))
         f.Close()
+    End Sub
+    ''' <summary>A row made for the test straight in the table, numbered MAX + 1, of company 1; its code.</summary>
+    Private Shared Function Crear(ByVal tabla As String, ByVal codigo As String, ByVal columnas As String, ByVal valores As String) As Long
+        BD.ABD.Ejecutar("INSERT INTO " & tabla & " (" & codigo & ", " & columnas & ", CODEMPRESA) SELECT ISNULL(MAX(" & codigo & "), 0) + 1, " & valores & ", 1 FROM " & tabla)
+        Return CLng(Sesion.Consultar("SELECT MAX(" & codigo & ") FROM " & tabla))
+    End Function
+
+    Private Shared Sub Llamar(ByVal f As Form, ByVal metodo As String)
+        f.GetType().GetMethod(metodo, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, Nothing)
+        Sesion.Esperar(30)
     End Sub
 #End Region
 
@@ -198,9 +210,196 @@ Public Class PersonasTests
         Assert.Equal(0, Contar("ESCALATARJETAS WHERE NUMESCALA = '" & a & "'"))
         f.Close()
     End Sub
+
+    <Fact>
+    Public Sub Supervisor_GuardaZonaSucursalYTopes()
+        Dim z As Long = Crear("ZONA", "CODZONA", "NUMZONA, DESZONA", "'Z" & Unico() & "', 'ZONA SUPERVISOR'")
+        Dim f = Sesion.Abrir(Of Stock.Supervisor)()
+        Dim a As String = Unico()
+        Alta(f, a, "SUPERVISOR " & a, Sub()
+                                          f.TextBox4.Text = "021 555"
+                                          f.TextBox7.Text = "1"
+                                          f.TextBox7.Tag = 1
+                                          f.FlatComboBox1.SelectedValue = CInt(z)
+                                          f.TxtMoneda1.Text = "1.500.000"
+                                      End Sub)
+        Assert.Equal(1, Contar("SUPERVISORVENTA WHERE NUMSUPERVISOR = '" & a & "' AND DESCRIPCION = 'SUPERVISOR " & a & "' AND CODZONA = " & z & " AND CODSUCURSAL = 1 AND MAXIMO = 1500000 AND TELEFONO = '021 555'"))
+        Assert.Equal("CASA CENTRAL", f.Label10.Text.Trim)
+        Assert.Equal(z, CLng(f.FlatComboBox1.SelectedValue))
+        Cambio(f, "JEFE " & a)
+        Assert.Contains("JEFE " & a, Columna(Informe(f), "DESSUPERVISOR"))
+        Baja(f)
+        Assert.Equal(0, Contar("SUPERVISORVENTA WHERE NUMSUPERVISOR = '" & a & "'"))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Vendedor_GuardaTodoLoQueLlevaDelVendedor()
+        Dim u As String = Unico()
+        Dim tv As Long = Crear("TIPOVENDEDOR", "CODTIPOVENDEDOR", "NUMTIPOVENDEDOR, DESTIPOVENDEDOR", "'T" & u & "', 'TIPO " & u & "'")
+        Dim z As Long = Crear("ZONA", "CODZONA", "NUMZONA, DESZONA", "'Z" & u & "', 'ZONA " & u & "'")
+        Dim c As Long = Crear("CIRCUITO", "CODCIRCUITO", "NUMCIRCUITO, DESCIRCUITO", "'C" & u & "', 'CIRCUITO " & u & "'")
+        Dim f = Sesion.Abrir(Of Stock.Vendedor)()
+        Dim a As String = Unico()
+        Alta(f, a, "VENDEDOR " & a, Sub()
+                                        f.TextBox3.Text = "MCAL. LOPEZ 1"
+                                        f.TextBox6.Text = "T" & u : f.TextBox6.Tag = tv
+                                        f.TextBox7.Text = "1" : f.TextBox7.Tag = 1
+                                        f.TextBox8.Text = "1" : f.TextBox8.Tag = 1
+                                        f.TextBox9.Tag = 1
+                                        f.TextBox12.Text = "Z" & u : f.TextBox12.Tag = z
+                                        f.TextBox15.Text = "C" & u : f.TextBox15.Tag = c
+                                        f.TextBox19.Tag = c
+                                        f.TxtMoneda1.Text = "2.000.000"
+                                    End Sub)
+        Assert.Equal(1, Contar("VENDEDOR WHERE NUMVENDEDOR = '" & a & "' AND DIRECCION = 'MCAL. LOPEZ 1' AND CODTIPOVENDEDOR = " & tv & " AND CODSUCURSALPERTENECE = 1 AND CODSUCURSALPRODUCTO = 1 " & _
+            "AND USUARIO = 1 AND CODZONA = " & z & " AND CODCIRCUITO = " & c & " AND CODCIRCUITO8 = " & c & " AND CODCIRCUITO2 IS NULL AND MAXIMO = 2000000 AND ESTADO = 1 AND PUNTOEXPEDISION = '0'"))
+        Assert.Equal(a, f.TextBox1.Text.Trim)
+        Assert.Equal("TIPO " & u, f.Label9.Text.Trim)
+        Assert.Equal("CIRCUITO " & u, f.Label31.Text.Trim)
+        Assert.Equal("ADMIN", f.TextBox9.Text.Trim)
+        Pulsar(f, "cmdModificar")
+        f.CheckBox1.Checked = False
+        f.TextBox4.Text = "0981 111"
+        Pulsar(f, "cmdGrabar")
+        Assert.Equal(1, Contar("VENDEDOR WHERE NUMVENDEDOR = '" & a & "' AND ESTADO = 0 AND TELEFONO = '0981 111' AND CODZONA = " & z))
+        Dim t As DataTable = Informe(f)
+        Assert.Contains(a, Columna(t, "NUMVENDEDOR"))
+        Assert.Equal("Listado de Vendedores", CStr(t.Rows(0)("TITULO")))
+        Baja(f)
+        Assert.Equal(0, Contar("VENDEDOR WHERE NUMVENDEDOR = '" & a & "'"))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub HistoricoVendedor_GuardaPeriodosYMarcaElVigente()
+        Dim u As String = Unico()
+        Dim t1 As Long = Crear("TIPOVENDEDOR", "CODTIPOVENDEDOR", "NUMTIPOVENDEDOR, DESTIPOVENDEDOR", "'A" & u & "', 'MOSTRADOR'")
+        Dim t2 As Long = Crear("TIPOVENDEDOR", "CODTIPOVENDEDOR", "NUMTIPOVENDEDOR, DESTIPOVENDEDOR", "'B" & u & "', 'CALLE'")
+        Dim v As Long = Crear("VENDEDOR", "CODVENDEDOR", "NUMVENDEDOR, DESVENDEDOR, CODTIPOVENDEDOR", "'" & u & "', 'VENDEDOR " & u & "', " & t1)
+        Dim f = Sesion.Abrir(Of Stock.HistoricoVendedor)()
+        Pulsar(f, "cmdUltimo")
+        Assert.Equal(u, f.TextBox1.Text.Trim)
+        f.TextBox2.Tag = t1 : f.TextBox2.Text = "A" & u : f.Label7.Text = "MOSTRADOR"
+        f.Fecha1.Text = "01/01/2024" : f.Fecha3.Text = "31/12/2024"
+        Llamar(f, "AgregarSalarios")
+        f.TextBox2.Tag = t2 : f.TextBox2.Text = "B" & u
+        f.Fecha1.Text = "01/01/2025"
+        f.FlatCheckBox1.Checked = True
+        Llamar(f, "AgregarSalarios")
+        Assert.Equal(2, Contar("HISTORICOVENDEDOR WHERE CODVENDEDOR = " & v))
+        Assert.Equal(1, Contar("HISTORICOVENDEDOR WHERE CODVENDEDOR = " & v & " AND TIPO = 1 AND CODTIPOVENDEDOR = " & t2 & " AND FECHAVIGENCIAHASTA IS NULL"))
+        Assert.Equal(1, Contar("VENDEDOR WHERE CODVENDEDOR = " & v & " AND CODTIPOVENDEDOR = " & t2))
+        Assert.Equal(2, CType(f.dgSalarios.DataSource, DataTable).Rows.Count)
+        Orden(f, 1)
+        Dim r As DataTable = Informe(f)
+        Assert.Equal(2, r.Rows.Count)
+        Assert.Equal("31/12/2024", CStr(r.Rows(0)("FECHAVIGENCIAHASTA")))
+        Baja(f)
+        Assert.Equal(0, Contar("HISTORICOVENDEDOR WHERE CODVENDEDOR = " & v))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub TraspasoDeClientes_PasaLosClientesAlOtroVendedor()
+        Dim u As String = Unico()
+        Dim v1 As Long = Crear("VENDEDOR", "CODVENDEDOR", "NUMVENDEDOR, DESVENDEDOR", "'O" & u & "', 'ORIGEN'")
+        Dim v2 As Long = Crear("VENDEDOR", "CODVENDEDOR", "NUMVENDEDOR, DESVENDEDOR", "'D" & u & "', 'DESTINO'")
+        Crear("CLIENTES", "CODCLIENTE", "NUMCLIENTE, APELLIDO, CODVENDEDOR", "'" & u & "1', 'UNO', " & v1)
+        Crear("CLIENTES", "CODCLIENTE", "NUMCLIENTE, APELLIDO, CODVENDEDOR", "'" & u & "2', 'DOS', " & v1)
+        Dim f = Sesion.Abrir(Of Stock.TraspasoDeClientes)()
+        f.txtOrigen.Text = "O" & u : f.txtOrigen.Tag = v1
+        f.txtDestino.Text = "D" & u : f.txtDestino.Tag = v2
+        Sesion.AlAbrir("frmMensaje", Sub(m) m.DialogResult = DialogResult.Yes)
+        f.btnProcesar.PerformClick()
+        Sesion.Esperar(30)
+        Assert.Equal(2, Contar("CLIENTES WHERE CODVENDEDOR = " & v2))
+        Assert.Equal(0, Contar("CLIENTES WHERE CODVENDEDOR = " & v1))
+        Assert.Equal("Traspaso finalizado..", Aviso())
+        Assert.Equal("", f.txtOrigen.Text)
+        f.Close()
+    End Sub
 #End Region
 
 #Region "Reglas"
+    <Fact>
+    Public Sub Traspaso_MismoVendedorNoHaceNada()
+        Dim u As String = Unico()
+        Dim v As Long = Crear("VENDEDOR", "CODVENDEDOR", "NUMVENDEDOR, DESVENDEDOR", "'M" & u & "', 'MISMO'")
+        Crear("CLIENTES", "CODCLIENTE", "NUMCLIENTE, APELLIDO, CODVENDEDOR", "'" & u & "', 'UNO', " & v)
+        Dim f = Sesion.Abrir(Of Stock.TraspasoDeClientes)()
+        f.txtOrigen.Tag = v : f.txtDestino.Tag = v
+        f.btnProcesar.PerformClick()
+        Sesion.Esperar(30)
+        Assert.Equal(1, Contar("CLIENTES WHERE CODVENDEDOR = " & v))
+        Assert.False(Application.OpenForms.Cast(Of Form).Any(Function(x) TypeOf x Is Stock.frmMensaje))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub TipoEnUso_NoSeBorra()
+        Dim u As String = Unico()
+        Dim f = Sesion.Abrir(Of Stock.TipoVendedor)()
+        Alta(f, u, "EN USO")
+        Dim tv As Long = CLng(Sesion.Consultar("SELECT CODTIPOVENDEDOR FROM TIPOVENDEDOR WHERE NUMTIPOVENDEDOR = '" & u & "'"))
+        Crear("VENDEDOR", "CODVENDEDOR", "NUMVENDEDOR, DESVENDEDOR, CODTIPOVENDEDOR", "'" & u & "', 'USA EL TIPO', " & tv)
+        Baja(f)
+        Assert.Equal("Registro no fue Eliminado", Aviso())
+        Assert.Equal(1, Contar("TIPOVENDEDOR WHERE CODTIPOVENDEDOR = " & tv))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Vendedor_SinDepositoGeneraUno()
+        Dim u As String = Unico()
+        Dim f = Sesion.Abrir(Of Stock.Vendedor)()
+        Sesion.Responder(DialogResult.Yes)
+        Alta(f, u, "CON DEPOSITO " & u, Sub()
+                                            f.TextBox6.Text = "1" : f.TextBox6.Tag = 1
+                                            f.TextBox7.Text = "1" : f.TextBox7.Tag = 1
+                                            f.TextBox12.Text = "1" : f.TextBox12.Tag = 1
+                                            f.TextBox15.Text = "1" : f.TextBox15.Tag = 1
+                                        End Sub)
+        Sesion.Responder(DialogResult.OK)
+        Dim dep As Long = CLng(Sesion.Consultar("SELECT CODSUCURSALPRODUCTO FROM VENDEDOR WHERE NUMVENDEDOR = '" & u & "'"))
+        Assert.Equal(1, Contar("SUCURSAL WHERE CODSUCURSAL = " & dep & " AND DESSUCURSAL = 'CON DEPOSITO " & u & "' AND CODSUCURSALPERTENECE = 1 AND CAST(NUMSUCURSAL AS INT) > 1000"))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub HistoricoVendedor_SinFechaNoGuarda()
+        Dim u As String = Unico()
+        Dim tv As Long = Crear("TIPOVENDEDOR", "CODTIPOVENDEDOR", "NUMTIPOVENDEDOR, DESTIPOVENDEDOR", "'" & u & "', 'SIN FECHA'")
+        Dim v As Long = Crear("VENDEDOR", "CODVENDEDOR", "NUMVENDEDOR, DESVENDEDOR", "'" & u & "', 'SIN FECHA'")
+        Dim f = Sesion.Abrir(Of Stock.HistoricoVendedor)()
+        Pulsar(f, "cmdUltimo")
+        f.TextBox2.Tag = tv : f.TextBox2.Text = u
+        Llamar(f, "AgregarSalarios")
+        Assert.Equal("Ingrese una Fecha de Vigencia", Aviso())
+        Assert.Equal(0, Contar("HISTORICOVENDEDOR WHERE CODVENDEDOR = " & v))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub LineaNegocio_BuscarMuestraLaLineaElegida()
+        Dim f = Sesion.Abrir(Of Stock.LineaNegocio)()
+        Dim a As String = Unico()
+        Alta(f, a, "BUSCADA " & a)
+        Alta(f, Unico(), "OTRA " & a)
+        Sesion.AlAbrir("BuscadoresGrilla",
+            Sub(b)
+                Dim buscador = CType(b, Stock.BuscadoresGrilla)
+                buscador.opDescripcion.Checked = True
+                buscador.TxtBuscar.Text = "BUSCADA " & a
+                Sesion.Esperar(1500)
+                buscador.GetType().GetMethod("TxtBuscar_KeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(buscador, New Object() {buscador.TxtBuscar, New KeyEventArgs(Keys.Enter)})
+            End Sub)
+        Pulsar(f, "cmdBuscar")
+        Assert.Equal(a, f.TextBox1.Text.Trim)
+        Assert.Equal("BUSCADA " & a, f.TextBox2.Text.Trim)
+        f.Close()
+    End Sub
+
     <Fact>
     Public Sub NumeroRepetido_NoSeGuarda()
         Dim f = Sesion.Abrir(Of Stock.TipoVendedor)()

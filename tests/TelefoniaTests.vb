@@ -47,8 +47,8 @@ Public Class TelefoniaTests
 
     ''' <summary>Types the path into the screen's path box and leaves it: the screen lists the sheets.</summary>
     Friend Shared Sub Elegir(ByVal f As Form, ByVal ruta As String)
-        CObj(f).TextBox1.Text = ruta
-        f.GetType().GetMethod("TextBox1_Validated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, New Object() {CObj(f).TextBox1, EventArgs.Empty})
+        Ctl(f, "TextBox1").Text = ruta
+        f.GetType().GetMethod("TextBox1_Validated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, New Object() {Ctl(f, "TextBox1"), EventArgs.Empty})
         Sesion.Esperar()
     End Sub
 
@@ -219,8 +219,12 @@ Public Class TelefoniaTests
         f.TextBox2.Text = "2024"
         Sesion.Responder(DialogResult.Yes)
         Sesion.AlAbrir("PlanillaAdelantos", Sub(d)
-                                                Elegir(d, ruta)
-                                                CObj(d).cmdAceptar.PerformClick()
+                                                Try
+                                                    Elegir(d, ruta)
+                                                    Ctl(d, "cmdAceptar").PerformClick()
+                                                Finally
+                                                    If d.Visible Then d.Close()
+                                                End Try
                                             End Sub)
         f.GetType().GetMethod("LinkLabel1_LinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, New Object() {f.LinkLabel1, New LinkLabelLinkClickedEventArgs(Nothing)})
         Sesion.Esperar()

@@ -12,6 +12,9 @@ Public Module Venta
     Public Popups As New List(Of String)
     ''' <summary>The answer frmMensaje gets (Yes prints, No does not).</summary>
     Public Imprimir As DialogResult = DialogResult.No
+    ''' <summary>The grid data of the stock dialogs (existencias) shown, and the days frmVencimiento is given.</summary>
+    Public Existencias As New List(Of DataTable)
+    Public Dias As String = "45"
     Private WithEvents reloj As Timer
 
     Public Function Cod(ByVal tabla As String, ByVal campo As String) As Long
@@ -27,11 +30,38 @@ Public Module Venta
         Return prefijo & (Cod("VENTAS", "CODVENTA") Mod 100).ToString & Guid.NewGuid.ToString("N").Substring(0, 4).ToUpper
     End Function
 
+    Public Function Pdfs() As IO.FileInfo()
+        Dim dir As New IO.DirectoryInfo("/var/spool/cups-pdf/" & Environment.UserName)
+        If Not dir.Exists Then Return New IO.FileInfo() {}
+        Return dir.GetFiles("*.pdf").OrderBy(Function(x) x.LastWriteTime).ToArray
+    End Function
+
+    ''' <summary>The text of the printer's newest output once it holds cuantos PDFs (waits up to 20 s).</summary>
+    Public Function TextoPdf(ByVal cuantos As Integer) As String
+        For i As Integer = 1 To 100
+            Dim p = Pdfs()
+            If p.Length >= cuantos Then
+                Sesion.Esperar(500)
+                Dim pr As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & p(p.Length - 1).FullName & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                Dim t As String = pr.StandardOutput.ReadToEnd
+                pr.WaitForExit()
+                Return t
+            End If
+            Sesion.Esperar(200)
+        Next
+        Return ""
+    End Function
+
     ''' <summary>Calls a private member of a screen.</summary>
     Public Function Llamar(ByVal f As Object, ByVal metodo As String, ParamArray args() As Object) As Object
         Dim m As MethodInfo = f.GetType().GetMethod(metodo, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance)
         Return m.Invoke(f, args)
     End Function
+
+    ''' <summary>Sets a private field of a screen (what a click on a grid row leaves, say).</summary>
+    Public Sub Campo(ByVal f As Object, ByVal nombre As String, ByVal valor As Object)
+        f.GetType().GetField(nombre, BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, valor)
+    End Sub
 
     Public Sub Validar(ByVal f As Object, ByVal caja As String)
         Llamar(f, caja & "_Validated", Nothing, EventArgs.Empty)
@@ -43,7 +73,7 @@ Public Module Venta
         For Each w As Object In New Object() {f.GetType().GetField("_WinPopup1", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(f), Stock.Principal.MDI.WinPopup1}
             If w Is Nothing Then Continue For
             Dim l As Label = CType(w.GetType().GetField("_lblMensaje", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(w), Label)
-            AddHandler l.TextChanged, Sub(s, e) If l.Text <> "" Then Popups.Add(l.Text & If(l.Text.StartsWith("La cot") Or l.Text.StartsWith("Ingrese una cot"), Environment.StackTrace, ""))
+            AddHandler l.TextChanged, Sub(s, e) If l.Text <> "" Then Popups.Add(l.Text)
         Next
         If reloj Is Nothing Then
             reloj = New Timer With {.Interval = 50}
@@ -59,6 +89,12 @@ Public Module Venta
                     f.DialogResult = Imprimir
                 Case "ClienteGirosR", "ClienteGiros"
                     f.DialogResult = DialogResult.OK
+                Case "existencias"
+                    Existencias.Add(CType(CType(f, Stock.existencias).dGexistencia.DataSource, DataTable).Copy)
+                    f.Close()
+                Case "frmVencimiento"
+                    CType(f, Stock.frmVencimiento).TextBox19.Text = Dias
+                    CType(f, Stock.frmVencimiento).btAceptarVe.PerformClick()
                 Case "MessageBoxForm"
                 Case Else
                     If f.GetType().FullName.Contains("Dialog") Then f.DialogResult = DialogResult.OK
@@ -76,7 +112,7 @@ Public Module Venta
         Public CodComprobante, CodVendedor, CodCliente, CodLista As Long
         Public Productos As New List(Of String), CodProductos As New List(Of Long)
 
-        Public Sub New(Optional ByVal precios() As Decimal = Nothing, Optional ByVal stock As Decimal = 10, Optional ByVal limite As Decimal = 0)
+        Public Sub New(Optional ByVal precios() As Decimal = Nothing, Optional ByVal existencia As Decimal = 10, Optional ByVal limite As Decimal = 0)
             Sesion.Iniciar()
             If precios Is Nothing Then precios = New Decimal() {10000, 5000}
             If CLng(Sesion.Consultar("SELECT COUNT(*) FROM IVA WHERE PRIORIDAD = 1 AND CODEMPRESA = 1")) = 0 Then
@@ -89,10 +125,13 @@ Public Module Venta
             Dim codIva As Long = CLng(Sesion.Consultar("SELECT MAX(CODIVA) FROM IVA WHERE PRIORIDAD = 1 AND CODEMPRESA = 1"))
             CodComprobante = Cod("TIPOCOMPROBANTE", "CODCOMPROBANTE") : Comprobante = Nuevo("T")
             Sql("INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, NUMTIPOCOMPRO, DESCOMPROBANTE, VENTAS, CONTROLTIMBRADO, CODEMPRESA) VALUES (" & CodComprobante & ", '" & Comprobante & "', 'FACTURA PRUEBA', 1, 1, 1)")
+            Sql("INSERT INTO DETPC (CODEMPRESA, CODSUCURSAL, IP, CODCOMPROBANTE, RANGO1, RANGO2, ULTIMO, IMPRESORA) VALUES (1, 1, '" & Stock.Principal.IpMaquina & "', " & CodComprobante & ", 1, 9999, 0, 'PDF')")
             CodVendedor = Cod("VENDEDOR", "CODVENDEDOR") : Vendedor = Nuevo("V")
             Sql("INSERT INTO VENDEDOR (CODVENDEDOR, NUMVENDEDOR, DESVENDEDOR, CODSUCURSALPERTENECE, CODSUCURSALPRODUCTO, CODEMPRESA) VALUES (" & CodVendedor & ", '" & Vendedor & "', 'VENDEDOR " & Vendedor & "', 1, 1, 1)")
             Sql("INSERT INTO RANGOVENDEDOR (CODVENDEDOR, CODCOMPROBANTE, RANGO1, RANGO2, ULTIMO, PUNTOEXPEDISION, NROTIMBRADO, FECHAINICIOVALIDEZ, FECHAVALIDEZ, CODSUCURSAL, CODEMPRESA) VALUES (" & _
-                CodVendedor & ", " & CodComprobante & ", 1, 9999, 0, '2', '12345678', CONVERT(DATETIME, '01/01/2020', 103), CONVERT(DATETIME, '31/12/2030', 103), 1, 1)")
+                CodVendedor & ", " & CodComprobante & ", 1, 9999999, " & CodVendedor * 1000 & ", '2', '12345678', CONVERT(DATETIME, '01/01/2020', 103), CONVERT(DATETIME, '31/12/2030', 103), 1, 1)")
+            Sql("INSERT INTO RANGOSACTIVOS (CODRANGO, CODSUCURSAL, CODCOMPROBANTE, RANGO1, RANGO2, ULTIMO, NROTIMBRADO, FECHAINICIOVALIDEZ, FECHAVALIDEZ, ACTIVO, CODEMPRESA) VALUES (" & Cod("RANGOSACTIVOS", "CODRANGO") & ", 1, " & _
+                CodComprobante & ", 0, 9999999, 0, '12345678', CONVERT(DATETIME, '01/01/2020', 103), CONVERT(DATETIME, '31/12/2030', 103), 1, 1)")
             CodLista = Cod("TIPOLISTA", "CODLISTA") : Lista = Nuevo("L")
             Sql("INSERT INTO TIPOLISTA (CODLISTA, NUMLISTA, DESLISTA, CODMONEDA, CODEMPRESA) VALUES (" & CodLista & ", '" & Lista & "', 'LISTA " & Lista & "', 1, 1)")
             CodCliente = Cod("CLIENTES", "CODCLIENTE") : Cliente = Nuevo("C")
@@ -101,7 +140,7 @@ Public Module Venta
                 Dim cp As Long = Cod("PRODUCTOS", "CODPRODUCTO"), cb As String = Nuevo("P")
                 Sql("INSERT INTO PRODUCTOS (CODPRODUCTO, CODIGOBARRA, DESPRODUCTO, CODLINEA, CODIVA, CODMONEDA, PRODUCTOACTIVO, ULTIMOCOSTO, COSTOPROMEDIO, ACTUALIZARSTOCK, CODEMPRESA) VALUES (" & _
                     cp & ", '" & cb & "', 'PRODUCTO " & cb & "', 9999, " & codIva & ", 1, 1, 100, 100, 1, 1)")
-                Sql("INSERT INTO PRODUCTOSUCURSAL (CODPRODUCTO, CODSUCURSAL, CANTIDAD, CODEMPRESA) VALUES (" & cp & ", 1, " & stock & ", 1)")
+                Sql("INSERT INTO PRODUCTOSUCURSAL (CODPRODUCTO, CODSUCURSAL, CANTIDAD, CODEMPRESA) VALUES (" & cp & ", 1, " & existencia & ", 1)")
                 Sql("INSERT INTO PRECIO (CODPRECIO, CODPRODUCTO, CODLISTA, CODMONEDA, CODPRIORIDAD, CODSUCURSAL, PRECIOVENTA, CODEMPRESA) VALUES (" & Cod("PRECIO", "CODPRECIO") & ", " & cp & ", " & CodLista & ", 1, " & _
                     "(SELECT MIN(CODPRIORIDAD) FROM PRECIOPRIORIDAD WHERE CODEMPRESA = 1), 1, " & precios(i).ToString(Globalization.CultureInfo.InvariantCulture) & ", 1)")
                 Productos.Add(cb) : CodProductos.Add(cp)
@@ -130,16 +169,24 @@ Public Module Venta
         Llamar(f, "txtFocus_GotFocus", Nothing, EventArgs.Empty)
     End Sub
 
+    ''' <summary>A saved cash sale of d (2 of the first product and 1 of the second): its CODVENTA.</summary>
+    Public Function Grabada(ByVal d As Datos) As Long
+        Dim f = Empezar(d)
+        Linea(f, d.Productos(0), 2)
+        If d.Productos.Count > 1 Then Linea(f, d.Productos(1), 1)
+        Dim cod As Long = Cobrar(f)
+        f.Close()
+        Return cod
+    End Function
+
     ''' <summary>Pays the whole sale in cash (the forms of payment panel) and saves it.</summary>
     Public Function Cobrar(ByVal f As Stock.Ventas) As Long
         Llamar(f, "cmdCobro_Click", Nothing, EventArgs.Empty)
         f.TextBox23.Text = "EFE" : Validar(f, "TextBox23")
         f.TextBox24.Text = "1" : Validar(f, "TextBox24")
         If Val(f.TxtMoneda29.Text) = 0 Then f.TxtMoneda29.Text = "1"
-        Console.WriteLine("COBRO: " & f.TxtMoneda30.Text & "/" & f.TxtMoneda29.Text & "/" & f.TxtMoneda28.Text & " " & f.TextBox23.Tag & " " & f.TextBox24.Tag)
         Llamar(f, "cmdAceptaFormaCobro_Click", Nothing, EventArgs.Empty)
         Llamar(f, "cmdSalirFormaCobro_Click", Nothing, EventArgs.Empty)
-        Console.WriteLine("GRABAR: " & f.TxtMoneda1.Text & "/" & f.TxtMoneda2.Text & " " & f.TxtMoneda25.Text)
         f.cmdGrabar.PerformClick()
         Sesion.Esperar()
         Return CLng(Val(f.TextBox1.Text))
@@ -148,19 +195,133 @@ End Module
 
 Public Class VentasTests
     <Fact>
-    Public Sub Venta_ContadoDosProductosGrabaDescuentaStockYCobra()
+    Public Sub Venta_ContadoDosProductosGrabaDescuentaStockCobraEImprime()
         Dim d As New Venta.Datos
         Dim f = Venta.Empezar(d)
         Venta.Linea(f, d.Productos(0), 2)
         Venta.Linea(f, d.Productos(1), 1)
-        Console.WriteLine("POPUPS: " & String.Join(" | ", Venta.Popups) & " cot1=" & f.TxtMoneda1.Text & " cot2=" & f.TxtMoneda2.Text & " num=" & f.TextBox4.Text & " tot=" & f.TxtMoneda12.Text & " lines=" & f.dgDetalle.DataSource?.Rows.Count)
+        Assert.Equal("27.500", f.TxtMoneda12.Text)
+        Dim pdfs As Integer = Venta.Pdfs().Length
+        Venta.Imprimir = DialogResult.Yes
         Dim cod = Venta.Cobrar(f)
-        Console.WriteLine("POPUPS: " & String.Join(" | ", Venta.Popups) & " MSG: " & String.Join(" | ", Sesion.Mensajes))
-        Assert.True(cod > 0)
+        Venta.Imprimir = DialogResult.No
+        Assert.Contains("Registro grabado correctamente", Venta.Popups)
         Assert.Equal(2L, CLng(Sesion.Consultar("SELECT COUNT(*) FROM VENTASDETALLE WHERE CODVENTA = " & cod)))
         Assert.Equal(27500D, CDec(Sesion.Consultar("SELECT TOTALVENTA FROM VENTAS WHERE CODVENTA = " & cod)))
+        Dim numero As String = "002" & (d.CodVendedor * 1000 + 1).ToString("0000000")
+        Assert.Equal("001" & numero, CStr(Sesion.Consultar("SELECT NUMVENTA FROM VENTAS WHERE CODVENTA = " & cod)))
         Assert.Equal(8D, CDec(Sesion.Consultar("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODSUCURSAL = 1 AND CODPRODUCTO = " & d.CodProductos(0))))
         Assert.Equal(27500D, CDec(Sesion.Consultar("SELECT SUM(F.IMPORTE) FROM CAJAFORMACOBRO F, CAJAFACTURASCOBRADAS C WHERE F.CODINGRESO = C.CODINGRESO AND C.CODVENTA = " & cod)))
+        Dim impreso As DataSet = CType(Stock.Principal.reporte, CrystalDecisions.CrystalReports.Engine.ReportDocument).DataSource
+        Assert.Equal("T R I P L I C A D O", impreso.Tables("Factura").Rows(0)("TITULO"))
+        Assert.Equal(2, impreso.Tables("Detalle").Rows.Count)
+        Assert.Equal(1L, CLng(Sesion.Consultar("SELECT ESTADOIMPRESION FROM VENTAS WHERE CODVENTA = " & cod)))
+        Assert.Contains(numero, Venta.TextoPdf(pdfs + 3))
+        f.Close()
+    End Sub
+    <Fact>
+    Public Sub Existencias_F7MuestraElStockDelProductoPorSucursal()
+        Dim d As New Venta.Datos(New Decimal() {1000}, 8)
+        Dim suc As Long = Venta.Cod("SUCURSAL", "CODSUCURSAL")
+        Venta.Sql("INSERT INTO SUCURSAL (CODSUCURSAL, NUMSUCURSAL, DESSUCURSAL, CODEMPRESA) VALUES (" & suc & ", '" & Venta.Nuevo("S") & "', 'DEPOSITO " & suc & "', 1)")
+        Venta.Sql("INSERT INTO PRODUCTOSUCURSAL (CODPRODUCTO, CODSUCURSAL, CANTIDAD, CODEMPRESA) VALUES (" & d.CodProductos(0) & ", " & suc & ", 5, 1)")
+        Dim f = Venta.Empezar(d)
+        f.TextBox9.Text = d.Productos(0) : Venta.Validar(f, "TextBox9")
+        Venta.Existencias.Clear()
+        Venta.Llamar(f, "Opciones", f, New KeyEventArgs(Keys.F7))
+        Dim t As DataTable = Venta.Existencias.Single
+        Assert.Equal(3, t.Rows.Count)
+        Assert.Equal("DEPOSITO " & suc, t.Rows(1)("Dessucursal"))
+        Assert.Equal("Disponible", t.Rows(2)("Dessucursal"))
+        Assert.Equal(13D, CDec(t.Rows(2)("Cantidad")))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub VerificarVencimientos_ListaLosLotesPorVencimiento()
+        Dim d As New Venta.Datos(New Decimal() {1000})
+        Venta.Sql("INSERT INTO PRODUCTOSUCURSALVENCIMIENTO (CODPRODUCTO, CODSUCURSAL, FECHAVCTO, LOTE, CANTIDAD, CODEMPRESA) VALUES (" & d.CodProductos(0) & ", 1, CONVERT(DATETIME, '30/06/2031', 103), 'L2', 4, 1)")
+        Venta.Sql("INSERT INTO PRODUCTOSUCURSALVENCIMIENTO (CODPRODUCTO, CODSUCURSAL, FECHAVCTO, LOTE, CANTIDAD, CODEMPRESA) VALUES (" & d.CodProductos(0) & ", 1, CONVERT(DATETIME, '31/01/2031', 103), 'L1', 6, 1)")
+        Dim f = Sesion.Abrir(Of Stock.VerificarVencimientos)()
+        Dim t As DataTable = CType(f.dGexistencia.DataSource, DataTable)
+        Dim mias = t.Select("CODPRODUCTO = " & d.CodProductos(0))
+        Assert.Equal(2, mias.Length)
+        Assert.Contains("VENCE 31/01/2031 - LOTE L1", CStr(mias(0)("Dessucursal")))
+        Assert.Equal(4D, CDec(mias(1)("Cantidad")))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Venta_CreditoGeneraCuotasConElVencimientoDeFrmVencimiento()
+        Dim d As New Venta.Datos(New Decimal() {100000}, limite:=1000000)
+        Dim f = Venta.Empezar(d, credito:=True)
+        Venta.Linea(f, d.Productos(0), 3)
+        Venta.Dias = "45"
+        Venta.Llamar(f, "Opciones", f, New KeyEventArgs(Keys.F11))
+        Assert.Equal(CDate(f.Fecha1.FechaCadena).AddDays(45), CDate(f.TextBox22.Text))
+        f.cmdGrabar.PerformClick()
+        f.btAceptar.PerformClick()
+        Sesion.Esperar()
+        Dim cod As Long = CLng(Val(f.TextBox1.Text))
+        Assert.True(cod > 0, String.Join(" | ", Venta.Popups))
+        Assert.Equal(1L, CLng(Sesion.Consultar("SELECT MODALIDADPAGO FROM VENTAS WHERE CODVENTA = " & cod)))
+        Assert.Equal(330000D, CDec(Sesion.Consultar("SELECT SUM(SALDOCUOTA) FROM FACTURACOBRAR WHERE CODVENTA = " & cod)))
+        Assert.Equal(0L, CLng(Sesion.Consultar("SELECT COUNT(*) FROM CAJAFACTURASCOBRADAS WHERE CODVENTA = " & cod)))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Venta_CreditoSobreElLimiteNoSeGraba()
+        Dim d As New Venta.Datos(New Decimal() {100000}, limite:=50000)
+        Dim f = Venta.Empezar(d, credito:=True)
+        Venta.Linea(f, d.Productos(0), 1)
+        Stock.Principal.CONTROLLIMITE = 1
+        Try
+            f.cmdGrabar.PerformClick()
+        Finally
+            Stock.Principal.CONTROLLIMITE = 0
+        End Try
+        Assert.Contains("Este cliente supera su límite de crédito definido", Venta.Popups)
+        Assert.Equal(0L, CLng(Sesion.Consultar("SELECT COUNT(*) FROM VENTAS WHERE CODCLIENTE = " & d.CodCliente)))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Venta_SinVendedorOSinLineasNoSeGraba()
+        Dim d As New Venta.Datos
+        Dim f = Venta.Empezar(d)
+        f.cmdGrabar.PerformClick()
+        Assert.Contains("no contiene lineas de Detalle", String.Join(" | ", Venta.Popups))
+        Venta.Linea(f, d.Productos(0), 1)
+        f.TextBox7.Text = ""
+        f.cmdGrabar.PerformClick()
+        Assert.Contains("Ingrese un Vendedor", Venta.Popups)
+        Assert.Equal(0L, CLng(Sesion.Consultar("SELECT COUNT(*) FROM VENTAS WHERE CODCLIENTE = " & d.CodCliente)))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Venta_SinStockAvisaYNoAgregaLaLinea()
+        Dim d As New Venta.Datos(New Decimal() {1000}, 2)
+        Dim f = Venta.Empezar(d)
+        Venta.Linea(f, d.Productos(0), 5)
+        Assert.Contains("Este producto no tiene sufuciciente existencia en esta Sucursal...Verifique!!!", Venta.Popups)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ClienteGirosR_PideTodosLosDatosDelRemitente()
+        Dim f = Sesion.Abrir(Of Stock.ClienteGirosR)()
+        Venta.Escuchar(f)
+        f.TextBox2.Text = "MARIA LOPEZ"
+        f.TextBox4.Text = "1234567"
+        f.cmdGrabar.PerformClick()
+        Assert.Contains("Ingrese Nº de Celular", Venta.Popups)
+        Assert.Equal(DialogResult.None, f.DialogResult)
+        f.TextBox6.Text = "0981111111"
+        f.TextBox5.Text = "ASUNCION"
+        f.cmdGrabar.PerformClick()
+        Assert.Equal(DialogResult.OK, f.DialogResult)
         f.Close()
     End Sub
 End Class

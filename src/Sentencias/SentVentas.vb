@@ -1,7 +1,7 @@
 Namespace Global.SentVentas
     ''' <summary>
     ''' What the sale's data access shares: quoting, numbers and dates for T-SQL, queries, and one
-    ''' transaction per save (Trans: an SQL error rolls it back, is written to the error output and
+    ''' transaction per save (Trans: an error rolls it back, is written to the error output and
     ''' gives Nothing). NI reads invariant numbers ("1234.5", TxtMonedaBase), NC the screen's
     ''' culture text ("1.234,5", the detail tables' columns).
     ''' </summary>
@@ -60,7 +60,7 @@ Namespace Global.SentVentas
                     Dim r As Object = trabajo(tr)
                     tr.Commit()
                     Return r
-                Catch ex As SqlClient.SqlException
+                Catch ex As Exception
                     Console.Error.WriteLine("SentVentas: " & ex.Message)
                     tr.Rollback()
                     Return Nothing
@@ -76,40 +76,74 @@ Namespace Global.SentVentas
 
     Public Class Ventas
         Public Function anular(ByVal p1 As Object, ByVal codSucursal As Long, ByVal dtDetalle As DataTable, ByVal dtCobranza As DataTable, ByVal p5 As Object, ByVal EmpCodigo As Long, ByVal p7 As String, ByVal p8 As Object, ByVal p9 As String, ByVal p10 As String, ByVal Fecha11 As String, ByVal p12 As String, ByVal Importe13 As String, ByVal UsuCodigo As Long, ByVal codingreso As Long) As Boolean
-            Throw New NotImplementedException()
+            ' Voids a sale: ESTADO 1, its stock and telephony items back, nothing left to collect, and its
+            ' cash income (codingreso) void too.
+            Return Trans(Function(tr)
+                             Dim c As Long = CLng(Val(p1))
+                             If CLng(Valor(tr, "SELECT COUNT(*) FROM VENTAS WHERE ESTADO = 0 AND CODVENTA = " & c & " AND CODEMPRESA = " & EmpCodigo)) = 0 Then Throw New InvalidOperationException()
+                             Devolver(tr, c, EmpCodigo)
+                             Ejec(tr, "UPDATE VENTAS SET ESTADO = 1, FECHAANULACION = GETDATE(), CODUSUARIOANULA = " & UsuCodigo & " WHERE CODVENTA = " & c)
+                             Ejec(tr, "UPDATE FACTURACOBRAR SET SALDOCUOTA = 0, ESTADO = 1 WHERE CODVENTA = " & c)
+                             If codingreso > 0 Then Ejec(tr, "UPDATE CAJAINGRESOS SET ESTADO = 1 WHERE CODINGRESO = " & codingreso)
+                             Return True
+                         End Function) IsNot Nothing
         End Function
         Public Function AutorizarReimpresion(ByVal CODVENTA As Object, ByVal CODSUCURSAL As Object, ByVal CODCOMPROBANTE As Object, ByVal EmpCodigo As Long, ByVal UsuCodigo As Long) As Boolean
-            Throw New NotImplementedException()
+            ' Allows a printed voucher to be printed once more (ESTADOIMPRESION back to 0); a void one is not.
+            Return BD.ABD.Ejecutar("UPDATE VENTAS SET ESTADOIMPRESION = 0 WHERE ESTADO = 0 AND CODVENTA = " & Val(CODVENTA) & " AND CODEMPRESA = " & EmpCodigo) > 0
         End Function
         Public Function CambiarDatos(ByVal p1 As Long, ByVal codSucursal As Long, ByVal p3 As Object, ByVal EmpCodigo As Long, ByVal p5 As String, ByVal p6 As Object, ByVal p7 As Object, ByVal p8 As Object, ByVal Fecha9 As Object, ByVal p10 As String, ByVal Importe11 As String, ByVal UsuCodigo As Long, ByVal p13 As Long, ByVal Fecha14 As String, ByVal p15 As Long, ByVal opcion As Integer) As Boolean
-            Throw New NotImplementedException()
+            ' Changes an invoice's date (opcion 0: the day, keeping the time, and its instalments' due dates
+            ' move with it) or its seller (opcion 1: p15).
+            Dim c As Long = p1
+            Return Trans(Function(tr)
+                             If opcion = 0 Then
+                                 Dim nueva As String = F(Fecha14)
+                                 If nueva = "NULL" Then Throw New ArgumentException(Fecha14)
+                                 Ejec(tr, "UPDATE FACTURACOBRAR SET FECHAVENCIMIENTO = DATEADD(DAY, DATEDIFF(DAY, (SELECT FECHAVENTA FROM VENTAS WHERE CODVENTA = " & c & "), " & nueva & "), FECHAVENCIMIENTO) WHERE CODVENTA = " & c)
+                                 Ejec(tr, "UPDATE VENTAS SET FECHAVENTA = DATEADD(DAY, DATEDIFF(DAY, FECHAVENTA, " & nueva & "), FECHAVENTA), CODUSUARIO = " & UsuCodigo & ", FECGRA = GETDATE() WHERE CODVENTA = " & c & " AND CODEMPRESA = " & EmpCodigo)
+                             Else
+                                 If p15 = 0 Then Throw New ArgumentException("vendedor")
+                                 Ejec(tr, "UPDATE VENTAS SET CODVENDEDOR = " & p15 & ", CODUSUARIO = " & UsuCodigo & ", FECGRA = GETDATE() WHERE CODVENTA = " & c & " AND CODEMPRESA = " & EmpCodigo)
+                             End If
+                             Return True
+                         End Function) IsNot Nothing
         End Function
         Public Function CargarASR(ByVal p1 As Object, ByVal EmpCodigo As Long) As DataTable
             Throw New NotImplementedException()
         End Function
         Public Function CargarDsn(ByVal CODVENTA As String) As DataTable
-            Throw New NotImplementedException()
+            ' The equipment (ESN) the sale sold.
+            Return Tabla("SELECT ROW_NUMBER() OVER (ORDER BY E.CODEQUIPO) AS Lin, E.CODEQUIPO AS CodDsn, E.CODPRODUCTO AS CodProducto, P.DESPRODUCTO AS Descripcion, E.ESN, 1 AS Cantidad, E.CODSUCURSAL AS CodSucursal" & _
+                " FROM EQUIPOSSTOCK E LEFT JOIN PRODUCTOS P ON P.CODPRODUCTO = E.CODPRODUCTO WHERE E.CODVENTA = " & Val(CODVENTA), "detEsn")
         End Function
         Public Function CargarDsn_MODIFICADO(ByVal CODVENTA As Long) As DataTable
-            Throw New NotImplementedException()
+            Return Tabla("SELECT E.CODEQUIPO, E.CODPRODUCTO, E.ESN, E.CODSUCURSAL FROM EQUIPOSSTOCK E WHERE E.CODVENTA = " & CODVENTA & " ORDER BY E.CODEQUIPO")
         End Function
         Public Function CargarOT(ByVal p1 As Object, ByVal EmpCodigo As Long) As DataTable
             Throw New NotImplementedException()
         End Function
         Public Function CargarRangos(ByVal CODVENTA As Double, ByVal CodigProducto As Long, ByVal Rango1 As String, ByVal Rango2 As String) As DataTable
-            Throw New NotImplementedException()
+            ' The TPYs of one range of the sale, one by one.
+            Return Tabla("SELECT CODTPY AS CodTpy, CODPRODUCTO AS CodProducto, NUMPTY AS NumTpy, 1 AS Cantidad FROM TPYSTOCK WHERE CODVENTA = " & CODVENTA & " AND CODPRODUCTO = " & CodigProducto & _
+                " AND NUMPTY BETWEEN " & Q(Rango1) & " AND " & Q(Rango2) & " ORDER BY NUMPTY", "RangosTpy")
         End Function
         Public Function CargarRangosGenerados(ByVal CODVENTA As Double) As DataTable
-            Throw New NotImplementedException()
+            ' The TPY ranges the sale sold.
+            Return Tabla("SELECT V.NUMVENTA, P.CODIGOBARRA AS CodigoBarra, T.CODPRODUCTO AS CodProducto, T.RANGO1 AS Rango1, T.RANGO2 AS Rango2, T.CANTIDAD AS Cantidad FROM VENTASTARJETAS T" & _
+                " INNER JOIN VENTAS V ON V.CODVENTA = T.CODVENTA LEFT JOIN PRODUCTOS P ON P.CODPRODUCTO = T.CODPRODUCTO WHERE T.CODVENTA = " & CODVENTA & " ORDER BY T.LIN", "Rangos")
         End Function
         Public Function CargarSimCard(ByVal CODVENTA As Object) As DataTable
-            Throw New NotImplementedException()
+            ' The SIM cards the sale sold.
+            Return Tabla("SELECT ROW_NUMBER() OVER (ORDER BY S.CODSIMCARD) AS Lin, S.CODSIMCARD AS CodSimcard, S.CODPRODUCTO AS CodProducto, P.DESPRODUCTO AS Descripcion, S.NUMSINCARD AS NUMSIMCARD, 1 AS Cantidad," & _
+                " ISNULL(S.NUMTELEFONO, '') AS NumTelefono, S.CODSUCURSAL AS CodSucursal FROM SIMCCARDSTOCK S LEFT JOIN PRODUCTOS P ON P.CODPRODUCTO = S.CODPRODUCTO WHERE S.CODVENTA = " & Val(CODVENTA), "SimCard")
         End Function
         Public Function CargarTarjetas(ByVal codigo As Long, ByVal p2 As String, ByVal p3 As String, ByVal sucursal As Long) As SqlClient.SqlDataReader
-            Throw New NotImplementedException()
+            ' How many TPYs of the product in stock at the branch lie in the range (NUMPTY desde..hasta).
+            Return Lector("SELECT COUNT(*) AS CANTIDAD FROM TPYSTOCK WHERE CODPRODUCTO = " & codigo & " AND CODSUCURSAL = " & sucursal & " AND ESTADO = 0 AND NUMPTY BETWEEN " & Q(p2) & " AND " & Q(p3))
         End Function
         Public Function CargarTarjetasValidadas(ByVal codigo As Long, ByVal p2 As String, ByVal p3 As String, ByVal sucursal As Long) As SqlClient.SqlDataReader
-            Throw New NotImplementedException()
+            Return Lector("SELECT COUNT(*) AS CANTIDAD FROM TPYSTOCK WHERE CODPRODUCTO = " & codigo & " AND CODSUCURSAL = " & sucursal & " AND ESTADO = 0 AND LEN(NUMPTY) = " & Len(p2) & " AND NUMPTY BETWEEN " & Q(p2) & " AND " & Q(p3))
         End Function
         Public Sub Deshabilitar_Reimpresion(ByVal CODVENTA As Double, ByVal SucCodigo As Long, ByVal CODCOMPROBANTE As Object, ByVal EmpCodigo As Long, ByVal UsuCodigo As Long)
             ' Once printed, the voucher may not be printed again until AutorizarReimpresion allows it.
@@ -170,10 +204,11 @@ Namespace Global.SentVentas
                 " FROM CAJATARJETA C WHERE C.CODINGRESO = " & Val(p1) & " ORDER BY C.CODFORMACOBRO")
         End Function
         Public Function dtDetalle(ByVal p1 As Long) As DataTable
-            Throw New NotImplementedException()
+            Return Tabla("SELECT D.LINEA, D.CODPRODUCTO, P.CODIGOBARRA, P.DESPRODUCTO, D.CODSUCURSAL, D.CANTIDADVENTA, D.PRECIOVENTABRUTO, D.EXENTA, D.GRAVADA, D.IMPORTEIVA, D.FECHAVCTO, D.LOTE" & _
+                " FROM VENTASDETALLE D LEFT JOIN PRODUCTOS P ON P.CODPRODUCTO = D.CODPRODUCTO WHERE D.CODVENTA = " & p1 & " ORDER BY D.LINEA", "detVentas")
         End Function
         Public Function dtFacturaCobrar(ByVal p1 As Long) As DataTable
-            Throw New NotImplementedException()
+            Return Tabla("SELECT NUMEROCUOTA AS Cuota, IMPORTECUOTA AS Importe, SALDOCUOTA, CONVERT(VARCHAR(10), FECHAVENCIMIENTO, 103) AS Vencimiento FROM FACTURACOBRAR WHERE CODVENTA = " & p1 & " ORDER BY NUMEROCUOTA", "detCobranza")
         End Function
         ' The sales book of the session's company between two days (dd/MM/yyyy), as ControlHechauka compares it with
         ' the Hechauka sheet: TIPO 2 (a detail record), RUC without check digit (44444401 for none), NUMVENTA, NROTIMBRADO,
@@ -190,13 +225,25 @@ Namespace Global.SentVentas
                 " GROUP BY V.CODVENTA, V.NUMVENTA, V.TIMBRADO, V.FECHAVENTA, V.COTIZACION1, C.RUC, C.APELLIDO, C.NOMBRE ORDER BY V.FECHAVENTA, V.NUMVENTA").Tables(0)
         End Function
         Public Function eliminar(ByVal CODVENTA As Double, ByVal CODSUCURSAL As Object, ByVal detVentas As DataTable, ByVal detCobranza As DataTable, ByVal EmpCodigo As Long, ByVal CODMONEDA As Object, ByVal Importe7 As String, ByVal Importe8 As String, ByVal NUMVENTATIMBRADO As String, ByVal CODCOMPROBANTE As Object, ByVal UsuCodigo As Long, ByVal Fecha12 As String, ByVal Fecha13 As String, ByVal Importe14 As String, ByVal CODCLIENTE As Object) As Boolean
-            Throw New NotImplementedException()
+            ' Deletes a valid sale: its stock goes back to the branches, its telephony items back to stock,
+            ' and its instalments, income split and cash income are deleted with it.
+            Return Trans(Function(tr)
+                             Devolver(tr, CLng(CODVENTA), EmpCodigo)
+                             Borrar(tr, CLng(CODVENTA))
+                             Return True
+                         End Function) IsNot Nothing
         End Function
         Public Function eliminarAnulado(ByVal CODVENTA As Double, ByVal CODSUCURSAL As Object, ByVal detVentas As DataTable, ByVal detCobranza As DataTable, ByVal EmpCodigo As Long, ByVal CODMONEDA As Object, ByVal Importe7 As String, ByVal Importe8 As String, ByVal NUMVENTATIMBRADO As String, ByVal CODCOMPROBANTE As Object, ByVal UsuCodigo As Long, ByVal Fecha12 As String, ByVal Fecha13 As String, ByVal Importe14 As String, ByVal CODCLIENTE As Object) As Boolean
-            Throw New NotImplementedException()
+            ' Deletes a void sale (its stock went back when it was voided).
+            Return Trans(Function(tr)
+                             Borrar(tr, CLng(CODVENTA))
+                             Return True
+                         End Function) IsNot Nothing
         End Function
         Public Function ExisteCierre(ByVal ultimacaja As String, ByVal EmpCodigo As Long, ByVal Fecha3 As String, ByVal UsuNivel As Integer) As Boolean
-            Throw New NotImplementedException()
+            ' True when the till was closed on the day or later.
+            If Val(ultimacaja) = 0 Then Return False
+            Return CLng(BD.ABD.Consulta("SELECT COUNT(*) FROM CIERRECAJA WHERE NUMCAJA = " & Val(ultimacaja) & " AND CODEMPRESA = " & EmpCodigo & " AND FECHACIERRE >= " & F(Fecha3)).Tables(0).Rows(0)(0)) > 0
         End Function
         Public Function Existencia_total_Producto(ByVal p1 As Long, ByVal EmpCodigo As Long) As DataTable
             ' The product's stock in every branch that holds some (existencias adds the total line).
@@ -204,7 +251,13 @@ Namespace Global.SentVentas
                 " WHERE PS.CODPRODUCTO = " & p1 & " AND PS.CANTIDAD <> 0 AND S.CODEMPRESA = " & EmpCodigo & " ORDER BY S.NUMSUCURSAL")
         End Function
         Public Function Insertar_reimpresion(ByVal CODVENTA As Object, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long, ByVal SucCodigo As Integer, ByVal CODCOMPROBANTE As Object, ByVal NUMVENTA As Object) As Long
-            Throw New NotImplementedException()
+            ' Records the authorisation of a reprint; -1 when recorded.
+            Dim r As Object = Trans(Function(tr)
+                                        Ejec(tr, "INSERT INTO REIMPRESIONVENTA (CODREIMPRESION, CODVENTA, CODSUCURSAL, CODCOMPROBANTE, NUMVENTA, AUTORIZADO, CODUSUARIO, FECGRA, CODEMPRESA) VALUES (" & Sig(tr, "CODREIMPRESION", "REIMPRESIONVENTA") & ", " & _
+                                            Val(CODVENTA) & ", " & SucCodigo & ", " & Val(CODCOMPROBANTE) & ", " & Q(NUMVENTA) & ", 1, " & UsuCodigo & ", GETDATE(), " & EmpCodigo & ")")
+                                        Return -1
+                                    End Function)
+            Return If(r Is Nothing, 0, -1)
         End Function
         Public Function Insertar_reimpresion_venta(ByVal CODVENTA As Long, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long, ByVal SucCodigo As Long, ByVal CODCOMPROBANTE As Integer, ByVal NUMVENTA As String) As Long
             ' Records a reprint; returns its number.
@@ -241,22 +294,45 @@ Namespace Global.SentVentas
                     GuardarCaja(tr, cod, NumCaja, CODSUCURSAL, fecha, mon, Importe13, Importe14, Importe42, vuelto, dtFormaCobro, dtCheque, dtTarjeta, dtNotaCredito, UsuCodigo, EmpCodigo)
                 End If
                 GuardarTipoIngreso(tr, cod, dtTipoIngreso, EmpCodigo)
+                GuardarTelefonia(tr, cod, detTarjeta, detDsn, detSimcard, EmpCodigo)
                 If IsNumeric(numero) Then Ejec(tr, "UPDATE RANGOVENDEDOR SET ULTIMO = " & CLng(numero) & " WHERE CODVENDEDOR = " & Val(CODVENDEDOR) & " AND CODCOMPROBANTE = " & codcompro & " AND CODEMPRESA = " & EmpCodigo & " AND ULTIMO < " & CLng(numero))
                 Return cod
             End Function)
             Return If(r Is Nothing, 0, CLng(r))
         End Function
         Public Function MODIFICAR(ByVal CODVENTA As String, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long, ByVal CODSUCURSAL As Object, ByVal detCobranza As DataTable, ByVal dtFormaCobro As DataTable, ByVal dtCheque As DataTable, ByVal dtTarjeta As DataTable, ByVal dtNotaCredito As DataTable, ByVal dtTipoIngreso As DataTable, ByVal MODALIDADPAGO As String, ByVal CODCOMPROBANTE As Object, ByVal NUMVENTA As String, ByVal Fecha14 As String, ByVal Fecha15 As String, ByVal Importe16 As String, ByVal Importe17 As String, ByVal CODMONEDA As Object, ByVal vuelto As Decimal, ByVal NumCaja As Long) As Boolean
-            Throw New NotImplementedException()
+            ' Changes a saved sale's header (voucher, number, date, rates, payment terms) with its instalments,
+            ' cash income and income split, taken again from the screen.
+            Return Trans(Function(tr)
+                             Dim c As Long = CLng(Val(CODVENTA)), fecha As String = F(Fecha14, Fecha15)
+                             Ejec(tr, "UPDATE VENTAS SET CODCOMPROBANTE = " & Val(CODCOMPROBANTE) & ", NUMVENTA = " & Q(NUMVENTA) & ", FECHAVENTA = " & fecha & ", COTIZACION1 = " & NI(Importe16) & ", COTIZACION2 = " & NI(Importe17) & _
+                                 ", MODALIDADPAGO = " & Val(MODALIDADPAGO) & ", VUELTO = " & NI(vuelto) & ", CODUSUARIO = " & UsuCodigo & ", FECGRA = GETDATE() WHERE CODVENTA = " & c & " AND CODEMPRESA = " & EmpCodigo)
+                             CambiarCobro(tr, c, Val(MODALIDADPAGO), fecha, detCobranza, dtFormaCobro, dtCheque, dtTarjeta, dtNotaCredito, NumCaja, vuelto, UsuCodigo, EmpCodigo)
+                             GuardarTipoIngreso(tr, c, dtTipoIngreso, EmpCodigo)
+                             Return True
+                         End Function) IsNot Nothing
         End Function
         Public Function MODIFICAR_CABECERA(ByVal CODVENTA As String, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long, ByVal CODSUCURSAL As Object, ByVal detCobranza As DataTable, ByVal dtFormaCobro As DataTable, ByVal dtCheque As DataTable, ByVal dtTarjeta As DataTable, ByVal dtNotaCredito As DataTable, ByVal MODALIDADPAGO As String, ByVal CODCOMPROBANTE As Object, ByVal NUMVENTA As String, ByVal Fecha13 As Date, ByVal Fecha14 As String, ByVal Importe15 As String, ByVal Importe16 As String, ByVal CODMONEDA As Object, ByVal vuelto As Decimal, ByVal NumCaja As Long, ByVal CODCLIENTE As Object) As Long
-            Throw New NotImplementedException()
+            ' The same for Ventas_modifica, which may also change the customer; -1 when saved.
+            Dim r As Object = Trans(Function(tr)
+                                        Dim c As Long = CLng(Val(CODVENTA)), fecha As String = F(Fecha13, Fecha14)
+                                        Ejec(tr, "UPDATE VENTAS SET CODCOMPROBANTE = " & Val(CODCOMPROBANTE) & ", NUMVENTA = " & Q(NUMVENTA) & ", FECHAVENTA = " & fecha & ", COTIZACION1 = " & NI(Importe15) & ", COTIZACION2 = " & NI(Importe16) & _
+                                            ", MODALIDADPAGO = " & Val(MODALIDADPAGO) & ", CODCLIENTE = " & Val(CODCLIENTE) & ", VUELTO = " & NI(vuelto) & ", CODUSUARIO = " & UsuCodigo & ", FECGRA = GETDATE() WHERE CODVENTA = " & c & " AND CODEMPRESA = " & EmpCodigo)
+                                        CambiarCobro(tr, c, Val(MODALIDADPAGO), fecha, detCobranza, dtFormaCobro, dtCheque, dtTarjeta, dtNotaCredito, NumCaja, vuelto, UsuCodigo, EmpCodigo)
+                                        Return -1
+                                    End Function)
+            Return If(r Is Nothing, 0, -1)
         End Function
         Public Function MODIFICAR_GIROS(ByVal CODVENTA As String, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long, ByVal CODSUCURSAL As Object, ByVal detCobranza As DataTable, ByVal dtFormaCobro As DataTable, ByVal dtCheque As DataTable, ByVal dtTarjeta As DataTable, ByVal dtNotaCredito As DataTable, ByVal MODALIDADPAGO As String, ByVal CODCOMPROBANTE As Object, ByVal NUMVENTA As String, ByVal Fecha13 As String, ByVal Importe14 As String, ByVal Importe15 As String, ByVal CODMONEDA As Object, ByVal vuelto As Decimal, ByVal NumCaja As Long, ByVal DIRENVIO As String) As Long
-            Throw New NotImplementedException()
+            ' Records a money transfer's reference (DIRENVIO) on the sale; -1 when saved.
+            Return If(BD.ABD.Ejecutar("UPDATE VENTAS SET DIRENVIO = " & Q(DIRENVIO) & ", CODUSUARIO = " & UsuCodigo & ", FECGRA = GETDATE() WHERE CODVENTA = " & Val(CODVENTA) & " AND CODEMPRESA = " & EmpCodigo) > 0, -1, 0)
         End Function
         Public Function ObtenerFacturas(ByVal condicion As String, ByVal EmpCodigo As Long) As SqlClient.SqlDataReader
-            Throw New NotImplementedException()
+            ' The sales the range screens work on (condicion: " AND ..." on V, the sale, C its customer, VEN its
+            ' seller, TC its voucher type, S its branch), in the order of their numbers.
+            Return Lector("SELECT V.CODVENTA, V.NUMVENTA, V.NUMVENTATIMBRADO, V.CODSUCURSAL, V.CODCOMPROBANTE, V.CODMONEDA, V.CODCLIENTE, V.FECHAVENTA, V.ESTADO, V.ESTADOIMPRESION, V.MODALIDADPAGO, TC.NUMTIPOCOMPRO," & _
+                " LTRIM(RTRIM(C.APELLIDO) + ' ' + RTRIM(ISNULL(C.NOMBRE, ''))) AS CLIENTE FROM VENTAS V LEFT JOIN CLIENTES C ON C.CODCLIENTE = V.CODCLIENTE LEFT JOIN VENDEDOR VEN ON VEN.CODVENDEDOR = V.CODVENDEDOR" & _
+                " LEFT JOIN TIPOCOMPROBANTE TC ON TC.CODCOMPROBANTE = V.CODCOMPROBANTE LEFT JOIN SUCURSAL S ON S.CODSUCURSAL = V.CODSUCURSAL WHERE V.CODEMPRESA = " & EmpCodigo & " " & condicion & " ORDER BY V.NUMVENTA, V.CODVENTA")
         End Function
         Public Function ObtenerManoObra(ByVal p1 As Object) As SqlClient.SqlDataReader
             Throw New NotImplementedException()
@@ -303,7 +379,9 @@ Namespace Global.SentVentas
             Throw New NotImplementedException()
         End Function
         Public Function RecorrerDetalleVencimientos(ByVal p1 As Object, ByVal p2 As Object) As DataTable
-            Throw New NotImplementedException()
+            ' The lots of a product in stock at a branch, the soonest to expire first.
+            Return Tabla("SELECT CANTIDAD AS Cantidad, CONVERT(VARCHAR(10), FECHAVCTO, 103) AS fechavcto, LOTE AS lote FROM PRODUCTOSUCURSALVENCIMIENTO WHERE CANTIDAD > 0 AND CODPRODUCTO = " & Val(p1) & _
+                " AND CODSUCURSAL = " & Val(p2) & " ORDER BY FECHAVCTO, LOTE")
         End Function
 
         ' A code for an optional column: NULL for none (0).
@@ -384,6 +462,68 @@ Namespace Global.SentVentas
                 Ejec(tr, "INSERT INTO VENTASTIPOINGRESO (CODVENTA, LIN, CODPLANCUENTA, CODCENTRO, CODTIPOGASTO, IMPORTEEXENTA, IMPORTEGRAVADA, MOVIMIENTO, CODEMPRESA) VALUES (" & cod & ", " & lin & ", " & _
                     Nul(t("CODPLANCUENTA")) & ", " & Nul(t("CODCENTRO")) & ", " & Nul(t("CODTIPOGASTO")) & ", " & NC(t("IMPORTEEXENTA")) & ", " & NC(t("IMPORTEGRAVADA")) & ", " & Val(t("MOVIMIENTO")) & ", " & emp & ")")
             Next
+        End Sub
+
+        ' The telephony items of the sale leave the stock (ESTADO 1) with its CODVENTA: the equipment
+        ' and SIM cards one by one, the TPYs by range (kept in VENTASTARJETAS).
+        Private Shared Sub GuardarTelefonia(ByVal tr As SqlClient.SqlTransaction, ByVal cod As Long, ByVal tarjetas As DataTable, ByVal dsn As DataTable, ByVal sims As DataTable, ByVal emp As Long)
+            Dim lin As Integer = 0
+            For Each t As DataRow In Filas(tarjetas)
+                lin += 1
+                Ejec(tr, "INSERT INTO VENTASTARJETAS (CODVENTA, LIN, CODPRODUCTO, CODSUCURSAL, RANGO1, RANGO2, CANTIDAD, CODEMPRESA) VALUES (" & cod & ", " & lin & ", " & Val(t("CodProducto")) & ", " & _
+                    Val(t("CodSucursal")) & ", " & Q(t("DesdeCodigo")) & ", " & Q(t("HastaCodigo")) & ", " & Val(t("Cantidad")) & ", " & emp & ")")
+                Ejec(tr, "UPDATE TPYSTOCK SET ESTADO = 1, CODVENTA = " & cod & " WHERE ESTADO = 0 AND CODPRODUCTO = " & Val(t("CodProducto")) & " AND CODSUCURSAL = " & Val(t("CodSucursal")) & _
+                    " AND NUMPTY BETWEEN " & Q(t("DesdeCodigo")) & " AND " & Q(t("HastaCodigo")))
+            Next
+            For Each d As DataRow In Filas(dsn)
+                Ejec(tr, "UPDATE EQUIPOSSTOCK SET ESTADO = 1, CODVENTA = " & cod & " WHERE CODEQUIPO = " & Val(d("CodDsn")))
+            Next
+            For Each s As DataRow In Filas(sims)
+                Ejec(tr, "UPDATE SIMCCARDSTOCK SET ESTADO = 1, CODVENTA = " & cod & ", NUMTELEFONO = ISNULL(" & Q(s("NumTelefono")) & ", NUMTELEFONO) WHERE CODSIMCARD = " & Val(s("CodSimcard")))
+            Next
+        End Sub
+
+        ' What a sale took out goes back: its lines' stock (signo +1) and its telephony items.
+        Private Shared Sub Devolver(ByVal tr As SqlClient.SqlTransaction, ByVal cod As Long, ByVal emp As Long)
+            Dim t As New DataTable
+            Using dr As SqlClient.SqlDataReader = New SqlClient.SqlCommand("SELECT CODPRODUCTO, CODSUCURSAL, CANTIDADVENTA, FECHAVCTO, LOTE FROM VENTASDETALLE WHERE CODVENTA = " & cod, tr.Connection, tr).ExecuteReader()
+                t.Load(dr)
+            End Using
+            For Each d As DataRow In t.Rows
+                MoverStock(tr, d("CODPRODUCTO"), d("CODSUCURSAL"), NI(d("CANTIDADVENTA")), d("FECHAVCTO"), d("LOTE"), emp, 1)
+            Next
+            For Each tabla As String In New String() {"TPYSTOCK", "EQUIPOSSTOCK", "SIMCCARDSTOCK"}
+                Ejec(tr, "UPDATE " & tabla & " SET ESTADO = 0, CODVENTA = NULL WHERE CODVENTA = " & cod)
+            Next
+        End Sub
+
+        ' Deletes the sale with everything kept under its code.
+        Private Shared Sub Borrar(ByVal tr As SqlClient.SqlTransaction, ByVal cod As Long)
+            For Each tabla As String In New String() {"CAJAFORMACOBRO", "CAJACHEQUESRECIBIDOS", "CAJATARJETA", "CAJANOTACREDITO", "CAJAINGRESOS"}
+                Ejec(tr, "DELETE FROM " & tabla & " WHERE CODINGRESO IN (SELECT CODINGRESO FROM CAJAFACTURASCOBRADAS WHERE CODVENTA = " & cod & ")")
+            Next
+            For Each tabla As String In New String() {"CAJAFACTURASCOBRADAS", "FACTURACOBRAR", "VENTASTIPOINGRESO", "VENTASTARJETAS", "VENTASDETALLE", "VENTAS"}
+                Ejec(tr, "DELETE FROM " & tabla & " WHERE CODVENTA = " & cod)
+            Next
+        End Sub
+
+        ' The sale's instalments (credit) or cash income (cash) taken again from the screen's tables.
+        Private Shared Sub CambiarCobro(ByVal tr As SqlClient.SqlTransaction, ByVal cod As Long, ByVal modo As Integer, ByVal fecha As String, ByVal cuotas As DataTable, ByVal formas As DataTable, ByVal cheques As DataTable, ByVal tarjetas As DataTable, ByVal notas As DataTable, ByVal caja As Long, ByVal vuelto As Decimal, ByVal usu As Long, ByVal emp As Long)
+            Dim v As New DataTable
+            Using dr As SqlClient.SqlDataReader = New SqlClient.SqlCommand("SELECT CODCLIENTE, CODMONEDA, CODSUCURSAL, COTIZACION1, COTIZACION2, TOTALVENTA FROM VENTAS WHERE CODVENTA = " & cod, tr.Connection, tr).ExecuteReader()
+                v.Load(dr)
+            End Using
+            Dim r As DataRow = v.Rows(0)
+            For Each tabla As String In New String() {"CAJAFORMACOBRO", "CAJACHEQUESRECIBIDOS", "CAJATARJETA", "CAJANOTACREDITO", "CAJAINGRESOS"}
+                Ejec(tr, "DELETE FROM " & tabla & " WHERE CODINGRESO IN (SELECT CODINGRESO FROM CAJAFACTURASCOBRADAS WHERE CODVENTA = " & cod & ")")
+            Next
+            Ejec(tr, "DELETE FROM CAJAFACTURASCOBRADAS WHERE CODVENTA = " & cod)
+            Ejec(tr, "DELETE FROM FACTURACOBRAR WHERE CODVENTA = " & cod)
+            If modo = 1 Then
+                GuardarCuotas(tr, cod, r("CODCLIENTE"), r("CODMONEDA"), fecha, cuotas, emp)
+            ElseIf Filas(formas).Length > 0 Then
+                GuardarCaja(tr, cod, caja, r("CODSUCURSAL"), fecha, r("CODMONEDA"), r("COTIZACION1"), r("COTIZACION2"), r("TOTALVENTA"), vuelto, formas, cheques, tarjetas, notas, usu, emp)
+            End If
         End Sub
     End Class
 End Namespace

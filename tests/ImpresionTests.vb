@@ -1,0 +1,102 @@
+Imports Xunit
+Imports System.Windows.Forms
+
+Public Class ImpresionTests
+    ''' <summary>A till of branch 1 with its collector; the sales made meanwhile are paid at it.</summary>
+    Private Shared Function Caja() As String
+        Dim cob As Long = Venta.Cod("COBRADOR", "CODCOBRADOR"), caj As Long = Venta.Cod("CAJA", "NUMCAJA"), num As String = Venta.Nuevo("K")
+        Venta.Sql("INSERT INTO COBRADOR (CODCOBRADOR, NUMCOBRADOR, DESCOBRADOR, CODEMPRESA) VALUES (" & cob & ", '" & num & "', 'CAJERO " & num & "', 1)")
+        Venta.Sql("INSERT INTO CAJA (NUMCAJA, NUMEROCAJA, DESCAJA, CODCOBRADOR, CODSUCURSAL, CODEMPRESA) VALUES (" & caj & ", '" & num & "', 'CAJA " & num & "', " & cob & ", 1, 1)")
+        Stock.Principal.NumCaja = caj
+        Return num
+    End Function
+
+    Private Shared Function Numero(ByVal cod As Long) As String
+        Return CStr(Sesion.Consultar("SELECT NUMVENTA FROM VENTAS WHERE CODVENTA = " & cod))
+    End Function
+
+    <Fact>
+    Public Sub RangoImpresionFacturas_ImprimeLasTresCopiasDeCadaFactura()
+        Dim d As New Venta.Datos
+        Dim v1 = Venta.Grabada(d), v2 = Venta.Grabada(d)
+        Dim f = Sesion.Abrir(Of Stock.RangoImpresionFacturas)()
+        Venta.Escuchar(f)
+        f.TextBox1.Text = "1" : Venta.Validar(f, "TextBox1")
+        f.TextBox4.Text = d.Comprobante : Venta.Validar(f, "TextBox4")
+        f.TextBox2.Text = Numero(v1) : f.TextBox3.Text = Numero(v2)
+        Dim pdfs = Venta.Pdfs().Length
+        Sesion.Responder(DialogResult.Yes)
+        Venta.Imprimir = DialogResult.Yes
+        f.cmdImprimir.PerformClick()
+        Venta.Imprimir = DialogResult.No
+        Sesion.Responder(DialogResult.OK)
+        Assert.Contains("Fueron Cargadas 2 Facturas", Venta.Popups)
+        Assert.Equal(2L, CLng(Sesion.Consultar("SELECT COUNT(*) FROM VENTAS WHERE ESTADOIMPRESION = 1 AND CODVENTA IN (" & v1 & ", " & v2 & ")")))
+        Dim impreso As DataSet = CType(Stock.Principal.reporte, CrystalDecisions.CrystalReports.Engine.ReportDocument).DataSource
+        Assert.Equal(Numero(v2), impreso.Tables("Factura").Rows(0)("NUMVENTA"))
+        Assert.Contains(Numero(v2), Venta.TextoPdf(pdfs + 6))
+        f.TextBox1.Text = ""
+        f.cmdImprimir.PerformClick()
+        Assert.Contains("Ingrese una Sucursal...", Venta.Popups)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub RangoImpresionTicket_ImprimeLosTicketsDelCajero()
+        Dim d As New Venta.Datos
+        Dim numCaja = Caja()
+        Dim v1 = Venta.Grabada(d)
+        Stock.Principal.NumCaja = 0
+        Dim f = Sesion.Abrir(Of Stock.RangoImpresionTicket)()
+        Venta.Escuchar(f)
+        f.TextBox1.Text = "1" : Venta.Validar(f, "TextBox1")
+        f.TextBox4.Text = d.Comprobante : Venta.Validar(f, "TextBox4")
+        f.TextBox11.Text = d.Vendedor : f.TextBox12.Text = d.Vendedor
+        f.TextBox2.Text = Numero(v1) : f.TextBox3.Text = Numero(v1)
+        Dim pdfs = Venta.Pdfs().Length
+        Venta.Imprimir = DialogResult.Yes
+        f.cmdImprimir.PerformClick()
+        Venta.Imprimir = DialogResult.No
+        Assert.Contains("Fueron Cargadas 1 Facturas", Venta.Popups)
+        Dim ticket As DataTable = CType(Stock.Principal.reporte, CrystalDecisions.CrystalReports.Engine.ReportDocument).DataSource.Tables("Ticket")
+        Assert.Contains(ticket.Rows.Cast(Of DataRow), Function(r) CStr(r("LINEA")).StartsWith("TOTAL: 27.500"))
+        Assert.Contains("TOTAL: 27.500", Venta.TextoPdf(pdfs + 1))
+        Assert.Equal(1L, CLng(Sesion.Consultar("SELECT ESTADOIMPRESION FROM VENTAS WHERE CODVENTA = " & v1)))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub CierreTicket_CierraLosTicketsDelDiaYReImpresionLoMuestra()
+        Dim d As New Venta.Datos
+        Dim numCaja = Caja()
+        Dim v1 = Venta.Grabada(d), v2 = Venta.Grabada(d)
+        Stock.Principal.NumCaja = 0
+        Dim f = Sesion.Abrir(Of Stock.CierreTicket)()
+        Venta.Escuchar(f)
+        f.TextBox1.Text = "1" : Venta.Validar(f, "TextBox1")
+        f.TextBox4.Text = d.Comprobante : Venta.Validar(f, "TextBox4")
+        f.TextBox3.Text = numCaja : Venta.Validar(f, "TextBox3")
+        f.Fecha3.Text = Now.ToString("dd/MM/yyyy")
+        f.cmdProcesar.PerformClick()
+        Assert.Contains("Cierre de Ticket Finalizado exitosamente...", Venta.Popups)
+        Dim cierre As Long = CLng(Sesion.Consultar("SELECT MAX(CODIGO) FROM CIERRETICKET WHERE NUMCAJA = (SELECT NUMCAJA FROM CAJA WHERE NUMEROCAJA = '" & numCaja & "')"))
+        Assert.Equal(2L, CLng(Sesion.Consultar("SELECT CANTIDAD FROM CIERRETICKET WHERE CODIGO = " & cierre)))
+        Assert.Equal(55000D, CDec(Sesion.Consultar("SELECT TOTAL FROM CIERRETICKET WHERE CODIGO = " & cierre)))
+        Assert.Equal(2L, CLng(Sesion.Consultar("SELECT COUNT(*) FROM VENTASCIERRE WHERE CODIGO = " & cierre & " AND CODVENTA IN (" & v1 & ", " & v2 & ")")))
+        f.TextBox1.Text = "1" : Venta.Validar(f, "TextBox1")
+        f.TextBox4.Text = d.Comprobante : Venta.Validar(f, "TextBox4")
+        f.TextBox3.Text = numCaja : Venta.Validar(f, "TextBox3")
+        f.Fecha3.Text = Now.ToString("dd/MM/yyyy")
+        f.cmdProcesar.PerformClick()
+        Assert.Contains("Ya se hizo un Cierre en la Fecha " & Now.ToString("dd/MM/yyyy") & " para la CAJA " & numCaja & " ", Venta.Popups)
+        f.Close()
+
+        Dim r = Sesion.Abrir(Of Stock.ReImpresiónTicket)()
+        r.Fecha1.Text = Now.ToString("dd/MM/yyyy")
+        r.TextBox3.Text = numCaja : Venta.Validar(r, "TextBox3")
+        r.ComboBox1.SelectedIndex = r.ComboBox1.Items.IndexOf("PDF")
+        r.cmdImprimir.PerformClick()
+        Assert.Equal("Imprimiendo Ticket Nº 1 ", r.Label7.Text)
+        r.Close()
+    End Sub
+End Class

@@ -1,0 +1,128 @@
+Imports Xunit
+Imports System.Windows.Forms
+
+Public Class ModificacionVentasTests
+    Private Shared Function Numero(ByVal cod As Long) As String
+        Return CStr(Sesion.Consultar("SELECT NUMVENTA FROM VENTAS WHERE CODVENTA = " & cod))
+    End Function
+
+    <Fact>
+    Public Sub Anular_AnulaLaFacturaYDevuelveElStock()
+        Dim d As New Venta.Datos
+        Dim cod = Venta.Grabada(d)
+        Dim f = Sesion.Abrir(Of Stock.Anular)()
+        Venta.Escuchar(f)
+        f.TextBox3.Text = d.Comprobante : Venta.Validar(f, "TextBox3")
+        f.TextBox4.Text = Numero(cod) : Venta.Validar(f, "TextBox4")
+        Assert.Equal("27.500,00", f.TxtMoneda4.Text)
+        Venta.Imprimir = DialogResult.Yes
+        f.cmdAnular.PerformClick()
+        Venta.Imprimir = DialogResult.No
+        Assert.Contains("Comprobante anulado correctamente", Venta.Popups)
+        Assert.Equal(1L, CLng(Sesion.Consultar("SELECT ESTADO FROM VENTAS WHERE CODVENTA = " & cod)))
+        Assert.Equal(10D, CDec(Sesion.Consultar("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODSUCURSAL = 1 AND CODPRODUCTO = " & d.CodProductos(0))))
+        Assert.Equal(1L, CLng(Sesion.Consultar("SELECT I.ESTADO FROM CAJAINGRESOS I, CAJAFACTURASCOBRADAS C WHERE I.CODINGRESO = C.CODINGRESO AND C.CODVENTA = " & cod)))
+        f.TextBox3.Text = d.Comprobante : Venta.Validar(f, "TextBox3")
+        f.TextBox4.Text = Numero(cod) : Venta.Validar(f, "TextBox4")
+        f.cmdAnular.PerformClick()
+        Assert.Contains("Esta factura ya fue anulada", Venta.Popups)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Anular_SinNumeroNoAnula()
+        Dim f = Sesion.Abrir(Of Stock.Anular)()
+        Venta.Escuchar(f)
+        f.TextBox3.Text = "X" : f.TextBox4.Text = ""
+        f.cmdAnular.PerformClick()
+        Assert.Contains("Ingrese un Número", Venta.Popups)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AutorizarImpresion_HabilitaLaReimpresionDeLoImpreso()
+        Dim d As New Venta.Datos
+        Dim cod = Venta.Grabada(d)
+        Venta.Sql("UPDATE VENTAS SET ESTADOIMPRESION = 1 WHERE CODVENTA = " & cod)
+        Dim f = Sesion.Abrir(Of Stock.AutorizarImpresión)()
+        Venta.Escuchar(f)
+        f.TextBox3.Text = d.Comprobante : Venta.Validar(f, "TextBox3")
+        f.TextBox6.Text = d.Vendedor : Venta.Validar(f, "TextBox6")
+        f.TextBox4.Text = Numero(cod) : Venta.Validar(f, "TextBox4")
+        f.TextBox5.Text = Numero(cod) : Venta.Validar(f, "TextBox5")
+        Venta.Imprimir = DialogResult.Yes
+        f.cmdAnular.PerformClick()
+        Venta.Imprimir = DialogResult.No
+        Assert.Contains("Comprobante autorizado para reimprimir correctamente", Venta.Popups)
+        Assert.Equal(0L, CLng(Sesion.Consultar("SELECT ESTADOIMPRESION FROM VENTAS WHERE CODVENTA = " & cod)))
+        Assert.Equal(1L, CLng(Sesion.Consultar("SELECT COUNT(*) FROM REIMPRESIONVENTA WHERE AUTORIZADO = 1 AND CODVENTA = " & cod)))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AutorizarImpresion_SinVendedorNoAutoriza()
+        Dim f = Sesion.Abrir(Of Stock.AutorizarImpresión)()
+        Venta.Escuchar(f)
+        f.TextBox3.Text = "X"
+        f.cmdAnular.PerformClick()
+        Assert.Contains("Ingrese un vendedor...", Venta.Popups)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub CambiarDatosFactura_CambiaLaFechaYElVendedor()
+        Dim d As New Venta.Datos
+        Dim cod = Venta.Grabada(d)
+        Dim otro As New Venta.Datos
+        Dim f = Sesion.Abrir(Of Stock.CambiarDatosFactura)()
+        Venta.Escuchar(f)
+        f.TextBox3.Text = d.Comprobante : Venta.Validar(f, "TextBox3")
+        f.TextBox4.Text = Numero(cod) : Venta.Validar(f, "TextBox4")
+        f.RadioButton1.Checked = True
+        f.Fecha2.Text = "02/01/2021"
+        Venta.Imprimir = DialogResult.Yes
+        f.cmdCambiar.PerformClick()
+        Assert.Contains("Comprobante Cambiado correctamente", Venta.Popups)
+        Assert.Equal("02/01/2021", CStr(Sesion.Consultar("SELECT CONVERT(VARCHAR(10), FECHAVENTA, 103) FROM VENTAS WHERE CODVENTA = " & cod)))
+        f.TextBox3.Text = d.Comprobante : Venta.Validar(f, "TextBox3")
+        f.TextBox4.Text = Numero(cod) : Venta.Validar(f, "TextBox4")
+        f.RadioButton2.Checked = True
+        f.TextBox2.Text = "" 
+        f.cmdCambiar.PerformClick()
+        Assert.Contains("Ingrese el Nuevo Vendedor...", Venta.Popups)
+        f.TextBox2.Text = otro.Vendedor : Venta.Validar(f, "TextBox2")
+        f.cmdCambiar.PerformClick()
+        Venta.Imprimir = DialogResult.No
+        Assert.Equal(otro.CodVendedor, CLng(Sesion.Consultar("SELECT CODVENDEDOR FROM VENTAS WHERE CODVENTA = " & cod)))
+        f.Close()
+    End Sub
+    <Fact>
+    Public Sub VentasModifica_CambiaLaFormaDeCobroDeUnaVentaContado()
+        Dim d As New Venta.Datos
+        Dim cod = Venta.Grabada(d)
+        Dim f = Sesion.Abrir(Of Stock.Ventas_modifica)()
+        Venta.Escuchar(f)
+        f.TextBox1.Text = cod.ToString
+        Venta.Llamar(f, "AsignarDataBindsBuscar", cod)
+        Assert.Equal(d.Cliente, f.TextBox2.Text)
+        Sesion.Responder(DialogResult.Yes)
+        f.cmdModificar.PerformClick()
+        Assert.Equal("&GrabarMod.", f.cmdGrabar.Text)
+        Venta.Llamar(f, "cmdCobro_Click", Nothing, EventArgs.Empty)
+        Venta.Campo(f, "lineaCobro", 0)
+        Venta.Llamar(f, "EliminarFormaCobro")
+        f.TextBox23.Text = "EFE" : Venta.Validar(f, "TextBox23")
+        f.TextBox24.Text = "1" : Venta.Validar(f, "TextBox24")
+        If Val(f.TxtMoneda29.Text) = 0 Then f.TxtMoneda29.Text = "1"
+        f.TxtMoneda28.Text = "30000"
+        Venta.Llamar(f, "cmdAceptaFormaCobro_Click", Nothing, EventArgs.Empty)
+        Venta.Llamar(f, "cmdSalirFormaCobro_Click", Nothing, EventArgs.Empty)
+        If Val(f.TxtMoneda2.Text) = 0 Then f.TxtMoneda2.Text = "1"
+        f.cmdGrabar.PerformClick()
+        Sesion.Responder(DialogResult.OK)
+        Assert.Contains("Registro Modificado", Venta.Popups)
+        Assert.Equal(30000D, CDec(Sesion.Consultar("SELECT SUM(F.IMPORTE) FROM CAJAFORMACOBRO F, CAJAFACTURASCOBRADAS C WHERE F.CODINGRESO = C.CODINGRESO AND C.CODVENTA = " & cod)))
+        Assert.Equal(2500D, CDec(Sesion.Consultar("SELECT VUELTO FROM VENTAS WHERE CODVENTA = " & cod)))
+        f.Close()
+    End Sub
+End Class
