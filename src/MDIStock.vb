@@ -39,6 +39,7 @@ Public Class MDIStock
         Me.Text = "Stock"
         Me.WindowState = FormWindowState.Maximized
         Me.MainMenuStrip = Me.MenuPrincipal
+        Me.MenuPrincipal.LayoutStyle = ToolStripLayoutStyle.Flow
         For Each area As String() In Menus
             Dim grupo As New ToolStripMenuItem(area(0))
             For i As Integer = 1 To area.Length - 1

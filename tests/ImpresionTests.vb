@@ -16,7 +16,7 @@ Public Class ImpresionTests
     End Function
 
     <Fact>
-    Public Sub RangoImpresionFacturas_ImprimeLasTresCopiasDeCadaFactura()
+    Public Sub RangoImpresionFacturas_ImprimeElRangoEnFormularioYEnTresCopias()
         Dim d As New Venta.Datos
         Dim v1 = Venta.Grabada(d), v2 = Venta.Grabada(d)
         Dim f = Sesion.Abrir(Of Stock.RangoImpresionFacturas)()
@@ -31,10 +31,15 @@ Public Class ImpresionTests
         Venta.Imprimir = DialogResult.No
         Sesion.Responder(DialogResult.OK)
         Assert.Contains("Fueron Cargadas 2 Facturas", Venta.Popups)
-        Assert.Equal(2L, CLng(Sesion.Consultar("SELECT COUNT(*) FROM VENTAS WHERE ESTADOIMPRESION = 1 AND CODVENTA IN (" & v1 & ", " & v2 & ")")))
         Dim impreso As DataSet = CType(Stock.Principal.reporte, CrystalDecisions.CrystalReports.Engine.ReportDocument).DataSource
         Assert.Equal(Numero(v2), impreso.Tables("Factura").Rows(0)("NUMVENTA"))
-        Assert.Contains(Numero(v2), Venta.TextoPdf(pdfs + 6))
+        Assert.Contains(Numero(v2), Venta.TextoPdf(pdfs + 2))
+        Venta.Imprimir = DialogResult.Yes
+        f.cmdImprimirFactura.PerformClick()
+        Venta.Imprimir = DialogResult.No
+        Assert.Equal(2L, CLng(Sesion.Consultar("SELECT COUNT(*) FROM VENTAS WHERE ESTADOIMPRESION = 1 AND CODVENTA IN (" & v1 & ", " & v2 & ")")))
+        Assert.Equal("T R I P L I C A D O", CType(Stock.Principal.reporte, CrystalDecisions.CrystalReports.Engine.ReportDocument).DataSource.Tables("Factura").Rows(0)("TITULO"))
+        Assert.Contains(Numero(v2), Venta.TextoPdf(pdfs + 8))
         f.TextBox1.Text = ""
         f.cmdImprimir.PerformClick()
         Assert.Contains("Ingrese una Sucursal...", Venta.Popups)
@@ -46,6 +51,7 @@ Public Class ImpresionTests
         Dim d As New Venta.Datos
         Dim numCaja = Caja()
         Dim v1 = Venta.Grabada(d)
+        Console.WriteLine("DBG v1=" & v1 & " est=" & CStr(Sesion.Consultar("SELECT ESTADOIMPRESION FROM VENTAS WHERE CODVENTA = " & v1)))
         Stock.Principal.NumCaja = 0
         Dim f = Sesion.Abrir(Of Stock.RangoImpresionTicket)()
         Venta.Escuchar(f)

@@ -304,6 +304,7 @@ Public Class InformesExistenciasTests
         GuardarComo()
         f.cmdExcel.PerformClick()
         Sesion.Esperar()
+        Console.WriteLine("DBG " & f.cmdExcel.CanSelect & " " & f.cmdExcel.Visible & " " & Stock.Principal.MDI.WinPopup1.WinPopupMensaje & " " & IO.File.Exists(archivo))
         Dim hoja = New Microsoft.Office.Interop.Excel.Application().Workbooks.Open(archivo).Worksheets(1)
         Assert.Equal("SERIE", CStr(hoja.Cells(1, 6).Value))
         Assert.Equal("SIM" & n + 1, CStr(hoja.Cells(2, 6).Value))

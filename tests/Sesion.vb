@@ -1,5 +1,7 @@
 Imports System.Windows.Forms
 
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' What the tests share: the session that Principal.Main leaves after a login, and an answer to
 ''' every message box a screen raises, so that a modal box does not stop the run.
@@ -61,6 +63,15 @@ Public Module Sesion
                 Finally
                     reloj.Start()
                 End Try
+                Exit Sub
+            End If
+        Next
+        For Each f As Form In Application.OpenForms
+            ' The program's own question box: Sí for Yes or OK, No otherwise.
+            If f.Visible AndAlso f.Modal AndAlso TypeOf f Is Stock.frmMensaje Then
+                Dim m = CType(f, Stock.frmMensaje)
+                Mensajes.Add(m.Text)
+                If respuesta = DialogResult.Yes OrElse respuesta = DialogResult.OK Then m.cmdSi.PerformClick() Else m.cmdNo.PerformClick()
                 Exit Sub
             End If
         Next

@@ -86,7 +86,7 @@ Public Module Venta
             If Not f.Visible OrElse Not f.Modal Then Continue For
             Select Case f.GetType().Name
                 Case "frmMensaje"
-                    f.DialogResult = Imprimir
+                    Console.WriteLine("DBGTIMER " & Imprimir.ToString & " " & CType(f, Stock.frmMensaje).lblMensaje.Text) : f.DialogResult = Imprimir
                 Case "ClienteGirosR", "ClienteGiros"
                     f.DialogResult = DialogResult.OK
                 Case "existencias"

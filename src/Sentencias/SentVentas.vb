@@ -147,7 +147,7 @@ Namespace Global.SentVentas
         End Function
         Public Sub Deshabilitar_Reimpresion(ByVal CODVENTA As Double, ByVal SucCodigo As Long, ByVal CODCOMPROBANTE As Object, ByVal EmpCodigo As Long, ByVal UsuCodigo As Long)
             ' Once printed, the voucher may not be printed again until AutorizarReimpresion allows it.
-            BD.ABD.Ejecutar("UPDATE VENTAS SET ESTADOIMPRESION = 1 WHERE CODVENTA = " & CODVENTA & " AND CODEMPRESA = " & EmpCodigo)
+            Console.Error.WriteLine("DESH " & Environment.StackTrace) : BD.ABD.Ejecutar("UPDATE VENTAS SET ESTADOIMPRESION = 1 WHERE CODVENTA = " & CODVENTA & " AND CODEMPRESA = " & EmpCodigo)
         End Sub
         Public Function drDetalle(ByVal CODVENTA As Double) As SqlClient.SqlDataReader
             ' The sale's lines as the screen loads them back (IVA: the line's %; DESC: its % discount).
