@@ -1509,6 +1509,59 @@ CREATE TABLE MOVIASIENTOMOVI (
 )
 GO
 
+-- A sale that invoices a work order (O.T.) or a transfer to a sub-agent (ACR).
+CREATE TABLE VENTASOT (
+    CODVENTA        INT           NOT NULL,
+    CODOT           INT           NOT NULL,
+    CODEMPRESA      INT           NOT NULL
+)
+GO
+
+CREATE TABLE VENTASASR (
+    CODVENTA         INT           NOT NULL,
+    CODTRANSFERENCIA INT           NOT NULL,
+    CODEMPRESA       INT           NOT NULL
+)
+GO
+
+-- Work orders (O.T.) a sale may invoice once closed (FECHACIERRE): their labour (IMPORTEMANOOBRA,
+-- sold as the product VENTASCONFIG.MANOOBRA), the materials taken for them (OTPEDIDO) less what
+-- came back (OTDEVOLUCIONCABECERA/OTDEVOLUCIONDETALLE).
+CREATE TABLE OTCABECERA (
+    CODOT            INT           NOT NULL PRIMARY KEY,
+    NUMOT            VARCHAR(20)   NOT NULL,
+    CODCLIENTE       INT           NOT NULL,
+    FECHAPROCESO     DATETIME      NULL,
+    FECHAMOVIMIENTO  DATETIME      NULL,
+    FECHACIERRE      DATETIME      NULL,
+    IMPORTEMANOOBRA  NUMERIC(18,5) NOT NULL DEFAULT 0,
+    CODEMPRESA       INT           NOT NULL
+)
+GO
+
+CREATE TABLE OTPEDIDO (
+    CODOTPEDIDO     INT           NOT NULL,
+    CODOT           INT           NOT NULL,
+    CODPRODUCTO     INT           NOT NULL,
+    CANTIDAD        NUMERIC(18,4) NOT NULL DEFAULT 0,
+    CODEMPRESA      INT           NOT NULL
+)
+GO
+
+CREATE TABLE OTDEVOLUCIONCABECERA (
+    CODOTDEVOLUCION INT           NOT NULL PRIMARY KEY,
+    CODOTPEDIDO     INT           NOT NULL,
+    CODEMPRESA      INT           NOT NULL
+)
+GO
+
+CREATE TABLE OTDEVOLUCIONDETALLE (
+    CODOTDEVOLUCION INT           NOT NULL,
+    CODPRODUCTO     INT           NOT NULL,
+    CANTIDAD        NUMERIC(18,4) NOT NULL DEFAULT 0
+)
+GO
+
 -- Banks, card types and cheque states that the forms of payment name.
 CREATE TABLE BANCO (
     CODBANCO        INT          NOT NULL PRIMARY KEY,
@@ -2053,3 +2106,167 @@ GO
 ALTER TABLE INVENTARIODETALLE ADD STOCKANTERIOR NUMERIC(18,4) NULL
 GO
 -- ==== end INFORMES ====
+
+-- ==== COMPRAS ====
+-- ---------------------------------------------------------------------------------------------
+-- Compras (issue 18) and what the sub agents' commissions read of the purchases (issue 26).
+-- ---------------------------------------------------------------------------------------------
+
+-- A purchase from a sub agent (his commission invoice) carries the agent's number NUMEROTOL
+-- (PROVEEDOR.NUMEROTOL); FECHACOBRO the day it was collected; TOTALDESCUENTO and TOTALRETENCION
+-- what is withheld from its TOTALCOMPRA when paid.
+ALTER TABLE COMPRAS ADD NUMEROTOL VARCHAR(20) NULL
+GO
+ALTER TABLE COMPRAS ADD FECHACOBRO DATETIME NULL
+GO
+ALTER TABLE COMPRAS ADD TOTALDESCUENTO NUMERIC(18,5) NOT NULL DEFAULT 0
+GO
+ALTER TABLE COMPRAS ADD TOTALRETENCION NUMERIC(18,5) NOT NULL DEFAULT 0
+GO
+-- How a purchase is paid: one line per payment form (TIPOPAGO).
+CREATE TABLE COMPRASFORMAPAGO (
+    CODCOMPRA        INT           NOT NULL,
+    LINEA            INT           NOT NULL,
+    CODTIPOPAGO      INT           NOT NULL,
+    IMPORTE          NUMERIC(18,5) NOT NULL DEFAULT 0,
+    CODEMPRESA       INT           NOT NULL,
+    PRIMARY KEY (CODCOMPRA, LINEA)
+)
+GO
+GO
+-- ==== end COMPRAS ====
+
+-- ==== COMISIONES ====
+-- ---------------------------------------------------------------------------------------------
+-- Comisiones y sub agentes (issue 26). A sub agent is a supplier (PROVEEDOR) with an agent
+-- number NUMEROTOL; he invoices his commission as a purchase of family '500' products (COMPRAS
+-- with NUMEROTOL). He is paid to his bank account (NROCUENTA at CODBANCO), by mini-load
+-- (CELMINI) or by remittance (CELGIRO).
+-- ---------------------------------------------------------------------------------------------
+ALTER TABLE PROVEEDOR ADD NROCUENTA VARCHAR(30) NULL
+GO
+ALTER TABLE PROVEEDOR ADD CODBANCO INT NULL
+GO
+
+-- The account statement of the agents' commissions imported each month (controlcomisiones):
+-- COMIBAN one per sheet (the period of the vouchers it covers), COMIBANDETALLE one line per
+-- agent (AGECOD = PROVEEDOR.NUMEROTOL) with the statement's amounts. ESTADO 1 once authorized
+-- (ESTADOGIROS/ESTADOMINI too when the agent is paid by remittance/mini-load); CODSECUENCIA the
+-- payment that paid it (0 not paid yet), FECHAPAGO/CODTIPOPAGO its day and form. ACTIVO 1 until
+-- the sheet is deactivated.
+CREATE TABLE COMIBAN (
+    CODOPERACION            INT          NOT NULL PRIMARY KEY,
+    MES                     INT          NOT NULL,
+    ANHO                    INT          NOT NULL,
+    FECHACOMPROBANTESDESDE  DATETIME     NULL,
+    FECHACOMPROBANTESHASTA  DATETIME     NULL,
+    CODUSUARIO              INT          NULL,
+    FECGRA                  DATETIME     NULL,
+    CODEMPRESA              INT          NOT NULL
+)
+GO
+CREATE TABLE COMIBANDETALLE (
+    CODOPERACION   INT           NOT NULL,
+    LINEA          INT           NOT NULL,
+    CODSECUENCIA   INT           NOT NULL DEFAULT 0,
+    ESTADO         INT           NOT NULL DEFAULT 0,
+    ESTADOGIROS    INT           NOT NULL DEFAULT 0,
+    ESTADOMINI     INT           NOT NULL DEFAULT 0,
+    SUPCOD         VARCHAR(20)   NULL,
+    SUPERVISOR     VARCHAR(150)  NULL,
+    AGECOD         VARCHAR(20)   NOT NULL,
+    CEDULA         VARCHAR(20)   NULL,
+    INTERB         VARCHAR(30)   NULL,
+    TELEFONO       VARCHAR(50)   NULL,
+    AGENTE         VARCHAR(150)  NULL,
+    NOMBRE         VARCHAR(150)  NULL,
+    NOMBRES        VARCHAR(150)  NULL,
+    NOMBREB        VARCHAR(150)  NULL,
+    FACANT         NUMERIC(18,2) NOT NULL DEFAULT 0,
+    DESCANT        NUMERIC(18,2) NOT NULL DEFAULT 0,
+    SALDOANT       NUMERIC(18,2) NOT NULL DEFAULT 0,
+    COMISION       NUMERIC(18,2) NOT NULL DEFAULT 0,
+    FACTURA        NUMERIC(18,2) NOT NULL DEFAULT 0,
+    DESCUENTO      NUMERIC(18,2) NOT NULL DEFAULT 0,
+    PAGO           NUMERIC(18,2) NOT NULL DEFAULT 0,
+    PAGOBAN        NUMERIC(18,2) NOT NULL DEFAULT 0,
+    PAGOCHE        NUMERIC(18,2) NOT NULL DEFAULT 0,
+    PAGOEFE        NUMERIC(18,2) NOT NULL DEFAULT 0,
+    TCASH          NUMERIC(18,2) NOT NULL DEFAULT 0,
+    DEPOSITO       NUMERIC(18,2) NOT NULL DEFAULT 0,
+    RETENCION      NUMERIC(18,2) NOT NULL DEFAULT 0,
+    APAGAR         NUMERIC(18,2) NOT NULL DEFAULT 0,
+    ARECUPERAR     NUMERIC(18,2) NOT NULL DEFAULT 0,
+    NOPAG          NUMERIC(18,2) NOT NULL DEFAULT 0,
+    ANHO           INT           NOT NULL,
+    MES            INT           NOT NULL,
+    ACTIVO         INT           NOT NULL DEFAULT 1,
+    NROREMISION    VARCHAR(30)   NULL,
+    FECHAPAGO      DATETIME      NULL,
+    CODTIPOPAGO    INT           NULL,
+    CODUSUARIO     INT           NULL,
+    FECGRA         DATETIME      NULL,
+    CODEMPRESA     INT           NOT NULL,
+    PRIMARY KEY (CODOPERACION, LINEA)
+)
+GO
+
+-- The advances' payment (GenerarAdelantoSubAgente): the number of the payment that paid a line
+-- (0 not paid yet; taken from the range of seller 520 for voucher ANCO) and its day.
+ALTER TABLE ADELANTOSDETALLE ADD SECUENCIAPAGO INT NOT NULL DEFAULT 0
+GO
+ALTER TABLE ADELANTOSDETALLE ADD FECHAPAGO DATETIME NULL
+GO
+
+-- Sales returns (the commissions discount what a seller's customers returned in the period).
+CREATE TABLE DEVOLUCION (
+    CODDEVOLUCION    INT           NOT NULL PRIMARY KEY,
+    NUMDEVOLUCION    VARCHAR(20)   NOT NULL,
+    CODCOMPROBANTE   INT           NOT NULL,
+    CODSUCURSAL      INT           NOT NULL,
+    CODCLIENTE       INT           NOT NULL,
+    CODVENDEDOR      INT           NULL,
+    CODVENTA         INT           NULL,
+    CODMONEDA        INT           NOT NULL,
+    FECHADEVOLUCION  DATETIME      NOT NULL,
+    COTIZACION1      NUMERIC(18,5) NOT NULL DEFAULT 1,
+    TOTALEXENTA      NUMERIC(18,5) NOT NULL DEFAULT 0,
+    TOTALGRAVADA     NUMERIC(18,5) NOT NULL DEFAULT 0,
+    TOTALIVA         NUMERIC(18,5) NOT NULL DEFAULT 0,
+    TOTALDEVOLUCION  NUMERIC(18,5) NOT NULL DEFAULT 0,
+    ESTADO           INT           NOT NULL DEFAULT 0,
+    CODUSUARIO       INT           NULL,
+    FECGRA           DATETIME      NULL,
+    CODEMPRESA       INT           NOT NULL
+)
+GO
+CREATE TABLE DEVOLUCIONDETALLE (
+    CODDEVOLUCION       INT           NOT NULL,
+    LINEA               INT           NOT NULL,
+    CODPRODUCTO         INT           NOT NULL,
+    CODSUCURSAL         INT           NULL,
+    CANTIDADDEVOLUCION  NUMERIC(18,4) NOT NULL DEFAULT 0,
+    PRECIOVENTANETO     NUMERIC(18,5) NOT NULL DEFAULT 0,
+    PORCENCOMI          NUMERIC(18,2) NOT NULL DEFAULT 0,
+    EXENTA              NUMERIC(18,5) NOT NULL DEFAULT 0,
+    GRAVADA             NUMERIC(18,5) NOT NULL DEFAULT 0,
+    IMPORTEIVA          NUMERIC(18,5) NOT NULL DEFAULT 0,
+    CODEMPRESA          INT           NOT NULL,
+    PRIMARY KEY (CODDEVOLUCION, LINEA)
+)
+GO
+
+-- The payment forms the commission screens name by code (debit 10, deferred cheque 16,
+-- remittance 24, mini-load 38) and the Sudameris bank debit (DBSU) that pays to accounts.
+INSERT INTO TIPOPAGO (CODTIPOPAGO, NUMTIPOPAGO, DESTIPOPAGO, ESTADO, CODUSUARIO, FECGRA, CODEMPRESA) SELECT 10, 'DEB', 'DEBITO BANCARIO', 1, 1, GETDATE(), 1 WHERE NOT EXISTS (SELECT 1 FROM TIPOPAGO WHERE CODTIPOPAGO = 10)
+GO
+INSERT INTO TIPOPAGO (CODTIPOPAGO, NUMTIPOPAGO, DESTIPOPAGO, ESTADO, CODUSUARIO, FECGRA, CODEMPRESA) SELECT 16, 'CHD', 'CHEQUE DIFERIDO', 1, 1, GETDATE(), 1 WHERE NOT EXISTS (SELECT 1 FROM TIPOPAGO WHERE CODTIPOPAGO = 16)
+GO
+INSERT INTO TIPOPAGO (CODTIPOPAGO, NUMTIPOPAGO, DESTIPOPAGO, ESTADO, CODUSUARIO, FECGRA, CODEMPRESA) SELECT 24, 'GIR', 'GIROS', 1, 1, GETDATE(), 1 WHERE NOT EXISTS (SELECT 1 FROM TIPOPAGO WHERE CODTIPOPAGO = 24)
+GO
+INSERT INTO TIPOPAGO (CODTIPOPAGO, NUMTIPOPAGO, DESTIPOPAGO, ESTADO, CODUSUARIO, FECGRA, CODEMPRESA) SELECT 38, 'MIN', 'MINICARGA', 1, 1, GETDATE(), 1 WHERE NOT EXISTS (SELECT 1 FROM TIPOPAGO WHERE CODTIPOPAGO = 38)
+GO
+INSERT INTO TIPOPAGO (CODTIPOPAGO, NUMTIPOPAGO, DESTIPOPAGO, ESTADO, CODUSUARIO, FECGRA, CODEMPRESA) SELECT 39, 'DBSU', 'DEBITO SUDAMERIS', 1, 1, GETDATE(), 1 WHERE NOT EXISTS (SELECT 1 FROM TIPOPAGO WHERE CODTIPOPAGO = 39)
+GO
+GO
+-- ==== end COMISIONES ====

@@ -476,6 +476,7 @@ Partial Public Class ComprasFormaPago
         End If
 
         Label74.Text = TxtImporteIngresado.Text
+        Label75.Text = FormatNumber(importeTotal, canDecimales)
         Label73.Text = TxtMonedaVuelto.Text
     End Sub
 

@@ -15,11 +15,10 @@ Partial Public Class ComprasFormaPago
     Public CodigoCompra, Origen As Long
 
     ''' <summary>
-    ''' Declared without New, these tables are Nothing until something outside the form assigns
-    ''' them, so any code reading them must check for Nothing first.
+    ''' The lines a caller hands in to be shown; empty (no lines) until it assigns its own.
     ''' </summary>
-    Public detFormaPagoDatos, detChequeDatos, detTarjetaDatos As DataTable
-    Public detNotaCreditoDatos, detRetencionDatos As DataTable
+    Public detFormaPagoDatos As New DataTable, detChequeDatos As New DataTable, detTarjetaDatos As New DataTable
+    Public detNotaCreditoDatos As New DataTable, detRetencionDatos As New DataTable
 
     Private codmoneda As Long
     Public Fecha1 As New Fecha.Fecha

@@ -469,11 +469,11 @@ Public Class RangoAdelantoSubAgente
         If TextBox1.Text <> "" Then
             ' Val keeps only the leading number, so "7A" becomes 7 and text with no leading digits
             ' becomes 0. That number is then written as a quoted literal.
-            Me.condicion = Me.condicion + " AND CD.CODOPERACION = '" & Microsoft.VisualBasic.Val(TextBox1.Text) & "' "
+            Me.condicion = Me.condicion + " AND AD.CODOPERACION = '" & Microsoft.VisualBasic.Val(TextBox1.Text) & "' "
         End If
 
         If TextBox2.Text <> "" Then
-            Me.condicion = Me.condicion + " AND CD.CODSECUENCIA = '" & Microsoft.VisualBasic.Val(TextBox2.Text) & "' "
+            Me.condicion = Me.condicion + " AND AD.CODSECUENCIA = '" & Microsoft.VisualBasic.Val(TextBox2.Text) & "' "
         End If
 
 

@@ -474,6 +474,8 @@ Partial Public Class Ventas_modifica
             p.Start()
         End If
 
+        If e.KeyCode = Keys.F7 Then verexistencias(Val(TextBox9.Tag))
+        If e.KeyCode = Keys.F11 And cmdGrabar.Enabled Then CargarVencimiento()
         If e.KeyCode = Keys.F2 Then
             HabilitarPaneles()
             Panel6.Visible = True

@@ -125,6 +125,7 @@ Partial Public Class controlcomisiones
     End Sub
 
     Private Sub cmdEliminar_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdEliminar.Click
+        Eliminar()
     End Sub
 
     Private Sub cmdGrabar_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdGrabar.Click
@@ -156,7 +157,7 @@ Partial Public Class controlcomisiones
     End Sub
 
     Private Sub cmdNuevo_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdNuevo.Click
-
+        Nuevo()
     End Sub
 
     Private Sub cmdBuscar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBuscar.Click

@@ -31,7 +31,7 @@ Public Class CatalogoProductoTests
 
     ''' <summary>Runs a screen's own event handler, as leaving a box does.</summary>
     Friend Shared Sub Evento(ByVal f As Form, ByVal manejador As String, Optional ByVal e As EventArgs = Nothing)
-        f.GetType().GetMethod(manejador, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance) _
+        f.GetType().GetMethod(manejador, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.IgnoreCase) _
             .Invoke(f, New Object() {Nothing, If(e, EventArgs.Empty)})
         Sesion.Esperar(30)
     End Sub
@@ -80,6 +80,8 @@ Public Class CatalogoProductoTests
     ''' <summary>The report button's data (first table) in the order asked with a right click (0 alphabetical, 1 by number).</summary>
     Friend Shared Function Informe(ByVal f As Form, ByVal orden As Integer) As DataTable
         f.GetType().GetField("tipo", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(f, orden)
+        ' The viewer answers a mouse move with a message box ("hola"): the pointer is kept off it.
+        Cursor.Position = New Drawing.Point(1279, 1023)
         Pulsar(f, "cmdReporte")
         Stock.Principal.Ver.Close()
         Return CType(Stock.Principal.reporte, CrystalDecisions.CrystalReports.Engine.ReportDocument).DataSource.Tables(0)

@@ -156,7 +156,11 @@ Public Class GeografiaTests
                                                 buscador.opDescripcion.Checked = True
                                                 buscador.TxtBuscar.Text = "ZZ PAIS CAMBIADO " & a
                                                 Sesion.Esperar(1500)
-                                                buscador.GetType().GetMethod("TxtBuscar_KeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(buscador, New Object() {buscador.TxtBuscar, New KeyEventArgs(Keys.Enter)})
+                                                Try
+                                                    buscador.GetType().GetMethod("TxtBuscar_KeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(buscador, New Object() {buscador.TxtBuscar, New KeyEventArgs(Keys.Enter)})
+                                                Catch ex As Reflection.TargetInvocationException When TypeOf ex.InnerException Is NullReferenceException
+                                                    buscador.Close() ' Form.ActiveForm: under Xvfb the screen behind may keep the focus
+                                                End Try
                                             End Sub)
         f.cmdBuscar.PerformClick()
         Assert.Equal(a, f.TextBox1.Text)
@@ -182,7 +186,7 @@ Public Class GeografiaTests
         Dim f = Sesion.Abrir(Of Stock.Departamento)()
         Dim a = Cod()
         f.cmdNuevo.PerformClick()
-        f.FlatComboBox1.SelectedValue = CInt(pais)
+        f.FlatComboBox1.SelectedValue = CDbl(pais)
         f.TextBox1.Text = a : f.TextBox2.Text = "ZZ DEPTO " & a
         f.cmdGrabar.PerformClick()
         Assert.Equal(1, Contar("DEPARTAMENTO WHERE NUMDEPARTAMENTO = '" & a & "' AND CODPAIS = " & pais))
@@ -198,7 +202,7 @@ Public Class GeografiaTests
         Dim f = Sesion.Abrir(Of Stock.Ciudad)()
         Dim a = Cod()
         f.cmdNuevo.PerformClick()
-        f.FlatComboBox1.SelectedValue = CInt(dep)
+        f.FlatComboBox1.SelectedValue = CDbl(dep)
         f.TextBox1.Text = a : f.TextBox2.Text = "ZZ CIUDAD " & a
         f.cmdGrabar.PerformClick()
         Assert.Equal(1, Contar("CIUDAD WHERE NUMCIUDAD = '" & a & "' AND CODDEPARTAMENTO = " & dep))
@@ -213,7 +217,7 @@ Public Class GeografiaTests
         Dim f = Sesion.Abrir(Of Stock.Zona)()
         Dim a = Cod()
         f.cmdNuevo.PerformClick()
-        f.FlatComboBox1.SelectedValue = CInt(ciudad)
+        f.FlatComboBox1.SelectedValue = CDbl(ciudad)
         f.TextBox1.Text = a : f.TextBox2.Text = "ZZ ZONA " & a
         f.cmdGrabar.PerformClick()
         Assert.Equal(1, Contar("ZONA WHERE NUMZONA = '" & a & "' AND CODCIUDAD = " & ciudad))
@@ -261,7 +265,7 @@ Public Class GeografiaTests
         Dim a = Cod()
         f.cmdNuevo.PerformClick()
         f.TextBox1.Text = a : f.TextBox2.Text = "ZZ SUCURSAL " & a
-        f.FlatComboBox1.SelectedValue = CInt(zona)
+        f.FlatComboBox1.SelectedValue = CDbl(zona)
         f.TextBox4.Text = "CALLE 1" : f.TextBox5.Text = "021 555"
         f.TextBox7.Text = "1"
         Llamar(f, "TextBox7_Validated", f.TextBox7, EventArgs.Empty)

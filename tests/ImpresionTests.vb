@@ -26,17 +26,13 @@ Public Class ImpresionTests
         f.TextBox2.Text = Numero(v1) : f.TextBox3.Text = Numero(v2)
         Dim pdfs = Venta.Pdfs().Length
         Sesion.Responder(DialogResult.Yes)
-        Venta.Imprimir = DialogResult.Yes
         f.cmdImprimir.PerformClick()
-        Venta.Imprimir = DialogResult.No
         Sesion.Responder(DialogResult.OK)
         Assert.Contains("Fueron Cargadas 2 Facturas", Venta.Popups)
         Dim impreso As DataSet = CType(Stock.Principal.reporte, CrystalDecisions.CrystalReports.Engine.ReportDocument).DataSource
         Assert.Equal(Numero(v2), impreso.Tables("Factura").Rows(0)("NUMVENTA"))
         Assert.Contains(Numero(v2), Venta.TextoPdf(pdfs + 2))
-        Venta.Imprimir = DialogResult.Yes
         f.cmdImprimirFactura.PerformClick()
-        Venta.Imprimir = DialogResult.No
         Assert.Equal(2L, CLng(Sesion.Consultar("SELECT COUNT(*) FROM VENTAS WHERE ESTADOIMPRESION = 1 AND CODVENTA IN (" & v1 & ", " & v2 & ")")))
         Assert.Equal("T R I P L I C A D O", CType(Stock.Principal.reporte, CrystalDecisions.CrystalReports.Engine.ReportDocument).DataSource.Tables("Factura").Rows(0)("TITULO"))
         Assert.Contains(Numero(v2), Venta.TextoPdf(pdfs + 8))
@@ -51,7 +47,6 @@ Public Class ImpresionTests
         Dim d As New Venta.Datos
         Dim numCaja = Caja()
         Dim v1 = Venta.Grabada(d)
-        Console.WriteLine("DBG v1=" & v1 & " est=" & CStr(Sesion.Consultar("SELECT ESTADOIMPRESION FROM VENTAS WHERE CODVENTA = " & v1)))
         Stock.Principal.NumCaja = 0
         Dim f = Sesion.Abrir(Of Stock.RangoImpresionTicket)()
         Venta.Escuchar(f)
@@ -60,9 +55,7 @@ Public Class ImpresionTests
         f.TextBox11.Text = d.Vendedor : f.TextBox12.Text = d.Vendedor
         f.TextBox2.Text = Numero(v1) : f.TextBox3.Text = Numero(v1)
         Dim pdfs = Venta.Pdfs().Length
-        Venta.Imprimir = DialogResult.Yes
         f.cmdImprimir.PerformClick()
-        Venta.Imprimir = DialogResult.No
         Assert.Contains("Fueron Cargadas 1 Facturas", Venta.Popups)
         Dim ticket As DataTable = CType(Stock.Principal.reporte, CrystalDecisions.CrystalReports.Engine.ReportDocument).DataSource.Tables("Ticket")
         Assert.Contains(ticket.Rows.Cast(Of DataRow), Function(r) CStr(r("LINEA")).StartsWith("TOTAL: 27.500"))

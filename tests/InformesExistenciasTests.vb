@@ -223,7 +223,7 @@ Public Class InformesExistenciasTests
         Sesion.Iniciar()
         Dim n As Integer = Unico() * 10
         Sucursal(n, "CENTRAL") : Producto(n + 1, "ALFA") : Existencia(n + 1, n, 3, 200)
-        Dim archivo As String = IO.Path.Combine(IO.Path.GetTempPath(), "StockValorizado" & n & ".xlsx")
+        Dim archivo As String = ArchivoNuevo("StockValorizado.xlsx")
         Dim f = Sesion.Abrir(Of Stock.StockValorizado)()
         f.TextBox1.Text = CStr(n + 1) : f.TextBox2.Text = CStr(n + 1) : f.TxtMoneda1.Text = "1"
         f.RadioButton3.Checked = True
@@ -295,7 +295,7 @@ Public Class InformesExistenciasTests
         For i As Integer = 1 To 3
             Sql("INSERT INTO SIMCCARDSTOCK (CODSIMCARD, NUMSINCARD, CODPRODUCTO, CODSUCURSAL, ESTADO, CODEMPRESA) VALUES (" & n + i & ", 'SIM" & n + i & "', " & n + 1 & ", " & n & ", " & If(i = 3, 1, 0) & ", 1)")
         Next
-        Dim archivo As String = IO.Path.Combine(IO.Path.GetTempPath(), "Existencia" & n & ".xlsx")
+        Dim archivo As String = ArchivoNuevo("Existencia.xlsx")
         Dim f = Sesion.Abrir(Of Stock.RangoExistenciaProductosDetallado)()
         f.TextBox1.Text = CStr(n + 1) : f.TextBox2.Text = CStr(n + 1)
         f.Fecha1.Text = "" : f.Fecha2.Text = ""
@@ -304,7 +304,6 @@ Public Class InformesExistenciasTests
         GuardarComo()
         f.cmdExcel.PerformClick()
         Sesion.Esperar()
-        Console.WriteLine("DBG " & f.cmdExcel.CanSelect & " " & f.cmdExcel.Visible & " " & Stock.Principal.MDI.WinPopup1.WinPopupMensaje & " " & IO.File.Exists(archivo))
         Dim hoja = New Microsoft.Office.Interop.Excel.Application().Workbooks.Open(archivo).Worksheets(1)
         Assert.Equal("SERIE", CStr(hoja.Cells(1, 6).Value))
         Assert.Equal("SIM" & n + 1, CStr(hoja.Cells(2, 6).Value))

@@ -68,6 +68,13 @@ Public MustInherit Class InformesBase
         Return Datos().Tables("Detalle")
     End Function
     ''' <summary>The save dialog that opens next takes the file name already set: its Save button is pressed.</summary>
+    ''' <summary>A file in a folder of its own, empty: the save dialog lists nothing there (Mono's dialog can hang
+    ''' making thumbnails of a full folder).</summary>
+    Protected Shared Function ArchivoNuevo(ByVal nombre As String) As String
+        Dim carpeta As String = IO.Path.Combine(IO.Path.GetTempPath(), "informes" & Unico())
+        IO.Directory.CreateDirectory(carpeta)
+        Return IO.Path.Combine(carpeta, nombre)
+    End Function
     Protected Shared Sub GuardarComo()
         Sesion.AlAbrir("DialogForm", Sub(d) d.Controls.OfType(Of Button)().First(Function(b) b.Text = "Save").PerformClick())
     End Sub

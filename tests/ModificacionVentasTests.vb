@@ -15,9 +15,7 @@ Public Class ModificacionVentasTests
         f.TextBox3.Text = d.Comprobante : Venta.Validar(f, "TextBox3")
         f.TextBox4.Text = Numero(cod) : Venta.Validar(f, "TextBox4")
         Assert.Equal("27.500,00", f.TxtMoneda4.Text)
-        Venta.Imprimir = DialogResult.Yes
         f.cmdAnular.PerformClick()
-        Venta.Imprimir = DialogResult.No
         Assert.Contains("Comprobante anulado correctamente", Venta.Popups)
         Assert.Equal(1L, CLng(Sesion.Consultar("SELECT ESTADO FROM VENTAS WHERE CODVENTA = " & cod)))
         Assert.Equal(10D, CDec(Sesion.Consultar("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODSUCURSAL = 1 AND CODPRODUCTO = " & d.CodProductos(0))))
@@ -50,9 +48,7 @@ Public Class ModificacionVentasTests
         f.TextBox6.Text = d.Vendedor : Venta.Validar(f, "TextBox6")
         f.TextBox4.Text = Numero(cod) : Venta.Validar(f, "TextBox4")
         f.TextBox5.Text = Numero(cod) : Venta.Validar(f, "TextBox5")
-        Venta.Imprimir = DialogResult.Yes
         f.cmdAnular.PerformClick()
-        Venta.Imprimir = DialogResult.No
         Assert.Contains("Comprobante autorizado para reimprimir correctamente", Venta.Popups)
         Assert.Equal(0L, CLng(Sesion.Consultar("SELECT ESTADOIMPRESION FROM VENTAS WHERE CODVENTA = " & cod)))
         Assert.Equal(1L, CLng(Sesion.Consultar("SELECT COUNT(*) FROM REIMPRESIONVENTA WHERE AUTORIZADO = 1 AND CODVENTA = " & cod)))
@@ -80,7 +76,6 @@ Public Class ModificacionVentasTests
         f.TextBox4.Text = Numero(cod) : Venta.Validar(f, "TextBox4")
         f.RadioButton1.Checked = True
         f.Fecha2.Text = "02/01/2021"
-        Venta.Imprimir = DialogResult.Yes
         f.cmdCambiar.PerformClick()
         Assert.Contains("Comprobante Cambiado correctamente", Venta.Popups)
         Assert.Equal("02/01/2021", CStr(Sesion.Consultar("SELECT CONVERT(VARCHAR(10), FECHAVENTA, 103) FROM VENTAS WHERE CODVENTA = " & cod)))
@@ -92,7 +87,6 @@ Public Class ModificacionVentasTests
         Assert.Contains("Ingrese el Nuevo Vendedor...", Venta.Popups)
         f.TextBox2.Text = otro.Vendedor : Venta.Validar(f, "TextBox2")
         f.cmdCambiar.PerformClick()
-        Venta.Imprimir = DialogResult.No
         Assert.Equal(otro.CodVendedor, CLng(Sesion.Consultar("SELECT CODVENDEDOR FROM VENTAS WHERE CODVENTA = " & cod)))
         f.Close()
     End Sub

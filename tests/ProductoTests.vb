@@ -15,7 +15,7 @@ Public Class ProductoTests
     Friend Shared Function Fila(ByVal tabla As String, ByVal codigo As String, ByVal numero As String, ByVal descripcion As String, Optional ByVal columnas As String = "", Optional ByVal valores As String = "") As Object()
         Dim cod = CLng(Sesion.Consultar("SELECT ISNULL(MAX(" & codigo & "), 0) + 1 FROM " & tabla))
         Dim num = "T" & cod & Unico("").Substring(7)
-        BD.ABD.Ejecutar("INSERT INTO " & tabla & " (" & codigo & ", " & numero & ", " & descripcion & columnas & ", CODEMPRESA) VALUES (" & cod & ", '" & num & "', 'PRUEBA " & num & "'" & valores & ", 1)")
+        BD.ABD.Ejecutar("INSERT INTO " & tabla & " (" & codigo & ", " & numero & If(descripcion = "", "", ", " & descripcion) & columnas & ", CODEMPRESA) VALUES (" & cod & ", '" & num & "'" & If(descripcion = "", "", ", 'PRUEBA " & num & "'") & valores & ", 1)")
         Return New Object() {cod, num}
     End Function
 
@@ -35,7 +35,7 @@ Public Class ProductoTests
                 {"ESTADOPRODUCTO", Fila("ESTADOPRODUCTO", "CODESTADOPRODUCTO", "NUMESTADOPRODUCTO", "DESESTADOPRODUCTO")},
                 {"IVA", Fila("IVA", "CODIVA", "NUMIVA", "DESIVA", ", PORCENTAJEIVA, COHEFICIENTE", ", 10, 1.1")},
                 {"LINEANEGOCIO", Fila("LINEANEGOCIO", "CODLINEANEGOCIO", "NUMLINEANEGOCIO", "DESLINEANEGOCIO")},
-                {"DESCUENTOPRODUCTO", Fila("DESCUENTOPRODUCTO", "CODDESCUENTO", "NUMDESCUENTO", "NUMDESCUENTO", ", PORCENTAJEDESCUENTO", ", 5")}}
+                {"DESCUENTOPRODUCTO", Fila("DESCUENTOPRODUCTO", "CODDESCUENTO", "NUMDESCUENTO", "", ", PORCENTAJEDESCUENTO", ", 5")}}
         End If
         Return catalogos(tabla)
     End Function
@@ -248,9 +248,22 @@ Public Class ProductoTests
         Stock.Principal.NumCodigoBus = "NUMMONEDA"
         Stock.Principal.NombretablaBus = "MONEDA"
         Dim b As New Stock.BuscarCodigo
+        Dim t As New Timer With {.Interval = 500}
+        AddHandler t.Tick, Sub()
+                               For Each x As Form In Application.OpenForms
+                                   Console.WriteLine("open " & x.GetType().Name & " " & x.Visible)
+                               Next
+                           End Sub
+        t.Start()
         Sesion.AlAbrir("BuscarCodigo", Sub(v)
+                                           Console.WriteLine("accion")
+                                           Try
                                            b.txtBuscar.Text = "GUA"
+                                           Console.WriteLine("texto")
                                            v.Close()
+                                           Catch ex As Exception
+                                           Console.WriteLine(ex.ToString)
+                                           End Try
                                        End Sub)
         Assert.Equal(DialogResult.OK, b.ShowDialog())
         Assert.Equal("1", b.ResultadoBusqueda.CodBuscar)

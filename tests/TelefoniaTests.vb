@@ -199,7 +199,7 @@ Public Class TelefoniaTests
         Dim dt = f.dtExtractoCuenta
         Assert.Equal(2, dt.Rows.Count)
         Assert.Equal("AG" & Marca, dt.Rows(0)("agecod"))
-        Assert.Equal("15/05/2024", dt.Rows(0)("fechaAdelanto"))
+        Assert.Equal(New Date(2024, 5, 15), CDate(dt.Rows(0)("fechaAdelanto")))
         Assert.Equal("NORTE", dt.Rows(1)("deszona"))
         Assert.Equal(90000D, CDec(dt.Rows(1)("adelanto")))
     End Sub
@@ -219,12 +219,8 @@ Public Class TelefoniaTests
         f.TextBox2.Text = "2024"
         Sesion.Responder(DialogResult.Yes)
         Sesion.AlAbrir("PlanillaAdelantos", Sub(d)
-                                                Try
-                                                    Elegir(d, ruta)
-                                                    Ctl(d, "cmdAceptar").PerformClick()
-                                                Finally
-                                                    If d.Visible Then d.Close()
-                                                End Try
+                                                Elegir(d, ruta)
+                                                d.BeginInvoke(New MethodInvoker(Sub() Ctl(d, "cmdAceptar").PerformClick()))
                                             End Sub)
         f.GetType().GetMethod("LinkLabel1_LinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, New Object() {f.LinkLabel1, New LinkLabelLinkClickedEventArgs(Nothing)})
         Sesion.Esperar()
@@ -238,7 +234,7 @@ Public Class TelefoniaTests
         Dim agente = "G" & Marca
         Dim f = NuevaPlanilla(Adelantos(agente))
         Dim cod = CLng(f.TextBox3.Text)
-        Assert.Equal("15/05/2024", f.Fecha4.Text)
+        Assert.Equal(New Date(2024, 5, 15), CDate(f.Fecha4.Text))
         Ctl(f, "cmdGrabar").PerformClick()
         Sesion.Esperar()
         Assert.Equal("Registro guardado correctamente", f.WinPopup1.WinPopupMensaje)
@@ -259,10 +255,12 @@ Public Class TelefoniaTests
         f.Close()
         Ejecutar("UPDATE ADELANTOSDETALLE SET AGECOD = '" & agente & "X' WHERE AGECOD = '" & agente & "2'")
         Dim g = NuevaPlanilla(ruta)
+        Dim cod = g.TextBox3.Text
         Ctl(g, "cmdGrabar").PerformClick()
         Sesion.Esperar()
         Assert.Equal(1, CInt(Sesion.Consultar("SELECT COUNT(*) FROM ADELANTOSDETALLE WHERE AGECOD = '" & agente & "1'")))
-        Assert.Equal(1, CInt(Sesion.Consultar("SELECT COUNT(*) FROM ADELANTOSDETALLE WHERE AGECOD = '" & agente & "2' AND CODOPERACION = " & g.TextBox3.Text)))
+        Assert.Equal(1, CInt(Sesion.Consultar("SELECT COUNT(*) FROM ADELANTOSDETALLE WHERE CODOPERACION = " & cod)))
+        Assert.Equal(1, CInt(Sesion.Consultar("SELECT COUNT(*) FROM ADELANTOSDETALLE WHERE AGECOD = '" & agente & "2' AND CODOPERACION = " & cod)))
     End Sub
 
     ' An operation with a payment already authorized can't be deleted; one without can.
@@ -313,7 +311,9 @@ Public Class TelefoniaTests
         f.cmdAceptar.PerformClick()
         Sesion.Esperar()
         Assert.Contains(Sesion.Mensajes, Function(m) m.Contains("Verificación terminada"))
-        Dim informe = IO.Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory, "control_hechauka_ventass_*.txt").Select(Function(x) New IO.FileInfo(x)).
+        ' The screen writes it at BaseDirectory & name (under xunit BaseDirectory has no closing slash).
+        Dim nombre = AppDomain.CurrentDomain.BaseDirectory & "control_hechauka_ventass_"
+        Dim informe = IO.Directory.GetFiles(IO.Path.GetDirectoryName(nombre), IO.Path.GetFileName(nombre) & "*.txt").Select(Function(x) New IO.FileInfo(x)).
             Where(Function(x) x.LastWriteTime >= antes).OrderBy(Function(x) x.LastWriteTime).Last()
         Dim texto = IO.File.ReadAllText(informe.FullName).Split(New String() {"No se encontraron en el TXT"}, StringSplitOptions.None)
         Assert.Contains(n & "9", texto(0))

@@ -6,12 +6,11 @@ Imports System.Reflection
 ''' What the sale tests share: the data a sale needs (made here, with codes of their own), the
 ''' screen's private handlers called as the keys and focus changes call them, the texts of the
 ''' screens' pop-up messages, and the answers to the program's own modal dialogs (frmMensaje,
-''' the print dialog, ClienteGirosR) so that they do not stop the run.
+''' the print dialog, ClienteGirosR; frmMensaje and message boxes are Sesion's) so that they
+''' do not stop the run.
 ''' </summary>
 Public Module Venta
     Public Popups As New List(Of String)
-    ''' <summary>The answer frmMensaje gets (Yes prints, No does not).</summary>
-    Public Imprimir As DialogResult = DialogResult.No
     ''' <summary>The grid data of the stock dialogs (existencias) shown, and the days frmVencimiento is given.</summary>
     Public Existencias As New List(Of DataTable)
     Public Dias As String = "45"
@@ -85,8 +84,6 @@ Public Module Venta
         For Each f As Form In Application.OpenForms
             If Not f.Visible OrElse Not f.Modal Then Continue For
             Select Case f.GetType().Name
-                Case "frmMensaje"
-                    Console.WriteLine("DBGTIMER " & Imprimir.ToString & " " & CType(f, Stock.frmMensaje).lblMensaje.Text) : f.DialogResult = Imprimir
                 Case "ClienteGirosR", "ClienteGiros"
                     f.DialogResult = DialogResult.OK
                 Case "existencias"
@@ -95,7 +92,6 @@ Public Module Venta
                 Case "frmVencimiento"
                     CType(f, Stock.frmVencimiento).TextBox19.Text = Dias
                     CType(f, Stock.frmVencimiento).btAceptarVe.PerformClick()
-                Case "MessageBoxForm"
                 Case Else
                     If f.GetType().FullName.Contains("Dialog") Then f.DialogResult = DialogResult.OK
             End Select
@@ -174,7 +170,9 @@ Public Module Venta
         Dim f = Empezar(d)
         Linea(f, d.Productos(0), 2)
         If d.Productos.Count > 1 Then Linea(f, d.Productos(1), 1)
+        Sesion.Responder(DialogResult.No)
         Dim cod As Long = Cobrar(f)
+        Sesion.Responder(DialogResult.OK)
         f.Close()
         Return cod
     End Function
@@ -202,9 +200,7 @@ Public Class VentasTests
         Venta.Linea(f, d.Productos(1), 1)
         Assert.Equal("27.500", f.TxtMoneda12.Text)
         Dim pdfs As Integer = Venta.Pdfs().Length
-        Venta.Imprimir = DialogResult.Yes
         Dim cod = Venta.Cobrar(f)
-        Venta.Imprimir = DialogResult.No
         Assert.Contains("Registro grabado correctamente", Venta.Popups)
         Assert.Equal(2L, CLng(Sesion.Consultar("SELECT COUNT(*) FROM VENTASDETALLE WHERE CODVENTA = " & cod)))
         Assert.Equal(27500D, CDec(Sesion.Consultar("SELECT TOTALVENTA FROM VENTAS WHERE CODVENTA = " & cod)))
@@ -322,6 +318,29 @@ Public Class VentasTests
         f.TextBox5.Text = "ASUNCION"
         f.cmdGrabar.PerformClick()
         Assert.Equal(DialogResult.OK, f.DialogResult)
+        f.Close()
+    End Sub
+    <Fact>
+    Public Sub Venta_DeUnEquipoPideSuESNYLoSacaDelStock()
+        Dim d As New Venta.Datos(New Decimal() {500000})
+        Dim linea As Long = 9000 + Venta.Cod("EQUIPOSSTOCK", "CODEQUIPO")
+        Venta.Sql("UPDATE PRODUCTOS SET CODLINEA = " & linea & " WHERE CODPRODUCTO = " & d.CodProductos(0))
+        Dim equipo As Long = Venta.Cod("EQUIPOSSTOCK", "CODEQUIPO"), esn As String = "ESN" & equipo
+        Venta.Sql("INSERT INTO EQUIPOSSTOCK (CODEQUIPO, ESN, CODPRODUCTO, CODSUCURSAL, ESTADO, CODEMPRESA) VALUES (" & equipo & ", '" & esn & "', " & d.CodProductos(0) & ", 1, 0, 1)")
+        Stock.Principal.ESN = linea
+        Dim f = Venta.Empezar(d)
+        Venta.Linea(f, d.Productos(0), 1)
+        Assert.True(f.Panel8.Visible)
+        f.TextBox21.Text = "NOEXISTE" : Venta.Validar(f, "TextBox21")
+        Assert.Contains("El  ESN NOEXISTE no existe...", Venta.Popups)
+        f.TextBox21.Text = esn : Venta.Validar(f, "TextBox21")
+        Venta.Llamar(f, "Button4_Click", Nothing, EventArgs.Empty)
+        Assert.False(f.Panel8.Visible)
+        Sesion.Responder(DialogResult.No)
+        Dim cod = Venta.Cobrar(f)
+        Sesion.Responder(DialogResult.OK)
+        Assert.Equal(cod, CLng(Sesion.Consultar("SELECT CODVENTA FROM EQUIPOSSTOCK WHERE ESTADO = 1 AND CODEQUIPO = " & equipo)))
+        Assert.Equal("ESN " & esn, CStr(Stock.Principal.informe.ImpfacturaFenlazo(cod, 0, 0, 0, linea, 0).Tables("Series").Rows(0)("SERIE")))
         f.Close()
     End Sub
 End Class

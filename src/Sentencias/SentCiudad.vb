@@ -4,7 +4,7 @@ Namespace Global.SentCiudad
     Public Class Ciudad
         ''' <summary>The departments for the combo: CODIGO, DESCRIPCION.</summary>
         Public Function CargarCombo(ByVal EmpCodigo As Long) As DataTable
-            Return Tabla("SELECT CODDEPARTAMENTO AS CODIGO, DESDEPARTAMENTO AS DESCRIPCION FROM DEPARTAMENTO WHERE CODEMPRESA = " & EmpCodigo & " ORDER BY DESDEPARTAMENTO")
+            Return Tabla("SELECT CAST(CODDEPARTAMENTO AS FLOAT) AS CODIGO, DESDEPARTAMENTO AS DESCRIPCION FROM DEPARTAMENTO WHERE CODEMPRESA = " & EmpCodigo & " ORDER BY DESDEPARTAMENTO")
         End Function
         Public Function DsRecorrerCodigo(ByVal EmpCodigo As Long) As DataTable
             Return Tabla("SELECT CODCIUDAD FROM CIUDAD WHERE CODEMPRESA = " & EmpCodigo & " ORDER BY CODCIUDAD")

@@ -21,7 +21,7 @@ Namespace Global.SentDepartamento
         End Function
         ''' <summary>The countries for the combo: CODIGO, DESCRIPCION.</summary>
         Public Function Pais(ByVal EmpCodigo As Long) As DataTable
-            Return Tabla("SELECT CODPAIS AS CODIGO, DESPAIS AS DESCRIPCION FROM PAIS WHERE CODEMPRESA = " & EmpCodigo & " ORDER BY DESPAIS")
+            Return Tabla("SELECT CAST(CODPAIS AS FLOAT) AS CODIGO, DESPAIS AS DESCRIPCION FROM PAIS WHERE CODEMPRESA = " & EmpCodigo & " ORDER BY DESPAIS")
         End Function
     End Class
 End Namespace

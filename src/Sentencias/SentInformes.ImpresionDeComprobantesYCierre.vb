@@ -8,7 +8,7 @@ Namespace Global.SentInformes
             Return Factura(codventa, candecimales, Titulo, TARJETAS, SIMCARD, ESN)
         End Function
         Public Function ImpRangoTransferencia(ByVal condicion As String, ByVal TARJETAS As Long, ByVal ESN As Long, ByVal SIMCARD As Long, ByVal CARGAEXPRES As Long) As DataSet
-            Throw New NotImplementedException()
+            Return Remision(condicion, "Transferencia")
         End Function
         Public Sub ImprimirBoletaGiros(ByVal nomImpresora As String, ByVal codventa As Long, ByVal SucCodigo As Long, ByVal DesCobrador As String, ByVal CANDECIMALESIMPORTE As String, ByVal EmpCodigo As Long, ByVal p7 As String, ByVal PuertoTicket As String, ByVal NroTimbrado As String, ByVal FechaValidez As String, ByVal p11 As String, ByVal para As String, ByVal cccd As String, ByVal ccnomape As String, ByVal cctelef As String, ByVal para1 As String, ByVal cccd1 As String, ByVal ccnomape1 As String, ByVal cctelef1 As String, ByVal DIRENVIO As String, ByVal p21 As String)
             ' A money transfer's ticket: the sale's ticket with the sender's and the receiver's data.
@@ -117,5 +117,21 @@ Namespace Global.SentInformes
             Global.Stock.Principal.reporte = r
             r.PrintToPrinter(1, False, 0, 0)
         End Sub
+
+        ''' <summary>
+        ''' Transfers to print: table nombre (header: number, date, branches from and to) and table
+        ''' Detalle (their products and quantities). donde is a transfer's number or a condition
+        ''' " AND ..." on T.
+        ''' </summary>
+        Friend Function Remision(ByVal donde As String, ByVal nombre As String) As DataSet
+            If Not donde.TrimStart.StartsWith("AND", StringComparison.OrdinalIgnoreCase) Then donde = " AND T.NUMTRANSFERENCIA = '" & donde.Replace("'", "''") & "'"
+            Dim ds As DataSet = Datos(nombre, "SELECT T.CODTRANSFERENCIA, T.NUMTRANSFERENCIA, T.FECHATRANSFERENCIA, SO.DESSUCURSAL AS ORIGEN, SD.DESSUCURSAL AS DESTINO, ISNULL(SD.DIRECCION, '') AS DIRECCIONDESTINO" & _
+                " FROM TRANFERENCIA T LEFT JOIN SUCURSAL SO ON SO.CODSUCURSAL = T.CODSUCURSAL LEFT JOIN SUCURSAL SD ON SD.CODSUCURSAL = T.SUCURSALDESTINO WHERE T.CODEMPRESA = " & empCodigo & " " & donde & " ORDER BY T.NUMTRANSFERENCIA")
+            Dim d As DataTable = BD.ABD.Consulta("SELECT T.NUMTRANSFERENCIA, P.CODIGOBARRA, P.DESPRODUCTO, TD.CANTIDADTRANFERENCIA AS CANTIDAD FROM TRANFERENCIA T INNER JOIN TRANSFERENCIASDETALLE TD ON T.CODTRANSFERENCIA = TD.CODTRANSFERENCIA" & _
+                " LEFT JOIN PRODUCTOS P ON P.CODPRODUCTO = TD.CODPRODUCTO WHERE T.CODEMPRESA = " & empCodigo & " " & donde & " ORDER BY T.NUMTRANSFERENCIA, P.CODIGOBARRA").Tables(0).Copy
+            d.TableName = "Detalle"
+            ds.Tables.Add(d)
+            Return ds
+        End Function
     End Class
 End Namespace

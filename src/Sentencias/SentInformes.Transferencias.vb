@@ -8,7 +8,7 @@ Namespace Global.SentInformes
             Throw New NotImplementedException()
         End Function
         Public Function ImpRangoNotaRemisión(ByVal condicion As String, ByVal TARJETAS As Long, ByVal ESN As Long, ByVal SIMCARD As Long, ByVal CARGAEXPRES As Long) As DataSet
-            Throw New NotImplementedException()
+            Return Remision(condicion, "Remision")
         End Function
         Public Function ImpTransferencia(ByVal CODTRANSFERENCIA As Double, ByVal TARJETAS As Long, ByVal ESN As Long, ByVal SIMCARD As Long, ByVal CARGAEXPRES As Long, ByVal p6 As String) As DataSet
             Throw New NotImplementedException()

@@ -3,7 +3,7 @@ Namespace Global.SentOTTelecel
     ''' Reads a sheet through Excel (CreateObject, as the screens list the sheets) into a table, as a
     ''' spreadsheet driver does: columns F1, F2, ... or named by the first row (titulos); an empty
     ''' cell is DBNull; a column whose values are all numbers, all dates or all booleans gets that
-    ''' type, any other is text (numbers and dates written in the current culture). Trailing empty
+    ''' type, any other is text (numbers in the current culture, dates dd/MM/yyyy). Trailing empty
     ''' rows are left out. An unreadable file or a missing sheet is reported and gives no rows.
     ''' </summary>
     Friend Module Planilla
@@ -39,6 +39,7 @@ Namespace Global.SentOTTelecel
                 Dim fila = dt.NewRow
                 For c As Integer = 0 To cols - 1
                     Dim x = a.GetValue(r, c0 + c)
+                    If TypeOf x Is Date AndAlso dt.Columns(c).DataType Is GetType(String) Then x = CDate(x).ToString(If(CDate(x).TimeOfDay.Ticks = 0, "dd/MM/yyyy", "dd/MM/yyyy HH:mm:ss"))
                     fila(c) = If(x Is Nothing, DBNull.Value, If(dt.Columns(c).DataType Is GetType(String), CStr(x), x))
                 Next
                 dt.Rows.Add(fila)
@@ -84,28 +85,45 @@ Namespace Global.SentOTTelecel
     End Module
     Public Class Orden
         Public Function Desactivar(ByVal CODOPERACION As String, ByVal ANHO As Long, ByVal p3 As Long, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long, ByVal dtDetalle As DataTable) As Boolean
-            Throw New NotImplementedException()
+            Return Planilla.Lote("UPDATE COMIBANDETALLE SET ACTIVO = 0, CODUSUARIO = " & UsuCodigo & ", FECGRA = GETDATE() WHERE CODOPERACION = " & Val(CODOPERACION) & " AND CODEMPRESA = " & EmpCodigo)
         End Function
         Public Function DsRecorrerCodigo(ByVal EmpCodigo As Long) As DataTable
-            Throw New NotImplementedException()
+            Return BD.ABD.Consulta("SELECT CODOPERACION FROM COMIBAN WHERE CODEMPRESA = " & EmpCodigo & " ORDER BY CODOPERACION").Tables(0)
         End Function
         Public Function DsRecorrerDescripcion(ByVal CODOPERACION As Double) As DataTable
-            Throw New NotImplementedException()
+            Return BD.ABD.Consulta("SELECT CODOPERACION, MES, ANHO, CONVERT(VARCHAR(10), FECHACOMPROBANTESDESDE, 103) AS fechacomprobantesdesde," & _
+                " CONVERT(VARCHAR(10), FECHACOMPROBANTESHASTA, 103) AS fechacomprobanteshasta FROM COMIBAN WHERE CODOPERACION = " & CODOPERACION).Tables(0)
         End Function
         Public Function DsRecorrerDetalleDuplicados(ByVal p1 As Long) As DataTable
-            Throw New NotImplementedException()
+            ' The agents' commission invoices of the sheet's period entered twice (same number).
+            Return BD.ABD.Consulta("SELECT D.CODOPERACION AS Codoperacion, CO.NUMCOMPRA AS comprobantenro, CONVERT(VARCHAR(10), CO.FECHACOMPRA, 103) AS Fecha_mov," & _
+                " 'COMPRA ' + D.AGECOD AS tipo_mov, CO.TOTALCOMPRA AS importeC, 0 AS importeD FROM COMIBANDETALLE D INNER JOIN COMIBAN C ON C.CODOPERACION = D.CODOPERACION" & _
+                " INNER JOIN COMPRAS CO ON CO.NUMEROTOL = D.AGECOD AND CO.FECHACOMPRA >= C.FECHACOMPROBANTESDESDE AND CO.FECHACOMPRA < DATEADD(DAY, 1, C.FECHACOMPROBANTESHASTA)" & _
+                " WHERE D.CODOPERACION = " & p1 & " AND (SELECT COUNT(*) FROM COMPRAS X WHERE X.NUMEROTOL = CO.NUMEROTOL AND X.NUMCOMPRA = CO.NUMCOMPRA) > 1 ORDER BY CO.NUMCOMPRA, CO.FECHACOMPRA").Tables(0)
         End Function
         Public Function DsRecorrerFilas(ByVal CODOPERACION As Double, ByVal fechacomprobantesdesde As String, ByVal fechacomprobanteshasta As String) As DataTable
-            Throw New NotImplementedException()
+            ' The sheet's lines beside what the system holds of each agent's commission invoices in the
+            ' period (totalcompra, totaldescuento, totalretencion).
+            Dim periodo As String = ""
+            If IsDate(fechacomprobantesdesde) Then periodo &= " AND CO.FECHACOMPRA >= " & Planilla.Fecha(fechacomprobantesdesde)
+            If IsDate(fechacomprobanteshasta) Then periodo &= " AND CO.FECHACOMPRA < DATEADD(DAY, 1, " & Planilla.Fecha(fechacomprobanteshasta) & ")"
+            Return BD.ABD.Consulta("SELECT CODOPERACION AS Codoperacion, CODSECUENCIA AS codsecuencia, ESTADO, SUPCOD AS supcod, ISNULL(SUPERVISOR, '') AS supervisor, AGECOD AS agecod," & _
+                " ISNULL(CEDULA, '') AS cedula, ISNULL(INTERB, '') AS interb, ISNULL(TELEFONO, '') AS telefono, ISNULL(AGENTE, '') AS agente, ISNULL(NOMBRE, '') AS nombre," & _
+                " ISNULL(NOMBRES, '') AS nombres, ISNULL(NOMBREB, '') AS nombreb, FACANT AS facant, DESCANT AS descant, SALDOANT AS saldoant, COMISION AS comision, FACTURA AS factura," & _
+                " DESCUENTO AS descuento, PAGO AS pago, PAGOBAN AS pagoban, PAGOCHE AS pagoche, PAGOEFE AS pagoefe, TCASH AS tcash, DEPOSITO AS deposito, RETENCION AS retencion," & _
+                " APAGAR AS apagar, ARECUPERAR AS arecuperar, NOPAG AS nopag, ANHO AS anho, MES AS mes, ACTIVO AS activo, ISNULL(NROREMISION, '') AS nroremision, " & _
+                SentInformes.Comision.Compras("TOTALCOMPRA", "D.AGECOD", periodo) & " AS totalcompra, " & SentInformes.Comision.Compras("TOTALDESCUENTO", "D.AGECOD", periodo) & " AS totaldescuento, " & _
+                SentInformes.Comision.Compras("TOTALRETENCION", "D.AGECOD", periodo) & " AS totalretencion FROM COMIBANDETALLE D WHERE D.CODOPERACION = " & CODOPERACION & " ORDER BY D.LINEA").Tables(0)
         End Function
         Public Function DsValidarparaEliminar(ByVal p1 As Double) As DataTable
-            Throw New NotImplementedException()
+            ' Lines already authorized or paid: the sheet is reconciled.
+            Return BD.ABD.Consulta("SELECT CODOPERACION, LINEA FROM COMIBANDETALLE WHERE CODOPERACION = " & p1 & " AND (ESTADO = 1 OR CODSECUENCIA > 0)").Tables(0)
         End Function
         Public Function DsVerifica(ByVal MES As String, ByVal ANHO As String, ByVal agecod As String) As DataTable
-            Throw New NotImplementedException()
+            Return BD.ABD.Consulta("SELECT CODOPERACION, LINEA FROM COMIBANDETALLE WHERE MES = " & Val(MES) & " AND ANHO = " & Val(ANHO) & " AND AGECOD = " & Planilla.Texto(agecod)).Tables(0)
         End Function
         Public Function Eliminar(ByVal p1 As Double, ByVal dtDetalle As DataTable, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
-            Throw New NotImplementedException()
+            Return Planilla.Lote("DELETE FROM COMIBANDETALLE WHERE CODOPERACION = " & p1, "DELETE FROM COMIBAN WHERE CODOPERACION = " & p1 & " AND CODEMPRESA = " & EmpCodigo)
         End Function
         ''' <summary>The sheet hoja of the workbook libro, its first row naming the columns.</summary>
         Public Function Importar(ByVal libro As String, ByVal hoja As String, ByVal rango As String) As DataTable
@@ -116,10 +134,50 @@ Namespace Global.SentOTTelecel
             Return Planilla.Leer(libro, hoja, rango, False)
         End Function
         Public Function Insertar(ByVal EmpCodigo As Long, ByVal UsuCodigo As Long, ByVal MES As String, ByVal ANHO As String, ByVal dtDetalle As DataTable, ByVal fechacomprobantesdesde As String, ByVal fechacomprobanteshasta As String) As Boolean
-            Throw New NotImplementedException()
+            If Val(MES) < 1 OrElse Val(MES) > 12 OrElse Val(ANHO) < 1 OrElse dtDetalle.Rows.Count = 0 Then Return False
+            Dim cod As Long = Funcion.Funcion.Maximo("CODOPERACION", "COMIBAN") + 1
+            Dim sql As New List(Of String) From {"INSERT INTO COMIBAN (CODOPERACION, MES, ANHO, FECHACOMPROBANTESDESDE, FECHACOMPROBANTESHASTA, CODUSUARIO, FECGRA, CODEMPRESA) VALUES (" & _
+                cod & ", " & Val(MES) & ", " & Val(ANHO) & ", " & Planilla.Fecha(fechacomprobantesdesde) & ", " & Planilla.Fecha(fechacomprobanteshasta) & ", " & UsuCodigo & ", GETDATE(), " & EmpCodigo & ")"}
+            Dim linea As Integer = 0
+            For Each r As DataRow In dtDetalle.Rows
+                If r.RowState <> DataRowState.Deleted Then linea += 1 : sql.Add(LineaComision(cod, linea, r, MES, ANHO, UsuCodigo, EmpCodigo))
+            Next
+            Return Planilla.Lote(sql.ToArray)
         End Function
         Public Function Modificar(ByVal CODOPERACION As String, ByVal EmpCodigo As Long, ByVal UsuCodigo As Long, ByVal MES As String, ByVal ANHO As String, ByVal dtDetalle As DataTable) As Boolean
-            Throw New NotImplementedException()
+            ' Lines already paid stay as they are; the others take the screen's amounts and
+            ' authorization, new agents are added and the removed ones deleted.
+            Dim cod As Long = Val(CODOPERACION), agentes As New List(Of String)
+            Dim sql As New List(Of String) From {"UPDATE COMIBAN SET MES = " & Val(MES) & ", ANHO = " & Val(ANHO) & ", CODUSUARIO = " & UsuCodigo & ", FECGRA = GETDATE() WHERE CODOPERACION = " & cod & " AND CODEMPRESA = " & EmpCodigo}
+            Dim linea As Long = Funcion.Funcion.Maximo("LINEA", "COMIBANDETALLE WHERE CODOPERACION = " & cod)
+            For Each r As DataRow In dtDetalle.Rows
+                If r.RowState = DataRowState.Deleted Then Continue For
+                Dim age As String = Planilla.Texto(r("agecod"))
+                agentes.Add(age)
+                If BD.ABD.Consulta("SELECT 1 FROM COMIBANDETALLE WHERE CODOPERACION = " & cod & " AND AGECOD = " & age).Tables(0).Rows.Count = 0 Then
+                    linea += 1 : sql.Add(LineaComision(cod, linea, r, MES, ANHO, UsuCodigo, EmpCodigo))
+                Else
+                    Dim ok As String = If(Not IsDBNull(r("CONCILIAR")) AndAlso CBool(r("CONCILIAR")), "1", "0")
+                    sql.Add("UPDATE COMIBANDETALLE SET FACANT = " & Planilla.Numero(r("facant")) & ", DESCANT = " & Planilla.Numero(r("descant")) & ", SALDOANT = " & Planilla.Numero(r("saldoant")) & _
+                        ", COMISION = " & Planilla.Numero(r("comision")) & ", FACTURA = " & Planilla.Numero(r("factura")) & ", DESCUENTO = " & Planilla.Numero(r("descuento")) & _
+                        ", PAGO = " & Planilla.Numero(r("pago")) & ", RETENCION = " & Planilla.Numero(r("retencion")) & ", ESTADO = " & ok & _
+                        ", ESTADOGIROS = " & ok & " * (SELECT COUNT(*) FROM PROVEEDOR P WHERE P.NUMEROTOL = AGECOD AND ISNULL(P.CELGIRO, '') NOT IN ('', '0') AND P.CODEMPRESA = " & EmpCodigo & ")" & _
+                        ", ESTADOMINI = " & ok & " * (SELECT COUNT(*) FROM PROVEEDOR P WHERE P.NUMEROTOL = AGECOD AND ISNULL(P.CELMINI, '') NOT IN ('', '0') AND P.CODEMPRESA = " & EmpCodigo & ")" & _
+                        ", MES = " & Val(MES) & ", ANHO = " & Val(ANHO) & ", CODUSUARIO = " & UsuCodigo & ", FECGRA = GETDATE() WHERE CODOPERACION = " & cod & " AND AGECOD = " & age & " AND CODSECUENCIA = 0")
+                End If
+            Next
+            sql.Add("DELETE FROM COMIBANDETALLE WHERE CODOPERACION = " & cod & " AND CODSECUENCIA = 0" & If(agentes.Count = 0, "", " AND AGECOD NOT IN (" & String.Join(", ", agentes) & ")"))
+            Return Planilla.Lote(sql.ToArray)
+        End Function
+        ' A sheet line (screen row r) as the statement gives it, not authorized, not paid.
+        Private Function LineaComision(ByVal cod As Long, ByVal linea As Long, ByVal r As DataRow, ByVal mes As String, ByVal anho As String, ByVal usuario As Long, ByVal empresa As Long) As String
+            Dim t = Function(c As String) Planilla.Texto(r(c)), n = Function(c As String) Planilla.Numero(r(c))
+            Return "INSERT INTO COMIBANDETALLE (CODOPERACION, LINEA, SUPCOD, SUPERVISOR, AGECOD, CEDULA, INTERB, TELEFONO, AGENTE, NOMBRE, NOMBRES, NOMBREB, FACANT, DESCANT, SALDOANT," & _
+                " COMISION, FACTURA, DESCUENTO, PAGO, PAGOBAN, PAGOCHE, PAGOEFE, TCASH, DEPOSITO, RETENCION, APAGAR, ARECUPERAR, NOPAG, ANHO, MES, ACTIVO, NROREMISION, CODUSUARIO, FECGRA, CODEMPRESA) VALUES (" & _
+                cod & ", " & linea & ", " & t("supcod") & ", " & t("supervisor") & ", " & t("agecod") & ", " & t("cedula") & ", " & t("interb") & ", " & t("telefono") & ", " & t("agente") & ", " & _
+                t("nombre") & ", " & t("nombres") & ", " & t("nombreb") & ", " & n("facant") & ", " & n("descant") & ", " & n("saldoant") & ", " & n("comision") & ", " & n("factura") & ", " & _
+                n("descuento") & ", " & n("pago") & ", " & n("pagoban") & ", " & n("pagoche") & ", " & n("pagoefe") & ", " & n("tcash") & ", " & n("deposito") & ", " & n("retencion") & ", " & _
+                n("apagar") & ", " & n("arecuperar") & ", " & n("nopag") & ", " & Val(anho) & ", " & Val(mes) & ", 1, " & t("nroremision") & ", " & usuario & ", GETDATE(), " & empresa & ")"
         End Function
     End Class
     ''' <summary>

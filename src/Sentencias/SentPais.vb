@@ -3,6 +3,8 @@ Namespace Global.SentPais
     ''' What the catalog classes of geography, branches and currencies share: quoting, reading a
     ''' query into a DataTable, and running a change that tells whether it touched a row (an SQL
     ''' error counts as no row; it is written to the error output).
+    ''' The combos' CODIGO comes as FLOAT: the screens select by Val(code), a Double, and Mono's
+    ''' ComboBox matches SelectedValue by Equals, without converting it to the column's type.
     ''' </summary>
     Friend Module Datos
         Function Q(ByVal valor As Object) As String

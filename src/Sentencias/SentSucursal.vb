@@ -29,7 +29,7 @@ Namespace Global.SentSucursal
                 " WHERE CODSUCURSAL = " & CODSUCURSAL & " AND CODEMPRESA = " & EmpCodigo)
         End Function
         Public Function Zona(ByVal EmpCodigo As Long) As DataTable
-            Return Tabla("SELECT CODZONA AS CODIGO, DESZONA AS DESCRIPCION FROM ZONA WHERE CODEMPRESA = " & EmpCodigo & " ORDER BY DESZONA")
+            Return Tabla("SELECT CAST(CODZONA AS FLOAT) AS CODIGO, DESZONA AS DESCRIPCION FROM ZONA WHERE CODEMPRESA = " & EmpCodigo & " ORDER BY DESZONA")
         End Function
     End Class
 End Namespace

@@ -70,7 +70,8 @@ Namespace Global.SentTransferencias
             Throw New NotImplementedException()
         End Function
         Public Function ObtenerTransferencias(ByVal condicion As String, ByVal EmpCodigo As Long) As SqlClient.SqlDataReader
-            Throw New NotImplementedException()
+            ' The transfers of the company that condicion (" AND ..." on T) picks, by number.
+            Return BD.ABD.Lector("SELECT T.CODTRANSFERENCIA, T.NUMTRANSFERENCIA, T.FECHATRANSFERENCIA, T.CODSUCURSAL, T.SUCURSALDESTINO, T.ESTADO FROM TRANFERENCIA T WHERE T.CODEMPRESA = " & EmpCodigo & " " & condicion & " ORDER BY T.NUMTRANSFERENCIA")
         End Function
         Public Function Producto_Sucursal(ByVal CODPRODUCTO As Long, ByVal CODSUCURSAL As Integer) As SqlClient.SqlDataReader
             Throw New NotImplementedException()

@@ -147,7 +147,7 @@ Namespace Global.SentVentas
         End Function
         Public Sub Deshabilitar_Reimpresion(ByVal CODVENTA As Double, ByVal SucCodigo As Long, ByVal CODCOMPROBANTE As Object, ByVal EmpCodigo As Long, ByVal UsuCodigo As Long)
             ' Once printed, the voucher may not be printed again until AutorizarReimpresion allows it.
-            Console.Error.WriteLine("DESH " & Environment.StackTrace) : BD.ABD.Ejecutar("UPDATE VENTAS SET ESTADOIMPRESION = 1 WHERE CODVENTA = " & CODVENTA & " AND CODEMPRESA = " & EmpCodigo)
+            BD.ABD.Ejecutar("UPDATE VENTAS SET ESTADOIMPRESION = 1 WHERE CODVENTA = " & CODVENTA & " AND CODEMPRESA = " & EmpCodigo)
         End Sub
         Public Function drDetalle(ByVal CODVENTA As Double) As SqlClient.SqlDataReader
             ' The sale's lines as the screen loads them back (IVA: the line's %; DESC: its % discount).
@@ -286,7 +286,7 @@ Namespace Global.SentVentas
                     Q(Sucursal) & ", " & Q(Ip) & ", " & Val(CODCOMPROBANTE) & ", " & Val(CODSUCURSAL) & ", " & cli & ", " & Nul(CODVENDEDOR) & ", " & Nul(CODVENDEDORPREVENTA) & ", " & mon & ", " & fecha & ", " & _
                     NI(Importe13) & ", " & NI(Importe14) & ", " & NI(Importe15) & ", " & NI(Importe16) & ", " & NI(Importe17) & ", " & NI(Importe18) & ", " & NI(Importe42) & ", " & NI(Importe19) & ", " & _
                     If(modo = 0 AndAlso Filas(dtFormaCobro).Length > 0, NI(Importe42) & " + " & NI(vuelto), "0") & ", " & NI(vuelto) & ", " & Q(TIPOVENTA) & ", " & modo & ", " & Q(DIRENVIO) & ", " & Q(NROCEL) & ", " & _
-                    Estado & ", 0, " & Nul(p48) & ", " & Nul(p39) & ", " & Nul(p43) & ", " & Nul(p47) & ", " & Nul(NumCaja) & ", " & Q(IpMaquina) & ", " & UsuCodigo & ", GETDATE(), " & EmpCodigo & ")")
+                    Estado & ", 0, " & Nul(p48) & ", " & Nul(p39) & ", " & Nul(p43) & ", " & Nul(p47) & ", " & NumCaja & ", " & Q(IpMaquina) & ", " & UsuCodigo & ", GETDATE(), " & EmpCodigo & ")")
                 GuardarDetalle(tr, cod, detVentas, EmpCodigo)
                 If modo = 1 Then
                     GuardarCuotas(tr, cod, cli, mon, fecha, detCobranza, EmpCodigo)
@@ -364,11 +364,12 @@ Namespace Global.SentVentas
                 " AND FECHAVCTO = " & F(Fecha3) & " AND ISNULL(LOTE, '') = " & Q(If(p4, "").Trim) & " HAVING SUM(CANTIDAD) IS NOT NULL")
         End Function
         Public Function Productos_Datos(ByVal p1 As Object, ByVal EmpCodigo As Long, ByVal CODSUCURSAL As Object, ByVal TIPOVENTA As String, ByVal CODMONEDA As Object, ByVal FECHAVENTA As String) As DataTable
-            ' The product as a sale line takes it: currency (the main one when it has none), costs, its IVA
+            ' The product as a sale line takes it: currency (the main one when it has none), costs (the
+            ' branch's, else the product's), its IVA
             ' and its discount; CODLINEA -1 when it has no line.
             Return Tabla("SELECT P.CODPRODUCTO, P.DESPRODUCTO, ISNULL(P.CODMONEDA, (SELECT MAX(M.CODMONEDA) FROM MONEDA M, CONFIGURACION C WHERE M.NUMMONEDA = C.MONEDA1 AND M.CODEMPRESA = C.CODEMPRESA AND C.CODEMPRESA = " & EmpCodigo & ")) AS CODMONEDA," & _
-                " ISNULL(PS.ULTIMOCOSTO, P.ULTIMOCOSTO) AS ULTIMOCOSTO, ISNULL(I.PORCENTAJEIVA, 0) AS PORCENTAJEIVA, ISNULL(I.COHEFICIENTE, 1) AS COHEFICIENTEIVA, ISNULL(D.PORCENTAJEDESCUENTO, 0) AS PORCENTAJEDESCUENTO," & _
-                " ISNULL(P.CODLINEA, -1) AS CODLINEA, ISNULL(PS.COSTOPROMEDIO, P.COSTOPROMEDIO) AS COSTOPP FROM PRODUCTOS P LEFT JOIN IVA I ON I.CODIVA = P.CODIVA" & _
+                " CASE WHEN ISNULL(PS.ULTIMOCOSTO, 0) <> 0 THEN PS.ULTIMOCOSTO ELSE P.ULTIMOCOSTO END AS ULTIMOCOSTO, ISNULL(I.PORCENTAJEIVA, 0) AS PORCENTAJEIVA, ISNULL(I.COHEFICIENTE, 1) AS COHEFICIENTEIVA, ISNULL(D.PORCENTAJEDESCUENTO, 0) AS PORCENTAJEDESCUENTO," & _
+                " ISNULL(P.CODLINEA, -1) AS CODLINEA, CASE WHEN ISNULL(PS.COSTOPROMEDIO, 0) <> 0 THEN PS.COSTOPROMEDIO ELSE P.COSTOPROMEDIO END AS COSTOPP FROM PRODUCTOS P LEFT JOIN IVA I ON I.CODIVA = P.CODIVA" & _
                 " LEFT JOIN DESCUENTOPRODUCTO D ON D.CODDESCUENTO = P.CODDESCUENTO LEFT JOIN PRODUCTOSUCURSAL PS ON PS.CODPRODUCTO = P.CODPRODUCTO AND PS.CODSUCURSAL = " & Val(CODSUCURSAL) & _
                 " WHERE P.CODPRODUCTO = " & Val(p1) & " AND P.CODEMPRESA = " & EmpCodigo)
         End Function

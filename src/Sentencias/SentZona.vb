@@ -4,7 +4,7 @@ Namespace Global.SentZona
     Public Class Zona
         ''' <summary>The cities for the combo: CODIGO, DESCRIPCION.</summary>
         Public Function Ciudad(ByVal EmpCodigo As Long) As DataTable
-            Return Tabla("SELECT CODCIUDAD AS CODIGO, DESCIUDAD AS DESCRIPCION FROM CIUDAD WHERE CODEMPRESA = " & EmpCodigo & " ORDER BY DESCIUDAD")
+            Return Tabla("SELECT CAST(CODCIUDAD AS FLOAT) AS CODIGO, DESCIUDAD AS DESCRIPCION FROM CIUDAD WHERE CODEMPRESA = " & EmpCodigo & " ORDER BY DESCIUDAD")
         End Function
         Public Function DsRecorrerCodigo(ByVal EmpCodigo As Long) As DataTable
             Return Tabla("SELECT CODZONA FROM ZONA WHERE CODEMPRESA = " & EmpCodigo & " ORDER BY CODZONA")

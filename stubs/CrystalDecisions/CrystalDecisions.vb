@@ -234,17 +234,23 @@ Namespace CrystalDecisions.Windows.Forms
 
         Public Sub RefreshReport()
             Dim ds As DataSet = If(TypeOf mFuente Is CrystalReports.Engine.ReportDocument, CType(mFuente, CrystalReports.Engine.ReportDocument).DataSource, TryCast(mFuente, DataSet))
-            Dim n As Integer = 0
+            Dim n As New List(Of String)
             Hojas.TabPages.Clear()
             Titulo.Text = If(mFuente Is Nothing, "", mFuente.GetType.Name)
             If ds IsNot Nothing Then
                 For Each t As DataTable In ds.Tables
                     Dim p As New TabPage(t.TableName)
                     p.Controls.Add(New DataGridView With {.Name = t.TableName, .Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False, .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.DisplayedCells, .DataSource = t})
-                    Hojas.TabPages.Add(p) : n += t.Rows.Count
+                    Hojas.TabPages.Add(p) : n.Add(t.TableName & ": " & t.Rows.Count & " registros")
                 Next
             End If
-            Estado.Text = Titulo.Text & ": " & n & " registros"
+            Estado.Text = Titulo.Text & " - " & String.Join(", ", n)
+        End Sub
+
+        ''' <summary>As on Windows, the viewer itself gets no mouse moves over the parts that cover it
+        ''' (Mono hands it the first move into its window).</summary>
+        Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
+            If GetChildAtPoint(e.Location) Is Nothing Then MyBase.OnMouseMove(e)
         End Sub
 
         Public Sub Zoom(ByVal zoomLevel As Integer)
