@@ -1892,6 +1892,31 @@ CREATE TABLE ADELANTOSDETALLE (
     PRIMARY KEY (CODOPERACION, CODSECUENCIA)
 )
 GO
+
+-- Transfers between branches (header): CODSUCURSAL from, SUCURSALDESTINO to; ConsultaESN shows
+-- an item's last one. Created here because this area needs it first.
+CREATE TABLE TRANSFERENCIAS (
+    CODTRANSFERENCIA    INT           NOT NULL PRIMARY KEY,
+    NUMTRANSFERENCIA    VARCHAR(20)   NOT NULL,
+    CODSUCURSAL         INT           NOT NULL,
+    SUCURSALDESTINO     INT           NOT NULL,
+    CODCOMPROBANTE      INT           NULL,
+    CODMONEDA           INT           NULL,
+    COTIZACION1         NUMERIC(18,5) NOT NULL DEFAULT 1,
+    COTIZACION2         NUMERIC(18,5) NOT NULL DEFAULT 1,
+    FECHATRANSFERENCIA  DATETIME      NOT NULL,
+    ESTADO              INT           NOT NULL DEFAULT 0,
+    REFERENCIA          VARCHAR(100)  NULL,
+    TIMBRADO            VARCHAR(20)   NULL,
+    CODCHOFER           INT           NULL,
+    CODCLIENTE          INT           NULL,
+    CODACOPIO           INT           NULL,
+    ASR                 INT           NULL,
+    CODUSUARIO          INT           NULL,
+    FECGRA              DATETIME      NULL,
+    CODEMPRESA          INT           NOT NULL
+)
+GO
 -- ==== end TELEFONIA ====
 
 -- ==== AJUSTES ====

@@ -275,6 +275,7 @@ Public Class ContablesTests
     ' credit side and the expense type's account on the debit side take the whole invoice.
     <Fact>
     Public Sub ComprasTipoGasto_RepartoDeUnaCompra()
+        Sesion.Iniciar()
         Dim proveedor = Cuenta("PROVEEDOR PRUEBA"), gasto = Cuenta("SERVICIOS")
         Dim n As String = H.Unico()
         Dim codProv As String = Fila("PROVEEDOR", "CODPROVEEDOR", "NUMPROVEEDOR, APELLIDO, CODPLANCUENTA", "'" & n & "', 'PROVEEDOR " & n & "', " & proveedor(0))
@@ -316,6 +317,7 @@ Public Class ContablesTests
     ' side and, per income type of the sale, its account on the credit side.
     <Fact>
     Public Sub VentasTipoIngreso_RepartoDeUnaVenta()
+        Sesion.Iniciar()
         Dim cliente = Cuenta("CLIENTE PRUEBA"), ingreso = Cuenta("VENTAS GRAVADAS")
         Dim n As String = H.Unico()
         Dim codCli As String = Fila("CLIENTES", "CODCLIENTE", "NUMCLIENTE, APELLIDO, CODPLANCUENTA", "'" & n & "', 'CLIENTE " & n & "', " & cliente(0))
@@ -358,6 +360,7 @@ Public Class ContablesTests
     ' with its cash desk and concept, taken once); Aceptar once the payments add up to the invoice.
     <Fact>
     Public Sub ComprasFormaPago_EfectivoYNotaDeCredito()
+        Sesion.Iniciar()
         Dim n As String = H.Unico()
         Fila("TIPOEGRESO", "CODTIPOEGRESO", "NUMTIPOEGRESO, DESTIPOEGRESO", "'" & n & "', 'EGRESO " & n & "'")
         BD.ABD.Ejecutar("INSERT INTO COTIZACION (CODCOTIZACION, CODMONEDA, FECHAMOVIMIENTO, VENTA, COBRO, CODEMPRESA) SELECT ISNULL(MAX(CODCOTIZACION), 0) + 1, 2, CONVERT(DATETIME, '31/12/2099', 103), 7000, 7000, 1 FROM COTIZACION")
@@ -393,8 +396,11 @@ Public Class ContablesTests
         Assert.Equal(2, f.detFormaPago.Rows.Count)
         Assert.Equal("NC", CStr(f.detFormaPago.Rows(1)("NUMTIPOPAGO")))
         Assert.Equal(1, f.dtNotaCredito.Rows.Count)
-        Console.WriteLine("DBG " & f.cmdAceptar.Enabled & " " & f.cmdAceptar.CanSelect & " " & f.cmdAceptar.Visible)
+        Console.WriteLine("DBG " & String.Join(",", f.Label74.Text.Select(Function(c) AscW(c).ToString)) & " / " & String.Join(",", f.Label75.Text.Select(Function(c) AscW(c).ToString)) & " " & CDec(f.Label74.Text) & " " & CDec(f.Label75.Text) & " " & Threading.Thread.CurrentThread.CurrentCulture.Name & " m=" & f.modificar)
+        AddHandler f.FormClosing, Sub(o, e) Console.WriteLine("DBG closing cancel=" & e.Cancel & " dr=" & f.DialogResult)
+        AddHandler f.FormClosed, Sub(o, e) Console.WriteLine("DBG closed dr=" & f.DialogResult)
         H.Evento(f, "cmdAceptar_Click")
+        Console.WriteLine("DBG active=" & If(f.ActiveControl Is Nothing, "-", f.ActiveControl.Name) & " after dr=" & f.DialogResult & " disp=" & f.IsDisposed & " vis=" & f.Visible & " msg=" & f.WinPopup1.WinPopupMensaje)
         Assert.True(f.DialogResult = DialogResult.OK, f.WinPopup1.WinPopupMensaje & " " & f.Label74.Text & "/" & f.Label75.Text)
     End Sub
 

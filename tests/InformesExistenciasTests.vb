@@ -308,7 +308,7 @@ Public Class InformesExistenciasTests
         Assert.Equal("SERIE", CStr(hoja.Cells(1, 6).Value))
         Assert.Equal("SIM" & n + 1, CStr(hoja.Cells(2, 6).Value))
         Assert.Equal("SIM" & n + 2, CStr(hoja.Cells(3, 6).Value))
-        Assert.Equal("", CStr(hoja.Cells(4, 6).Value))
+        Assert.True(String.IsNullOrEmpty(CStr(hoja.Cells(4, 6).Value)))
         Assert.Equal(1D, CDec(hoja.Cells(2, 7).Value))
         f.Close()
     End Sub

@@ -321,4 +321,86 @@ Public Class TelefoniaTests
         Assert.Contains(n & "2", texto(1))
         Assert.DoesNotContain(n & "1 ", texto(1))
     End Sub
+
+    Private Shared Function Siguiente(ByVal codigo As String, ByVal tabla As String) As Integer
+        Return CInt(Sesion.Consultar("SELECT ISNULL(MAX(" & codigo & "), 0) + 1 FROM " & tabla))
+    End Function
+
+    ' ConsultaESN: the equipment's supplier and purchase, its branch and its adjustment (in less),
+    ' on screen and in the report.
+    <Fact>
+    Public Sub ConsultaESN_MuestraLaHistoriaDelEquipo()
+        Sesion.Iniciar()
+        Dim esn = "ESN" & Marca, prod = Producto("Q" & Marca, "EQUIPO PRUEBA")
+        Dim prov = Siguiente("CODPROVEEDOR", "PROVEEDOR"), com = Siguiente("CODCOMPRA", "COMPRAS"), aju = Siguiente("CODAJUSTE", "AJUSTE")
+        Ejecutar("INSERT INTO PROVEEDOR (CODPROVEEDOR, NUMPROVEEDOR, APELLIDO, NOMBRE, CODEMPRESA) VALUES (" & prov & ", 'PV" & Marca & "', 'TELECEL', 'SA', 1)")
+        Ejecutar("INSERT INTO COMPRAS (CODCOMPRA, NUMCOMPRA, CODCOMPROBANTE, CODSUCURSAL, CODPROVEEDOR, CODMONEDA, FECHACOMPRA, CODEMPRESA) VALUES (" & com & ", 'C" & Marca & "', 1, 1, " & prov & ", 1, CONVERT(DATETIME, '02/01/2024', 103), 1)")
+        Ejecutar("INSERT INTO AJUSTE (CODAJUSTE, NUMAJUSTE, CODSUCURSAL, FECHAAJUSTE, TIPOAJUSTE, CODEMPRESA) VALUES (" & aju & ", 'AJ" & Marca & "', 1, CONVERT(DATETIME, '10/02/2024', 103), 0, 1)")
+        Ejecutar("INSERT INTO EQUIPOSSTOCK (CODEQUIPO, ESN, CODPRODUCTO, CODSUCURSAL, ESTADO, CODCOMPRA, CODAJUSTE, CODEMPRESA) VALUES (" & Siguiente("CODEQUIPO", "EQUIPOSSTOCK") & ", '" & esn & "', " & prod & ", 1, 1, " & com & ", " & aju & ", 1)")
+        Dim f = Sesion.Abrir(Of Stock.ConsultaESN)()
+        f.TextBox1.Text = esn
+        f.cmdConsultar.PerformClick()
+        Assert.Equal("PV" & Marca, f.TextBox4.Text)
+        Assert.Equal("TELECEL SA", f.Label2.Text)
+        Assert.Equal("C" & Marca, f.TextBox7.Text)
+        Assert.Equal(New Date(2024, 1, 2), f.Fecha1.FechaDate)
+        Assert.Equal("CASA CENTRAL", f.Label14.Text)
+        Assert.Equal("AJ" & Marca, f.TextBox10.Text)
+        Assert.True(f.FlatRadioButton2.Checked)
+        Assert.Equal("", f.TextBox8.Text)
+        f.cmdMostrar.PerformClick()
+        Dim ds As DataSet = CType(Stock.Principal.reporte, CrystalDecisions.CrystalReports.Engine.ReportDocument).DataSource
+        Assert.Equal(esn, ds.Tables(0).Rows(0)("NUMERO"))
+        Assert.Equal("EQUIPO PRUEBA", ds.Tables(0).Rows(0)("DESPRODUCTO"))
+        Stock.Principal.Ver.Close()
+    End Sub
+
+    ' An ESN that doesn't exist is reported and nothing is shown.
+    <Fact>
+    Public Sub ConsultaESN_NumeroInexistente()
+        Sesion.Iniciar()
+        Dim f = Sesion.Abrir(Of Stock.ConsultaESN)()
+        f.TextBox1.Text = "NO" & Marca
+        f.GetType().GetMethod("TextBox1_Validated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, New Object() {f.TextBox1, EventArgs.Empty})
+        Assert.Equal("Número de ESN no existe...", Stock.Principal.MDI.WinPopup1.WinPopupMensaje)
+        Assert.Equal("", f.TextBox5.Text)
+    End Sub
+
+    ' ConsultaSimcard: a SIM card sold shows its customer and sale.
+    <Fact>
+    Public Sub ConsultaSimcard_MuestraLaVenta()
+        Sesion.Iniciar()
+        Dim sim = "SIM" & Marca, prod = Producto("S" & Marca, "CHIP PRUEBA")
+        Dim cli = Siguiente("CODCLIENTE", "CLIENTES"), ven = Siguiente("CODVENTA", "VENTAS")
+        Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, NUMCLIENTE, APELLIDO, NOMBRE, CODEMPRESA) VALUES (" & cli & ", 'CL" & Marca & "', 'GOMEZ', 'ANA', 1)")
+        Ejecutar("INSERT INTO VENTAS (CODVENTA, NUMVENTA, CODCOMPROBANTE, CODSUCURSAL, CODCLIENTE, CODMONEDA, FECHAVENTA, CODEMPRESA) VALUES (" & ven & ", 'V" & Marca & "', 1, 1, " & cli & ", 1, CONVERT(DATETIME, '20/03/2024', 103), 1)")
+        Ejecutar("INSERT INTO SIMCCARDSTOCK (CODSIMCARD, NUMSINCARD, CODPRODUCTO, CODSUCURSAL, ESTADO, CODVENTA, CODEMPRESA) VALUES (" & Siguiente("CODSIMCARD", "SIMCCARDSTOCK") & ", '" & sim & "', " & prod & ", 1, 1, " & ven & ", 1)")
+        Dim f = Sesion.Abrir(Of Stock.ConsultaSimcard)()
+        f.TextBox1.Text = sim
+        f.cmdConsultar.PerformClick()
+        Assert.Equal("CL" & Marca, f.TextBox2.Text)
+        Assert.Equal("GOMEZ ANA", f.Label13.Text)
+        Assert.Equal("V" & Marca, f.TextBox8.Text)
+        Assert.Equal(New Date(2024, 3, 20), f.Fecha2.FechaDate)
+        Assert.False(f.FlatRadioButton1.Checked Or f.FlatRadioButton2.Checked)
+    End Sub
+
+    ' ConsultaTPY: a TPY still in stock, adjusted in more, shows its branch and the adjustment.
+    <Fact>
+    Public Sub ConsultaTPY_MuestraElAjuste()
+        Sesion.Iniciar()
+        Dim tpy = "TPY" & Marca, prod = Producto("T" & Marca, "TPY PRUEBA"), aju = Siguiente("CODAJUSTE", "AJUSTE")
+        Ejecutar("INSERT INTO AJUSTE (CODAJUSTE, NUMAJUSTE, CODSUCURSAL, FECHAAJUSTE, TIPOAJUSTE, CODEMPRESA) VALUES (" & aju & ", 'AT" & Marca & "', 1, CONVERT(DATETIME, '05/04/2024', 103), 1, 1)")
+        Ejecutar("INSERT INTO TPYSTOCK (CODTPY, NUMPTY, CODPRODUCTO, CODSUCURSAL, ESTADO, CODAJUSTE, CODEMPRESA) VALUES (" & Siguiente("CODTPY", "TPYSTOCK") & ", '" & tpy & "', " & prod & ", 1, 0, " & aju & ", 1)")
+        Dim f As New Stock.ConsultaTPY
+        f.Show()
+        Sesion.Esperar()
+        f.TextBox1.Text = tpy
+        f.cmdConsultar.PerformClick()
+        Assert.Equal("1", f.TextBox5.Text)
+        Assert.Equal("AT" & Marca, f.TextBox10.Text)
+        Assert.Equal(New Date(2024, 4, 5), f.Fecha4.FechaDate)
+        Assert.True(f.FlatRadioButton1.Checked)
+        Assert.Equal("", f.TextBox7.Text)
+    End Sub
 End Class

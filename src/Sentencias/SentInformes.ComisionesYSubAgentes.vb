@@ -27,9 +27,9 @@ Namespace Global.SentInformes
         Function Secuencia(ByVal vendedor As String, ByVal comprobante As String, ByVal siguiente As String, ByVal empresa As Long) As Long
             Dim t As DataTable = BD.ABD.Consulta("SELECT R.ULTIMO, R.CODVENDEDOR, R.CODCOMPROBANTE FROM RANGOVENDEDOR R INNER JOIN VENDEDOR V ON V.CODVENDEDOR = R.CODVENDEDOR" & _
                 " INNER JOIN TIPOCOMPROBANTE T ON T.CODCOMPROBANTE = R.CODCOMPROBANTE WHERE V.NUMVENDEDOR = '" & vendedor & "' AND T.NUMTIPOCOMPRO = '" & comprobante & "' AND R.CODEMPRESA = " & empresa).Tables(0)
-            Dim n As Long = CLng(BD.ABD.Consulta(siguiente).Tables(0).Rows(0)(0))
-            If t.Rows.Count > 0 Then
-                n = Math.Max(n, CLng(t.Rows(0)("ULTIMO")) + 1)
+            If t.Rows.Count = 0 Then Return CLng(BD.ABD.Consulta(siguiente).Tables(0).Rows(0)(0))
+            Dim n As Long = CLng(t.Rows(0)("ULTIMO")) + 1
+            If True Then
                 BD.ABD.Ejecutar("UPDATE RANGOVENDEDOR SET ULTIMO = " & n & " WHERE CODVENDEDOR = " & t.Rows(0)("CODVENDEDOR") & " AND CODCOMPROBANTE = " & t.Rows(0)("CODCOMPROBANTE") & " AND CODEMPRESA = " & empresa)
             End If
             Return n
@@ -70,6 +70,7 @@ Namespace Global.SentInformes
 
         Private Function SubAgentesInforme(ByVal t As DataTable, ByVal ParamArray criterios() As Object) As DataSet
             Dim ds As New DataSet
+            If t.DataSet IsNot Nothing Then t.DataSet.Tables.Remove(t)
             ds.Tables.Add(t)
             Return InfArmar(ds, empCodigo, empDescripcion, criterios)
         End Function

@@ -110,7 +110,9 @@ Namespace Global.SentVentas
                          End Function) IsNot Nothing
         End Function
         Public Function CargarASR(ByVal p1 As Object, ByVal EmpCodigo As Long) As DataTable
-            Throw New NotImplementedException()
+            ' The products of a transfer to a sub-agent (ACR), to be invoiced.
+            Return Tabla("SELECT P.CODIGOBARRA, TD.CODPRODUCTO, TD.CANTIDADTRANFERENCIA AS CANTIDAD FROM TRANSFERENCIASDETALLE TD INNER JOIN PRODUCTOS P ON P.CODPRODUCTO = TD.CODPRODUCTO" & _
+                " WHERE TD.CODTRANSFERENCIA = " & Val(p1) & " AND P.CODEMPRESA = " & EmpCodigo)
         End Function
         Public Function CargarDsn(ByVal CODVENTA As String) As DataTable
             ' The equipment (ESN) the sale sold.
@@ -121,7 +123,9 @@ Namespace Global.SentVentas
             Return Tabla("SELECT E.CODEQUIPO, E.CODPRODUCTO, E.ESN, E.CODSUCURSAL FROM EQUIPOSSTOCK E WHERE E.CODVENTA = " & CODVENTA & " ORDER BY E.CODEQUIPO")
         End Function
         Public Function CargarOT(ByVal p1 As Object, ByVal EmpCodigo As Long) As DataTable
-            Throw New NotImplementedException()
+            ' The customer of a work order.
+            Return Tabla("SELECT O.CODOT, O.NUMOT, O.CODCLIENTE, C.NUMCLIENTE, LTRIM(RTRIM(C.APELLIDO) + ' ' + RTRIM(ISNULL(C.NOMBRE, ''))) AS CLIENTE FROM OTCABECERA O INNER JOIN CLIENTES C ON C.CODCLIENTE = O.CODCLIENTE" & _
+                " WHERE O.CODOT = " & Val(p1) & " AND O.CODEMPRESA = " & EmpCodigo)
         End Function
         Public Function CargarRangos(ByVal CODVENTA As Double, ByVal CodigProducto As Long, ByVal Rango1 As String, ByVal Rango2 As String) As DataTable
             ' The TPYs of one range of the sale, one by one.
@@ -158,13 +162,20 @@ Namespace Global.SentVentas
                 " LEFT JOIN SUCURSAL S ON S.CODSUCURSAL = D.CODSUCURSAL LEFT JOIN CLIENTES C ON C.CODCLIENTE = V.CODCLIENTE WHERE D.CODVENTA = " & CODVENTA & " ORDER BY D.LINEA")
         End Function
         Public Function drDetalleAgrupado(ByVal CODVENTA As Long) As SqlClient.SqlDataReader
-            Throw New NotImplementedException()
+            ' The sale's lines one per product (quantities added up), as a return takes them.
+            Return Lector("SELECT D.CODVENTA, D.CODPRODUCTO, SUM(D.CANTIDADVENTA) AS CANTIDADVENTA, MAX(D.PORIVA) AS IVA, MAX(D.PORDESC) AS [DESC], MAX(D.PORCENCOMI) AS PORCENCOMI, MAX(ISNULL(D.CODMONEDA, V.CODMONEDA)) AS CODMONEDA," & _
+                " MAX(D.PRECIOVENTABRUTO) AS PRECIOVENTABRUTO, MAX(D.PRECIOVENTANETO) AS PRECIOVENTANETO, MAX(D.PRECIOVENTALISTA) AS PRECIOVENTALISTA, MAX(D.COSTOULTIMO) AS COSTOULTIMO, MAX(D.COSTOPROMEDIO) AS COSTOPROMEDIO" & _
+                " FROM VENTASDETALLE D INNER JOIN VENTAS V ON V.CODVENTA = D.CODVENTA WHERE D.CODVENTA = " & CODVENTA & " GROUP BY D.CODVENTA, D.CODPRODUCTO ORDER BY MIN(D.LINEA)")
         End Function
         Public Function drfaccob(ByVal CODVENTA As Double) As SqlClient.SqlDataReader
             Return Lector("SELECT NUMEROCUOTA AS cuota, IMPORTECUOTA AS importe, CONVERT(VARCHAR(10), FECHAVENCIMIENTO, 103) AS vencimiento, SALDOCUOTA FROM FACTURACOBRAR WHERE CODVENTA = " & CODVENTA & " ORDER BY NUMEROCUOTA")
         End Function
         Public Function DsDetallePedidoNoCubierto(ByVal CODCLIENTE As Object, ByVal SucCodigo As Long, ByVal EmpCodigo As Long) As DataTable
-            Throw New NotImplementedException()
+            ' What the customer's orders still wait for (Estado "A": pending), with its price and costs.
+            Return Tabla("SELECT 'A' AS Estado, D.CODPEDIDO, D.CODPRODUCTO, P.CODIGOBARRA, P.DESPRODUCTO, D.CANTIDADPEDIDO - ISNULL(D.CANTIDADENTREGADA, 0) AS CANTIDADPEN, D.PRECIOVENTABRUTO, D.PRECIOVENTABRUTO AS PRECIOVENTALISTA," & _
+                " ISNULL(I.PORCENTAJEIVA, 0) AS IVA, ISNULL(I.COHEFICIENTE, 1) AS COHEFICIENTE, ISNULL(D.PORDESC, 0) AS DESCUENTO, P.PORCENCOMI, ISNULL(P.CODMONEDA, 1) AS CODMONEDA, P.ULTIMOCOSTO AS COSTOULTIMO, P.COSTOPROMEDIO" & _
+                " FROM PEDIDO PE INNER JOIN PEDIDODETALLE D ON D.CODPEDIDO = PE.CODPEDIDO INNER JOIN PRODUCTOS P ON P.CODPRODUCTO = D.CODPRODUCTO LEFT JOIN IVA I ON I.CODIVA = P.CODIVA" & _
+                " WHERE PE.CODCLIENTE = " & Val(CODCLIENTE) & " AND PE.CODSUCURSAL = " & SucCodigo & " AND PE.CODEMPRESA = " & EmpCodigo & " AND D.CANTIDADPEDIDO - ISNULL(D.CANTIDADENTREGADA, 0) > 0", "detPedidoNo")
         End Function
         Public Function DsRecorrerCheque(ByVal p1 As String) As SqlClient.SqlDataReader
             Return Lector("SELECT C.CODFORMACOBRO, C.CODBANCO, ISNULL((SELECT MAX(B.DESBANCO) FROM BANCO B WHERE B.CODBANCO = C.CODBANCO), '') AS DESBANCO, C.NUMCHEQUE, ISNULL(C.CODESTADO, 0) AS CODESTADO," & _
@@ -295,6 +306,8 @@ Namespace Global.SentVentas
                 End If
                 GuardarTipoIngreso(tr, cod, dtTipoIngreso, EmpCodigo)
                 GuardarTelefonia(tr, cod, detTarjeta, detDsn, detSimcard, EmpCodigo)
+                If Val(p39) <> 0 Then Ejec(tr, "INSERT INTO VENTASOT (CODVENTA, CODOT, CODEMPRESA) VALUES (" & cod & ", " & Val(p39) & ", " & EmpCodigo & ")")
+                If Val(p43) <> 0 Then Ejec(tr, "INSERT INTO VENTASASR (CODVENTA, CODTRANSFERENCIA, CODEMPRESA) VALUES (" & cod & ", " & Val(p43) & ", " & EmpCodigo & ")")
                 If IsNumeric(numero) Then Ejec(tr, "UPDATE RANGOVENDEDOR SET ULTIMO = " & CLng(numero) & " WHERE CODVENDEDOR = " & Val(CODVENDEDOR) & " AND CODCOMPROBANTE = " & codcompro & " AND CODEMPRESA = " & EmpCodigo & " AND ULTIMO < " & CLng(numero))
                 Return cod
             End Function)
@@ -335,13 +348,24 @@ Namespace Global.SentVentas
                 " LEFT JOIN TIPOCOMPROBANTE TC ON TC.CODCOMPROBANTE = V.CODCOMPROBANTE LEFT JOIN SUCURSAL S ON S.CODSUCURSAL = V.CODSUCURSAL WHERE V.CODEMPRESA = " & EmpCodigo & " " & condicion & " ORDER BY V.NUMVENTA, V.CODVENTA")
         End Function
         Public Function ObtenerManoObra(ByVal p1 As Object) As SqlClient.SqlDataReader
-            Throw New NotImplementedException()
+            ' The labour of a work order, when it has any.
+            Return Lector("SELECT IMPORTEMANOOBRA AS IMPORTE FROM OTCABECERA WHERE IMPORTEMANOOBRA <> 0 AND CODOT = " & Val(p1))
         End Function
         Public Function ObtenerPedidosMateriales(ByVal p1 As Object) As SqlClient.SqlDataReader
-            Throw New NotImplementedException()
+            ' The materials taken for a work order.
+            Return Lector("SELECT CODOTPEDIDO, CODPRODUCTO, CANTIDAD FROM OTPEDIDO WHERE CODOT = " & Val(p1) & " ORDER BY CODOTPEDIDO, CODPRODUCTO")
         End Function
         Public Function ObtenerSubDetalles(ByVal p1 As Object, ByVal p2 As Integer, ByVal CodProducto As Object) As SqlClient.SqlDataReader
-            Throw New NotImplementedException()
+            ' The telephony items a transfer carried for a product: p2 0 TPY ranges, 1 SIM cards, 2 equipment.
+            Dim donde As String = " WHERE CODTRANSFERENCIA = " & Val(p1) & " AND CODPRODUCTO = " & Val(CodProducto)
+            Select Case p2
+                Case 0
+                    Return Lector("SELECT CODPRODUCTO, MIN(NUMPTY) AS RANGO1, MAX(NUMPTY) AS RANGO2, COUNT(*) AS CANTIDAD FROM TPYSTOCK" & donde & " GROUP BY CODPRODUCTO")
+                Case 1
+                    Return Lector("SELECT CODPRODUCTO, CODSIMCARD, NUMSINCARD AS NUMSIMCARD FROM SIMCCARDSTOCK" & donde & " ORDER BY CODSIMCARD")
+                Case Else
+                    Return Lector("SELECT CODPRODUCTO, CODEQUIPO, ESN FROM EQUIPOSSTOCK" & donde & " ORDER BY CODEQUIPO")
+            End Select
         End Function
         Public Function OrdenPrioridad(ByVal p1 As String, ByVal p2 As String, ByVal p3 As String, ByVal p4 As String, ByVal EmpCodigo As Long) As DataTable
             ' The priorities of the price lists in the order they are tried (ORDEN 1 first).
@@ -374,10 +398,16 @@ Namespace Global.SentVentas
                 " WHERE P.CODPRODUCTO = " & Val(p1) & " AND P.CODEMPRESA = " & EmpCodigo)
         End Function
         Public Function RecorrerDescripcionPedido(ByVal codPedido As Long) As DataTable
-            Throw New NotImplementedException()
+            ' The header of an order (PEDIDO) to be invoiced.
+            Return Tabla("SELECT P.CODPEDIDO, P.NUMPEDIDO, TC.NUMTIPOCOMPRO, P.CODVENDEDOR, V.NUMVENDEDOR, V.DESVENDEDOR, P.CODCLIENTE, C.NUMCLIENTE, LTRIM(RTRIM(C.APELLIDO) + ' ' + RTRIM(ISNULL(C.NOMBRE, ''))) AS NOMBRECLIENTE," & _
+                " ISNULL(P.DIRENVIO, '') AS DIRENVIO, P.CODMONEDA, M.NUMMONEDA, M.DESMONEDA FROM PEDIDO P LEFT JOIN TIPOCOMPROBANTE TC ON TC.CODCOMPROBANTE = P.CODCOMPROBANTE LEFT JOIN VENDEDOR V ON V.CODVENDEDOR = P.CODVENDEDOR" & _
+                " LEFT JOIN CLIENTES C ON C.CODCLIENTE = P.CODCLIENTE LEFT JOIN MONEDA M ON M.CODMONEDA = P.CODMONEDA WHERE P.CODPEDIDO = " & codPedido, "PEDIDOS")
         End Function
         Public Function RecorrerDetallePedido(ByVal codPedido As Long) As DataTable
-            Throw New NotImplementedException()
+            ' The lines of an order (PEDIDODETALLE) with what the sale's line needs of their products.
+            Return Tabla("SELECT D.LINEANUMERO, D.CODPRODUCTO, P.CODIGOBARRA, P.DESPRODUCTO, D.CANTIDADPEDIDO, D.PRECIOVENTABRUTO, ISNULL(I.PORCENTAJEIVA, 0) AS PORCENTAJEIVA, ISNULL(I.PORCENTAJEIVA, 0) AS IVA," & _
+                " ISNULL(I.COHEFICIENTE, 1) AS COHEFICIENTE, ISNULL(D.PORDESC, 0) AS [DESC], P.PORCENCOMI, ISNULL(P.CODMONEDA, 1) AS CODMONEDA, P.ULTIMOCOSTO AS COSTOULTIMO, P.COSTOPROMEDIO FROM PEDIDODETALLE D" & _
+                " INNER JOIN PRODUCTOS P ON P.CODPRODUCTO = D.CODPRODUCTO LEFT JOIN IVA I ON I.CODIVA = P.CODIVA WHERE D.CODPEDIDO = " & codPedido & " ORDER BY D.LINEANUMERO", "detallePedido")
         End Function
         Public Function RecorrerDetalleVencimientos(ByVal p1 As Object, ByVal p2 As Object) As DataTable
             ' The lots of a product in stock at a branch, the soonest to expire first.
@@ -503,7 +533,7 @@ Namespace Global.SentVentas
             For Each tabla As String In New String() {"CAJAFORMACOBRO", "CAJACHEQUESRECIBIDOS", "CAJATARJETA", "CAJANOTACREDITO", "CAJAINGRESOS"}
                 Ejec(tr, "DELETE FROM " & tabla & " WHERE CODINGRESO IN (SELECT CODINGRESO FROM CAJAFACTURASCOBRADAS WHERE CODVENTA = " & cod & ")")
             Next
-            For Each tabla As String In New String() {"CAJAFACTURASCOBRADAS", "FACTURACOBRAR", "VENTASTIPOINGRESO", "VENTASTARJETAS", "VENTASDETALLE", "VENTAS"}
+            For Each tabla As String In New String() {"CAJAFACTURASCOBRADAS", "FACTURACOBRAR", "VENTASTIPOINGRESO", "VENTASTARJETAS", "VENTASOT", "VENTASASR", "VENTASDETALLE", "VENTAS"}
                 Ejec(tr, "DELETE FROM " & tabla & " WHERE CODVENTA = " & cod)
             Next
         End Sub
