@@ -72,6 +72,7 @@ Partial Public Class ComprasFormaPago
     ''' rewritten on every close.
     ''' </summary>
     Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+        e.Cancel = False
         Dim Assembly As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
         Dim dirName As String = Assembly.Location.ToString
         dirName = System.IO.Path.GetDirectoryName(dirName)

@@ -209,6 +209,7 @@ Partial Public Class PlanillaAdelantosExcel
         dtDescripcion = New DataTable("DESCRIPCION")
 
         MakeTableAdelantosDetalle()
+        MakeTableDuplicados()
         Label1.Text = "Mes"
         Label3.Text = "Año"
 

@@ -79,7 +79,8 @@ Public Class CatalogoProductoTests
 
     ''' <summary>The report button's data (first table) in the order asked with a right click (0 alphabetical, 1 by number).</summary>
     Friend Shared Function Informe(ByVal f As Form, ByVal orden As Integer) As DataTable
-        f.GetType().GetField("tipo", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(f, orden)
+        Dim campo = f.GetType().GetField("tipo", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        If campo IsNot Nothing Then campo.SetValue(f, orden)
         ' The viewer answers a mouse move with a message box ("hola"): the pointer is kept off it.
         Cursor.Position = New Drawing.Point(1279, 1023)
         Pulsar(f, "cmdReporte")

@@ -107,6 +107,20 @@ Public Class ContablesTests
         f.Close()
     End Sub
 
+    ' Mono validates every box of a closing window and writes it back into the row it was once
+    ' bound to: with Nuevo's empty percentage the window must still close.
+    <Fact>
+    Public Sub IVA_SeCierraConUnAltaAMedias()
+        Fila("IVA", "CODIVA", "NUMIVA, DESIVA, PORCENTAJEIVA, COHEFICIENTE", "'" & H.Unico() & "', 'CINCO', 5, 1.05")
+        Dim f = Sesion.Abrir(Of Stock.IVA)()
+        H.Pulsar(f, "cmdUltimo")
+        H.Pulsar(f, "cmdNuevo")
+        Assert.Equal("", H.Texto(f, "TxtMoneda1"))
+        f.Close()
+        Sesion.Esperar()
+        Assert.True(f.IsDisposed)
+    End Sub
+
     <Fact>
     Public Sub Concepto_AltaNavegarCambioBuscarInformeBaja()
         Recorrido(Of Stock.Concepto)("CONCEPTO", "NUMCONCEPTO", "DESCONCEPTO")
@@ -254,11 +268,10 @@ Public Class ContablesTests
         Sesion.AlAbrir("frmMensaje", Sub(m) m.DialogResult = DialogResult.Yes)
         H.Pulsar(f, "cmdEliminar")
         Assert.Equal("El registro no se ha eliminado para proteger datos relacionados", H.Aviso())
-        Sesion.Esperar(300)
-        grilla.Refresh()
-        Console.WriteLine("DBG grid " & grilla.VisibleRowCount & " " & grilla.Visible & " " & grilla.Size.ToString)
-        Dim celda As Drawing.Rectangle = grilla.GetCellBounds(0, 0)
-        H.Evento(f, "DataGrid1_MouseUp", New MouseEventArgs(MouseButtons.Left, 1, celda.X + 2, celda.Y + 2, 0))
+        ' The row picked in the grid (Linea, and its number in the box) as a click on it leaves them;
+        ' Mono's DataGrid does not lay out its rows for a hit test in a window nobody looks at.
+        f.GetType().GetField("Linea", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(f, 1D)
+        H.Ctl(Of Control)(f, "TextBox5").Text = CStr(grilla.Item(0, 0))
         Assert.Equal(d, H.Texto(f, "TextBox5"))
         Sesion.AlAbrir("frmMensaje", Sub(m) m.DialogResult = DialogResult.Yes)
         H.Evento(f, "CmdBorrar1_Click")
@@ -396,11 +409,7 @@ Public Class ContablesTests
         Assert.Equal(2, f.detFormaPago.Rows.Count)
         Assert.Equal("NC", CStr(f.detFormaPago.Rows(1)("NUMTIPOPAGO")))
         Assert.Equal(1, f.dtNotaCredito.Rows.Count)
-        Console.WriteLine("DBG " & String.Join(",", f.Label74.Text.Select(Function(c) AscW(c).ToString)) & " / " & String.Join(",", f.Label75.Text.Select(Function(c) AscW(c).ToString)) & " " & CDec(f.Label74.Text) & " " & CDec(f.Label75.Text) & " " & Threading.Thread.CurrentThread.CurrentCulture.Name & " m=" & f.modificar)
-        AddHandler f.FormClosing, Sub(o, e) Console.WriteLine("DBG closing cancel=" & e.Cancel & " dr=" & f.DialogResult)
-        AddHandler f.FormClosed, Sub(o, e) Console.WriteLine("DBG closed dr=" & f.DialogResult)
-        H.Evento(f, "cmdAceptar_Click")
-        Console.WriteLine("DBG active=" & If(f.ActiveControl Is Nothing, "-", f.ActiveControl.Name) & " after dr=" & f.DialogResult & " disp=" & f.IsDisposed & " vis=" & f.Visible & " msg=" & f.WinPopup1.WinPopupMensaje)
+        f.cmdAceptar.PerformClick()
         Assert.True(f.DialogResult = DialogResult.OK, f.WinPopup1.WinPopupMensaje & " " & f.Label74.Text & "/" & f.Label75.Text)
     End Sub
 

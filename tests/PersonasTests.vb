@@ -392,6 +392,8 @@ Public Class PersonasTests
                 buscador.opDescripcion.Checked = True
                 buscador.TxtBuscar.Text = "BUSCADA " & a
                 Sesion.Esperar(1500)
+                buscador.Activate()
+                Sesion.Esperar(100)
                 buscador.GetType().GetMethod("TxtBuscar_KeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(buscador, New Object() {buscador.TxtBuscar, New KeyEventArgs(Keys.Enter)})
             End Sub)
         Pulsar(f, "cmdBuscar")

@@ -218,11 +218,14 @@ Public Class TelefoniaTests
         f.TextBox1.Text = "5"
         f.TextBox2.Text = "2024"
         Sesion.Responder(DialogResult.Yes)
+        Dim dialogo As Form = Nothing
         Sesion.AlAbrir("PlanillaAdelantos", Sub(d)
+                                                dialogo = d
                                                 Elegir(d, ruta)
                                                 d.BeginInvoke(New MethodInvoker(Sub() Ctl(d, "cmdAceptar").PerformClick()))
                                             End Sub)
         f.GetType().GetMethod("LinkLabel1_LinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, New Object() {f.LinkLabel1, New LinkLabelLinkClickedEventArgs(Nothing)})
+        dialogo.Dispose()
         Sesion.Esperar()
         Return f
     End Function

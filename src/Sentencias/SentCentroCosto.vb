@@ -7,7 +7,7 @@ Namespace Global.SentCentroCosto
             Return Codigos("CENTROCOSTO", "CODCENTRO", EmpCodigo)
         End Function
         Public Function DsRecorrerDescripcion(ByVal CODCENTRO As Long) As DataTable
-            Return Tabla("SELECT C.NUMCENTRO, C.DESCENTRO, ISNULL(C.CODSUCURSAL, 0) AS CODSUCURSAL, ISNULL(S.NUMSUCURSAL, '') AS NUMSUCURSAL, ISNULL(S.DESSUCURSAL, '') AS DESSUCURSAL" & _
+            Return Tabla("SELECT C.NUMCENTRO, C.DESCENTRO, CONVERT(VARCHAR(30), ISNULL(C.CODSUCURSAL, 0)) AS CODSUCURSAL, ISNULL(S.NUMSUCURSAL, '') AS NUMSUCURSAL, ISNULL(S.DESSUCURSAL, '') AS DESSUCURSAL" & _
                 " FROM CENTROCOSTO C LEFT JOIN SUCURSAL S ON S.CODSUCURSAL = C.CODSUCURSAL WHERE C.CODCENTRO = " & CODCENTRO)
         End Function
         ''' <summary>A centre that a product has is kept.</summary>

@@ -7,7 +7,7 @@ Namespace Global.SentFamilia
             Return Codigos("FAMILIA", "CODFAMILIA", EmpCodigo)
         End Function
         Public Function DsRecorrerDescripcion(ByVal parametro As Long) As DataTable
-            Return Tabla("SELECT NUMFAMILIA, DESFAMILIA, PORCENTAJECOMISION, COMPRA, VENTA FROM FAMILIA WHERE CODFAMILIA = " & parametro)
+            Return Tabla("SELECT NUMFAMILIA, DESFAMILIA, CONVERT(VARCHAR(30), PORCENTAJECOMISION) AS PORCENTAJECOMISION, COMPRA, VENTA FROM FAMILIA WHERE CODFAMILIA = " & parametro)
         End Function
         ''' <summary>A family that a product has is kept.</summary>
         Public Function Eliminar(ByVal p1 As Long, ByVal NUMFAMILIA As String, ByVal DESFAMILIA As String, ByVal PRODUCTO1 As String, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean

@@ -23,15 +23,17 @@ Namespace Global.SentInformes
         Function Sql(ByVal d As Decimal) As String
             Return d.ToString(CultureInfo.InvariantCulture)
         End Function
+        ' An amount in SQL form as SQL text (0 when it is none).
+        Function Base(ByVal texto As String) As String
+            Return Sql(Monto(texto))
+        End Function
         ''' <summary>The next payment number: the seller's range for the voucher moved on by one, or (no range) the query's next number.</summary>
         Function Secuencia(ByVal vendedor As String, ByVal comprobante As String, ByVal siguiente As String, ByVal empresa As Long) As Long
             Dim t As DataTable = BD.ABD.Consulta("SELECT R.ULTIMO, R.CODVENDEDOR, R.CODCOMPROBANTE FROM RANGOVENDEDOR R INNER JOIN VENDEDOR V ON V.CODVENDEDOR = R.CODVENDEDOR" & _
                 " INNER JOIN TIPOCOMPROBANTE T ON T.CODCOMPROBANTE = R.CODCOMPROBANTE WHERE V.NUMVENDEDOR = '" & vendedor & "' AND T.NUMTIPOCOMPRO = '" & comprobante & "' AND R.CODEMPRESA = " & empresa).Tables(0)
             If t.Rows.Count = 0 Then Return CLng(BD.ABD.Consulta(siguiente).Tables(0).Rows(0)(0))
             Dim n As Long = CLng(t.Rows(0)("ULTIMO")) + 1
-            If True Then
-                BD.ABD.Ejecutar("UPDATE RANGOVENDEDOR SET ULTIMO = " & n & " WHERE CODVENDEDOR = " & t.Rows(0)("CODVENDEDOR") & " AND CODCOMPROBANTE = " & t.Rows(0)("CODCOMPROBANTE") & " AND CODEMPRESA = " & empresa)
-            End If
+            BD.ABD.Ejecutar("UPDATE RANGOVENDEDOR SET ULTIMO = " & n & " WHERE CODVENDEDOR = " & t.Rows(0)("CODVENDEDOR") & " AND CODCOMPROBANTE = " & t.Rows(0)("CODCOMPROBANTE") & " AND CODEMPRESA = " & empresa)
             Return n
         End Function
     End Module

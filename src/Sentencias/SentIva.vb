@@ -6,10 +6,14 @@ Namespace Global.SentIva
         Public Function DsRecorrerCodigo(ByVal EmpCodigo As Long) As DataTable
             Return Codigos("IVA", "CODIVA", EmpCodigo)
         End Function
-        ''' <summary>The rate with its debit and credit accounts (code 0 and empty texts when none).</summary>
+        ''' <summary>
+        ''' The rate with its debit and credit accounts (code 0 and empty texts when none). Numbers come as
+        ''' text in SQL form, as the screen shows them (TextoSQL); text also takes whatever a box left
+        ''' bound to the row holds when the window closes (Mono validates every box on closing).
+        ''' </summary>
         Public Function DsRecorrerDescripcion(ByVal CODIVA As Double) As DataTable
-            Return Tabla("SELECT I.NUMIVA, I.DESIVA, I.PORCENTAJEIVA, I.COHEFICIENTE, I.PRIORIDAD, ISNULL(I.CUENTADEBE, 0) AS CUENTADEBE, ISNULL(D.NUMPLANCUENTA, '') AS NUMCUENTADEBE," & _
-                " ISNULL(D.DESPLANCUENTA, '') AS DESCUENTADEBE, ISNULL(I.CUENTAHABER, 0) AS CUENTAHABER, ISNULL(H.NUMPLANCUENTA, '') AS NUMCUENTAHABER, ISNULL(H.DESPLANCUENTA, '') AS DESCUENTAHABER" & _
+            Return Tabla("SELECT I.NUMIVA, I.DESIVA, CONVERT(VARCHAR(30), I.PORCENTAJEIVA) AS PORCENTAJEIVA, CONVERT(VARCHAR(30), I.COHEFICIENTE) AS COHEFICIENTE, CONVERT(VARCHAR(30), I.PRIORIDAD) AS PRIORIDAD, CONVERT(VARCHAR(30), ISNULL(I.CUENTADEBE, 0)) AS CUENTADEBE, ISNULL(D.NUMPLANCUENTA, '') AS NUMCUENTADEBE," & _
+                " ISNULL(D.DESPLANCUENTA, '') AS DESCUENTADEBE, CONVERT(VARCHAR(30), ISNULL(I.CUENTAHABER, 0)) AS CUENTAHABER, ISNULL(H.NUMPLANCUENTA, '') AS NUMCUENTAHABER, ISNULL(H.DESPLANCUENTA, '') AS DESCUENTAHABER" & _
                 " FROM IVA I LEFT JOIN PLANCUENTAS D ON D.CODPLANCUENTA = I.CUENTADEBE LEFT JOIN PLANCUENTAS H ON H.CODPLANCUENTA = I.CUENTAHABER WHERE I.CODIVA = " & CLng(CODIVA))
         End Function
         ''' <summary>A rate that a product has is kept.</summary>

@@ -5,19 +5,24 @@ Namespace Global.SentVentasConfig
     ''' The stock configuration of the company (VENTASCONFIG, one row), which
     ''' Principal.CargarVentasConfig reads at the start. SIMCARD, TARJETAS and ESN are CODLINEA;
     ''' CARGA and MANOOBRA CODPRODUCTO; CLIENTES the general customer; RANGOCOMPROBANTE and
-    ''' RANGOTICKET CODCOMPROBANTE. Dates travel as dd/MM/yyyy text.
+    ''' RANGOTICKET CODCOMPROBANTE. Dates travel as dd/MM/yyyy text and the screen gets numbers as
+    ''' text too, into which any box still bound to them can be written back when it closes.
     ''' </summary>
     Public Class SentVentasConfig
         Public Function DsRecorrerCodigo(ByVal EmpCodigo As Long) As DataTable
             Return Tabla("SELECT CODCONFIG AS CodConfig FROM VENTASCONFIG WHERE CODEMPRESA = " & EmpCodigo & " ORDER BY CODCONFIG")
         End Function
         Public Function DsRecorrerDescripcion(ByVal p1 As Long, ByVal EmpCodigo As Long) As DataTable
-            Return Tabla("SELECT V.SIMCARD, V.TARJETAS, V.ESN, V.VENCIMIENTOFACTURA AS VencimientoFactura, V.PORCIENTODESCUENTO AS PorcientoDescuento, V.CONTROLLIMITE AS Controllimite," & _
-                " V.MODIFICAPRECIO AS Modificaprecio, V.STOCKNEGATIVO AS Stocknegativo, V.CLIENTES AS CODCLIENTE, ISNULL(C.NUMCLIENTE, '') AS NUMCLIENTE," & _
-                " ISNULL(RTRIM(C.APELLIDO) + ' ' + RTRIM(ISNULL(C.NOMBRE, '')), '') AS DESCRIPCIONCLIENTE, V.MANOOBRA, V.CARGA, V.RANGOCOMPROBANTE AS CODCOMPROBANTE," & _
-                " V.RANGOTICKET AS TICKET, ISNULL(V.NROTIMBRADO, '') AS NROTIMBRADO, ISNULL(CONVERT(VARCHAR(10), V.FECHAVALIDEZ, 103), '') AS FECHAVALIDEZ," & _
+            Return Tabla("SELECT " & Texto("V.SIMCARD SIMCARD, V.TARJETAS TARJETAS, V.ESN ESN, V.VENCIMIENTOFACTURA VencimientoFactura, V.PORCIENTODESCUENTO PorcientoDescuento," & _
+                " V.CONTROLLIMITE Controllimite, V.MODIFICAPRECIO Modificaprecio, V.STOCKNEGATIVO Stocknegativo, V.CLIENTES CODCLIENTE, V.MANOOBRA MANOOBRA, V.CARGA CARGA," & _
+                " V.RANGOCOMPROBANTE CODCOMPROBANTE, V.RANGOTICKET TICKET") & ", ISNULL(C.NUMCLIENTE, '') AS NUMCLIENTE, ISNULL(RTRIM(C.APELLIDO) + ' ' + RTRIM(ISNULL(C.NOMBRE, '')), '') AS DESCRIPCIONCLIENTE," & _
+                " ISNULL(V.NROTIMBRADO, '') AS NROTIMBRADO, ISNULL(CONVERT(VARCHAR(10), V.FECHAVALIDEZ, 103), '') AS FECHAVALIDEZ," & _
                 " CONVERT(VARCHAR(10), V.FECHADESDE, 103) AS FECHADESDE, CONVERT(VARCHAR(10), V.FECHAHASTA, 103) AS FECHAHASTA" & _
                 " FROM VENTASCONFIG V LEFT JOIN CLIENTES C ON C.CODCLIENTE = V.CLIENTES WHERE V.CODCONFIG = " & p1 & " AND V.CODEMPRESA = " & EmpCodigo)
+        End Function
+        ' "COLUMNA ALIAS, ..." as CONVERT(VARCHAR(30), COLUMNA) AS ALIAS, ...
+        Private Shared Function Texto(ByVal columnas As String) As String
+            Return String.Join(",", Array.ConvertAll(columnas.Split(","c), Function(c) "CONVERT(VARCHAR(30), " & c.Trim.Split(" "c)(0) & ") AS " & c.Trim.Split(" "c)(1)))
         End Function
         Public Function Eliminar(ByVal p1 As String) As Boolean
             Return Baja("VENTASCONFIG", "CODCONFIG = " & CLng(Val(p1)))

@@ -12,10 +12,10 @@ Namespace Global.sentTipoGasto
                 " FROM TIPOGASTODET D LEFT JOIN PLANCUENTAS P ON P.CODPLANCUENTA = D.CODPLANCUENTA WHERE D.CODTIPOGASTO = " & Cabecera & " ORDER BY D.CODTIPOGASTODET")
         End Function
         Public Function DsRecorrerCodigo(ByVal EmpCodigo As Long) As DataSet
-            Return BD.ABD.Consulta("SELECT CODTIPOGASTO FROM TIPOGASTO WHERE CODEMPRESA = " & EmpCodigo & " ORDER BY CODTIPOGASTO")
+            Return BD.ABD.Consulta("SELECT CONVERT(VARCHAR(30), CODTIPOGASTO) AS CODTIPOGASTO FROM TIPOGASTO WHERE CODEMPRESA = " & EmpCodigo & " ORDER BY CODTIPOGASTO")
         End Function
         Public Function DsRecorrerDescripcion(ByVal CODTIPOGASTO As Double, ByVal EmpCodigo As Long) As DataSet
-            Return BD.ABD.Consulta("SELECT NUMTIPOGASTO, DESTIPOGASTO, PRIORIDAD FROM TIPOGASTO WHERE CODTIPOGASTO = " & CLng(CODTIPOGASTO) & " AND CODEMPRESA = " & EmpCodigo)
+            Return BD.ABD.Consulta("SELECT NUMTIPOGASTO, DESTIPOGASTO, CONVERT(VARCHAR(30), PRIORIDAD) AS PRIORIDAD FROM TIPOGASTO WHERE CODTIPOGASTO = " & CLng(CODTIPOGASTO) & " AND CODEMPRESA = " & EmpCodigo)
         End Function
         ''' <summary>A group that still has types is kept.</summary>
         Public Function Eliminar(ByVal CODTIPOGASTO As String) As Boolean

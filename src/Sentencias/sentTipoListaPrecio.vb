@@ -6,10 +6,13 @@ Namespace Global.sentTipoListaPrecio
         Public Function DsRecorrerCodigo(ByVal EmpCodigo As Long) As DataTable
             Return Codigos("TIPOLISTA", "CODLISTA", EmpCodigo)
         End Function
-        ''' <summary>The list with its currency and base list (NUMLISTA1, DESLISTA1); code 0 and empty texts when none.</summary>
+        ''' <summary>
+        ''' The list with its currency and base list (NUMLISTA1, DESLISTA1); code 0 and empty texts when
+        ''' none. Numbers come as text in SQL form, as the screen shows them (TextoSQL).
+        ''' </summary>
         Public Function DsRecorrerDescripcion(ByVal CODLISTA As Long) As DataTable
-            Return Tabla("SELECT T.NUMLISTA, T.DESLISTA, ISNULL(T.CODMONEDA, 0) AS CODMONEDA, ISNULL(M.NUMMONEDA, '') AS NUMMONEDA, ISNULL(M.DESMONEDA, '') AS DESMONEDA," & _
-                " ISNULL(T.CODLISTABASE, 0) AS CODLISTABASE, ISNULL(B.NUMLISTA, '') AS NUMLISTA1, ISNULL(B.DESLISTA, '') AS DESLISTA1, T.REDONDEO, T.PORCENTAJE" & _
+            Return Tabla("SELECT T.NUMLISTA, T.DESLISTA, CONVERT(VARCHAR(30), ISNULL(T.CODMONEDA, 0)) AS CODMONEDA, ISNULL(M.NUMMONEDA, '') AS NUMMONEDA, ISNULL(M.DESMONEDA, '') AS DESMONEDA," & _
+                " CONVERT(VARCHAR(30), ISNULL(T.CODLISTABASE, 0)) AS CODLISTABASE, ISNULL(B.NUMLISTA, '') AS NUMLISTA1, ISNULL(B.DESLISTA, '') AS DESLISTA1, CONVERT(VARCHAR(30), T.REDONDEO) AS REDONDEO, CONVERT(VARCHAR(30), T.PORCENTAJE) AS PORCENTAJE" & _
                 " FROM TIPOLISTA T LEFT JOIN MONEDA M ON M.CODMONEDA = T.CODMONEDA LEFT JOIN TIPOLISTA B ON B.CODLISTA = T.CODLISTABASE WHERE T.CODLISTA = " & CODLISTA)
         End Function
         ''' <summary>A list that others derive from, or that a customer buys at, is kept.</summary>

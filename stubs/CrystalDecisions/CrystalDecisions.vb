@@ -212,7 +212,34 @@ Namespace CrystalDecisions.Windows.Forms
             Barra.Items.AddRange(New ToolStripItem() {imprimir, New ToolStripSeparator, Titulo})
             Hojas.Dock = DockStyle.Fill
             Controls.AddRange(New Control() {Hojas, Barra, Estado})
+            Visores.RemoveAll(Function(w) Not w.IsAlive)
+            Visores.Add(New WeakReference(Me))
+            If Filtro Is Nothing Then Filtro = New FiltroMovimientos : Application.AddMessageFilter(Filtro)
         End Sub
+
+        ' On Windows a mouse move goes only to the control under the pointer; Mono also hands the
+        ' first move into a window to every control around it. For the viewer and the controls
+        ' that hold it those moves are dropped, so that their MouseMove handlers see what they
+        ' would see on Windows: nothing, the viewer's parts covering them.
+        Private Shared ReadOnly Visores As New List(Of WeakReference)
+        Private Shared Filtro As FiltroMovimientos
+
+        Private Class FiltroMovimientos
+            Implements IMessageFilter
+            Public Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
+                If m.Msg <> &H200 Then Return False   ' WM_MOUSEMOVE
+                Dim c As Control = Control.FromHandle(m.HWnd)
+                If c Is Nothing OrElse c.GetChildAtPoint(c.PointToClient(Control.MousePosition)) Is Nothing Then Return False
+                For Each w As WeakReference In Visores
+                    Dim v As Control = TryCast(w.Target, Control)
+                    Do While v IsNot Nothing
+                        If v Is c Then Return True
+                        v = v.Parent
+                    Loop
+                Next
+                Return False
+            End Function
+        End Class
 
         Public Property ReportSource() As Object
             Get
@@ -245,12 +272,6 @@ Namespace CrystalDecisions.Windows.Forms
                 Next
             End If
             Estado.Text = Titulo.Text & " - " & String.Join(", ", n)
-        End Sub
-
-        ''' <summary>As on Windows, the viewer itself gets no mouse moves over the parts that cover it
-        ''' (Mono hands it the first move into its window).</summary>
-        Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
-            If GetChildAtPoint(e.Location) Is Nothing Then MyBase.OnMouseMove(e)
         End Sub
 
         Public Sub Zoom(ByVal zoomLevel As Integer)

@@ -42,6 +42,27 @@ Namespace vbWindowsUI
             End Set
         End Property
 
+        ''' <summary>
+        ''' The value is taken in the type of the value column, as Windows Forms finds it (a code
+        ''' given as Double still picks an Integer row); Mono's ComboBox compares without converting.
+        ''' </summary>
+        Public Shadows Property SelectedValue() As Object
+            Get
+                Return MyBase.SelectedValue
+            End Get
+            Set(ByVal value As Object)
+                Dim dt As System.Data.DataTable = TryCast(DataSource, System.Data.DataTable)
+                If dt Is Nothing AndAlso TypeOf DataSource Is System.Data.DataView Then dt = CType(DataSource, System.Data.DataView).Table
+                If dt IsNot Nothing AndAlso value IsNot Nothing AndAlso Not IsDBNull(value) AndAlso dt.Columns.Contains(ValueMember) Then
+                    Try
+                        value = Convert.ChangeType(value, dt.Columns(ValueMember).DataType)
+                    Catch ex As Exception
+                    End Try
+                End If
+                MyBase.SelectedValue = value
+            End Set
+        End Property
+
         Private Function Miembro(ByVal ruta As String) As String
             If ruta Is Nothing OrElse ruta.IndexOf("."c) < 0 Then Return ruta
             Dim tabla As String = ruta.Substring(0, ruta.IndexOf("."c))

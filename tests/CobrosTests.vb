@@ -1,0 +1,148 @@
+Imports Xunit
+Imports System.Windows.Forms
+Imports System.Reflection
+
+''' <summary>Customer receipts: a sale with instalments pending, collected through CobroCliente.</summary>
+Public Class CobrosTests
+    Private Shared Function Cod(ByVal tabla As String, ByVal campo As String) As Long
+        Return CLng(Sesion.Consultar("SELECT ISNULL(MAX(" & campo & "), 0) + 1 FROM " & tabla))
+    End Function
+
+    Private Shared Sub Llamar(ByVal f As Object, ByVal metodo As String)
+        f.GetType().GetMethod(metodo, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(f, New Object() {f, EventArgs.Empty})
+    End Sub
+
+    ''' <summary>A customer and a credit sale of two instalments of 100000; gives CODVENTA.</summary>
+    Private Shared Function Venta(ByRef codCli As Long, ByRef codCompro As Long, ByRef numVenta As String) As Long
+        Sesion.Iniciar()
+        codCompro = Cod("TIPOCOMPROBANTE", "CODCOMPROBANTE")
+        BD.ABD.Ejecutar("INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, NUMTIPOCOMPRO, DESCOMPROBANTE, VENTAS, CODEMPRESA) VALUES (" & codCompro & ", 'F" & codCompro & "', 'FACTURA', 1, 1)")
+        codCli = Cod("CLIENTES", "CODCLIENTE")
+        BD.ABD.Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, NUMCLIENTE, APELLIDO, NOMBRE, CODEMPRESA) VALUES (" & codCli & ", 'C" & codCli & "', 'PEREZ', 'JUAN', 1)")
+        Dim cv As Long = Cod("VENTAS", "CODVENTA")
+        numVenta = "V" & cv
+        BD.ABD.Ejecutar("INSERT INTO VENTAS (CODVENTA, NUMVENTA, CODCOMPROBANTE, CODSUCURSAL, CODCLIENTE, CODMONEDA, FECHAVENTA, TOTALVENTA, MODALIDADPAGO, CODEMPRESA) VALUES (" & cv & ", '" & numVenta & "', " & codCompro & ", 1, " & codCli & ", 1, GETDATE(), 200000, 1, 1)")
+        For i As Integer = 1 To 2
+            BD.ABD.Ejecutar("INSERT INTO FACTURACOBRAR (CODVENTA, NUMEROCUOTA, CODCLIENTE, CODMONEDA, IMPORTECUOTA, SALDOCUOTA, FECHAVENCIMIENTO, CODEMPRESA) VALUES (" & cv & ", " & i & ", " & codCli & ", 1, 100000, 100000, DATEADD(DAY, " & 30 * i & ", GETDATE()), 1)")
+        Next
+        Return cv
+    End Function
+
+    Private Shared Function Pantalla(ByVal codCli As Long, ByVal codCompro As Long, ByVal importe As String) As Stock.CobroCliente
+        Dim f = Sesion.Abrir(Of Stock.CobroCliente)()
+        f.Nuevo()
+        Dim hoy As String = Date.Today.ToString("dd/MM/yyyy")
+        f.TextBox2.Text = "1" : f.TextBox2.Tag = 1
+        f.TextBox3.Text = "C" & codCli : f.TextBox3.Tag = codCli
+        f.TextBox4.Text = "F" & codCompro : f.TextBox4.Tag = codCompro
+        f.TextBox5.Text = "R" & codCli
+        f.TextBox6.Text = "1" : f.TextBox6.Tag = 1
+        f.TxtMoneda25.Text = "1" : f.TxtMoneda26.Text = "1"
+        f.TxtMoneda1.Text = importe
+        f.TextBox9.Text = hoy : f.TextBox30.Text = hoy
+        f.TextBox10.Text = "1"
+        f.CheckedListBox1.SelectedIndex = 0
+        Return f
+    End Function
+
+    ''' <summary>Adds instalment cuota of the sale through the debit panel, for importe.</summary>
+    Private Shared Sub Cuota(ByVal f As Stock.CobroCliente, ByVal codCompro As Long, ByVal numVenta As String, ByVal cuota As String, ByVal importe As String)
+        f.TextBox17.Text = "F" & codCompro : f.TextBox17.Tag = codCompro
+        f.TextBox18.Text = numVenta
+        Llamar(f, "TextBox18_Validated")
+        f.TextBox19.Text = cuota
+        Llamar(f, "TextBox19_Validated")
+        f.TxtMoneda9.Text = importe
+        f.AgregarFactura()
+    End Sub
+
+    Private Shared Sub Efectivo(ByVal f As Stock.CobroCliente, ByVal importe As String)
+        f.TextBox51.Text = "EFE" : f.TextBox51.Tag = 1
+        f.TextBox50.Text = "1" : f.TextBox50.Tag = 1
+        f.TxtMoneda5.Text = "1" : f.TxtMoneda6.Text = "1"
+        f.TxtMoneda4.Text = importe
+        f.AgregarFP()
+    End Sub
+
+    ' A receipt of 150000 pays instalment 1 whole and 50000 of instalment 2: the balances go down.
+    <Fact>
+    Public Sub CobroCliente_CobraCuotasYBajaSaldo()
+        Dim codCli, codCompro As Long, numVenta As String = ""
+        Dim cv = Venta(codCli, codCompro, numVenta)
+        Dim f = Pantalla(codCli, codCompro, "150000")
+        Cuota(f, codCompro, numVenta, "1", "100000")
+        Cuota(f, codCompro, numVenta, "2", "50000")
+        Efectivo(f, "150000")
+        f.Grabar()
+        Assert.Equal("Registro guardado correctamente", f.WinPopup1.WinPopupMensaje)
+        Dim cod = CLng(f.TextBox1.Text)
+        Assert.Equal(0D, CDec(Sesion.Consultar("SELECT SALDOCUOTA FROM FACTURACOBRAR WHERE CODVENTA = " & cv & " AND NUMEROCUOTA = 1")))
+        Assert.Equal(50000D, CDec(Sesion.Consultar("SELECT SALDOCUOTA FROM FACTURACOBRAR WHERE CODVENTA = " & cv & " AND NUMEROCUOTA = 2")))
+        Assert.Equal(codCli, CLng(Sesion.Consultar("SELECT CODCLIENTE FROM COBRANZAS WHERE CODCOBRANZA = " & cod)))
+        Assert.Equal(150000D, CDec(Sesion.Consultar("SELECT SUM(IMPORTECOBRO) FROM COBRANZASFORMACOBRO WHERE CODCOBRANZA = " & cod)))
+        f.Dispose()
+    End Sub
+
+    ' Without a payment form nothing is saved and the balances stay as they were.
+    <Fact>
+    Public Sub CobroCliente_SinFormaDeCobroNoGraba()
+        Dim codCli, codCompro As Long, numVenta As String = ""
+        Dim cv = Venta(codCli, codCompro, numVenta)
+        Dim f = Pantalla(codCli, codCompro, "100000")
+        Cuota(f, codCompro, numVenta, "1", "100000")
+        f.Grabar()
+        Assert.Equal("Ingrese la Forma de Cobro", f.WinPopup1.WinPopupMensaje)
+        Assert.Equal(200000D, CDec(Sesion.Consultar("SELECT SUM(SALDOCUOTA) FROM FACTURACOBRAR WHERE CODVENTA = " & cv)))
+        f.Dispose()
+    End Sub
+    ' After a receipt is saved, the day's rendering lists its cash income with the customer.
+    <Fact>
+    Public Sub Rendicion_ListaElCobroDelDia()
+        Dim codCli, codCompro As Long, numVenta As String = ""
+        Dim cv = Venta(codCli, codCompro, numVenta)
+        Dim f = Pantalla(codCli, codCompro, "100000")
+        Cuota(f, codCompro, numVenta, "1", "100000")
+        Efectivo(f, "100000")
+        f.Grabar()
+        f.Dispose()
+        Dim r = Sesion.Abrir(Of Stock.RendiciionDiariaIngresosEgresos)()
+        r.Fecha1.Text = Date.Today.ToString("dd/MM/yyyy") : r.Fecha2.Text = r.Fecha1.Text
+        r.TextBox1.Text = "1" : r.TextBox1.Tag = 1
+        r.TxtMoneda1.Text = "1" : r.TxtMoneda2.Text = "1"
+        r.cmdMostrar.PerformClick()
+        Dim ds As DataSet = CType(Stock.Principal.reporte, CrystalDecisions.CrystalReports.Engine.ReportDocument).DataSource
+        Dim filas = ds.Tables(0).Select("NOMBRE = 'JUAN' AND TIPO = 'INGRESO'")
+        Assert.NotEmpty(filas)
+        Assert.Equal(100000D, CDec(filas(filas.Length - 1)("IMPORTEMONEDA")))
+        r.Dispose()
+    End Sub
+    ' The automatic receipt spreads 150000 over the oldest instalments: the first is paid, the second keeps 50000.
+    <Fact>
+    Public Sub CobroAutomatico_RepartePorVencimiento()
+        Dim codCli, codCompro As Long, numVenta As String = ""
+        Dim cv = Venta(codCli, codCompro, numVenta)
+        Dim f = Sesion.Abrir(Of Stock.CobroAutomaticoCliente)()
+        f.Nuevo()
+        Dim hoy As String = Date.Today.ToString("dd/MM/yyyy")
+        f.TextBox2.Text = "1" : f.TextBox2.Tag = 1
+        f.TextBox3.Text = "C" & codCli : f.TextBox3.Tag = codCli
+        f.TextBox4.Text = "F" & codCompro : f.TextBox4.Tag = codCompro
+        f.TextBox5.Text = "RA" & codCli
+        f.TextBox6.Text = "1" : f.TextBox6.Tag = 1
+        f.TxtMoneda25.Text = "1" : f.TxtMoneda26.Text = "1"
+        f.TextBox9.Text = hoy : f.TextBox30.Text = hoy
+        f.TextBox10.Text = "1"
+        f.TxtMoneda1.Text = "150000"
+        Llamar(f, "TxtMoneda1_Validated")
+        f.TextBox51.Text = "EFE" : f.TextBox51.Tag = 1
+        f.TextBox50.Text = "1" : f.TextBox50.Tag = 1
+        f.TxtMoneda5.Text = "1" : f.TxtMoneda6.Text = "1"
+        f.TxtMoneda4.Text = "150000"
+        f.AgregarFP()
+        f.Grabar()
+        Assert.Equal("Registro guardado correctamente", f.WinPopup1.WinPopupMensaje)
+        Assert.Equal(0D, CDec(Sesion.Consultar("SELECT SALDOCUOTA FROM FACTURACOBRAR WHERE CODVENTA = " & cv & " AND NUMEROCUOTA = 1")))
+        Assert.Equal(50000D, CDec(Sesion.Consultar("SELECT SALDOCUOTA FROM FACTURACOBRAR WHERE CODVENTA = " & cv & " AND NUMEROCUOTA = 2")))
+        f.Dispose()
+    End Sub
+End Class

@@ -1,0 +1,100 @@
+Imports Xunit
+Imports System.Windows.Forms
+Imports System.Reflection
+
+''' <summary>Supplier payments: a purchase with instalments owed, paid through Paganzas.</summary>
+Public Class PagosTests
+    Private Shared Function Cod(ByVal tabla As String, ByVal campo As String) As Long
+        Return CLng(Sesion.Consultar("SELECT ISNULL(MAX(" & campo & "), 0) + 1 FROM " & tabla))
+    End Function
+
+    Private Shared Sub Llamar(ByVal f As Object, ByVal metodo As String)
+        f.GetType().GetMethod(metodo, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(f, New Object() {f, EventArgs.Empty})
+    End Sub
+
+    ''' <summary>A supplier and a purchase of two instalments of 100000; gives CODCOMPRA.</summary>
+    Private Shared Function Compra(ByRef codProv As Long, ByRef codCompro As Long, ByRef numCompra As String) As Long
+        Sesion.Iniciar()
+        codCompro = Cod("TIPOCOMPROBANTE", "CODCOMPROBANTE")
+        BD.ABD.Ejecutar("INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, NUMTIPOCOMPRO, DESCOMPROBANTE, COMPRAS, CODEMPRESA) VALUES (" & codCompro & ", 'P" & codCompro & "', 'FACTURA COMPRA', 1, 1)")
+        codProv = Cod("PROVEEDOR", "CODPROVEEDOR")
+        BD.ABD.Ejecutar("INSERT INTO PROVEEDOR (CODPROVEEDOR, NUMPROVEEDOR, APELLIDO, NOMBRE, CODEMPRESA) VALUES (" & codProv & ", 'PR" & codProv & "', 'ACME', 'ACME SA', 1)")
+        Dim cc As Long = Cod("COMPRAS", "CODCOMPRA")
+        numCompra = "C" & cc
+        BD.ABD.Ejecutar("INSERT INTO COMPRAS (CODCOMPRA, NUMCOMPRA, CODCOMPROBANTE, CODSUCURSAL, CODPROVEEDOR, CODMONEDA, FECHACOMPRA, TOTALCOMPRA, MODALIDADPAGO, CODEMPRESA) VALUES (" & cc & ", '" & numCompra & "', " & codCompro & ", 1, " & codProv & ", 1, GETDATE(), 200000, 1, 1)")
+        For i As Integer = 1 To 2
+            BD.ABD.Ejecutar("INSERT INTO FACTURAPAGAR (CODCOMPRA, NUMEROCUOTA, CODPROVEEDOR, CODMONEDA, IMPORTECUOTA, SALDOCUOTA, FECHAVENCIMIENTO, CODEMPRESA) VALUES (" & cc & ", " & i & ", " & codProv & ", 1, 100000, 100000, DATEADD(DAY, " & 30 * i & ", GETDATE()), 1)")
+        Next
+        If CLng(Sesion.Consultar("SELECT COUNT(*) FROM TIPOPAGO WHERE CODTIPOPAGO = 1")) = 0 Then
+            BD.ABD.Ejecutar("INSERT INTO TIPOPAGO (CODTIPOPAGO, NUMTIPOPAGO, DESTIPOPAGO, CODEMPRESA) VALUES (1, 'EFE', 'EFECTIVO', 1)")
+        End If
+        Return cc
+    End Function
+
+    Private Shared Function Pantalla(ByVal codProv As Long, ByVal codCompro As Long, ByVal importe As String) As Stock.Paganzas
+        Dim f = Sesion.Abrir(Of Stock.Paganzas)()
+        f.Nuevo()
+        Dim hoy As String = Date.Today.ToString("dd/MM/yyyy")
+        f.TextBox2.Text = "1" : f.TextBox2.Tag = 1
+        f.TextBox3.Text = "PR" & codProv : f.TextBox3.Tag = codProv
+        f.TextBox4.Text = "P" & codCompro : f.TextBox4.Tag = codCompro
+        f.TextBox5.Text = "OP" & codProv
+        f.TextBox6.Text = "1" : f.TextBox6.Tag = 1
+        f.TxtMoneda25.Text = "1" : f.TxtMoneda26.Text = "1"
+        f.TxtMoneda1.Text = importe
+        f.TextBox9.Text = hoy
+        f.CheckedListBox1.SelectedIndex = 0
+        Return f
+    End Function
+
+    Private Shared Sub Cuota(ByVal f As Stock.Paganzas, ByVal codCompro As Long, ByVal numCompra As String, ByVal cuota As String, ByVal importe As String)
+        f.TextBox17.Text = "P" & codCompro : f.TextBox17.Tag = codCompro
+        f.TextBox18.Text = numCompra
+        Llamar(f, "TextBox18_Validated")
+        f.TextBox19.Text = cuota
+        Llamar(f, "TextBox19_Validated")
+        f.TxtMoneda9.Text = importe
+        f.AgregarFactura()
+        f.GetType().GetMethod("TotalFacturas", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
+    End Sub
+
+    ' A payment of 150000 settles instalment 1 and 50000 of instalment 2: the balances go down.
+    <Fact>
+    Public Sub Paganzas_PagaCuotasYBajaSaldo()
+        Dim codProv, codCompro As Long, numCompra As String = ""
+        Dim cc = Compra(codProv, codCompro, numCompra)
+        Dim f = Pantalla(codProv, codCompro, "150000")
+        Cuota(f, codCompro, numCompra, "1", "100000")
+        Cuota(f, codCompro, numCompra, "2", "50000")
+        f.TextBox51.Text = "EFE" : f.TextBox51.Tag = 1
+        f.TextBox50.Text = "1" : f.TextBox50.Tag = 1
+        f.TxtMoneda5.Text = "1" : f.TxtMoneda6.Text = "1"
+        f.TxtMoneda4.Text = "150000"
+        f.AgregarFP()
+        f.Grabar()
+        Assert.Equal("Registro guardado correctamente", f.WinPopup1.WinPopupMensaje)
+        Dim cod = CLng(f.TextBox1.Text)
+        Assert.Equal(0D, CDec(Sesion.Consultar("SELECT SALDOCUOTA FROM FACTURAPAGAR WHERE CODCOMPRA = " & cc & " AND NUMEROCUOTA = 1")))
+        Assert.Equal(50000D, CDec(Sesion.Consultar("SELECT SALDOCUOTA FROM FACTURAPAGAR WHERE CODCOMPRA = " & cc & " AND NUMEROCUOTA = 2")))
+        Assert.Equal(codProv, CLng(Sesion.Consultar("SELECT CODPROVEEDOR FROM PAGANZAS WHERE CODPAGANZAS = " & cod)))
+        f.Dispose()
+    End Sub
+
+    ' Invoices that do not add up to the payment are refused and nothing is saved.
+    <Fact>
+    Public Sub Paganzas_TotalDistintoNoGraba()
+        Dim codProv, codCompro As Long, numCompra As String = ""
+        Dim cc = Compra(codProv, codCompro, numCompra)
+        Dim f = Pantalla(codProv, codCompro, "150000")
+        Cuota(f, codCompro, numCompra, "1", "100000")
+        f.TextBox51.Text = "EFE" : f.TextBox51.Tag = 1
+        f.TextBox50.Text = "1" : f.TextBox50.Tag = 1
+        f.TxtMoneda5.Text = "1" : f.TxtMoneda6.Text = "1"
+        f.TxtMoneda4.Text = "150000"
+        f.AgregarFP()
+        f.Grabar()
+        Assert.Equal("Total de Comprobantes a pagar es distinto al importe Total del recibo", f.WinPopup1.WinPopupMensaje)
+        Assert.Equal(200000D, CDec(Sesion.Consultar("SELECT SUM(SALDOCUOTA) FROM FACTURAPAGAR WHERE CODCOMPRA = " & cc)))
+        f.Dispose()
+    End Sub
+End Class
