@@ -962,7 +962,8 @@ GO
 -- ==== CATPRODUCTO ====
 -- ---------------------------------------------------------------------------------------------
 -- Catálogos de producto (issue 10). Codes (COD*) are numbered by the program (MAX + 1); the
--- number a user types (NUM*) is unique per company. COLOR and TALLE are keyed by their number.
+-- number a user types (NUM*) is unique per company. COLOR and TALLE are keyed by their number;
+-- their code only keeps the order they were created in.
 -- ---------------------------------------------------------------------------------------------
 
 CREATE TABLE CATEGORIAPRODUCTO (
@@ -1036,6 +1037,7 @@ CREATE TABLE MARCA (
 GO
 
 CREATE TABLE TALLE (
+    CODTALLE        INT          NOT NULL,
     NUMTALLE        VARCHAR(10)  NOT NULL,
     DESTALLE        VARCHAR(100) NOT NULL,
     CODUSUARIO      INT          NULL,
@@ -1046,6 +1048,7 @@ CREATE TABLE TALLE (
 GO
 
 CREATE TABLE COLOR (
+    CODCOLOR        INT          NOT NULL,
     NUMCOLOR        VARCHAR(10)  NOT NULL,
     DESCOLOR        VARCHAR(100) NOT NULL,
     CODUSUARIO      INT          NULL,
@@ -2531,3 +2534,24 @@ CREATE TABLE PAGONOTACREDITO (
 GO
 GO
 -- ==== end PAGOS ====
+
+-- ==== TRANSFERENCIAS ====
+-- Transfer lines (Transferencias): CANTIDADTRANFERENCIA units of a product moved from the
+-- header's CODSUCURSAL to SUCURSALDESTINO, at the origin's costs.
+CREATE TABLE TRANSFERENCIASDETALLE (
+    CODTRANSFERENCIA      INT           NOT NULL,
+    LINEA                 INT           NOT NULL,
+    CODPRODUCTO           INT           NOT NULL,
+    CANTIDADTRANFERENCIA  NUMERIC(18,4) NOT NULL DEFAULT 0,
+    COSTOULTIMO           NUMERIC(18,5) NOT NULL DEFAULT 0,
+    COSTOPROMEDIO         NUMERIC(18,5) NOT NULL DEFAULT 0,
+    VENCIMIENTO           VARCHAR(10)   NULL,
+    LOTE                  VARCHAR(30)   NULL,
+    PRIMARY KEY (CODTRANSFERENCIA, LINEA)
+)
+GO
+-- The screens name the transfer header TRANFERENCIA too.
+CREATE VIEW TRANFERENCIA AS SELECT * FROM TRANSFERENCIAS
+GO
+GO
+-- ==== end TRANSFERENCIAS ====

@@ -567,7 +567,7 @@ Partial Class TipoGasto
         Me.TxtConta1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.TxtConta1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.TxtConta1.Cuenta = "0"
-        Me.TxtConta1.Enabled = False
+        Me.TxtConta1.Enabled = True
         Me.TxtConta1.Location = New System.Drawing.Point(554, 120)
         Me.TxtConta1.Mask = "#&##&##&##&###"
         Me.TxtConta1.Name = "TxtConta1"

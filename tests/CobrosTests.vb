@@ -145,4 +145,21 @@ Public Class CobrosTests
         Assert.Equal(50000D, CDec(Sesion.Consultar("SELECT SALDOCUOTA FROM FACTURACOBRAR WHERE CODVENTA = " & cv & " AND NUMEROCUOTA = 2")))
         f.Dispose()
     End Sub
+    ' Deleting a receipt gives its amount back to the instalments it paid.
+    <Fact>
+    Public Sub CobroCliente_EliminarDevuelveSaldo()
+        Dim codCli, codCompro As Long, numVenta As String = ""
+        Dim cv = Venta(codCli, codCompro, numVenta)
+        Dim f = Pantalla(codCli, codCompro, "100000")
+        Cuota(f, codCompro, numVenta, "1", "100000")
+        Efectivo(f, "100000")
+        f.Grabar()
+        Dim cod = CLng(f.TextBox1.Text)
+        Sesion.Responder(DialogResult.Yes)
+        f.Eliminar()
+        Assert.Equal("Registro Eliminado", f.WinPopup1.WinPopupMensaje)
+        Assert.Equal(200000D, CDec(Sesion.Consultar("SELECT SUM(SALDOCUOTA) FROM FACTURACOBRAR WHERE CODVENTA = " & cv)))
+        Assert.Equal(0L, CLng(Sesion.Consultar("SELECT COUNT(*) FROM COBRANZAS WHERE CODCOBRANZA = " & cod)))
+        f.Dispose()
+    End Sub
 End Class

@@ -51,8 +51,8 @@ Namespace Global.SentCobranzas
         Public Function Eliminar(ByVal CODCOBRANZA As String, ByVal detFactura As DataTable) As Boolean
             Dim cod As Long = Val(CODCOBRANZA)
             Return Trans(Function(tr)
-                             Ejec(tr, "UPDATE FACTURACOBRAR SET SALDOCUOTA = SALDOCUOTA + D.IMPORTEDEBITO FROM COBRANZASFACTURA D WHERE D.CODCOBRANZA = " & cod & _
-                                  " AND FACTURACOBRAR.CODVENTA = D.CODVENTA AND FACTURACOBRAR.NUMEROCUOTA = D.NUMEROCUOTA")
+                             Ejec(tr, "UPDATE FACTURACOBRAR SET SALDOCUOTA = SALDOCUOTA + (SELECT SUM(D.IMPORTEDEBITO) FROM COBRANZASFACTURA D WHERE D.CODCOBRANZA = " & cod & " AND D.CODVENTA = FACTURACOBRAR.CODVENTA AND D.NUMEROCUOTA = FACTURACOBRAR.NUMEROCUOTA)" & _
+                                  " WHERE EXISTS (SELECT 1 FROM COBRANZASFACTURA D WHERE D.CODCOBRANZA = " & cod & " AND D.CODVENTA = FACTURACOBRAR.CODVENTA AND D.NUMEROCUOTA = FACTURACOBRAR.NUMEROCUOTA)")
                              Ejec(tr, "DELETE FROM COBRANZASFACTURA WHERE CODCOBRANZA = " & cod)
                              Ejec(tr, "DELETE FROM COBRANZASFORMACOBRO WHERE CODCOBRANZA = " & cod)
                              Return Ejec(tr, "DELETE FROM COBRANZAS WHERE CODCOBRANZA = " & cod) > 0

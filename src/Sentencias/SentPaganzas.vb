@@ -37,8 +37,8 @@ Namespace Global.SentPaganzas
         Public Function Eliminar(ByVal CODPAGANZAS As String, ByVal detFactura As DataTable, ByVal CODSUCURSAL As Long, ByVal EmpCodigo As Long, ByVal CODPROVEEDOR As Long, ByVal CODCOMPROBANTE As Long, ByVal NUMCOMPROBANTE As String, ByVal MONEDARECIBO As Long, ByVal Importe9 As String, ByVal Importe10 As String, ByVal UsuCodigo As Long, ByVal FECHAPAGO As String, ByVal Importe13 As String) As Boolean
             Dim cod As Long = Val(CODPAGANZAS)
             Return Trans(Function(tr)
-                             Ejec(tr, "UPDATE FACTURAPAGAR SET SALDOCUOTA = SALDOCUOTA + D.IMPORTEDEBITO FROM PAGANZASFACTURA D WHERE D.CODPAGANZAS = " & cod & _
-                                  " AND FACTURAPAGAR.CODCOMPRA = D.CODCOMPRA AND FACTURAPAGAR.NUMEROCUOTA = D.NUMEROCUOTA")
+                             Ejec(tr, "UPDATE FACTURAPAGAR SET SALDOCUOTA = SALDOCUOTA + (SELECT SUM(D.IMPORTEDEBITO) FROM PAGANZASFACTURA D WHERE D.CODPAGANZAS = " & cod & " AND D.CODCOMPRA = FACTURAPAGAR.CODCOMPRA AND D.NUMEROCUOTA = FACTURAPAGAR.NUMEROCUOTA)" & _
+                                  " WHERE EXISTS (SELECT 1 FROM PAGANZASFACTURA D WHERE D.CODPAGANZAS = " & cod & " AND D.CODCOMPRA = FACTURAPAGAR.CODCOMPRA AND D.NUMEROCUOTA = FACTURAPAGAR.NUMEROCUOTA)")
                              Ejec(tr, "DELETE FROM PAGANZASFACTURA WHERE CODPAGANZAS = " & cod)
                              Ejec(tr, "DELETE FROM PAGANZASFORMAPAGO WHERE CODPAGANZAS = " & cod)
                              Return Ejec(tr, "DELETE FROM PAGANZAS WHERE CODPAGANZAS = " & cod & " AND CODEMPRESA = " & EmpCodigo) > 0

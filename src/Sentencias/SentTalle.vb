@@ -1,10 +1,10 @@
 Imports SentCatalogo
 
 Namespace Global.SentTalle
-    ''' <summary>Sizes (TALLE), known by their number alone; listed by number.</summary>
+    ''' <summary>Sizes (TALLE), known by their number alone; listed in the order they were created.</summary>
     Public Class Talle
         Public Function DsRecorrerCodigo(ByVal EmpCodigo As Long) As DataTable
-            Return Tabla("SELECT NUMTALLE FROM TALLE WHERE CODEMPRESA = " & EmpCodigo & " ORDER BY LEN(NUMTALLE), NUMTALLE")
+            Return Tabla("SELECT NUMTALLE FROM TALLE WHERE CODEMPRESA = " & EmpCodigo & " ORDER BY CODTALLE")
         End Function
         Public Function DsRecorrerDescripcion(ByVal NUMTALLE As String, ByVal EmpCodigo As Long) As DataTable
             Return Tabla("SELECT DESTALLE FROM TALLE WHERE NUMTALLE = " & Q(NUMTALLE) & " AND CODEMPRESA = " & EmpCodigo)
@@ -14,9 +14,7 @@ Namespace Global.SentTalle
             Return Baja("TALLE", "NUMTALLE = " & Q(NUMTALLE) & " AND CODEMPRESA = " & EmpCodigo, "PRODUCTOS P WHERE P.NUMTALLE = " & Q(NUMTALLE) & " AND P.CODEMPRESA = " & EmpCodigo)
         End Function
         Public Function Insertar(ByVal NUMTALLE As String, ByVal DESTALLE As String, ByVal PRODUCTO5 As String, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
-            If NUMTALLE.Trim = "" Then Return False
-            Return Cambiar("INSERT INTO TALLE (NUMTALLE, DESTALLE, CODUSUARIO, FECGRA, CODEMPRESA) SELECT " & Q(NUMTALLE) & ", " & Q(DESTALLE) & ", " & UsuCodigo & ", GETDATE(), " & EmpCodigo & _
-                " WHERE NOT EXISTS (SELECT 1 FROM TALLE WHERE NUMTALLE = " & Q(NUMTALLE) & " AND CODEMPRESA = " & EmpCodigo & ")")
+            Return Alta("TALLE", "CODTALLE", "NUMTALLE", NUMTALLE, "DESTALLE", Q(DESTALLE), UsuCodigo, EmpCodigo)
         End Function
         Public Function Modificar(ByVal NUMTALLE As String, ByVal DESTALLE As String, ByVal PRODUCTO5 As String, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
             Return Cambio("TALLE", "DESTALLE = " & Q(DESTALLE), "NUMTALLE = " & Q(NUMTALLE) & " AND CODEMPRESA = " & EmpCodigo, UsuCodigo)

@@ -1,10 +1,10 @@
 Imports SentCatalogo
 
 Namespace Global.sentColores
-    ''' <summary>Colours (COLOR), known by their number alone; listed by number.</summary>
+    ''' <summary>Colours (COLOR), known by their number alone; listed in the order they were created.</summary>
     Public Class Colores
         Public Function DsRecorrerCodigo(ByVal EmpCodigo As Long) As DataTable
-            Return Tabla("SELECT NUMCOLOR FROM COLOR WHERE CODEMPRESA = " & EmpCodigo & " ORDER BY LEN(NUMCOLOR), NUMCOLOR")
+            Return Tabla("SELECT NUMCOLOR FROM COLOR WHERE CODEMPRESA = " & EmpCodigo & " ORDER BY CODCOLOR")
         End Function
         Public Function DsRecorrerDescripcion(ByVal NUMCOLOR As String, ByVal EmpCodigo As Long) As DataTable
             Return Tabla("SELECT DESCOLOR FROM COLOR WHERE NUMCOLOR = " & Q(NUMCOLOR) & " AND CODEMPRESA = " & EmpCodigo)
@@ -14,9 +14,7 @@ Namespace Global.sentColores
             Return Baja("COLOR", "NUMCOLOR = " & Q(NUMCOLOR) & " AND CODEMPRESA = " & EmpCodigo, "PRODUCTOS P WHERE P.NUMCOLOR = " & Q(NUMCOLOR) & " AND P.CODEMPRESA = " & EmpCodigo)
         End Function
         Public Function Insertar(ByVal NUMCOLOR As String, ByVal DESCOLOR As String, ByVal PRODUCTO4 As String, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
-            If NUMCOLOR.Trim = "" Then Return False
-            Return Cambiar("INSERT INTO COLOR (NUMCOLOR, DESCOLOR, CODUSUARIO, FECGRA, CODEMPRESA) SELECT " & Q(NUMCOLOR) & ", " & Q(DESCOLOR) & ", " & UsuCodigo & ", GETDATE(), " & EmpCodigo & _
-                " WHERE NOT EXISTS (SELECT 1 FROM COLOR WHERE NUMCOLOR = " & Q(NUMCOLOR) & " AND CODEMPRESA = " & EmpCodigo & ")")
+            Return Alta("COLOR", "CODCOLOR", "NUMCOLOR", NUMCOLOR, "DESCOLOR", Q(DESCOLOR), UsuCodigo, EmpCodigo)
         End Function
         Public Function Modificar(ByVal NUMCOLOR As String, ByVal DESCOLOR As String, ByVal PRODUCTO4 As String, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
             Return Cambio("COLOR", "DESCOLOR = " & Q(DESCOLOR), "NUMCOLOR = " & Q(NUMCOLOR) & " AND CODEMPRESA = " & EmpCodigo, UsuCodigo)

@@ -1,6 +1,6 @@
 ' Stand-in for SQL Server: the functions and operators that each PostgreSQL database gets so that translated T-SQL runs.
 Public Module Helpers
-    Public Const Version As Integer = 8
+    Public Const Version As Integer = 9
 
     Public Function Script() As String
         Dim ops As New Text.StringBuilder(), cmp As New Text.StringBuilder()
@@ -54,6 +54,8 @@ CREATE OR REPLACE FUNCTION ts_bytea_text(bytea) RETURNS text LANGUAGE sql IMMUTA
 CREATE OR REPLACE FUNCTION ts_bytea_varchar(bytea) RETURNS varchar LANGUAGE sql IMMUTABLE STRICT AS $$ SELECT convert_from($1, 'UTF8') $$;
 CREATE OR REPLACE FUNCTION ts_bytea_citext(bytea) RETURNS citext LANGUAGE sql IMMUTABLE STRICT AS $$ SELECT convert_from($1, 'UTF8')::citext $$;
 CREATE OR REPLACE FUNCTION ts_cat(text, text) RETURNS citext LANGUAGE sql IMMUTABLE STRICT AS $$ SELECT ($1 || $2)::citext $$;
+CREATE OR REPLACE FUNCTION ts_empty(anyelement) RETURNS anyelement LANGUAGE plpgsql STABLE AS $$ DECLARE r ALIAS FOR $0; t text := pg_typeof($1)::text; BEGIN
+  EXECUTE format('SELECT %L::%s', CASE WHEN t LIKE 'timestamp%' OR t = 'date' THEN '1900-01-01' WHEN t IN ('text', 'citext', 'bytea') OR t LIKE 'char%' THEN '' ELSE '0' END, t) INTO r; RETURN r; END $$;
 CREATE OR REPLACE FUNCTION ts_addays(timestamp, numeric) RETURNS timestamp LANGUAGE sql IMMUTABLE STRICT AS $$ SELECT $1 + $2 * interval '1 day' $$;
 CREATE OR REPLACE FUNCTION ts_subdays(timestamp, numeric) RETURNS timestamp LANGUAGE sql IMMUTABLE STRICT AS $$ SELECT $1 - $2 * interval '1 day' $$;
 CREATE OR REPLACE FUNCTION ts_addays(timestamp, integer) RETURNS timestamp LANGUAGE sql IMMUTABLE STRICT AS $$ SELECT $1 + $2 * interval '1 day' $$;

@@ -314,6 +314,10 @@ Public Module Translate
                 ' SQL Server converts the second value to the first one's type: an untyped literal does that here.
                 If b.Count = 1 AndAlso b(0).Kind = TK.Num Then b = New List(Of Tok) From {New Tok(TK.Str, b(0).Text)}
                 If b.Count = 2 AndAlso b(0).IsOp("-") AndAlso b(1).Kind = TK.Num Then b = New List(Of Tok) From {New Tok(TK.Str, "-" & b(1).Text)}
+                If b.Count = 1 AndAlso b(0).Kind = TK.Str AndAlso b(0).Text = "" Then
+                    Dim e As New List(Of Tok) From {Rt("ts_empty"), Ot("(")} : e.AddRange(arg(0)) : e.Add(Ot(")"))
+                    b = e
+                End If
                 call_("coalesce", New List(Of List(Of Tok)) From {arg(0), b})
             Case "CONVERT", "TRY_CONVERT"
                 If a.Count < 2 Then Return False

@@ -1,0 +1,162 @@
+Imports Xunit
+Imports System.Windows.Forms
+
+Public Class TransferenciasTests
+    Private Shared ReadOnly azar As New Random
+
+    Private Shared Sub Sql(ByVal s As String)
+        BD.ABD.Ejecutar(s)
+    End Sub
+
+    ''' <summary>Two branches, a transfer voucher and two products with stock at the first branch; returns the base code n.</summary>
+    Private Shared Function Datos() As Integer
+        Dim n As Integer = azar.Next(10000, 99999) * 10
+        Sql("INSERT INTO SUCURSAL (CODSUCURSAL, NUMSUCURSAL, DESSUCURSAL, CODEMPRESA) VALUES (" & n & ", '" & n & "', 'ORIGEN', 1)")
+        Sql("INSERT INTO SUCURSAL (CODSUCURSAL, NUMSUCURSAL, DESSUCURSAL, CODEMPRESA) VALUES (" & n + 1 & ", '" & n + 1 & "', 'DESTINO', 1)")
+        Sql("INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, NUMTIPOCOMPRO, DESCOMPROBANTE, CODEMPRESA) VALUES (" & n & ", 'RM" & n & "', 'REMISION', 1)")
+        For p As Integer = 1 To 2
+            Sql("INSERT INTO PRODUCTOS (CODPRODUCTO, CODIGOBARRA, DESPRODUCTO, COSTOPROMEDIO, ULTIMOCOSTO, CODLINEA, FECHAINGRESO, CODEMPRESA) VALUES (" & n + p & ", 'T" & n + p & "', 'PRODUCTO " & p & "', 100, 100, " & n & ", GETDATE(), 1)")
+            Sql("INSERT INTO PRODUCTOSUCURSAL (CODPRODUCTO, CODSUCURSAL, CANTIDAD, ULTIMOCOSTO, COSTOPROMEDIO, CODEMPRESA) VALUES (" & n + p & ", " & n & ", 10, 100, 100, 1)")
+        Next
+        Return n
+    End Function
+
+    Private Shared Sub Llamar(ByVal f As Form, ByVal metodo As String)
+        f.GetType().GetMethod(metodo, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).Invoke(f, New Object() {f, EventArgs.Empty})
+    End Sub
+
+    ''' <summary>New transfer from n to n+1 with the given lines {product code, units}.</summary>
+    Private Shared Function Cargar(ByVal n As Integer, ByVal ParamArray lineas()() As Integer) As Stock.Transferencias
+        Stock.Principal.PERIODO1 = "01/01/2000" : Stock.Principal.PERIODO2 = "31/12/2099"
+        Dim f = Sesion.Abrir(Of Stock.Transferencias)()
+        f.cmdNuevo.PerformClick()
+        f.TextBox1.Text = CStr(n) : f.TextBox1.Tag = n
+        f.TextBox2.Text = CStr(n + 1) : f.TextBox2.Tag = n + 1
+        f.TextBox3.Text = "RM" & n : f.TextBox3.Tag = n
+        f.TextBox4.Text = "001-001-" & n
+        f.TextBox5.Text = "1" : f.TextBox5.Tag = 1
+        f.TxtMoneda1.Text = "1" : f.TxtMoneda2.Text = "1"
+        For Each l In lineas
+            f.TextBox6.Text = "T" & l(0)
+            Llamar(f, "TextBox6_Validated")
+            f.TxtMoneda3.Text = CStr(l(1))
+            f.agregarDetalle()
+        Next
+        Return f
+    End Function
+
+    Private Shared Function Existencia(ByVal producto As Integer, ByVal sucursal As Integer) As Decimal
+        Return CDec(Sesion.Consultar("SELECT ISNULL(SUM(CANTIDAD), 0) FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = " & producto & " AND CODSUCURSAL = " & sucursal))
+    End Function
+
+    ' Two products move from the origin branch to the destination: the transfer and its lines are
+    ' written, the origin loses the units and the destination (no row before) gains them.
+    <Fact>
+    Public Sub Transferencia_MueveStockEntreSucursales()
+        Sesion.Iniciar()
+        Dim n = Datos()
+        Dim f = Cargar(n, {n + 1, 3}, {n + 2, 4})
+        f.cmdGrabar.PerformClick()
+        Assert.Equal("Comprobante no impreso", f.WinPopup1.WinPopupMensaje)
+        Dim cod = CInt(Sesion.Consultar("SELECT CODTRANSFERENCIA FROM TRANSFERENCIAS WHERE NUMTRANSFERENCIA = '001-001-" & n & "'"))
+        Assert.Equal(CStr(cod), f.TextBox8.Text)
+        Assert.Equal(2, CInt(Sesion.Consultar("SELECT COUNT(*) FROM TRANSFERENCIASDETALLE WHERE CODTRANSFERENCIA = " & cod)))
+        Assert.Equal(7D, Existencia(n + 1, n)) : Assert.Equal(3D, Existencia(n + 1, n + 1))
+        Assert.Equal(6D, Existencia(n + 2, n)) : Assert.Equal(4D, Existencia(n + 2, n + 1))
+        Llamar(f, "cmdPantalla_Click")
+        Dim ds = CType(CType(Stock.Principal.reporte, CrystalDecisions.CrystalReports.Engine.ReportDocument).DataSource, DataSet)
+        Assert.Equal("DESTINO", ds.Tables(0).Rows(0)("DESTINO"))
+        Assert.Equal(2, ds.Tables("Detalle").Rows.Count)
+        Stock.Principal.Ver.Close()
+        f.Close()
+    End Sub
+
+    ' Modifying a saved transfer (a second line added) gives back the old lines' stock and moves
+    ' the new lines'.
+    <Fact>
+    Public Sub TransferenciaModificacion_AgregaLinea()
+        Sesion.Iniciar()
+        Dim n = Datos()
+        Dim f = Cargar(n, {n + 1, 3})
+        f.cmdGrabar.PerformClick()
+        f.Close()
+        Dim m = Sesion.Abrir(Of Stock.TransferenciasModificacion)()
+        m.cmdUltimo.PerformClick()
+        Assert.Equal("001-001-" & n, m.TextBox4.Text)
+        m.cmdModificar.PerformClick()
+        m.TextBox6.Text = "T" & n + 2
+        Llamar(m, "TextBox6_Validated")
+        m.TxtMoneda3.Text = "4"
+        m.agregarDetalle()
+        m.cmdGrabar.PerformClick()
+        Assert.Equal("Registro modificado correctamente", m.WinPopup1.WinPopupMensaje)
+        Assert.Equal(7D, Existencia(n + 1, n)) : Assert.Equal(3D, Existencia(n + 1, n + 1))
+        Assert.Equal(6D, Existencia(n + 2, n)) : Assert.Equal(4D, Existencia(n + 2, n + 1))
+        m.Close()
+    End Sub
+
+    ' Voiding a transfer marks it voided and gives the units back to the origin branch.
+    <Fact>
+    Public Sub AnularTransferencia_DevuelveStock()
+        Sesion.Iniciar()
+        Dim n = Datos()
+        Dim f = Cargar(n, {n + 1, 3}, {n + 2, 4})
+        f.cmdGrabar.PerformClick()
+        f.Close()
+        Dim a = Sesion.Abrir(Of Stock.AnularTransferencias)()
+        a.TextBox3.Text = "RM" & n
+        Llamar(a, "TextBox3_Validated")
+        a.TextBox4.Text = "001-001-" & n
+        Llamar(a, "TextBox4_Validated")
+        a.cmdAnular.PerformClick()
+        Assert.Equal(1, CInt(Sesion.Consultar("SELECT ESTADO FROM TRANSFERENCIAS WHERE NUMTRANSFERENCIA = '001-001-" & n & "'")))
+        Assert.Equal(10D, Existencia(n + 1, n)) : Assert.Equal(0D, Existencia(n + 1, n + 1))
+        Assert.Equal(10D, Existencia(n + 2, n)) : Assert.Equal(0D, Existencia(n + 2, n + 1))
+        a.Close()
+    End Sub
+
+    ' Each sale of the Giros branch not yet transferred becomes a transfer from depot 1308 to the
+    ' chosen branch, and the sale is marked with it; "Eliminar" undoes it and frees the sale.
+    <Fact>
+    Public Sub GirosTigo_GeneraYEliminaTransferencias()
+        Sesion.Iniciar()
+        Dim n = Datos()
+        If CInt(Sesion.Consultar("SELECT COUNT(*) FROM SUCURSAL WHERE NUMSUCURSAL = '1308'")) = 0 Then
+            Sql("INSERT INTO SUCURSAL (CODSUCURSAL, NUMSUCURSAL, DESSUCURSAL, CODEMPRESA) VALUES (1308, '1308', 'BILLETERA', 1)")
+        End If
+        Dim hoy = Now.ToString("dd/MM/yyyy")
+        For v As Integer = 0 To 1
+            Sql("INSERT INTO VENTAS (CODVENTA, NUMVENTA, CODCOMPROBANTE, CODSUCURSAL, CODCLIENTE, CODVENDEDOR, CODMONEDA, FECHAVENTA, TOTALGRAVADA, TOTALIVA, TOTALVENTA, CODEMPRESA) VALUES (" & _
+                n + v & ", '" & n + v & "', " & n & ", " & n & ", 1, 1, 1, CONVERT(DATETIME, '" & hoy & "', 103), 0, 0, 0, 1)")
+            Sql("INSERT INTO VENTASDETALLE (CODVENTA, LINEA, CODPRODUCTO, CODSUCURSAL, CANTIDADVENTA, GRAVADA, IMPORTEIVA, COSTOPROMEDIO, CODEMPRESA) VALUES (" & n + v & ", 1, " & n + 1 + v & ", " & n & ", " & 2 + v & ", 0, 0, 100, 1)")
+        Next
+        Dim f = Sesion.Abrir(Of Stock.AjustesGirosTigo)()
+        f.TextBox1.Text = CStr(n) : Llamar(f, "TextBox1_Validated")
+        f.TextBox2.Text = CStr(n + 1) : Llamar(f, "TextBox2_Validated")
+        f.TextBox4.Text = "RM" & n : Llamar(f, "TextBox4_Validated")
+        f.Fecha1.Text = hoy : f.Fecha2.Text = hoy
+        f.cmdImprimir.PerformClick()
+        Assert.StartsWith("Cantidad de Transferencias generadas : 2", f.Label7.Text)
+        Dim t = Sesion.Consultar("SELECT CODTRANSFERENCIA FROM VENTAS WHERE CODVENTA = " & n + 1)
+        Assert.Equal(1308, CInt(Sesion.Consultar("SELECT CODSUCURSAL FROM TRANSFERENCIAS WHERE CODTRANSFERENCIA = " & t)))
+        Assert.Equal(2D, Existencia(n + 1, n + 1)) : Assert.Equal(3D, Existencia(n + 2, n + 1))
+        f.TextBox4.Text = "RM" & n : Llamar(f, "TextBox4_Validated")
+        f.cmdEliminar.PerformClick()
+        Assert.Equal(0, CInt(Sesion.Consultar("SELECT COUNT(*) FROM VENTAS WHERE CODTRANSFERENCIA IS NOT NULL AND CODSUCURSAL = " & n)))
+        Assert.Equal(0D, Existencia(n + 1, n + 1))
+        f.Close()
+    End Sub
+
+    ' A transfer without a number is refused and writes nothing.
+    <Fact>
+    Public Sub Transferencia_SinNumero_NoGraba()
+        Sesion.Iniciar()
+        Dim n = Datos()
+        Dim f = Cargar(n, {n + 1, 2})
+        f.TextBox4.Text = ""
+        f.cmdGrabar.PerformClick()
+        Assert.Equal("Ingrese un Número", f.WinPopup1.WinPopupMensaje)
+        Assert.Equal(10D, Existencia(n + 1, n))
+        f.Close()
+    End Sub
+End Class
