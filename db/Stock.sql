@@ -2555,3 +2555,75 @@ CREATE VIEW TRANFERENCIA AS SELECT * FROM TRANSFERENCIAS
 GO
 GO
 -- ==== end TRANSFERENCIAS ====
+
+-- ==== PEDIDOS ====
+-- Orders (Pedidos) and their lines; collection sheets (PlanillaAcopio) gather orders.
+CREATE TABLE PEDIDO (
+    CODPEDIDO        INT            NOT NULL PRIMARY KEY,
+    NUMPEDIDO        VARCHAR(30)    NULL,
+    CODCOMPROBANTE   INT            NULL,
+    CODSUCURSAL      INT            NULL,
+    CODCLIENTE       INT            NULL,
+    CODMONEDA        INT            NULL,
+    CODVENDEDOR      INT            NULL,
+    CODCONDICIONPAGO INT            NULL,
+    CODLISTA         INT            NULL,
+    FECHAPEDIDO      DATETIME       NULL,
+    COTIZACION1      DECIMAL(18,4)  NULL,
+    COTIZACION2      DECIMAL(18,4)  NULL,
+    TOTALEXENTA      DECIMAL(18,4)  NULL,
+    TOTALGRAVADA     DECIMAL(18,4)  NULL,
+    TOTALIVA         DECIMAL(18,4)  NULL,
+    TOTALDESCUENTO   DECIMAL(18,4)  NULL,
+    TIPOPEDIDO       VARCHAR(20)    NULL,
+    TIPOPRECIO       INT            NULL,
+    MODALIDADPAGO    INT            NULL,
+    DIRENVIO         VARCHAR(200)   NULL,
+    ESTADO           INT            NULL,
+    IPMAQUINA        VARCHAR(50)    NULL,
+    CODUSUARIO       INT            NULL,
+    FECGRA           DATETIME       NULL,
+    CODEMPRESA       INT            NULL
+)
+GO
+CREATE TABLE PEDIDODETALLE (
+    CODPEDIDO            INT            NOT NULL,
+    LINEANUMERO          INT            NOT NULL,
+    CODPRODUCTO          INT            NULL,
+    CANTIDADPEDIDO       DECIMAL(18,4)  NULL,
+    CANTIDADENTREGADA    DECIMAL(18,4)  NULL,
+    PRECIOVENTABRUTO     DECIMAL(18,4)  NULL,
+    PRECIOVENTANETO      DECIMAL(18,4)  NULL,
+    PRECIOVENTALISTA     DECIMAL(18,4)  NULL,
+    EXENTA               DECIMAL(18,4)  NULL,
+    GRAVADA              DECIMAL(18,4)  NULL,
+    IVA                  DECIMAL(18,4)  NULL,
+    PORIVA               DECIMAL(18,4)  NULL,
+    PORDESC              DECIMAL(18,4)  NULL,
+    DESCUENTO            DECIMAL(18,4)  NULL,
+    COSTOPROMEDIO        DECIMAL(18,4)  NULL,
+    ULTIMOCOSTO          DECIMAL(18,4)  NULL,
+    PORCENCOMI           DECIMAL(18,4)  NULL,
+    CODLISTA             INT            NULL,
+    CODPRODUCTOPROMOCION VARCHAR(30)    NULL
+)
+GO
+CREATE TABLE ACOPIODETALLE (
+    CODACOPIO    INT            NOT NULL,
+    CODPEDIDO    INT            NULL,
+    CODPRODUCTO  INT            NULL,
+    CANTIDAD     DECIMAL(18,4)  NULL
+)
+GO
+GO
+-- ==== end PEDIDOS ====
+
+-- ==== DEVOLUCIONES ====
+-- Sales returns (Devolucion, AnularDevolucionVenta): the second rate and the stamp (timbrado) of
+-- the credit note; ESTADO 1 once voided.
+ALTER TABLE DEVOLUCION ADD COTIZACION2 NUMERIC(18,5) NOT NULL DEFAULT 1
+GO
+ALTER TABLE DEVOLUCION ADD TIMBRADO VARCHAR(20) NULL
+GO
+GO
+-- ==== end DEVOLUCIONES ====

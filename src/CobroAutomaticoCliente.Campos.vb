@@ -72,7 +72,7 @@ Partial Public Class CobroAutomaticoCliente
             TextBox50.Focus()
             Exit Sub
         End If
-        If TxtMoneda4.Text.Length = 0 OrElse Val(TxtMoneda4.Text) <= 0 Then
+        If TxtMoneda4.Text.Length = 0 OrElse Not IsNumeric(TxtMoneda4.Text) OrElse CDec(TxtMoneda4.Text) <= 0 Then
             Call Mensaje("Ingrese Importe de Forma de Cobro")
             TxtMoneda4.Focus()
             Exit Sub

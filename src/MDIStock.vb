@@ -45,6 +45,10 @@ Public Class MDIStock
             For i As Integer = 1 To area.Length - 1
                 Dim partes As String() = area(i).Split("|"c)
                 Dim item As New ToolStripMenuItem(partes(0))
+                ' Two screens of an area with the same title are told apart by their class.
+                For Each otro As ToolStripItem In grupo.DropDownItems
+                    If otro.Text = partes(0) Then item.Text = partes(0) & " (" & partes(1) & ")"
+                Next
                 item.Tag = partes(1)
                 AddHandler item.Click, AddressOf AbrirPantalla
                 grupo.DropDownItems.Add(item)

@@ -162,4 +162,23 @@ Public Class CobrosTests
         Assert.Equal(0L, CLng(Sesion.Consultar("SELECT COUNT(*) FROM COBRANZAS WHERE CODCOBRANZA = " & cod)))
         f.Dispose()
     End Sub
+    ' A saved receipt shown again (Ultimo) brings back its customer, amount, instalments and payment form.
+    <Fact>
+    Public Sub CobroCliente_UltimoMuestraElCobroGuardado()
+        Dim codCli, codCompro As Long, numVenta As String = ""
+        Dim cv = Venta(codCli, codCompro, numVenta)
+        Dim f = Pantalla(codCli, codCompro, "100000")
+        Cuota(f, codCompro, numVenta, "1", "100000")
+        Efectivo(f, "100000")
+        f.Grabar()
+        Dim cod = f.TextBox1.Text
+        f.Cancelar()
+        f.Ultimo()
+        Assert.Equal(cod, f.TextBox1.Text.Trim)
+        Assert.Equal("C" & codCli, f.TextBox3.Text)
+        Assert.Equal(100000D, CDec(f.TxtMoneda1.Text))
+        Assert.Equal(1, CType(f.dgFacturas.DataSource, DataTable).Rows.Count)
+        Assert.Equal(1, CType(f.dgformas.DataSource, DataTable).Rows.Count)
+        f.Dispose()
+    End Sub
 End Class

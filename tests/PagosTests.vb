@@ -124,4 +124,27 @@ Public Class PagosTests
         Assert.Equal(50000D, CDec(Sesion.Consultar("SELECT SALDOCUOTA FROM FACTURAPAGAR WHERE CODCOMPRA = " & cc & " AND NUMEROCUOTA = 2")))
         f.Dispose()
     End Sub
+    ' A saved payment shown again (Ultimo) brings back its supplier, amount, instalments and payment form.
+    <Fact>
+    Public Sub Paganzas_UltimoMuestraElPagoGuardado()
+        Dim codProv, codCompro As Long, numCompra As String = ""
+        Dim cc = Compra(codProv, codCompro, numCompra)
+        Dim f = Pantalla(codProv, codCompro, "100000")
+        Cuota(f, codCompro, numCompra, "1", "100000")
+        f.TextBox51.Text = "EFE" : f.TextBox51.Tag = 1
+        f.TextBox50.Text = "1" : f.TextBox50.Tag = 1
+        f.TxtMoneda5.Text = "1" : f.TxtMoneda6.Text = "1"
+        f.TxtMoneda4.Text = "100000"
+        f.AgregarFP()
+        f.Grabar()
+        Dim cod = f.TextBox1.Text
+        f.Cancelar()
+        f.Ultimo()
+        Assert.Equal(cod, f.TextBox1.Text.Trim)
+        Assert.Equal("PR" & codProv, f.TextBox3.Text)
+        Assert.Equal(100000D, CDec(f.TxtMoneda1.Text))
+        Assert.Equal(1, CType(f.dgFacturas.DataSource, DataTable).Rows.Count)
+        Assert.Equal(1, CType(f.dgformas.DataSource, DataTable).Rows.Count)
+        f.Dispose()
+    End Sub
 End Class

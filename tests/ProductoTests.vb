@@ -261,6 +261,7 @@ Public Class ProductoTests
                                            b.txtBuscar.Text = "GUA"
                                            Console.WriteLine("texto")
                                            v.Close()
+                                           Console.WriteLine("cerrado " & v.Visible & " " & v.DialogResult.ToString & " " & v.IsDisposed)
                                            Catch ex As Exception
                                            Console.WriteLine(ex.ToString)
                                            End Try

@@ -19,11 +19,12 @@ Namespace Global.Funcion
 
         ''' <summary>
         ''' Accounts: reader with CodCuenta, NumCuenta, DesCuenta and SubCuenta. empresa may carry
-        ''' more conditions ("1  and asentable = 1"); orden 2 sorts by description, any other by number.
+        ''' more conditions ("1  and asentable = 1"); orden 1 sorts by description, 3 by sub-account,
+        ''' any other by number (BuscarCuenta's three order buttons).
         ''' </summary>
         Public Shared Function BuscarCuenta(ByVal empresa As Object, ByVal orden As Integer, ByVal codigo As String, ByVal numero As String, ByVal descripcion As String, ByVal subcuenta As String, ByVal tabla As String, ByVal campoEmpresa As String) As SqlDataReader
             Return ABD.Lector("SELECT " & codigo & " AS CodCuenta, " & numero & " AS NumCuenta, " & descripcion & " AS DesCuenta, " & subcuenta & " AS SubCuenta FROM " & tabla & _
-                " WHERE " & campoEmpresa & " = " & empresa & vbCrLf & "ORDER BY " & If(orden = 2, "3", "2"))
+                " WHERE " & campoEmpresa & " = " & empresa & vbCrLf & "ORDER BY " & If(orden = 1, "3, 2", If(orden = 3, "4, 2", "2")))
         End Function
 
         ''' <summary>

@@ -1,7 +1,17 @@
 Namespace Global.SentDevolucion
     Public Class Devolucion
         Public Function anular(ByVal p1 As Object, ByVal codSucursal As Long, ByVal dtDetalle As DataTable, ByVal p4 As Object, ByVal EmpCodigo As Long, ByVal p6 As String, ByVal p7 As Object, ByVal p8 As Object, ByVal p9 As Object, ByVal Fecha10 As Object, ByVal Importe11 As String, ByVal UsuCodigo As Long) As Boolean
-            Throw New NotImplementedException()
+            ' Marks the return voided (ESTADO 1) and takes the returned units out of stock again.
+            Try
+                Dim sql As String = "UPDATE DEVOLUCION SET ESTADO = 1, CODUSUARIO = " & UsuCodigo & ", FECGRA = GETDATE() WHERE CODDEVOLUCION = " & Val(p1) & " AND CODEMPRESA = " & EmpCodigo & vbCrLf
+                For Each r As DataRow In dtDetalle.Rows
+                    sql &= "UPDATE PRODUCTOSUCURSAL SET CANTIDAD = CANTIDAD - " & Str(r("CANTIDAD")) & " WHERE CODPRODUCTO = " & r("CODPRODUCTO") & " AND CODSUCURSAL = " & r("CODSUCURSAL") & vbCrLf
+                Next
+                BD.ABD.Ejecutar(sql)
+                Return True
+            Catch ex As Exception
+                Return False
+            End Try
         End Function
         Public Function cantidad_devuelta(ByVal CODVENTA As Object, ByVal p2 As Object) As SqlClient.SqlDataReader
             Throw New NotImplementedException()
@@ -25,7 +35,7 @@ Namespace Global.SentDevolucion
             Throw New NotImplementedException()
         End Function
         Public Function DsRecorrerDescripcionA(ByVal p1 As Long) As DataTable
-            Throw New NotImplementedException()
+            Return BD.ABD.Consulta("SELECT D.CODPRODUCTO, D.CANTIDADDEVOLUCION AS CANTIDAD, ISNULL(D.CODSUCURSAL, V.CODSUCURSAL) AS CODSUCURSAL FROM DEVOLUCIONDETALLE D INNER JOIN DEVOLUCION V ON V.CODDEVOLUCION = D.CODDEVOLUCION WHERE D.CODDEVOLUCION = " & p1 & " ORDER BY D.LINEA").Tables(0)
         End Function
         Public Function eliminar(ByVal CODDEVOLUCION As Double, ByVal CODSUCURSAL As Object, ByVal detDevolucion As DataTable, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long, ByVal CODMONEDA As Object, ByVal CODCOMPROBANTE As Object, ByVal Importe8 As String, ByVal Importe9 As String, ByVal Fecha10 As String, ByVal Importe11 As String, ByVal NUMDEVOLUCION As String) As Boolean
             Throw New NotImplementedException()

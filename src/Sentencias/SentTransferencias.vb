@@ -122,7 +122,7 @@ Namespace Global.SentTransferencias
             Return BD.ABD.Lector("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = " & CODPRODUCTO & " AND CODSUCURSAL = " & CODSUCURSAL)
         End Function
         Public Function Producto_Sucursal_Vencimientos(ByVal codProducto As Double, ByVal CODSUCURSAL As Object) As SqlClient.SqlDataReader
-            Throw New NotImplementedException()
+            Return BD.ABD.Lector("SELECT CANTIDAD, CONVERT(VARCHAR(10), FECHAVCTO, 103) AS FECHAVCTO, LOTE FROM PRODUCTOSUCURSALVENCIMIENTO WHERE CODPRODUCTO = " & codProducto & " AND CODSUCURSAL = " & Val(CODSUCURSAL) & " AND CANTIDAD > 0 ORDER BY FECHAVCTO")
         End Function
         Public Function Productos_Datos(ByVal Codigo As Long, ByVal EmpCodigo As Long, ByVal CODSUCURSAL As String) As DataTable
             Return BD.ABD.Consulta("SELECT P.DESPRODUCTO, ISNULL(P.CODMONEDA, 1) AS CODMONEDA, ISNULL(S.ULTIMOCOSTO, P.ULTIMOCOSTO) AS ULTIMOCOSTO, ISNULL(S.COSTOPROMEDIO, P.COSTOPROMEDIO) AS COSTOPP, ISNULL(P.CODLINEA, 0) AS CODLINEA FROM PRODUCTOS P LEFT JOIN PRODUCTOSUCURSAL S ON S.CODPRODUCTO = P.CODPRODUCTO AND S.CODSUCURSAL = " & Val(CODSUCURSAL) & " WHERE P.CODPRODUCTO = " & Codigo & " AND P.CODEMPRESA = " & EmpCodigo).Tables(0)
@@ -136,7 +136,9 @@ Namespace Global.SentTransferencias
             Return BD.ABD.Lector("SELECT T.CODTRANSFERENCIA AS CODTRANSFERENCIAS, TD.COSTOPROMEDIO, TD.COSTOULTIMO, TD.CANTIDADTRANFERENCIA AS CANTIDAD, T.NUMTRANSFERENCIA, V.CODSUCURSAL FROM VENTAS V INNER JOIN TRANSFERENCIAS T ON T.CODTRANSFERENCIA = V.CODTRANSFERENCIA INNER JOIN TRANSFERENCIASDETALLE TD ON TD.CODTRANSFERENCIA = T.CODTRANSFERENCIA" & w & " ORDER BY T.CODTRANSFERENCIA")
         End Function
         Public Function VerificarDisponibilidadParaEliminar(ByVal p1 As Long, ByVal CODTRANSFERENCIA As Double, ByVal p3 As Integer) As DataTable
-            Throw New NotImplementedException()
+            ' Row 0: the transfer's items (p3 0 TPYs, 1 devices) of product p1 still in stock; row 1: all its items of that product.
+            Dim t As String = IIf(p3 = 0, "TPYSTOCK", "EQUIPOSSTOCK") & " WHERE CODTRANSFERENCIA = " & CODTRANSFERENCIA & " AND CODPRODUCTO = " & p1
+            Return BD.ABD.Consulta("SELECT 0 AS ORDEN, COUNT(*) AS CANTIDAD FROM " & t & " AND ESTADO = 0 UNION ALL SELECT 1, COUNT(*) FROM " & t & " ORDER BY 1").Tables(0)
         End Function
         ''' <summary>The lines of transfer cod and their stock move: origen loses, destino (given a row when it has none) gains.</summary>
         Private Shared Function Lineas(ByVal cod As Long, ByVal det As DataTable, ByVal origen As Long, ByVal destino As Long) As String
