@@ -46,18 +46,24 @@ Public Class PedidosTests
         Llamar(f, "MakeDataSet")
     End Sub
 
-    ' Job "Cargar Pedido": an order of two lines is saved, read back and shown again on the screen.
-    <Fact>
-    Public Sub CargarPedido_GrabaCabeceraYLineas()
-        Sesion.Iniciar()
-        Dim d = Datos()
-        Dim f = Sesion.Abrir(Of Stock.Pedidos)()
+    ''' <summary>An order of two lines saved through the screen (left open); returns its code.</summary>
+    Private Shared Function Pedido(ByVal d As Long(), ByRef f As Stock.Pedidos) As Long
+        f = Sesion.Abrir(Of Stock.Pedidos)()
         Cabecera(f, d)
         Linea(f, d(3), "3", "2500", d(2))
         Linea(f, d(4), "2", "1000", d(2))
         f.cmdGrabar.PerformClick()
         Sesion.Esperar()
-        Dim cod = CLng(Sesion.Consultar("SELECT MAX(CODPEDIDO) FROM PEDIDO WHERE CODCLIENTE = " & d(0)))
+        Return CLng(Sesion.Consultar("SELECT ISNULL(MAX(CODPEDIDO), 0) FROM PEDIDO WHERE CODCLIENTE = " & d(0)))
+    End Function
+
+    ' Job "Cargar Pedido": an order of two lines is saved, read back and shown again on the screen.
+    <Fact>
+    Public Sub CargarPedido_GrabaCabeceraYLineas()
+        Sesion.Iniciar()
+        Dim d = Datos()
+        Dim f As Stock.Pedidos = Nothing
+        Dim cod = Pedido(d, f)
         Assert.Equal(2, CInt(Sesion.Consultar("SELECT COUNT(*) FROM PEDIDODETALLE WHERE CODPEDIDO = " & cod)))
         Assert.Equal(3D, CDec(Sesion.Consultar("SELECT CANTIDADPEDIDO FROM PEDIDODETALLE WHERE CODPEDIDO = " & cod & " AND CODPRODUCTO = " & d(3))))
         Assert.Equal(1000D, CDec(Sesion.Consultar("SELECT PRECIOVENTABRUTO FROM PEDIDODETALLE WHERE CODPEDIDO = " & cod & " AND LINEANUMERO = 2")))
@@ -84,6 +90,43 @@ Public Class PedidosTests
         Sesion.Esperar()
         Assert.Equal(0, CInt(Sesion.Consultar("SELECT COUNT(*) FROM PEDIDO WHERE CODLISTA = " & d(2))))
         Assert.True(f.cmdGrabar.Enabled)
+        f.Close()
+    End Sub
+
+    ' Job "Planilla de Acopio": filtering by the customer lists the order saved for him, unmarked.
+    <Fact>
+    Public Sub PlanillaAcopio_FiltraElPedidoDelCliente()
+        Sesion.Iniciar()
+        BD.ABD.Ejecutar("UPDATE SUCURSAL SET CODSUCURSALPERTENECE = CODSUCURSAL WHERE CODSUCURSAL = 1 AND CODSUCURSALPERTENECE IS NULL")
+        Dim d = Datos()
+        Dim p As Stock.Pedidos = Nothing
+        Dim cod = Pedido(d, p)
+        p.Close()
+        Dim f = Sesion.Abrir(Of Stock.PlanillaAcopio)()
+        f.TextBox2.Text = "1" : f.TextBox2.Tag = 1
+        f.TextBox1.Text = "PC" & d(0) : f.TextBox1.Tag = d(0)
+        f.TextBox6.Text = Today.ToString("dd/MM/yyyy") : f.TextBox3.Text = Today.ToString("dd/MM/yyyy")
+        f.cmdFiltrar.PerformClick()
+        Dim conci = CType(f.GetType().GetField("detConci", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).GetValue(f), DataTable)
+        Assert.Equal(1, conci.Rows.Count)
+        Assert.Equal(CStr(cod), CStr(conci.Rows(0)("CODPEDIDO")))
+        Assert.Contains("GOMEZ", CStr(conci.Rows(0)("CLIENTE")))
+        Assert.False(CBool(conci.Rows(0)("ACOPIO")))
+        ' The user marks the order, picks delivery man, driver and voucher, and saves the sheet.
+        Dim ven = Sig("VENDEDOR", "CODVENDEDOR"), cho = Sig("CHOFERES", "CODCHOFER")
+        BD.ABD.Ejecutar("INSERT INTO VENDEDOR (CODVENDEDOR, NUMVENDEDOR, DESVENDEDOR, CODEMPRESA) VALUES (" & ven & ", 'R" & ven & "', 'REPARTIDOR', 1)")
+        BD.ABD.Ejecutar("INSERT INTO CHOFERES (CODCHOFER, NUMCHOFER, DESCHOFER, CODEMPRESA) VALUES (" & cho & ", 'CH" & cho & "', 'CHOFER', 1)")
+        BD.ABD.Ejecutar("INSERT INTO DETPC (CODEMPRESA, CODSUCURSAL, IP, CODCOMPROBANTE, RANGO1, RANGO2, ULTIMO) VALUES (1, 1, '" & Stock.Principal.IpMaquina & "', " & d(1) & ", 1, 999, 40)")
+        conci.Rows(0)("ACOPIO") = True
+        f.TextBox7.Text = "R" & ven : f.TextBox7.Tag = ven
+        f.TextBox8.Text = "CH" & cho : f.TextBox8.Tag = cho
+        f.TextBox4.Text = "PE" & d(1) : f.TextBox4.Tag = d(1)
+        f.Button1.PerformClick()
+        Sesion.Esperar()
+        Dim aco = CLng(Sesion.Consultar("SELECT ISNULL(MAX(CODACOPIO), 0) FROM ACOPIODETALLE WHERE CODPEDIDO = " & cod))
+        Assert.True(aco > 0)
+        Assert.Equal("41", CStr(Sesion.Consultar("SELECT NUMACOPIO FROM ACOPIO WHERE CODACOPIO = " & aco)).Trim)
+        Assert.Equal(CLng(cho), CLng(Sesion.Consultar("SELECT CODCHOFER FROM ACOPIO WHERE CODACOPIO = " & aco)))
         f.Close()
     End Sub
 End Class

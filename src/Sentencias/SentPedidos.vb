@@ -1,36 +1,36 @@
 Namespace Global.SentPedidos
     Public Class Pedidos
-        Private Function Q(ByVal v As Object) As String
+        Friend Shared Function Q(ByVal v As Object) As String
             If v Is Nothing OrElse IsDBNull(v) Then Return "NULL"
             Return "'" & CStr(v).Replace("'", "''") & "'"
         End Function
-        Private Function N(ByVal v As Object) As String
+        Friend Shared Function N(ByVal v As Object) As String
             If v Is Nothing OrElse IsDBNull(v) OrElse Not IsNumeric(v) Then Return "0"
             Return CDec(v).ToString(Globalization.CultureInfo.InvariantCulture)
         End Function
-        Private Function Nul(ByVal v As Object) As String
+        Friend Shared Function Nul(ByVal v As Object) As String
             If v Is Nothing OrElse IsDBNull(v) OrElse Val(v) = 0 Then Return "NULL"
             Return CStr(CLng(Val(v)))
         End Function
-        Private Function F(ByVal fecha As String) As String
+        Friend Shared Function F(ByVal fecha As String) As String
             Dim d As Date
             If Not Date.TryParseExact(If(fecha, "").Trim, New String() {"dd/MM/yyyy", "d/M/yyyy"}, Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, d) Then d = Date.Today
             Return "'" & d.ToString("yyyy-MM-dd", Globalization.CultureInfo.InvariantCulture) & "'"
         End Function
-        Private Function Tabla(ByVal sql As String, ByVal nombre As String) As DataTable
+        Friend Shared Function Tabla(ByVal sql As String, ByVal nombre As String) As DataTable
             Dim t As DataTable = BD.ABD.Consulta(sql).Tables(0)
             t.TableName = nombre
             Return t
         End Function
-        Private Function Valor(ByVal tr As SqlClient.SqlTransaction, ByVal sql As String) As Object
+        Friend Shared Function Valor(ByVal tr As SqlClient.SqlTransaction, ByVal sql As String) As Object
             Dim v As Object = New SqlClient.SqlCommand(sql, tr.Connection, tr).ExecuteScalar()
             If v Is Nothing OrElse IsDBNull(v) Then Return 0
             Return v
         End Function
-        Private Function Ejec(ByVal tr As SqlClient.SqlTransaction, ByVal sql As String) As Integer
+        Friend Shared Function Ejec(ByVal tr As SqlClient.SqlTransaction, ByVal sql As String) As Integer
             Return New SqlClient.SqlCommand(sql, tr.Connection, tr).ExecuteNonQuery()
         End Function
-        Private Function Trans(ByVal trabajo As Func(Of SqlClient.SqlTransaction, Object)) As Object
+        Friend Shared Function Trans(ByVal trabajo As Func(Of SqlClient.SqlTransaction, Object)) As Object
             Using cn As SqlClient.SqlConnection = BD.ABD.Conectar()
                 Dim tr As SqlClient.SqlTransaction = cn.BeginTransaction()
                 Try
