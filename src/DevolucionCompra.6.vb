@@ -353,6 +353,7 @@ Partial Public Class DevolucionCompra
                         TextBox9.Text = (DsDetalle.Rows(Registro).Item("CODIGOBARRA"))
                         TextBox10.Text = (DsDetalle.Rows(Registro).Item("DESPRODUCTO"))
                         TextBox10.Tag = (DsDetalle.Rows(Registro).Item("CODMONEDA"))
+                        CodigoLinea.Text = (DsDetalle.Rows(Registro).Item("CODLINEA"))
                         Fecha3.Text = (DsDetalle.Rows(Registro).Item("FECHAVCTO"))
                         TextBox45.Text = (DsDetalle.Rows(Registro).Item("LOTE"))
                         DecimalCotizacionProducto()

@@ -31,25 +31,27 @@ Public Class ComprasTests
         End If
         Return n
     End Function
-    ''' <summary>A product "PRC" + code with its cost and 10% IVA, and the stock held in branch 1.</summary>
+    ''' <summary>A product "PRC" + code of a line of its own with its cost and 10% IVA, and the stock held in branch 1.</summary>
     Private Shared Function Producto(ByVal costo As Decimal, ByVal stock As Decimal) As Long
         Dim p = Nuevo("PRODUCTOS", "CODPRODUCTO")
         If Valor("SELECT COUNT(*) FROM IVA WHERE PORCENTAJEIVA = 10") = 0 Then
             Sql("INSERT INTO IVA (CODIVA, NUMIVA, DESIVA, PORCENTAJEIVA, COHEFICIENTE, PRIORIDAD, CODEMPRESA) VALUES (" & Nuevo("IVA", "CODIVA") & ", 'I10', 'IVA 10', 10, 1.1, 0, 1)")
         End If
-        Sql("INSERT INTO PRODUCTOS (CODPRODUCTO, CODIGOBARRA, DESPRODUCTO, CODMONEDA, ULTIMOCOSTO, COSTOPROMEDIO, CODIVA, CODEMPRESA) SELECT " & p & ", 'PRC" & p & "', 'ARTICULO " & p & "', 1, " & costo & ", " & costo & ", MIN(CODIVA), 1 FROM IVA WHERE PORCENTAJEIVA = 10", _
+        Dim l = Nuevo("LINEA", "CODLINEA")
+        Sql("INSERT INTO LINEA (CODLINEA, NUMLINEA, DESLINEA, CODEMPRESA) VALUES (" & l & ", 'LC" & l & "', 'LINEA COMPRAS', 1)", _
+            "INSERT INTO PRODUCTOS (CODPRODUCTO, CODIGOBARRA, DESPRODUCTO, CODLINEA, CODMONEDA, ULTIMOCOSTO, COSTOPROMEDIO, CODIVA, CODEMPRESA) SELECT " & p & ", 'PRC" & p & "', 'ARTICULO " & p & "', " & l & ", 1, " & costo & ", " & costo & ", MIN(CODIVA), 1 FROM IVA WHERE PORCENTAJEIVA = 10", _
             "INSERT INTO PRODUCTOSUCURSAL (CODPRODUCTO, CODSUCURSAL, CANTIDAD, CODEMPRESA) VALUES (" & p & ", 1, " & stock & ", 1)")
         Return p
     End Function
     Private Shared Function Existencia(ByVal p As Long) As Decimal
         Return Valor("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = " & p & " AND CODSUCURSAL = 1")
     End Function
-    ''' <summary>A purchase of the supplier with voucher "C" + n and number "F" + n: (product, units, cost with IVA) per line.</summary>
+    ''' <summary>A purchase of the supplier with voucher "C" + n and number "F" + n: (product, units, cost) per line, exempt of IVA.</summary>
     Private Shared Function Compra(ByVal n As Long, ByVal fecha As String, ByVal ParamArray lineas()() As Object) As Long
         Dim c = Nuevo("COMPRAS", "CODCOMPRA"), total As Decimal = 0
         For i As Integer = 0 To lineas.Length - 1
             total += CDec(lineas(i)(1)) * CDec(lineas(i)(2))
-            Sql("INSERT INTO COMPRASDETALLE (CODCOMPRA, LINEA, CODPRODUCTO, CODSUCURSAL, CANTIDADCOMPRA, COSTOBRUTO, IVA, CODEMPRESA) VALUES (" & c & ", " & i + 1 & ", " & lineas(i)(0) & ", 1, " & lineas(i)(1) & ", " & lineas(i)(2) & ", 10, 1)")
+            Sql("INSERT INTO COMPRASDETALLE (CODCOMPRA, LINEA, CODPRODUCTO, CODSUCURSAL, CANTIDADCOMPRA, COSTOBRUTO, IVA, CODEMPRESA) VALUES (" & c & ", " & i + 1 & ", " & lineas(i)(0) & ", 1, " & lineas(i)(1) & ", " & lineas(i)(2) & ", 0, 1)")
         Next
         Sql("INSERT INTO COMPRAS (CODCOMPRA, NUMCOMPRA, NROORDEN, CODCOMPROBANTE, CODSUCURSAL, CODPROVEEDOR, CODMONEDA, FECHACOMPRA, TOTALCOMPRA, CODEMPRESA) SELECT " & c & ", 'F" & n & "', 'OP" & n & "', CODCOMPROBANTE, 1, " & n & _
             ", 1, CONVERT(DATETIME, '" & fecha & "', 103), " & total & ", 1 FROM TIPOCOMPROBANTE WHERE NUMTIPOCOMPRO = 'C" & n & "'")
@@ -68,6 +70,7 @@ Public Class ComprasTests
         f.TextBox2.Text = "PC" & n : f.TextBox3.Text = "C" & n : f.TextBox7.Text = "T" & t : f.TextBox5.Text = "RESP"
         Validar(f, "TextBox2", "TextBox3", "TextBox7")
         f.TextBox7.Tag = t
+        f.TxtMoneda2.Text = "1"
         Assert.Equal("42", f.Textbox4.Text)
         For Each x In New Object() {New Object() {p, "2"}, New Object() {q, "4"}}
             f.TextBox9.Text = "PRC" & x(0)
@@ -128,6 +131,7 @@ Public Class ComprasTests
         f.TextBox7.Text = "F" & n
         Sesion.Responder(DialogResult.Yes)
         Validar(f, "TextBox7")
+        f.TxtMoneda2.Text = "1"
         Return f
     End Function
 
@@ -135,20 +139,21 @@ Public Class ComprasTests
     Public Sub DevolucionCompra_DevuelveLaFacturaYSacaDelStock()
         Dim n = Proveedor(), p = Producto(1100, 10), q = Producto(2200, 5)
         Compra(n, "02/03/2024", New Object() {p, 3, 1100}, New Object() {q, 1, 2200})
-        Dim f = Devolver(n, "D" & n)
+        Dim f = Devolver(n, "9" & n)
         Assert.Equal(2, f.dgDetalle.DataSource.Rows.Count)
         Sesion.Responder(DialogResult.No)
         f.cmdGrabar.PerformClick()
-        Dim d = Valor("SELECT MAX(CODDEVOLUCION) FROM DEVOLUCIONCOMPRA WHERE NUMDEVOLUCION = 'D" & n & "'")
+        Dim d = Valor("SELECT MAX(CODDEVOLUCION) FROM DEVOLUCIONCOMPRA WHERE NUMDEVOLUCION = '9" & n & "'")
         Assert.Equal(5500D, Valor("SELECT TOTALDEVOLUCION FROM DEVOLUCIONCOMPRA WHERE CODDEVOLUCION = " & d))
         Assert.Equal(3D, Valor("SELECT CANTIDADDEVUELTA FROM DEVOLUCIONCOMPRADETALLE WHERE CODDEVOLUCION = " & d & " AND CODPRODUCTO = " & p))
         Assert.Equal(7D, Existencia(p))
         Assert.Equal(4D, Existencia(q))
 
         ' Deleted: the goods come back.
-        f.cmdUltimo.PerformClick()
-        Assert.Equal("D" & n, f.TextBox4.Text)
         Sesion.Responder(DialogResult.Yes)
+        f.cmdCancelar.PerformClick()
+        f.cmdUltimo.PerformClick()
+        Assert.Equal("9" & n, f.TextBox4.Text)
         f.cmdEliminar.PerformClick()
         Assert.Equal(0D, Valor("SELECT COUNT(*) FROM DEVOLUCIONCOMPRA WHERE CODDEVOLUCION = " & d))
         Assert.Equal(10D, Existencia(p))
@@ -159,11 +164,11 @@ Public Class ComprasTests
     Public Sub DevolucionCompra_FacturaYaDevueltaNoCargaLineas()
         Dim n = Proveedor(), p = Producto(500, 10)
         Compra(n, "03/03/2024", New Object() {p, 2, 500})
-        Dim f = Devolver(n, "D" & n)
+        Dim f = Devolver(n, "9" & n)
         Sesion.Responder(DialogResult.No)
         f.cmdGrabar.PerformClick()
         f.Close()
-        Dim g = Devolver(n, "E" & n)
+        Dim g = Devolver(n, "8" & n)
         Assert.Equal("", g.TextBox7.Text)
         Assert.Null(g.dgDetalle.DataSource)
         Assert.Equal(8D, Existencia(p))
@@ -174,7 +179,7 @@ Public Class ComprasTests
     Public Sub MovimientoDevolucionCompra_LineasDelProveedorEnElPeriodo()
         Dim n = Proveedor(), p = Producto(1000, 10), q = Producto(300, 10)
         Compra(n, "04/03/2024", New Object() {p, 2, 1000}, New Object() {q, 5, 300})
-        Dim d = Devolver(n, "M" & n)
+        Dim d = Devolver(n, "7" & n)
         Sesion.Responder(DialogResult.No)
         d.cmdGrabar.PerformClick()
         d.Close()

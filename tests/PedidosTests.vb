@@ -117,7 +117,9 @@ Public Class PedidosTests
         BD.ABD.Ejecutar("INSERT INTO VENDEDOR (CODVENDEDOR, NUMVENDEDOR, DESVENDEDOR, CODEMPRESA) VALUES (" & ven & ", 'R" & ven & "', 'REPARTIDOR', 1)")
         BD.ABD.Ejecutar("INSERT INTO CHOFERES (CODCHOFER, NUMCHOFER, DESCHOFER, CODEMPRESA) VALUES (" & cho & ", 'CH" & cho & "', 'CHOFER', 1)")
         BD.ABD.Ejecutar("INSERT INTO DETPC (CODEMPRESA, CODSUCURSAL, IP, CODCOMPROBANTE, RANGO1, RANGO2, ULTIMO) VALUES (1, 1, '" & Stock.Principal.IpMaquina & "', " & d(1) & ", 1, 999, 40)")
-        conci.Rows(0)("ACOPIO") = True
+        Dim celda = f.dgDetalle.GetCellBounds(0, 1)
+        f.GetType().GetMethod("dgDetalle_MouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, New Object() {f.dgDetalle, New MouseEventArgs(MouseButtons.Left, 1, celda.X + 2, celda.Y + 2, 0)})
+        Assert.True(CBool(conci.Rows(0)("ACOPIO")))
         f.TextBox7.Text = "R" & ven : f.TextBox7.Tag = ven
         f.TextBox8.Text = "CH" & cho : f.TextBox8.Tag = cho
         f.TextBox4.Text = "PE" & d(1) : f.TextBox4.Tag = d(1)
@@ -127,6 +129,101 @@ Public Class PedidosTests
         Assert.True(aco > 0)
         Assert.Equal("41", CStr(Sesion.Consultar("SELECT NUMACOPIO FROM ACOPIO WHERE CODACOPIO = " & aco)).Trim)
         Assert.Equal(CLng(cho), CLng(Sesion.Consultar("SELECT CODCHOFER FROM ACOPIO WHERE CODACOPIO = " & aco)))
+        ' Neither product has stock in the branch: both lines are kept as not covered, and printed.
+        Assert.Equal(2, CInt(Sesion.Consultar("SELECT COUNT(*) FROM PEDIDONOCUBIERTO WHERE CODACOPIO = " & aco)))
+        ' (The sheet as browsing leaves it: its code in Label10.Tag.)
+        f.Label10.Tag = aco
+        f.Button8.PerformClick()
+        Dim ds = CType(CType(Stock.Principal.reporte, CrystalDecisions.CrystalReports.Engine.ReportDocument).DataSource, DataSet)
+        Assert.Equal(2, ds.Tables(0).Rows.Count)
+        f.Close()
+    End Sub
+
+    ' Job "Planilla de Acopio de Reparto": the report of a sheet lists its orders' product lines.
+    <Fact>
+    Public Sub PlanillaAcopioReparto_MuestraLasLineasDeLaPlanilla()
+        Sesion.Iniciar()
+        Dim d = Datos()
+        Dim p As Stock.Pedidos = Nothing
+        Dim cod = Pedido(d, p)
+        p.Close()
+        Dim aco = Sig("ACOPIO", "CODACOPIO")
+        BD.ABD.Ejecutar("INSERT INTO ACOPIO (CODACOPIO, NUMACOPIO, CODCOMPROBANTE, CODSUCURSAL, FECHAACOPIO, CODEMPRESA) VALUES (" & aco & ", 'A" & aco & "', " & d(1) & ", 1, '" & Today.ToString("yyyy-MM-dd") & "', 1)")
+        BD.ABD.Ejecutar("INSERT INTO ACOPIODETALLE (CODACOPIO, CODPEDIDO) VALUES (" & aco & ", " & cod & ")")
+        Dim f = Sesion.Abrir(Of Stock.PlanillaAcopioReparto)()
+        f.TextBox19.Text = "1" : f.TextBox19.Tag = 1 : f.TxtMoneda1.Text = "1"
+        f.TextBox11.Text = "A" & aco : f.TextBox12.Text = "A" & aco
+        f.cmdMostrar.PerformClick()
+        Dim ds = CType(CType(Stock.Principal.reporte, CrystalDecisions.CrystalReports.Engine.ReportDocument).DataSource, DataSet)
+        Dim t = ds.Tables("Planilla")
+        Assert.Equal(2, t.Rows.Count)
+        Assert.Contains("ARROZ", CStr(t.Rows(0)("DESPRODUCTO")))
+        Assert.Equal(7500D, CDec(t.Rows(0)("IMPORTE")))
+        f.Close()
+    End Sub
+
+    ' Job "Pedidos No Cubiertos" (opened from Ventas with the customer in TextBox2.Tag): it lists the
+    ' lines still pending of his order; the user marks one to leave out.
+    <Fact>
+    Public Sub PedidoNoCubierto_ListaLoPendienteDelCliente()
+        Sesion.Iniciar()
+        Dim d = Datos()
+        Dim p As Stock.Pedidos = Nothing
+        Dim cod = Pedido(d, p)
+        p.Close()
+        BD.ABD.Ejecutar("UPDATE PEDIDODETALLE SET CANTIDADENTREGADA = 1 WHERE CODPEDIDO = " & cod & " AND LINEANUMERO = 1")
+        Dim f As New Stock.frmPedidoNoCubierto
+        f.TextBox2.Tag = d(0)
+        f.Show()
+        Sesion.Esperar()
+        Assert.Equal(2, f.detPedidoNo.Rows.Count)
+        Dim arroz = f.detPedidoNo.Select("CodProducto = '" & d(3) & "'")(0)
+        Assert.Equal(2D, CDec(arroz("CantidadPen")))
+        f.GetType().GetField("Linea", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(f, 2)
+        f.cmdEliminar.PerformClick()
+        Assert.Equal("E", CStr(f.detPedidoNo.Rows(1)("Estado")))
+        f.Close()
+    End Sub
+
+    ' Deleting: an order already gathered in an acopio sheet is refused; once free, it goes with its lines.
+    <Fact>
+    Public Sub EliminarPedido_SoloSiNoEstaEnAcopio()
+        Sesion.Iniciar()
+        Sesion.Responder(DialogResult.Yes)
+        Dim d = Datos()
+        Dim f As Stock.Pedidos = Nothing
+        Dim cod = Pedido(d, f)
+        Llamar(f, "Cancelar")
+        f.Ultimo()
+        Assert.Equal(CStr(cod), f.TextBox1.Text)
+        Dim aco = Sig("ACOPIODETALLE", "CODACOPIO")
+        BD.ABD.Ejecutar("INSERT INTO ACOPIODETALLE (CODACOPIO, CODPEDIDO) VALUES (" & aco & ", " & cod & ")")
+        Llamar(f, "Eliminar")
+        Assert.Equal(1, CInt(Sesion.Consultar("SELECT COUNT(*) FROM PEDIDO WHERE CODPEDIDO = " & cod)))
+        BD.ABD.Ejecutar("DELETE FROM ACOPIODETALLE WHERE CODACOPIO = " & aco)
+        Llamar(f, "Eliminar")
+        Assert.Equal(0, CInt(Sesion.Consultar("SELECT COUNT(*) FROM PEDIDO WHERE CODPEDIDO = " & cod)))
+        Assert.Equal(0, CInt(Sesion.Consultar("SELECT COUNT(*) FROM PEDIDODETALLE WHERE CODPEDIDO = " & cod)))
+        f.Close()
+    End Sub
+
+    ' Changing a saved order: a new delivery address is kept, and its lines stay.
+    <Fact>
+    Public Sub ModificarPedido_GuardaLosCambios()
+        Sesion.Iniciar()
+        Sesion.Responder(DialogResult.Yes)
+        Dim d = Datos()
+        Dim f As Stock.Pedidos = Nothing
+        Dim cod = Pedido(d, f)
+        Llamar(f, "Cancelar")
+        f.Ultimo()
+        Llamar(f, "Modificar")
+        Assert.Equal("&GrabarMod.", f.cmdGrabar.Text)
+        f.TextBox18.Text = "AVDA. ESPAÑA 123"
+        f.cmdGrabar.PerformClick()
+        Sesion.Esperar()
+        Assert.Equal("AVDA. ESPAÑA 123", CStr(Sesion.Consultar("SELECT DIRENVIO FROM PEDIDO WHERE CODPEDIDO = " & cod)))
+        Assert.Equal(2, CInt(Sesion.Consultar("SELECT COUNT(*) FROM PEDIDODETALLE WHERE CODPEDIDO = " & cod)))
         f.Close()
     End Sub
 End Class

@@ -392,9 +392,12 @@ Public Class PersonasTests
                 buscador.opDescripcion.Checked = True
                 buscador.TxtBuscar.Text = "BUSCADA " & a
                 Sesion.Esperar(1500)
-                buscador.Activate()
-                Sesion.Esperar(100)
-                buscador.GetType().GetMethod("TxtBuscar_KeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(buscador, New Object() {buscador.TxtBuscar, New KeyEventArgs(Keys.Enter)})
+                Try
+                    buscador.GetType().GetMethod("TxtBuscar_KeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(buscador, New Object() {buscador.TxtBuscar, New KeyEventArgs(Keys.Enter)})
+                Catch ex As Reflection.TargetInvocationException
+                    ' Enter takes the row, then closes Form.ActiveForm, which is Nothing while no window has the focus.
+                    buscador.Close()
+                End Try
             End Sub)
         Pulsar(f, "cmdBuscar")
         Assert.Equal(a, f.TextBox1.Text.Trim)

@@ -388,7 +388,8 @@ Public Class TelefoniaTests
         Assert.False(f.FlatRadioButton1.Checked Or f.FlatRadioButton2.Checked)
     End Sub
 
-    ' ConsultaTPY: a TPY still in stock, adjusted in more, shows its branch and the adjustment.
+    ' ConsultaTPY: a TPY still in stock, adjusted in more, shows its branch and the adjustment, on
+    ' screen and in the report.
     <Fact>
     Public Sub ConsultaTPY_MuestraElAjuste()
         Sesion.Iniciar()
@@ -405,5 +406,9 @@ Public Class TelefoniaTests
         Assert.Equal(New Date(2024, 4, 5), f.Fecha4.FechaDate)
         Assert.True(f.FlatRadioButton1.Checked)
         Assert.Equal("", f.TextBox7.Text)
+        f.cmdMostrar.PerformClick()
+        Dim ds As DataSet = CType(Stock.Principal.reporte, CrystalDecisions.CrystalReports.Engine.ReportDocument).DataSource
+        Assert.Equal(tpy, ds.Tables(0).Rows(0)("NUMERO"))
+        Stock.Principal.Ver.Close()
     End Sub
 End Class

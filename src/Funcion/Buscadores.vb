@@ -59,9 +59,21 @@ Namespace Global.Funcion
             Return t
         End Function
 
-        ''' <summary>The same for BuscadoresGrilla2, whose campos may carry another TOP.</summary>
+        ''' <summary>The same for BuscadoresGrilla2, whose campos may carry another TOP; a fifth column CAMPO5 holds the voucher type (TC.NUMTIPOCOMPRO) when the search joins TIPOCOMPROBANTE TC.</summary>
         Public Shared Function CargarBuscadorGrilla_Dig(ByVal tabla As String, ByVal campos As String, ByVal numero As String, ByVal descripcion As String, ByVal empresa As String, ByVal columna As Integer, ByVal filtro As String, ByVal agrupar As String, ByVal condicionGrupo As String, ByVal orden As String, ByVal campo1 As String, ByVal campo2 As String, ByVal campo3 As String, ByVal campo4 As String) As DataTable
-            Return CargarBuscadorGrilla(tabla, campos, numero, descripcion, empresa, columna, filtro, agrupar, condicionGrupo, orden, campo1, campo2, campo3, campo4)
+            Dim tipo As String = If((" " & tabla.ToUpper & " ").Contains(" TIPOCOMPROBANTE TC "), "TC.NUMTIPOCOMPRO", "''")
+            Dim sql As String = "SELECT " & campos & " AS CODIGO, " & numero & " AS NUMCODIGO, " & descripcion & " AS DESCRIPCION"
+            Dim extra() As String = {campo1, campo2, campo3, campo4, tipo}
+            For i As Integer = 0 To 4
+                sql &= ", " & If(extra(i) Is Nothing OrElse extra(i).Trim = "", "''", extra(i)) & " AS CAMPO" & (i + 1)
+            Next
+            sql &= " FROM " & tabla & " WHERE " & filtro & empresa
+            If agrupar <> "" Then sql &= vbCrLf & "GROUP BY " & agrupar
+            If condicionGrupo <> "" Then sql &= vbCrLf & "HAVING " & condicionGrupo
+            sql &= vbCrLf & "ORDER BY " & If(orden <> "", orden, CStr(columna + 2))
+            Dim t As DataTable = ABD.Consulta(sql).Tables(0)
+            t.TableName = "dtResultado"
+            Return t
         End Function
 
     End Class

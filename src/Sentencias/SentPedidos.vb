@@ -96,10 +96,15 @@ Namespace Global.SentPedidos
             Return BD.ABD.Consulta("SELECT " & p1 & ", " & p2 & ", " & p3 & " FROM " & p4 & " WHERE ESTADO = 0 AND CODEMPRESA = " & EmpCodigo & " ORDER BY ORDEN")
         End Function
         Public Function Producto_Precio(ByVal CodProducto As Long, ByVal EmpCodigo As Long, ByVal CodSucursal As Long) As DataSet
-            Throw New NotImplementedException()
+            ' The product's prices in force for the branch, with promotion dates as dd/mm/yyyy text.
+            Return BD.ABD.Consulta("SELECT CODLISTA, CODMONEDA, CODSUCURSAL, CODPRIORIDAD, CODTIPOCLIENTE, ISNULL(PRECIOVENTA, 0) AS PRECIOVENTA, ISNULL(PRECIOPROMOCION, 0) AS PRECIOPROMOCION," & _
+                " ISNULL(CONVERT(VARCHAR(10), VIGENCIADESDE, 103), '') AS VIGENCIADESDE, ISNULL(CONVERT(VARCHAR(10), VIGENCIAHASTA, 103), '') AS VIGENCIAHASTA, CANTIDADDESDE, CANTIDADHASTA" & _
+                " FROM PRECIO WHERE CODPRODUCTO = " & CodProducto & " AND CODSUCURSAL = " & CodSucursal & " AND CODEMPRESA = " & EmpCodigo & " ORDER BY CODLISTA")
         End Function
         Public Function ProductosDatos(ByVal Codigo As Long) As DataTable
-            Throw New NotImplementedException()
+            Return Tabla("SELECT P.DESPRODUCTO, ISNULL(P.CODMONEDA, 1) AS CODMONEDA, P.ULTIMOCOSTO, P.COSTOPROMEDIO AS COSTOPP, ISNULL(I.PORCENTAJEIVA, 0) AS PORCENTAJEIVA, ISNULL(I.COHEFICIENTE, 1) AS COHEFICIENTE," & _
+                " ISNULL(D.PORCENTAJEDESCUENTO, 0) AS PORCENTAJEDESCUENTO, ISNULL(E.NUMESTADOPRODUCTO, '') AS NUMESTADO FROM PRODUCTOS P LEFT JOIN IVA I ON I.CODIVA = P.CODIVA" & _
+                " LEFT JOIN DESCUENTOPRODUCTO D ON D.CODDESCUENTO = P.CODDESCUENTO LEFT JOIN ESTADOPRODUCTO E ON E.CODESTADOPRODUCTO = P.CODESTADOPRODUCTO WHERE P.CODPRODUCTO = " & Codigo, "Datos")
         End Function
         Public Function RecorrerCodigo(ByVal EmpCodigo As Long, ByVal SucCodigo As Long) As DataTable
             Return Tabla("SELECT CODPEDIDO FROM PEDIDO WHERE CODEMPRESA = " & EmpCodigo & " AND CODSUCURSAL = " & SucCodigo & " ORDER BY CODPEDIDO", "CODIGO")
