@@ -259,7 +259,7 @@ Public Class ProductoTests
                                            Console.WriteLine("accion")
                                            Try
                                            b.txtBuscar.Text = "GUA"
-                                           Console.WriteLine("texto")
+                                           Console.WriteLine("texto " & v.Enabled & " " & v.Modal & " " & v.IsHandleCreated)
                                            v.Close()
                                            Console.WriteLine("cerrado " & v.Visible & " " & v.DialogResult.ToString & " " & v.IsDisposed)
                                            Catch ex As Exception

@@ -74,7 +74,7 @@ Public Module Lexer
                 Loop While depth > 0 AndAlso i < n
             ElseIf c = "'"c OrElse ((c = "N"c OrElse c = "n"c) AndAlso nx = "'"c) Then
                 If c <> "'"c Then i += 1
-                r.Add(New Tok(TK.Str, Quoted(sql, i, "'"c)))
+                r.Add(New Tok(TK.Str, Meridiano(Quoted(sql, i, "'"c))))
             ElseIf c = "["c Then
                 r.Add(New Tok(TK.QName, Quoted(sql, i, "]"c)))
             ElseIf c = """"c Then
@@ -161,5 +161,10 @@ Public Module Lexer
             prev = t
         Next
         Return sb.ToString()
+    End Function
+    ' A date written in the Spanish culture ends in "a. m." / "p. m."; SQL Server reads it as AM / PM.
+    Private Function Meridiano(t As String) As String
+        If Not Text.RegularExpressions.Regex.IsMatch(t, "^\d{1,4}[-/.]\d{1,2}[-/.]\d{1,4} \d{1,2}:\d{2}(:\d{2})?\s*[ap]\.\s?m\.$", Text.RegularExpressions.RegexOptions.IgnoreCase) Then Return t
+        Return Text.RegularExpressions.Regex.Replace(t, "([ap])\.\s?m\.$", "$1M", Text.RegularExpressions.RegexOptions.IgnoreCase).ToUpperInvariant()
     End Function
 End Module
