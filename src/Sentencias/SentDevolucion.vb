@@ -26,7 +26,9 @@ Namespace Global.SentDevolucion
             Throw New NotImplementedException()
         End Function
         Public Function drDetalle(ByVal CODDEVOLUCION As Double) As SqlClient.SqlDataReader
-            Throw New NotImplementedException()
+            Return BD.ABD.Lector("SELECT D.CODPRODUCTO, ISNULL(P.CODLINEA, 0) AS CODLINEA, P.CODIGOBARRA, P.DESPRODUCTO, '' AS FECHAVCTO, '' AS LOTE, ISNULL(C.CLIENTEEXENTO, 0) AS CLIENTEEXENTO, D.CANTIDADDEVOLUCION AS CANTIDADDEVUELTA, D.PRECIOVENTABRUTO AS PRECIOBRUTO, D.PORIVA AS IVA," & _
+                " ISNULL(D.CODMONEDA, V.CODMONEDA) AS CODMONEDA, (100 + D.PORIVA) / 100 AS COHEFICIENTE, D.COSTOULTIMO, D.COSTOPROMEDIO, D.PORDESC AS [DESC] FROM DEVOLUCIONDETALLE D INNER JOIN DEVOLUCION V ON V.CODDEVOLUCION = D.CODDEVOLUCION" & _
+                " INNER JOIN PRODUCTOS P ON P.CODPRODUCTO = D.CODPRODUCTO LEFT JOIN CLIENTES C ON C.CODCLIENTE = V.CODCLIENTE WHERE D.CODDEVOLUCION = " & CODDEVOLUCION & " ORDER BY D.LINEA")
         End Function
         Public Function DsRecorrerCodigo(ByVal EmpCodigo As Long) As DataTable
             Return BD.ABD.Consulta("SELECT CODDEVOLUCION FROM DEVOLUCION WHERE CODEMPRESA = " & EmpCodigo & " ORDER BY CODDEVOLUCION").Tables(0)
@@ -44,10 +46,53 @@ Namespace Global.SentDevolucion
             Throw New NotImplementedException()
         End Function
         Public Function insertar(ByVal CODMONEDA As Object, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long, ByVal CODSUCURSAL As Object, ByVal CODCLIENTE As Object, ByVal CODCOMPROBANTE As Integer, ByVal NUMDEVOLUCION As String, ByVal Fecha8 As String, ByVal Importe9 As String, ByVal Importe10 As String, ByVal Importe11 As String, ByVal Importe12 As String, ByVal Importe13 As String, ByVal Importe14 As String, ByVal Importe15 As String, ByVal CODVENTA As Object, ByVal Importe17 As String, ByVal detDevolucion As DataTable, ByVal IpMaquina As String, ByVal CODVENDEDOR As Object, ByVal detDsn As DataTable, ByVal detSimcard As DataTable, ByVal detTarjetas As DataTable, ByVal p24 As String, ByVal NumsucursalTimb As String, ByVal ipboleta As String, ByVal TimbradoVendedor As String) As Long
-            Throw New NotImplementedException()
+            ' Saves the return (header, lines) and puts the returned units back into the branch's stock; gives its new code, 0 on failure.
+            Try
+                Dim cod As Long = Val(BD.ABD.Consulta("SELECT ISNULL(MAX(CODDEVOLUCION), 0) + 1 FROM DEVOLUCION").Tables(0).Rows(0)(0))
+                BD.ABD.Ejecutar("INSERT INTO DEVOLUCION (CODDEVOLUCION, NUMDEVOLUCION, CODCOMPROBANTE, CODSUCURSAL, CODCLIENTE, CODVENDEDOR, CODVENTA, CODMONEDA, FECHADEVOLUCION, COTIZACION1, COTIZACION2, TOTALEXENTA, TOTALGRAVADA, TOTALIVA, TOTALDEVOLUCION, TOTALDESCUENTO, TIMBRADO, ESTADO, CODUSUARIO, FECGRA, CODEMPRESA) VALUES (" & _
+                    cod & ", '" & NUMDEVOLUCION.Replace("'", "''") & "', " & CODCOMPROBANTE & ", " & Val(CODSUCURSAL) & ", " & Val(CODCLIENTE) & ", " & IIf(Val(CODVENDEDOR) = 0, "NULL", Val(CODVENDEDOR)) & ", " & IIf(Val(CODVENTA) = 0, "NULL", Val(CODVENTA)) & ", " & Val(CODMONEDA) & ", CONVERT(DATETIME, '" & Fecha8 & "', 103), " & _
+                    Str(Val(Importe9)).Trim & ", " & Str(Val(Importe10)).Trim & ", " & Str(Val(Importe11)).Trim & ", " & Str(Val(Importe12)).Trim & ", " & Str(Val(Importe13)).Trim & ", " & Str(Val(Importe14)).Trim & ", " & Str(Val(Importe15)).Trim & ", '" & Replace(TimbradoVendedor & "", "'", "''") & "', 0, " & UsuCodigo & ", GETDATE(), " & EmpCodigo & ")")
+                GrabarDetalle(cod, CODSUCURSAL, CODMONEDA, detDevolucion, EmpCodigo)
+                Return cod
+            Catch ex As Exception
+                Return 0
+            End Try
+        End Function
+        Private Sub GrabarDetalle(ByVal cod As Long, ByVal CODSUCURSAL As Object, ByVal CODMONEDA As Object, ByVal det As DataTable, ByVal EmpCodigo As Long)
+            Dim sql As String = "", lin As Integer = 0
+            For Each r As DataRow In det.Rows
+                If r.RowState = DataRowState.Deleted OrElse Val(r("Eliminado") & "") <> 0 Then Continue For
+                lin += 1
+                Dim cant As String = Num(r("Cantidad"))
+                sql &= "INSERT INTO DEVOLUCIONDETALLE (CODDEVOLUCION, LINEA, CODPRODUCTO, CODSUCURSAL, CANTIDADDEVOLUCION, PRECIOVENTABRUTO, PRECIOVENTANETO, PRECIOVENTALISTA, COSTOPROMEDIO, COSTOULTIMO, PORIVA, PORDESC, DESCUENTO, PORCENCOMI, EXENTA, GRAVADA, IMPORTEIVA, CODMONEDA, CODEMPRESA) VALUES (" & _
+                    cod & ", " & lin & ", " & r("CodProducto") & ", " & Val(CODSUCURSAL) & ", " & cant & ", " & Num(r("Precioventabruto")) & ", " & Num(r("Precioventaneto")) & ", " & Num(r("Precioventalista")) & ", " & Num(r("Costopromedio")) & ", " & Num(r("UltimoCosto")) & ", " & _
+                    Num(r("PorIva")) & ", " & Num(r("PorDesc")) & ", " & Num(r("Descuento")) & ", " & Num(r("Porcencomi")) & ", " & Num(r("Exenta")) & ", " & Num(r("Gravada")) & ", " & Num(r("Iva")) & ", " & IIf(IsDBNull(r("CodMoneda")), Val(CODMONEDA), r("CodMoneda")) & ", " & EmpCodigo & ")" & vbCrLf & _
+                    "UPDATE PRODUCTOSUCURSAL SET CANTIDAD = CANTIDAD + " & cant & " WHERE CODPRODUCTO = " & r("CodProducto") & " AND CODSUCURSAL = " & Val(CODSUCURSAL) & vbCrLf
+            Next
+            If sql <> "" Then BD.ABD.Ejecutar(sql)
+        End Sub
+        Private Shared Function Num(ByVal v As Object) As String
+            ' The grid keeps amounts as text in the current culture.
+            Dim d As Decimal
+            If IsDBNull(v) OrElse Not Decimal.TryParse(CStr(v), d) Then Return "0"
+            Return d.ToString(Globalization.CultureInfo.InvariantCulture)
         End Function
         Public Function Modificar(ByVal CODDEVOLUCION As Object, ByVal CODMONEDA As Object, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long, ByVal CODSUCURSAL As Object, ByVal CODCLIENTE As Object, ByVal CODCOMPROBANTE As Integer, ByVal NUMDEVOLUCION As String, ByVal Fecha9 As String, ByVal Importe10 As String, ByVal Importe11 As String, ByVal Importe12 As String, ByVal Importe13 As String, ByVal Importe14 As String, ByVal Importe15 As String, ByVal Importe16 As String, ByVal CODVENTA As Object, ByVal Importe18 As String, ByVal detDevolucion As DataTable, ByVal CODVENDEDOR As Object) As Boolean
-            Throw New NotImplementedException()
+            ' Takes the old lines' units out of stock again, rewrites header and lines, and puts the new lines' units back.
+            Try
+                Dim cod As Long = Val(CODDEVOLUCION), sql As String = ""
+                For Each r As DataRow In BD.ABD.Consulta("SELECT CODPRODUCTO, CANTIDADDEVOLUCION, ISNULL(CODSUCURSAL, " & Val(CODSUCURSAL) & ") AS CODSUCURSAL FROM DEVOLUCIONDETALLE WHERE CODDEVOLUCION = " & cod).Tables(0).Rows
+                    sql &= "UPDATE PRODUCTOSUCURSAL SET CANTIDAD = CANTIDAD - " & Str(r(1)).Trim & " WHERE CODPRODUCTO = " & r(0) & " AND CODSUCURSAL = " & r(2) & vbCrLf
+                Next
+                BD.ABD.Ejecutar(sql & "DELETE FROM DEVOLUCIONDETALLE WHERE CODDEVOLUCION = " & cod & vbCrLf & _
+                    "UPDATE DEVOLUCION SET NUMDEVOLUCION = '" & NUMDEVOLUCION.Replace("'", "''") & "', CODCOMPROBANTE = " & CODCOMPROBANTE & ", CODSUCURSAL = " & Val(CODSUCURSAL) & ", CODCLIENTE = " & Val(CODCLIENTE) & ", CODVENDEDOR = " & IIf(Val(CODVENDEDOR) = 0, "NULL", Val(CODVENDEDOR)) & ", CODVENTA = " & IIf(Val(CODVENTA) = 0, "NULL", Val(CODVENTA)) & _
+                    ", CODMONEDA = " & Val(CODMONEDA) & ", FECHADEVOLUCION = CONVERT(DATETIME, '" & Fecha9 & "', 103), COTIZACION1 = " & Str(Val(Importe10)).Trim & ", COTIZACION2 = " & Str(Val(Importe11)).Trim & ", TOTALEXENTA = " & Str(Val(Importe12)).Trim & ", TOTALGRAVADA = " & Str(Val(Importe13)).Trim & ", TOTALIVA = " & Str(Val(Importe14)).Trim & ", TOTALDEVOLUCION = " & Str(Val(Importe15)).Trim & _
+                    ", TOTALDESCUENTO = " & Str(Val(Importe16)).Trim & ", CODUSUARIO = " & UsuCodigo & ", FECGRA = GETDATE() WHERE CODDEVOLUCION = " & cod & " AND CODEMPRESA = " & EmpCodigo)
+                GrabarDetalle(cod, CODSUCURSAL, CODMONEDA, detDevolucion, EmpCodigo)
+                Return True
+            Catch ex As Exception
+                Return False
+            End Try
         End Function
         Public Function Productos_Datos(ByVal CodProd As Long, ByVal EmpCodigo As Long) As DataTable
             Throw New NotImplementedException()

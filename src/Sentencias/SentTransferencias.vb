@@ -22,7 +22,12 @@ Namespace Global.SentTransferencias
             Return BD.ABD.Consulta("SELECT CODPRODUCTO, ESN AS Esn FROM EQUIPOSSTOCK WHERE CODTRANSFERENCIA = " & Val(CODTRANSFERENCIA)).Tables(0)
         End Function
         Public Function CargarRangos(ByVal CODTRANSFERENCIA As Double, ByVal CodigProducto As Long, ByVal Rango1 As String, ByVal Rango2 As String) As DataTable
-            Throw New NotImplementedException()
+            ' The TPYs of transfer CODTRANSFERENCIA and product CodigProducto between Rango1 and Rango2 (all when none is given).
+            Dim w As String = ""
+            If (Rango1 & "").Trim <> "" Then w = " AND NUMPTY BETWEEN '" & Rango1.Trim.Replace("'", "''") & "' AND '" & (Rango2 & "").Trim.Replace("'", "''") & "'"
+            Dim dt As DataTable = BD.ABD.Consulta("SELECT NUMPTY AS NumTpy FROM TPYSTOCK WHERE CODTRANSFERENCIA = " & CODTRANSFERENCIA & " AND CODPRODUCTO = " & CodigProducto & w & " ORDER BY NUMPTY").Tables(0)
+            dt.TableName = "RangosTpy"
+            Return dt
         End Function
         Public Function CargarRangosGenerados(ByVal CODTRANSFERENCIA As Double, ByVal p2 As Integer) As DataTable
             Return BD.ABD.Consulta("SELECT CODPRODUCTO, NUMPTY AS Numero FROM TPYSTOCK WHERE CODTRANSFERENCIA = " & CODTRANSFERENCIA).Tables(0)
@@ -31,19 +36,24 @@ Namespace Global.SentTransferencias
             Return BD.ABD.Consulta("SELECT CODPRODUCTO, NUMSINCARD AS Numero FROM SIMCCARDSTOCK WHERE CODTRANSFERENCIA = " & Val(CODTRANSFERENCIA)).Tables(0)
         End Function
         Public Function CargarSubdetalle(ByVal CODTRANSFERENCIA As String) As DataTable
-            Throw New NotImplementedException()
+            Return BD.ABD.Consulta("SELECT CODTPY AS CODIGO, CODPRODUCTO, 1 AS CANTIDAD, NUMPTY AS NUMTPY FROM TPYSTOCK WHERE CODTRANSFERENCIA = " & Val(CODTRANSFERENCIA) & " ORDER BY NUMPTY").Tables(0)
         End Function
         Public Function CargarSubdetalleOtro(ByVal CODTRANSFERENCIA As Double, ByVal p2 As Integer) As Decimal
-            Throw New NotImplementedException()
+            ' How many TPYs (p2 0) or devices (p2 1) of the transfer are still in stock (not sold).
+            Return CDec(BD.ABD.Consulta("SELECT COUNT(*) FROM " & IIf(p2 = 0, "TPYSTOCK", "EQUIPOSSTOCK") & " WHERE ESTADO = 0 AND CODTRANSFERENCIA = " & CODTRANSFERENCIA).Tables(0).Rows(0)(0))
         End Function
         Public Function CargarTarjetas(ByVal codigo As Long, ByVal p2 As String, ByVal p3 As String, ByVal sucursal As Long, ByVal p5 As Integer) As SqlClient.SqlDataReader
-            Throw New NotImplementedException()
+            ' One row per TPY of product codigo numbered p2..p3 in stock at the branch (p5 1: not yet in any transfer).
+            Return BD.ABD.Lector("SELECT CODTPY AS CODIGO, CODPRODUCTO, 1 AS CANTIDAD, NUMPTY AS NUMTPY FROM TPYSTOCK WHERE ESTADO = 0 AND CODPRODUCTO = " & codigo & " AND CODSUCURSAL = " & sucursal & _
+                " AND LEN(NUMPTY) = " & Len(p2) & " AND NUMPTY BETWEEN '" & p2.Replace("'", "''") & "' AND '" & p3.Replace("'", "''") & "'" & IIf(p5 = 1, " AND CODTRANSFERENCIA IS NULL", "") & " ORDER BY NUMPTY")
         End Function
         Public Function CargarTarjetasValidadas(ByVal codigo As Long, ByVal p2 As String, ByVal p3 As String, ByVal CODSUCURSAL As Double) As SqlClient.SqlDataReader
-            Throw New NotImplementedException()
+            ' One row: how many TPYs of product codigo numbered p2..p3 are in stock at the branch.
+            Return BD.ABD.Lector("SELECT COUNT(*) AS CANTIDAD FROM TPYSTOCK WHERE ESTADO = 0 AND CODPRODUCTO = " & codigo & " AND CODSUCURSAL = " & CODSUCURSAL & _
+                " AND LEN(NUMPTY) = " & Len(p2) & " AND NUMPTY BETWEEN '" & p2.Replace("'", "''") & "' AND '" & p3.Replace("'", "''") & "'")
         End Function
         Public Function ContarRemisiones(ByVal p1 As Long) As DataTable
-            Throw New NotImplementedException()
+            Return GenerarRemisiones(p1)
         End Function
         Public Function drDetalle(ByVal CODTRANSFERENCIA As Double) As SqlClient.SqlDataReader
             Return BD.ABD.Lector("SELECT RTRIM(P.CODIGOBARRA) AS CODIGO, D.CODPRODUCTO, RTRIM(P.DESPRODUCTO) AS DESCRIPCION, ISNULL(P.CODLINEA, 0) AS CODLINEA, ISNULL(D.VENCIMIENTO, '') AS VENCIMIENTO, ISNULL(D.LOTE, '') AS LOTE, D.CANTIDADTRANFERENCIA AS CANTIDAD, D.COSTOULTIMO, D.COSTOPROMEDIO, ISNULL(T.CODMONEDA, 0) AS CODMONEDA FROM TRANSFERENCIASDETALLE D INNER JOIN TRANSFERENCIAS T ON T.CODTRANSFERENCIA = D.CODTRANSFERENCIA INNER JOIN PRODUCTOS P ON P.CODPRODUCTO = D.CODPRODUCTO WHERE D.CODTRANSFERENCIA = " & CODTRANSFERENCIA & " ORDER BY D.LINEA")
@@ -72,13 +82,21 @@ Namespace Global.SentTransferencias
             End Try
         End Function
         Public Function GenerarRemisiones(ByVal p1 As Long) As DataTable
-            Throw New NotImplementedException()
+            ' The products of batch order p1, one row each with the units to send from the order's branch.
+            Return BD.ABD.Consulta("SELECT D.CODPRODUCTO, A.CODSUCURSAL, SUM(D.CANTIDAD) AS CANTIDAD, RTRIM(P.CODIGOBARRA) AS CODIGO, RTRIM(P.DESPRODUCTO) AS DESCRIPCION, ISNULL(P.CODLINEA, 0) AS CODLINEA, ISNULL(P.CODMONEDA, 1) AS CODMONEDA, ISNULL(P.COSTOPROMEDIO, 0) AS COSTOPROMEDIO, ISNULL(P.ULTIMOCOSTO, 0) AS COSTOULTIMO" & _
+                " FROM ACOPIODETALLE D INNER JOIN ACOPIO A ON A.CODACOPIO = D.CODACOPIO INNER JOIN PRODUCTOS P ON P.CODPRODUCTO = D.CODPRODUCTO WHERE D.CODACOPIO = " & p1 & _
+                " GROUP BY D.CODPRODUCTO, A.CODSUCURSAL, P.CODIGOBARRA, P.DESPRODUCTO, P.CODLINEA, P.CODMONEDA, P.COSTOPROMEDIO, P.ULTIMOCOSTO ORDER BY P.DESPRODUCTO").Tables(0)
         End Function
         Public Function Insertar(ByVal CodDepDestino As Long, ByVal SUCURSALDESTINO As Long, ByVal CodComprobante As Object, ByVal NumeroFactura As String, ByVal Fecha5 As String, ByVal codMoneda As Long, ByVal cotizacion1 As String, ByVal cotizacion2 As String, ByVal EmpCodigo As Long, ByVal UsuCodigo As Long, ByVal detTransferencias As DataTable, ByVal IpMaquina As String, ByVal dtTarjeta As DataTable, ByVal DtDsn As DataTable, ByVal DtSimcard As DataTable, ByVal NumeroSugerido As String, ByVal Cantidad As String, ByVal ASR As Boolean, ByVal Observacion As String) As Long
             Return Insertar_NUEVOCOPIA(CodDepDestino, SUCURSALDESTINO, CodComprobante, NumeroFactura, Fecha5, codMoneda, cotizacion1, cotizacion2, EmpCodigo, UsuCodigo, detTransferencias, IpMaquina, dtTarjeta, DtDsn, DtSimcard, NumeroSugerido, Cantidad, ASR, Observacion, "", 0, Nothing, 0, 0)
         End Function
         Public Sub Insertar_No_Cubiertos(ByVal detNoCubierto As DataTable)
-            Throw New NotImplementedException()
+            Dim sql As String = ""
+            For Each r As DataRow In detNoCubierto.Rows
+                sql &= "INSERT INTO PEDIDONOCUBIERTO (CODACOPIO, CODPEDIDO, CODPRODUCTO, CANTIDADSOLICITADA, CANTIDADSISTEMA, CANTIDADATENDIDA, CANTIDADPENDIENTE, FECHA, ESTADO, OBSERVACION) VALUES (" & Val(r("CodAcopio") & "") & ", " & Val(r("CodPedido") & "") & ", " & Val(r("CodProducto") & "") & ", " & _
+                    Str(Num(r("CantidadSolicitada"))) & ", " & Str(Num(r("CantidadSistema"))) & ", " & Str(Num(r("CantidadAtendida"))) & ", " & Str(Num(r("CantidadPendiente"))) & ", " & IIf(IsDate(r("Fecha")), "CONVERT(DATETIME, '" & r("Fecha") & "', 103)", "GETDATE()") & ", '" & (r("Estado") & "").Replace("'", "''") & "', '" & (r("Observacion") & "").Replace("'", "''") & "')" & vbCrLf
+            Next
+            If sql <> "" Then BD.ABD.Ejecutar(sql)
         End Sub
         Public Function Insertar_NUEVOCOPIA(ByVal CODSUCURSAL As Object, ByVal SUCURSALDESTINO As Object, ByVal CODCOMPROBANTE As Object, ByVal NUMTRANSFERENCIA As String, ByVal Fecha5 As String, ByVal CODMONEDA As Object, ByVal Importe7 As String, ByVal Importe8 As String, ByVal EmpCodigo As Long, ByVal UsuCodigo As Long, ByVal detTransferencias As DataTable, ByVal IpMaquina As String, ByVal detTarjeta As DataTable, ByVal detDsn As DataTable, ByVal detSimcard As DataTable, ByVal NumeroSugerido As String, ByVal Importe17 As String, ByVal ASR As Boolean, ByVal REFERENCIA As String, ByVal tim As String, ByVal CODCHOFER As Object, ByVal detNoCubierto As DataTable, ByVal CODCLIENTE As Object, ByVal conAcopio As Long) As Long
             ' Header, lines and the stock move (origin less, destination more) in one batch; returns the new code, 0 on failure.
