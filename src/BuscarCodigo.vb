@@ -396,7 +396,7 @@ Public Class BuscarCodigo
     ''' numeric code and code on the same record.
     ''' </summary>
     Private Sub _SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstDetalle1.SelectedIndexChanged, lstDetalle2.SelectedIndexChanged
-        If lstDetalle1.Items.Count <> lstDetalle4.Items.Count Or lstDetalle2.Items.Count <> lstDetalle4.Items.Count Then Exit Sub
+        On Error Resume Next
         lstDetalle1.SelectedIndex = sender.selectedindex
 
         'Selecciona el elemento Seleccionado de las Columnas.

@@ -16,7 +16,7 @@ Public Class DevolucionesTests
         Sql("INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, NUMTIPOCOMPRO, DESCOMPROBANTE, CODEMPRESA) VALUES (" & n & ", 'NC" & n & "', 'NOTA CREDITO', 1)")
         Sql("INSERT INTO CLIENTES (CODCLIENTE, NUMCLIENTE, APELLIDO, FECHAINGRESO, CODEMPRESA) VALUES (" & n & ", '" & n & "', 'CLIENTE', GETDATE(), 1)")
         For p As Integer = 1 To 2
-            Sql("INSERT INTO PRODUCTOS (CODPRODUCTO, CODIGOBARRA, DESPRODUCTO, FECHAINGRESO, CODEMPRESA) VALUES (" & n + p & ", 'D" & n + p & "', 'PRODUCTO " & p & "', GETDATE(), 1)")
+            Sql("INSERT INTO PRODUCTOS (CODPRODUCTO, CODIGOBARRA, DESPRODUCTO, CODLINEA, FECHAINGRESO, CODEMPRESA) VALUES (" & n + p & ", 'D" & n + p & "', 'PRODUCTO " & p & "', " & n & ", GETDATE(), 1)")
             Sql("INSERT INTO PRODUCTOSUCURSAL (CODPRODUCTO, CODSUCURSAL, CANTIDAD, CODEMPRESA) VALUES (" & n + p & ", 1, 10, 1)")
             Sql("INSERT INTO DEVOLUCIONDETALLE (CODDEVOLUCION, LINEA, CODPRODUCTO, CODSUCURSAL, CANTIDADDEVOLUCION, CODEMPRESA) VALUES (" & n & ", " & p & ", " & n + p & ", 1, " & p + 1 & ", 1)")
         Next
@@ -31,6 +31,87 @@ Public Class DevolucionesTests
         Assert.Equal(1, CInt(Sesion.Consultar("SELECT ESTADO FROM DEVOLUCION WHERE CODDEVOLUCION = " & n)))
         Assert.Equal(8D, CDec(Sesion.Consultar("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODSUCURSAL = 1 AND CODPRODUCTO = " & n + 1)))
         Assert.Equal(7D, CDec(Sesion.Consultar("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODSUCURSAL = 1 AND CODPRODUCTO = " & n + 2)))
+        f.Close()
+    End Sub
+    Private Shared Sub Llamar(ByVal f As Object, ByVal nombre As String)
+        f.GetType().GetMethod(nombre, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).Invoke(f, If(nombre.Contains("_"), New Object() {f, EventArgs.Empty}, Nothing))
+    End Sub
+
+    Private Shared Function C(ByVal f As Object, ByVal nombre As String) As Object
+        Const b As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance
+        Dim pr = f.GetType().GetProperty(nombre, b)
+        Return If(pr IsNot Nothing, pr.GetValue(f, Nothing), f.GetType().GetField(nombre, b).GetValue(f))
+    End Function
+
+    ' A customer with a seller whose credit-note range is valid, two products in stock 10 each, and a sale of 3 and 2 of them.
+    Private Shared Function Venta() As Integer
+        Dim n As Integer = azar.Next(10000, 99999) * 10
+        Sql("INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, NUMTIPOCOMPRO, DESCOMPROBANTE, CODEMPRESA) VALUES (" & n & ", 'NC" & n & "', 'NOTA CREDITO', 1)")
+        Sql("INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, NUMTIPOCOMPRO, DESCOMPROBANTE, CODEMPRESA) VALUES (" & n + 5 & ", 'FV" & n & "', 'FACTURA', 1)")
+        Sql("INSERT INTO VENDEDOR (CODVENDEDOR, NUMVENDEDOR, DESVENDEDOR, CODSUCURSALPERTENECE, CODEMPRESA) VALUES (" & n & ", 'V" & n & "', 'VENDEDOR', 1, 1)")
+        Sql("INSERT INTO RANGOVENDEDOR (CODVENDEDOR, CODCOMPROBANTE, RANGO1, RANGO2, ULTIMO, PUNTOEXPEDISION, NROTIMBRADO, FECHAVALIDEZ, CODEMPRESA) VALUES (" & n & ", " & n & ", 1, 999999, 10, '1', 'T" & n & "', DATEADD(DAY, 365, GETDATE()), 1)")
+        Sql("INSERT INTO CLIENTES (CODCLIENTE, NUMCLIENTE, APELLIDO, NOMBRE, CODVENDEDOR, FECHAINGRESO, CODEMPRESA) VALUES (" & n & ", '" & n & "', 'CLIENTE', 'DEVOLUCION', " & n & ", GETDATE(), 1)")
+        Sql("INSERT INTO VENTAS (CODVENTA, NUMVENTA, CODCOMPROBANTE, CODSUCURSAL, CODCLIENTE, CODVENDEDOR, CODMONEDA, FECHAVENTA, TOTALVENTA, CODEMPRESA) VALUES (" & n & ", 'FV-" & n & "', " & n + 5 & ", 1, " & n & ", " & n & ", 1, GETDATE(), 5000, 1)")
+        For p As Integer = 1 To 2
+            Sql("INSERT INTO PRODUCTOS (CODPRODUCTO, CODIGOBARRA, DESPRODUCTO, CODLINEA, FECHAINGRESO, CODEMPRESA) VALUES (" & n + p & ", 'D" & n + p & "', 'PRODUCTO " & p & "', " & n & ", GETDATE(), 1)")
+            Sql("INSERT INTO PRODUCTOSUCURSAL (CODPRODUCTO, CODSUCURSAL, CANTIDAD, CODEMPRESA) VALUES (" & n + p & ", 1, 10, 1)")
+            Sql("INSERT INTO VENTASDETALLE (CODVENTA, LINEA, CODPRODUCTO, CODSUCURSAL, CODMONEDA, CANTIDADVENTA, PRECIOVENTABRUTO, PRECIOVENTANETO, PRECIOVENTALISTA, EXENTA, CODEMPRESA) VALUES (" & _
+                n & ", " & p & ", " & n + p & ", 1, 1, " & 4 - p & ", 1000, 1000, 1000, " & (4 - p) * 1000 & ", 1)")
+        Next
+        Return n
+    End Function
+
+    ' Fills a new return for the sale n and its two products, as a user types it.
+    Private Shared Function Cargar(ByVal f As Object, ByVal n As Integer) As Object
+        Stock.Principal.PERIODO1 = "01/01/2000"
+        Stock.Principal.PERIODO2 = "31/12/2099"
+        CType(C(f, "cmdNuevo"), Button).PerformClick()
+        C(f, "TextBox2").Text = CStr(n) : Llamar(f, "TextBox2_Validated")
+        C(f, "TextBox3").Text = "NC" & n : Llamar(f, "TextBox3_Validated")
+        Llamar(f, "TextBox13_Validated")
+        C(f, "TextBox8").Text = "FV" & n : Llamar(f, "TextBox8_Validated")
+        C(f, "TextBox7").Text = "FV-" & n : Llamar(f, "TextBox7_Validated")
+        For p As Integer = 1 To 2
+            C(f, "TextBox9").Text = "D" & n + p : Llamar(f, "TextBox9_Validated")
+            f.agregarDetalle()
+        Next
+        Return f
+    End Function
+
+    ' Returning what was sold puts the units back in stock and saves the return against the sale.
+    <Fact>
+    Public Sub Devolucion_DevuelveVentaYRepone()
+        Sesion.Iniciar()
+        Dim n As Integer = Venta()
+        Dim f = Cargar(Sesion.Abrir(Of Stock.Devolucion)(), n)
+        Sesion.Responder(DialogResult.No)
+        CType(C(f, "cmdGrabar"), Button).Select()
+        CType(C(f, "cmdGrabar"), Button).PerformClick()
+        Dim cod As Integer = CInt(Sesion.Consultar("SELECT ISNULL(MAX(CODDEVOLUCION), 0) FROM DEVOLUCION WHERE CODVENTA = " & n))
+        Assert.True(cod > 0, C(f, "WinPopup1").WinPopupMensaje & " | " & C(f, "Label61").Text & " | " & CStr(C(f, "TextBox2").Tag) & " | " & CStr(C(f, "TextBox7").Tag) & " | " & C(f, "TxtMoneda12").Text & " | " & C(f, "TxtMoneda1").Text & " | " & C(f, "TextBox1").Text)
+        Assert.Equal("001001" & "0000011", CStr(Sesion.Consultar("SELECT NUMDEVOLUCION FROM DEVOLUCION WHERE CODDEVOLUCION = " & cod)).Trim)
+        Assert.Equal(2, CInt(Sesion.Consultar("SELECT COUNT(*) FROM DEVOLUCIONDETALLE WHERE CODDEVOLUCION = " & cod)))
+        Assert.Equal(11, CInt(Sesion.Consultar("SELECT ULTIMO FROM RANGOVENDEDOR WHERE CODVENDEDOR = " & n)))
+        Assert.Equal(13D, CDec(Sesion.Consultar("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODSUCURSAL = 1 AND CODPRODUCTO = " & n + 1)))
+        Assert.Equal(12D, CDec(Sesion.Consultar("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODSUCURSAL = 1 AND CODPRODUCTO = " & n + 2)))
+        f.Close()
+    End Sub
+
+    ' DevolucionTORVELIX saves the same return of a sale.
+    <Fact>
+    Public Sub DevolucionTorvelix_DevuelveVentaYRepone()
+        Sesion.Iniciar()
+        Dim n As Integer = Venta()
+        Dim f = Cargar(Sesion.Abrir(Of Stock.DevolucionTORVELIX)(), n)
+        Sesion.Responder(DialogResult.No)
+        Console.WriteLine("ACTIVO antes: " & CType(f, Form).ActiveControl?.Name)
+        CType(C(f, "cmdGrabar"), Button).Select()
+        CType(C(f, "cmdGrabar"), Button).PerformClick()
+        Dim cod As Integer = CInt(Sesion.Consultar("SELECT ISNULL(MAX(CODDEVOLUCION), 0) FROM DEVOLUCION WHERE CODVENTA = " & n))
+        Assert.True(cod > 0, C(f, "WinPopup1").WinPopupMensaje & " | " & C(f, "Label61").Text & " | " & CStr(C(f, "TextBox7").Tag) & " | " & C(f, "TxtMoneda12").Text)
+        Assert.Equal(5000D, CDec(Sesion.Consultar("SELECT TOTALDEVOLUCION FROM DEVOLUCION WHERE CODDEVOLUCION = " & cod)))
+        Assert.Equal(13D, CDec(Sesion.Consultar("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODSUCURSAL = 1 AND CODPRODUCTO = " & n + 1)))
+        Assert.Equal(12D, CDec(Sesion.Consultar("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODSUCURSAL = 1 AND CODPRODUCTO = " & n + 2)))
         f.Close()
     End Sub
 End Class

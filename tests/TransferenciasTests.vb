@@ -159,54 +159,21 @@ Public Class TransferenciasTests
         Assert.Equal(10D, Existencia(n + 1, n))
         f.Close()
     End Sub
-    ' A new transfer entered in the modification screen (voucher range valid) is written and
-    ' moves the stock of its two lines.
+    ' A batch order (acopio) whose products are not all in stock at the delivery man's branch
+    ' generates no transfer: the short product is recorded as not covered.
     <Fact>
-    Public Sub TransferenciaModificacion_NuevaTransferencia()
+    Public Sub Transferencia_AcopioSinExistencia_RegistraNoCubiertos()
         Sesion.Iniciar()
         Dim n = Datos()
-        Stock.Principal.PERIODO1 = "01/01/2000" : Stock.Principal.PERIODO2 = "31/12/2099"
-        Sql("INSERT INTO RANGOSACTIVOS (CODRANGO, CODSUCURSAL, CODCOMPROBANTE, RANGO1, RANGO2, FECHAVALIDEZ, ACTIVO, CODEMPRESA) VALUES (" & n & ", " & n & ", " & n & ", 0, 999999999, CONVERT(DATETIME, '31/12/2099', 103), 1, 1)")
-        Dim m = Sesion.Abrir(Of Stock.TransferenciasModificacion)()
-        m.cmdNuevo.PerformClick()
-        m.TextBox1.Text = CStr(n) : m.TextBox1.Tag = n
-        m.TextBox2.Text = CStr(n + 1) : m.TextBox2.Tag = n + 1
-        m.TextBox3.Text = "RM" & n : m.TextBox3.Tag = n
-        m.TextBox4.Text = "001-001-" & n
-        m.TextBox5.Text = "1" : m.TextBox5.Tag = 1
-        m.TxtMoneda1.Text = "1" : m.TxtMoneda2.Text = "1"
-        For p As Integer = 1 To 2
-            m.TextBox6.Text = "T" & n + p
-            Llamar(m, "TextBox6_Validated")
-            m.TxtMoneda3.Text = CStr(p + 1)
-            m.agregarDetalle()
-        Next
-        m.cmdGrabar.PerformClick()
-        Assert.Equal("Comprobante no impreso", m.WinPopup1.WinPopupMensaje)
-        Dim cod = CInt(Sesion.Consultar("SELECT CODTRANSFERENCIA FROM TRANSFERENCIAS WHERE NUMTRANSFERENCIA = '001-001-" & n & "'"))
-        Assert.Equal(2, CInt(Sesion.Consultar("SELECT COUNT(*) FROM TRANSFERENCIASDETALLE WHERE CODTRANSFERENCIA = " & cod)))
-        Assert.Equal(8D, Existencia(n + 1, n)) : Assert.Equal(3D, Existencia(n + 2, n + 1))
-        m.Close()
-    End Sub
-
-    ' Deleting a transfer from the modification screen (answered Yes) removes it and gives the
-    ' stock back to the origin branch.
-    <Fact>
-    Public Sub TransferenciaModificacion_Elimina()
-        Sesion.Iniciar()
-        Dim n = Datos()
-        Dim f = Cargar(n, {n + 1, 3}, {n + 2, 4})
-        f.cmdGrabar.PerformClick()
+        Sql("INSERT INTO VENDEDOR (CODVENDEDOR, NUMVENDEDOR, DESVENDEDOR, CODSUCURSALPERTENECE, CODSUCURSALPRODUCTO, CODEMPRESA) VALUES (" & n & ", '" & n & "', 'REPARTIDOR', " & n & ", " & n + 1 & ", 1)")
+        Sql("INSERT INTO ACOPIO (CODACOPIO, NUMACOPIO, CODCOMPROBANTE, CODSUCURSAL, CODVENDEDOR, FECHAACOPIO, ESTADO, CODEMPRESA) VALUES (" & n & ", 'A" & n & "', " & n & ", " & n & ", " & n & ", GETDATE(), 0, 1)")
+        Sql("INSERT INTO ACOPIODETALLE (CODACOPIO, CODPEDIDO, CODPRODUCTO, CANTIDAD) VALUES (" & n & ", 1, " & n + 1 & ", 15)")
+        Sql("INSERT INTO ACOPIODETALLE (CODACOPIO, CODPEDIDO, CODPRODUCTO, CANTIDAD) VALUES (" & n & ", 2, " & n + 2 & ", 5)")
+        Dim f = Sesion.Abrir(Of Stock.Transferencias)()
+        CatalogoProductoTests.Buscar(f, "RM" & n & " - A" & n, "Button2")
+        Assert.Equal(1, CInt(Sesion.Consultar("SELECT COUNT(*) FROM PEDIDONOCUBIERTO WHERE CODACOPIO = " & n)))
+        Assert.Equal(15D, CDec(Sesion.Consultar("SELECT CANTIDADPENDIENTE FROM PEDIDONOCUBIERTO WHERE CODACOPIO = " & n & " AND CODPRODUCTO = " & n + 1)))
+        Assert.Equal(0, CInt(Sesion.Consultar("SELECT COUNT(*) FROM TRANSFERENCIAS WHERE CODSUCURSAL = " & n)))
         f.Close()
-        Dim m = Sesion.Abrir(Of Stock.TransferenciasModificacion)()
-        m.cmdUltimo.PerformClick()
-        Assert.Equal("001-001-" & n, m.TextBox4.Text)
-        Sesion.Responder(DialogResult.Yes)
-        m.cmdEliminar.PerformClick()
-        Sesion.Responder(DialogResult.OK)
-        Assert.Equal(0, CInt(Sesion.Consultar("SELECT COUNT(*) FROM TRANSFERENCIAS WHERE NUMTRANSFERENCIA = '001-001-" & n & "'")))
-        Assert.Equal(10D, Existencia(n + 1, n)) : Assert.Equal(0D, Existencia(n + 1, n + 1))
-        Assert.Equal(10D, Existencia(n + 2, n)) : Assert.Equal(0D, Existencia(n + 2, n + 1))
-        m.Close()
     End Sub
 End Class

@@ -14,17 +14,34 @@ Namespace Global.SentDevolucion
             End Try
         End Function
         Public Function cantidad_devuelta(ByVal CODVENTA As Object, ByVal p2 As Object) As SqlClient.SqlDataReader
-            Throw New NotImplementedException()
+            ' Units of the product already returned against the sale (voided returns left out).
+            Return BD.ABD.Lector("SELECT ISNULL(SUM(D.CANTIDADDEVOLUCION), 0) AS CANTIDADDEVUELTA FROM DEVOLUCIONDETALLE D INNER JOIN DEVOLUCION V ON V.CODDEVOLUCION = D.CODDEVOLUCION WHERE V.ESTADO = 0 AND V.CODVENTA = " & Val(CODVENTA) & " AND D.CODPRODUCTO = " & Val(p2))
         End Function
         Public Function CargarDsn(ByVal CODDEVOLUCION As Object) As DataTable
-            Throw New NotImplementedException()
+            Return Series(CODDEVOLUCION, "E", "CodDsn", "ESN", "")
         End Function
         Public Function CargarSimCard(ByVal CODDEVOLUCION As Object) As DataTable
-            Throw New NotImplementedException()
+            Return Series(CODDEVOLUCION, "S", "CodSimcard", "NUMSIMCARD", ", ISNULL(S.NUMTELEFONO, '') AS NumTelefono")
         End Function
         Public Function CargarTpy(ByVal CODDEVOLUCION As Object) As DataTable
-            Throw New NotImplementedException()
+            Return Series(CODDEVOLUCION, "T", "CodTpy", "NUMTPY", "")
         End Function
+        Private Function Series(ByVal cod As Object, ByVal tipo As String, ByVal colCodigo As String, ByVal colNumero As String, ByVal extra As String) As DataTable
+            ' The serials of one kind saved with the return, in the columns of the screen's own grid table.
+            Return BD.ABD.Consulta("SELECT S.LINEA AS Lin, CAST(S.CODPRODUCTO AS VARCHAR(20)) AS CodProducto, S.CODIGO AS " & colCodigo & ", P.DESPRODUCTO AS Descripcion, S.NUMERO AS " & colNumero & ", CAST(S.CANTIDAD AS VARCHAR(20)) AS Cantidad" & extra & _
+                " FROM DEVOLUCIONSERIE S LEFT JOIN PRODUCTOS P ON P.CODPRODUCTO = S.CODPRODUCTO WHERE S.TIPO = '" & tipo & "' AND S.CODDEVOLUCION = " & Val(cod) & " ORDER BY S.LINEA").Tables(0)
+        End Function
+        Private Sub GrabarSeries(ByVal cod As Long, ByVal det As DataTable, ByVal tipo As String, ByVal colCodigo As String, ByVal colNumero As String, ByVal EmpCodigo As Long)
+            If det Is Nothing Then Exit Sub
+            Dim sql As String = "", lin As Integer = 0
+            For Each r As DataRow In det.Rows
+                If r.RowState = DataRowState.Deleted Then Continue For
+                lin += 1
+                sql &= "INSERT INTO DEVOLUCIONSERIE (CODDEVOLUCION, TIPO, LINEA, CODIGO, CODPRODUCTO, NUMERO, CANTIDAD, NUMTELEFONO, CODEMPRESA) VALUES (" & cod & ", '" & tipo & "', " & lin & ", '" & Replace(r(colCodigo) & "", "'", "''") & "', " & Val(r("CodProducto") & "") & ", '" & Replace(r(colNumero) & "", "'", "''") & "', " & _
+                    IIf(Num(r("Cantidad")) = "0", "1", Num(r("Cantidad"))) & ", '" & IIf(det.Columns.Contains("NumTelefono"), Replace(r("NumTelefono") & "", "'", "''"), "") & "', " & EmpCodigo & ")" & vbCrLf
+            Next
+            If sql <> "" Then BD.ABD.Ejecutar(sql)
+        End Sub
         Public Function drDetalle(ByVal CODDEVOLUCION As Double) As SqlClient.SqlDataReader
             Return BD.ABD.Lector("SELECT D.CODPRODUCTO, ISNULL(P.CODLINEA, 0) AS CODLINEA, P.CODIGOBARRA, P.DESPRODUCTO, '' AS FECHAVCTO, '' AS LOTE, ISNULL(C.CLIENTEEXENTO, 0) AS CLIENTEEXENTO, D.CANTIDADDEVOLUCION AS CANTIDADDEVUELTA, D.PRECIOVENTABRUTO AS PRECIOBRUTO, D.PORIVA AS IVA," & _
                 " ISNULL(D.CODMONEDA, V.CODMONEDA) AS CODMONEDA, (100 + D.PORIVA) / 100 AS COHEFICIENTE, D.COSTOULTIMO, D.COSTOPROMEDIO, D.PORDESC AS [DESC] FROM DEVOLUCIONDETALLE D INNER JOIN DEVOLUCION V ON V.CODDEVOLUCION = D.CODDEVOLUCION" & _
@@ -53,6 +70,10 @@ Namespace Global.SentDevolucion
                     cod & ", '" & NUMDEVOLUCION.Replace("'", "''") & "', " & CODCOMPROBANTE & ", " & Val(CODSUCURSAL) & ", " & Val(CODCLIENTE) & ", " & IIf(Val(CODVENDEDOR) = 0, "NULL", Val(CODVENDEDOR)) & ", " & IIf(Val(CODVENTA) = 0, "NULL", Val(CODVENTA)) & ", " & Val(CODMONEDA) & ", CONVERT(DATETIME, '" & Fecha8 & "', 103), " & _
                     Str(Val(Importe9)).Trim & ", " & Str(Val(Importe10)).Trim & ", " & Str(Val(Importe11)).Trim & ", " & Str(Val(Importe12)).Trim & ", " & Str(Val(Importe13)).Trim & ", " & Str(Val(Importe14)).Trim & ", " & Str(Val(Importe15)).Trim & ", '" & Replace(TimbradoVendedor & "", "'", "''") & "', 0, " & UsuCodigo & ", GETDATE(), " & EmpCodigo & ")")
                 GrabarDetalle(cod, CODSUCURSAL, CODMONEDA, detDevolucion, EmpCodigo)
+                GrabarSeries(cod, detDsn, "E", "CodDsn", "ESN", EmpCodigo)
+                GrabarSeries(cod, detSimcard, "S", "CodSimcard", "NUMSIMCARD", EmpCodigo)
+                GrabarSeries(cod, detTarjetas, "T", "CodTpy", "NUMTPY", EmpCodigo)
+                If Val(p24) > 0 AndAlso Val(CODVENDEDOR) > 0 Then BD.ABD.Ejecutar("UPDATE RANGOVENDEDOR SET ULTIMO = " & Val(p24) & " WHERE CODCOMPROBANTE = " & CODCOMPROBANTE & " AND CODVENDEDOR = " & Val(CODVENDEDOR) & " AND CODEMPRESA = " & EmpCodigo)
                 Return cod
             Catch ex As Exception
                 Return 0
@@ -95,10 +116,12 @@ Namespace Global.SentDevolucion
             End Try
         End Function
         Public Function Productos_Datos(ByVal CodProd As Long, ByVal EmpCodigo As Long) As DataTable
-            Throw New NotImplementedException()
+            Return BD.ABD.Consulta("SELECT P.DESPRODUCTO, ISNULL(P.CODMONEDA, 1) AS CODMONEDA, P.ULTIMOCOSTO, P.COSTOPROMEDIO, ISNULL(I.PORCENTAJEIVA, 0) AS PORCENTAJEIVA, ISNULL(I.COHEFICIENTE, 1) AS COHEFICIENTEIVA, 0 AS PORCENTAJEDESCUENTO, P.PRODUCTOACTIVO, ISNULL(P.CODLINEA, 0) AS CODLINEA" & _
+                " FROM PRODUCTOS P LEFT JOIN IVA I ON I.CODIVA = P.CODIVA WHERE P.CODPRODUCTO = " & CodProd & " AND P.CODEMPRESA = " & EmpCodigo).Tables(0)
         End Function
         Public Function SaldoCliente(ByVal CODCLIENTE As Long, ByVal EmpCodigo As Long, ByVal Fecha3 As String) As SqlClient.SqlDataReader
-            Throw New NotImplementedException()
+            ' What the customer still owes on its credit invoices.
+            Return BD.ABD.Lector("SELECT F.CODVENTA, SUM(F.SALDOCUOTA) AS SALDOCLIENTE FROM FACTURACOBRAR F WHERE F.SALDOCUOTA > 0 AND F.CODCLIENTE = " & CODCLIENTE & " AND F.CODEMPRESA = " & EmpCodigo & " GROUP BY F.CODVENTA")
         End Function
     End Class
 End Namespace
