@@ -16,7 +16,7 @@ Public Class MDIStock
         New String() {"Ventas", "Ventas|Ventas", "Disponibilidades|VerificarVencimientos"},
         New String() {"Modificación y anulación de ventas", "Modificación de Ventas|Ventas_modifica", "Anular|Anular", "Autorizar Reimpresión|AutorizarImpresión", "Facturas|CambiarDatosFactura"},
         New String() {"Impresión de comprobantes y cierre de ticket", "Cierre de Ticket|CierreTicket", "ReImpresión de Ticket|ReImpresiónTicket", "Impresión de Facturas|RangoImpresionFacturas", "Impresión de Facturas|RangoImpresionTicket", "Transferencia con Impresión de Nota de Remisión|RangoImpresionTransferencia"},
-        New String() {"Devoluciones de venta", "Devolución|Devolucion", "Devolución|DevolucionTORVELIX", "Anular Devolución  por Venta|AnularDevolucionVenta"},
+        New String() {"Devoluciones de venta", "Devolución|Devolucion", "Devolución con Aplicación por Factura|Devolucion|AplicaciónFactura", "Devolución|DevolucionTORVELIX", "Devolución con Aplicación por Factura|DevolucionTORVELIX|AplicaciónFactura", "Anular Devolución  por Venta|AnularDevolucionVenta"},
         New String() {"Pedidos y acopio", "Cargar Pedido|Pedidos", "Planilla de Acopio|PlanillaAcopio", "Planilla de Acopio de Reparto|PlanillaAcopioReparto"},
         New String() {"Compras", "Orden de Compra|OrdenCompra", "Devolución de Compras|DevolucionCompra", "Movimiento de Devolución de Compras|MovimientoDevolucionCompra"},
         New String() {"Rangos de comprobantes y timbrado", "Proveedor Timbrado|ProveedorTimbrado", "Rango de Comprobantes|RangodeComprobantes", "Rangos Activos|RangosActivos", "Rango de Comprobantes para Vendedores|RangoVendedores"},
@@ -27,7 +27,7 @@ Public Class MDIStock
         New String() {"Informes de existencias y movimientos", "Stock valorizado|StockValorizado", "Existencia de Productos Detallado|RangoExistenciaProductosDetallado", "Existencia de Productos Detallado|RangoExistenciaProductosDetallado2", "Existencia de Productos Detallado Reconstruido a la fecha|RangoExistenciaProductosDetalladoReconstruido", "Existencia Total de Productos|RangoExistenciaTotalVendedores", "Diferencia de Inventario|RangoDiferenciaInventario", "Movimiento de Productos en Inventario|MovimientoInventario", "Movimiento de Productos en Venta|MovimientoVenta", "Control de Carga de Ajustes|ControlCargaAjustes", "Control de Carga de Compras|ControlCargaCompras", "Control de Carga de Inventario|ControlCargaInventario"},
         New String() {"Informes de ventas, compras y clientes", "Estadístico de Compras por Cantidad|EstadisticoComprasCantidad", "Estadístico de Compras por Importe|EstadisticoComprasImporte", "Estadístico de Ventas por Cantidad|EstadisticoVentasCantidad", "Estadístico de Ventas por Importe|EstadisticoVentasImporte", "Estadístico de ventas por vendedor|EstadisticoVentasVendedor", "Ranking de Productos Vendidos|ProductosVendidos", "Ranking de Vendedores por Utilidad|VendedoresUtilidad", "Control de Rentabilidad|ControlRentabilidad", "Listado de Cliente|RangoCliente", "Listado de Proveedor|RangoProveedor", "Resumen de Compras Realizadas por Cliente|RangoResumenCompraCliente", "Facturas Anuladas|RangoFacturasAnuladas", "Facturas Emitidas|RangoFacturasEmitidas", "Cobranzas POS|RangoCobranzasPOS"},
         New String() {"Comisiones y sub agentes", "Comisiones Sub Agentes|RangoComisionSubAgente", "Control de Comisiones Sub Agentes|RangoComisionSubAgente_control", "Comisiones Supervisor|RangoComisionSupervisor", "Comisiones Mostrador|RangoComisionVendedor", "Comisiones Desarrollador|RangoComisionVendedorDesarrollador", "Comisiones Tarjetas|RangoComisionVendedorTarjetas", "Control de Comisiones|controlcomisiones", "Generar Pago Adelanto a Sub Agentes|GenerarAdelantoSubAgente", "Generar Pago a Sub Agentes|GenerarPagoSubAgentes", "Adelantos de Comisiones Sub Agentes|RangoAdelantoSubAgente"},
-        New String() {"Telefonía: consultas e importaciones", "Consulta de ESN|ConsultaESN", "Consulta de Simcard|ConsultaSimcard", "Importar Planilla de Adelantos|PlanillaAdelantosExcel", "Importar Datos de Excel Productos|productosplanilla", "Importar Datos de Excel Precios|productosprecio", "Importar Datos de Excel Inventario|inventariomigr", "Control Hechauka|ControlHechauka"},
+        New String() {"Telefonía: consultas e importaciones", "Consulta de ESN|ConsultaESN", "Consulta de Simcard|ConsultaSimcard", "Consulta de TPY|ConsultaTPY", "Importar Planilla de Adelantos|PlanillaAdelantosExcel", "Importar Datos de Excel Productos|productosplanilla", "Importar Datos de Excel Precios|productosprecio", "Importar Datos de Excel Inventario|inventariomigr", "Control Hechauka|ControlHechauka"},
         New String() {"Administración", "Usuarios|UsuariosContraseña", "Módulos|Modulos", "Copia de Seguridad de Elrivo|Backup", "Restaurar Copia de Seguridad|Restauracion", "Verificacion|Verificacion", "Acceso|AccesoCajero", "Texto|Texto"}}
 
     Public Sub New()
@@ -49,7 +49,7 @@ Public Class MDIStock
                 For Each otro As ToolStripItem In grupo.DropDownItems
                     If otro.Text = partes(0) Then item.Text = partes(0) & " (" & partes(1) & ")"
                 Next
-                item.Tag = partes(1)
+                item.Tag = area(i)
                 AddHandler item.Click, AddressOf AbrirPantalla
                 grupo.DropDownItems.Add(item)
             Next
@@ -71,10 +71,12 @@ Public Class MDIStock
 
     Private components As System.ComponentModel.IContainer
 
-    ' Creates the screen named by the item's Tag and shows it as a child of this window.
+    ' Creates the screen named by the item's Tag ("title|class|screen tag") and shows it as a child of this window.
     Private Sub AbrirPantalla(ByVal sender As Object, ByVal e As EventArgs)
-        Dim tipo As Type = Me.GetType().Assembly.GetType("Stock." & CStr(CType(sender, ToolStripMenuItem).Tag), False, True)
+        Dim partes As String() = CStr(CType(sender, ToolStripMenuItem).Tag).Split("|"c)
+        Dim tipo As Type = Me.GetType().Assembly.GetType("Stock." & partes(1), False, True)
         Dim pantalla As Form = CType(Activator.CreateInstance(tipo), Form)
+        If partes.Length > 2 Then pantalla.Tag = partes(2)
         pantalla.MdiParent = Me
         pantalla.Show()
     End Sub

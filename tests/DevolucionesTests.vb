@@ -85,7 +85,6 @@ Public Class DevolucionesTests
         Dim n As Integer = Venta()
         Dim f = Cargar(Sesion.Abrir(Of Stock.Devolucion)(), n)
         Sesion.Responder(DialogResult.No)
-        CType(C(f, "cmdGrabar"), Button).Select()
         CType(C(f, "cmdGrabar"), Button).PerformClick()
         Dim cod As Integer = CInt(Sesion.Consultar("SELECT ISNULL(MAX(CODDEVOLUCION), 0) FROM DEVOLUCION WHERE CODVENTA = " & n))
         Assert.True(cod > 0, C(f, "WinPopup1").WinPopupMensaje & " | " & C(f, "Label61").Text & " | " & CStr(C(f, "TextBox2").Tag) & " | " & CStr(C(f, "TextBox7").Tag) & " | " & C(f, "TxtMoneda12").Text & " | " & C(f, "TxtMoneda1").Text & " | " & C(f, "TextBox1").Text)
@@ -94,6 +93,9 @@ Public Class DevolucionesTests
         Assert.Equal(11, CInt(Sesion.Consultar("SELECT ULTIMO FROM RANGOVENDEDOR WHERE CODVENDEDOR = " & n)))
         Assert.Equal(13D, CDec(Sesion.Consultar("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODSUCURSAL = 1 AND CODPRODUCTO = " & n + 1)))
         Assert.Equal(12D, CDec(Sesion.Consultar("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODSUCURSAL = 1 AND CODPRODUCTO = " & n + 2)))
+        Dim ds As DataSet = f.ImpDevolucion()
+        Assert.Equal(5000D, CDec(ds.Tables("DEVOLUCION").Rows(0)("TOTALDEVOLUCION")))
+        Assert.Equal(2, ds.Tables("DEVOLUCIONDETALLE").Rows.Count)
         f.Close()
     End Sub
 
@@ -104,14 +106,57 @@ Public Class DevolucionesTests
         Dim n As Integer = Venta()
         Dim f = Cargar(Sesion.Abrir(Of Stock.DevolucionTORVELIX)(), n)
         Sesion.Responder(DialogResult.No)
-        Console.WriteLine("ACTIVO antes: " & CType(f, Form).ActiveControl?.Name)
-        CType(C(f, "cmdGrabar"), Button).Select()
-        CType(C(f, "cmdGrabar"), Button).PerformClick()
+        Try
+            CType(C(f, "cmdGrabar"), Button).PerformClick()
+        Catch ex As NullReferenceException When ex.StackTrace.Contains("DataGrid.OnLeave")
+            ' Mono's DataGrid throws when it loses the focus after the save cleared its rows (Nuevo); the save is done by then.
+        End Try
         Dim cod As Integer = CInt(Sesion.Consultar("SELECT ISNULL(MAX(CODDEVOLUCION), 0) FROM DEVOLUCION WHERE CODVENTA = " & n))
         Assert.True(cod > 0, C(f, "WinPopup1").WinPopupMensaje & " | " & C(f, "Label61").Text & " | " & CStr(C(f, "TextBox7").Tag) & " | " & C(f, "TxtMoneda12").Text)
         Assert.Equal(5000D, CDec(Sesion.Consultar("SELECT TOTALDEVOLUCION FROM DEVOLUCION WHERE CODDEVOLUCION = " & cod)))
         Assert.Equal(13D, CDec(Sesion.Consultar("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODSUCURSAL = 1 AND CODPRODUCTO = " & n + 1)))
         Assert.Equal(12D, CDec(Sesion.Consultar("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODSUCURSAL = 1 AND CODPRODUCTO = " & n + 2)))
+        f.Close()
+    End Sub
+
+    ' A product that is not in the sale is refused, and a return without lines is not saved.
+    <Fact>
+    Public Sub Devolucion_ProductoFueraDeLaVenta_NoGraba()
+        Sesion.Iniciar()
+        Dim n As Integer = Venta()
+        Stock.Principal.PERIODO1 = "01/01/2000"
+        Stock.Principal.PERIODO2 = "31/12/2099"
+        Dim f = Sesion.Abrir(Of Stock.Devolucion)()
+        f.cmdNuevo.PerformClick()
+        f.TextBox2.Text = CStr(n) : Llamar(f, "TextBox2_Validated")
+        f.TextBox3.Text = "NC" & n : Llamar(f, "TextBox3_Validated")
+        Llamar(f, "TextBox13_Validated")
+        f.TextBox8.Text = "FV" & n : Llamar(f, "TextBox8_Validated")
+        f.TextBox7.Text = "FV-" & n : Llamar(f, "TextBox7_Validated")
+        Sql("INSERT INTO PRODUCTOS (CODPRODUCTO, CODIGOBARRA, DESPRODUCTO, CODLINEA, FECHAINGRESO, CODEMPRESA) VALUES (" & n + 3 & ", 'D" & n + 3 & "', 'NO VENDIDO', " & n & ", GETDATE(), 1)")
+        f.TextBox9.Text = "D" & n + 3 : Llamar(f, "TextBox9_Validated")
+        Assert.Equal("Este producto no se encuentra en la venta especificada...!", f.WinPopup1.WinPopupMensaje)
+        Sesion.Responder(DialogResult.No)
+        f.cmdGrabar.PerformClick()
+        Assert.Contains("no contiene lineas de Detalle", f.WinPopup1.WinPopupMensaje)
+        Assert.Equal(0, CInt(Sesion.Consultar("SELECT COUNT(*) FROM DEVOLUCION WHERE CODVENTA = " & n)))
+        f.Close()
+    End Sub
+
+    ' Applied to a credit sale, the return pays its amount off the invoice through an automatic receipt.
+    <Fact>
+    Public Sub Devolucion_AplicaALaFacturaACredito()
+        Sesion.Iniciar()
+        Dim n As Integer = Venta()
+        Sql("UPDATE VENTAS SET MODALIDADPAGO = 1 WHERE CODVENTA = " & n)
+        Sql("INSERT INTO FACTURACOBRAR (CODVENTA, NUMEROCUOTA, CODCLIENTE, CODMONEDA, IMPORTECUOTA, SALDOCUOTA, FECHAVENCIMIENTO, CODEMPRESA) VALUES (" & n & ", 1, " & n & ", 1, 8000, 8000, GETDATE(), 1)")
+        Sql("INSERT INTO TIPOFORMACOBRO (CODFORCOBRO, NUMFORCOBRO, DESFORCOBRO, PRIORIDAD, CAJA, ESTADO, CODEMPRESA) SELECT 4, 'NC', 'NOTA DE CREDITO', 0, 0, 1, 1 WHERE NOT EXISTS (SELECT 1 FROM TIPOFORMACOBRO WHERE NUMFORCOBRO = 'NC')")
+        Dim f = Cargar(Sesion.Abrir(Of Stock.Devolucion)(), n)
+        Sesion.Responder(DialogResult.No)
+        Sesion.AlAbrir("frmMensaje", Sub(m) CType(m, Stock.frmMensaje).cmdSi.PerformClick())
+        CType(C(f, "cmdGrabar"), Button).PerformClick()
+        Assert.Equal(3000D, CDec(Sesion.Consultar("SELECT SALDOCUOTA FROM FACTURACOBRAR WHERE CODVENTA = " & n)))
+        Assert.Equal(1, CInt(Sesion.Consultar("SELECT COUNT(*) FROM DEVOLUCION WHERE CODVENTA = " & n)))
         f.Close()
     End Sub
 End Class

@@ -2,6 +2,17 @@ Imports Xunit
 Imports System.Windows.Forms
 
 Public Class InicioTests
+    Implements IDisposable
+    ' A login changes the session's user; the tests after these expect the one Sesion.Iniciar set.
+    Private ReadOnly antes() As Object
+    Public Sub New()
+        Sesion.Iniciar()
+        antes = {Stock.Principal.Entrar, Stock.Principal.UsuCodigo, Stock.Principal.UsuNivel}
+    End Sub
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Stock.Principal.Entrar = antes(0) : Stock.Principal.UsuCodigo = antes(1) : Stock.Principal.UsuNivel = antes(2)
+    End Sub
+
     Private Function Login(ByVal usuario As String, ByVal clave As String) As Stock.Acceso
         Sesion.Iniciar()
         Stock.Principal.Entrar = 0

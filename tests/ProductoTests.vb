@@ -248,23 +248,15 @@ Public Class ProductoTests
         Stock.Principal.NumCodigoBus = "NUMMONEDA"
         Stock.Principal.NombretablaBus = "MONEDA"
         Dim b As New Stock.BuscarCodigo
-        Dim t As New Timer With {.Interval = 500}
-        AddHandler t.Tick, Sub()
-                               For Each x As Form In Application.OpenForms
-                                   Console.WriteLine("open " & x.GetType().Name & " " & x.Visible)
-                               Next
-                           End Sub
-        t.Start()
         Sesion.AlAbrir("BuscarCodigo", Sub(v)
-                                           Console.WriteLine("accion")
-                                           Try
                                            b.txtBuscar.Text = "GUA"
-                                           Console.WriteLine("texto " & v.Enabled & " " & v.Modal & " " & v.IsHandleCreated)
-                                           v.Close()
-                                           Console.WriteLine("cerrado " & v.Visible & " " & v.DialogResult.ToString & " " & v.IsDisposed)
-                                           Catch ex As Exception
-                                           Console.WriteLine(ex.ToString)
+                                           ' Enter takes the row and closes the active window (there is none under Xvfb).
+                                           Dim enter = v.GetType().GetMethod("txtBuscar_KeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                           Try
+                                               enter.Invoke(v, New Object() {b.txtBuscar, New KeyEventArgs(Keys.Enter)})
+                                           Catch ex As Reflection.TargetInvocationException
                                            End Try
+                                           v.Close()
                                        End Sub)
         Assert.Equal(DialogResult.OK, b.ShowDialog())
         Assert.Equal("1", b.ResultadoBusqueda.CodBuscar)

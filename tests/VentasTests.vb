@@ -93,7 +93,8 @@ Public Module Venta
                     CType(f, Stock.frmVencimiento).TextBox19.Text = Dias
                     CType(f, Stock.frmVencimiento).btAceptarVe.PerformClick()
                 Case Else
-                    If f.GetType().FullName.Contains("Dialog") Then f.DialogResult = DialogResult.OK
+                    ' Only the print dialog: this timer outlives the sale tests, and the save dialogs of later tests are theirs.
+                    If f.GetType().FullName.Contains("Dialog") AndAlso Not f.Controls.OfType(Of Button)().Any(Function(b) b.Text = "Save" OrElse b.Text = "Open") Then f.DialogResult = DialogResult.OK
             End Select
             Exit For
         Next
@@ -106,6 +107,8 @@ Public Module Venta
     Public Class Datos
         Public Comprobante, Vendedor, Cliente, Lista As String
         Public CodComprobante, CodVendedor, CodCliente, CodLista As Long
+        ''' <summary>The seller's last number: within the 7 digits of the range whatever codes other tests gave sellers.</summary>
+        Public Ultimo As Long
         Public Productos As New List(Of String), CodProductos As New List(Of Long)
 
         Public Sub New(Optional ByVal precios() As Decimal = Nothing, Optional ByVal existencia As Decimal = 10, Optional ByVal limite As Decimal = 0)
@@ -122,10 +125,10 @@ Public Module Venta
             CodComprobante = Cod("TIPOCOMPROBANTE", "CODCOMPROBANTE") : Comprobante = Nuevo("T")
             Sql("INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, NUMTIPOCOMPRO, DESCOMPROBANTE, VENTAS, CONTROLTIMBRADO, CODEMPRESA) VALUES (" & CodComprobante & ", '" & Comprobante & "', 'FACTURA PRUEBA', 1, 1, 1)")
             Sql("INSERT INTO DETPC (CODEMPRESA, CODSUCURSAL, IP, CODCOMPROBANTE, RANGO1, RANGO2, ULTIMO, IMPRESORA) VALUES (1, 1, '" & Stock.Principal.IpMaquina & "', " & CodComprobante & ", 1, 9999, 0, 'PDF')")
-            CodVendedor = Cod("VENDEDOR", "CODVENDEDOR") : Vendedor = Nuevo("V")
+            CodVendedor = Cod("VENDEDOR", "CODVENDEDOR") : Vendedor = Nuevo("V") : Ultimo = (CodVendedor Mod 9000) * 1000
             Sql("INSERT INTO VENDEDOR (CODVENDEDOR, NUMVENDEDOR, DESVENDEDOR, CODSUCURSALPERTENECE, CODSUCURSALPRODUCTO, CODEMPRESA) VALUES (" & CodVendedor & ", '" & Vendedor & "', 'VENDEDOR " & Vendedor & "', 1, 1, 1)")
             Sql("INSERT INTO RANGOVENDEDOR (CODVENDEDOR, CODCOMPROBANTE, RANGO1, RANGO2, ULTIMO, PUNTOEXPEDISION, NROTIMBRADO, FECHAINICIOVALIDEZ, FECHAVALIDEZ, CODSUCURSAL, CODEMPRESA) VALUES (" & _
-                CodVendedor & ", " & CodComprobante & ", 1, 9999999, " & CodVendedor * 1000 & ", '2', '12345678', CONVERT(DATETIME, '01/01/2020', 103), CONVERT(DATETIME, '31/12/2030', 103), 1, 1)")
+                CodVendedor & ", " & CodComprobante & ", 1, 9999999, " & Ultimo & ", '2', '12345678', CONVERT(DATETIME, '01/01/2020', 103), CONVERT(DATETIME, '31/12/2030', 103), 1, 1)")
             Sql("INSERT INTO RANGOSACTIVOS (CODRANGO, CODSUCURSAL, CODCOMPROBANTE, RANGO1, RANGO2, ULTIMO, NROTIMBRADO, FECHAINICIOVALIDEZ, FECHAVALIDEZ, ACTIVO, CODEMPRESA) VALUES (" & Cod("RANGOSACTIVOS", "CODRANGO") & ", 1, " & _
                 CodComprobante & ", 0, 9999999, 0, '12345678', CONVERT(DATETIME, '01/01/2020', 103), CONVERT(DATETIME, '31/12/2030', 103), 1, 1)")
             CodLista = Cod("TIPOLISTA", "CODLISTA") : Lista = Nuevo("L")
@@ -204,7 +207,7 @@ Public Class VentasTests
         Assert.Contains("Registro grabado correctamente", Venta.Popups)
         Assert.Equal(2L, CLng(Sesion.Consultar("SELECT COUNT(*) FROM VENTASDETALLE WHERE CODVENTA = " & cod)))
         Assert.Equal(27500D, CDec(Sesion.Consultar("SELECT TOTALVENTA FROM VENTAS WHERE CODVENTA = " & cod)))
-        Dim numero As String = "002" & (d.CodVendedor * 1000 + 1).ToString("0000000")
+        Dim numero As String = "002" & (d.Ultimo + 1).ToString("0000000")
         Assert.Equal("001" & numero, CStr(Sesion.Consultar("SELECT NUMVENTA FROM VENTAS WHERE CODVENTA = " & cod)))
         Assert.Equal(8D, CDec(Sesion.Consultar("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODSUCURSAL = 1 AND CODPRODUCTO = " & d.CodProductos(0))))
         Assert.Equal(27500D, CDec(Sesion.Consultar("SELECT SUM(F.IMPORTE) FROM CAJAFORMACOBRO F, CAJAFACTURASCOBRADAS C WHERE F.CODINGRESO = C.CODINGRESO AND C.CODVENTA = " & cod)))

@@ -60,7 +60,18 @@ Namespace Global.SentDevolucion
             Return BD.ABD.Consulta("SELECT D.CODPRODUCTO, D.CANTIDADDEVOLUCION AS CANTIDAD, ISNULL(D.CODSUCURSAL, V.CODSUCURSAL) AS CODSUCURSAL FROM DEVOLUCIONDETALLE D INNER JOIN DEVOLUCION V ON V.CODDEVOLUCION = D.CODDEVOLUCION WHERE D.CODDEVOLUCION = " & p1 & " ORDER BY D.LINEA").Tables(0)
         End Function
         Public Function eliminar(ByVal CODDEVOLUCION As Double, ByVal CODSUCURSAL As Object, ByVal detDevolucion As DataTable, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long, ByVal CODMONEDA As Object, ByVal CODCOMPROBANTE As Object, ByVal Importe8 As String, ByVal Importe9 As String, ByVal Fecha10 As String, ByVal Importe11 As String, ByVal NUMDEVOLUCION As String) As Boolean
-            Throw New NotImplementedException()
+            ' Deletes the return and takes its returned units out of the branch's stock again.
+            Try
+                Dim sql As String = ""
+                For Each r As DataRow In BD.ABD.Consulta("SELECT CODPRODUCTO, CANTIDADDEVOLUCION, ISNULL(CODSUCURSAL, " & Val(CODSUCURSAL) & ") FROM DEVOLUCIONDETALLE WHERE CODDEVOLUCION = " & CODDEVOLUCION).Tables(0).Rows
+                    sql &= "UPDATE PRODUCTOSUCURSAL SET CANTIDAD = CANTIDAD - " & Str(r(1)).Trim & " WHERE CODPRODUCTO = " & r(0) & " AND CODSUCURSAL = " & r(2) & vbCrLf
+                Next
+                BD.ABD.Ejecutar(sql & "DELETE FROM DEVOLUCIONSERIE WHERE CODDEVOLUCION = " & CODDEVOLUCION & vbCrLf & "DELETE FROM DEVOLUCIONDETALLE WHERE CODDEVOLUCION = " & CODDEVOLUCION & vbCrLf & _
+                    "DELETE FROM DEVOLUCION WHERE CODDEVOLUCION = " & CODDEVOLUCION & " AND CODEMPRESA = " & EmpCodigo)
+                Return True
+            Catch ex As Exception
+                Return False
+            End Try
         End Function
         Public Function insertar(ByVal CODMONEDA As Object, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long, ByVal CODSUCURSAL As Object, ByVal CODCLIENTE As Object, ByVal CODCOMPROBANTE As Integer, ByVal NUMDEVOLUCION As String, ByVal Fecha8 As String, ByVal Importe9 As String, ByVal Importe10 As String, ByVal Importe11 As String, ByVal Importe12 As String, ByVal Importe13 As String, ByVal Importe14 As String, ByVal Importe15 As String, ByVal CODVENTA As Object, ByVal Importe17 As String, ByVal detDevolucion As DataTable, ByVal IpMaquina As String, ByVal CODVENDEDOR As Object, ByVal detDsn As DataTable, ByVal detSimcard As DataTable, ByVal detTarjetas As DataTable, ByVal p24 As String, ByVal NumsucursalTimb As String, ByVal ipboleta As String, ByVal TimbradoVendedor As String) As Long
             ' Saves the return (header, lines) and puts the returned units back into the branch's stock; gives its new code, 0 on failure.
