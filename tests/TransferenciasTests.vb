@@ -167,8 +167,9 @@ Public Class TransferenciasTests
         Dim n = Datos()
         Sql("INSERT INTO VENDEDOR (CODVENDEDOR, NUMVENDEDOR, DESVENDEDOR, CODSUCURSALPERTENECE, CODSUCURSALPRODUCTO, CODEMPRESA) VALUES (" & n & ", '" & n & "', 'REPARTIDOR', " & n & ", " & n + 1 & ", 1)")
         Sql("INSERT INTO ACOPIO (CODACOPIO, NUMACOPIO, CODCOMPROBANTE, CODSUCURSAL, CODVENDEDOR, FECHAACOPIO, ESTADO, CODEMPRESA) VALUES (" & n & ", 'A" & n & "', " & n & ", " & n & ", " & n & ", GETDATE(), 0, 1)")
-        Sql("INSERT INTO ACOPIODETALLE (CODACOPIO, CODPEDIDO, CODPRODUCTO, CANTIDAD) VALUES (" & n & ", 1, " & n + 1 & ", 15)")
-        Sql("INSERT INTO ACOPIODETALLE (CODACOPIO, CODPEDIDO, CODPRODUCTO, CANTIDAD) VALUES (" & n & ", 2, " & n + 2 & ", 5)")
+        ' Order codes no real order takes (orders are numbered MAX+1): other tests' sheets must not find theirs held here.
+        Sql("INSERT INTO ACOPIODETALLE (CODACOPIO, CODPEDIDO, CODPRODUCTO, CANTIDAD) VALUES (" & n & ", " & -n & ", " & n + 1 & ", 15)")
+        Sql("INSERT INTO ACOPIODETALLE (CODACOPIO, CODPEDIDO, CODPRODUCTO, CANTIDAD) VALUES (" & n & ", " & -n - 1 & ", " & n + 2 & ", 5)")
         Dim f = Sesion.Abrir(Of Stock.Transferencias)()
         CatalogoProductoTests.Buscar(f, "RM" & n & " - A" & n, "Button2")
         Assert.Equal(1, CInt(Sesion.Consultar("SELECT COUNT(*) FROM PEDIDONOCUBIERTO WHERE CODACOPIO = " & n)))

@@ -330,20 +330,25 @@ Public Class VentasTests
         Venta.Sql("UPDATE PRODUCTOS SET CODLINEA = " & linea & " WHERE CODPRODUCTO = " & d.CodProductos(0))
         Dim equipo As Long = Venta.Cod("EQUIPOSSTOCK", "CODEQUIPO"), esn As String = "ESN" & equipo
         Venta.Sql("INSERT INTO EQUIPOSSTOCK (CODEQUIPO, ESN, CODPRODUCTO, CODSUCURSAL, ESTADO, CODEMPRESA) VALUES (" & equipo & ", '" & esn & "', " & d.CodProductos(0) & ", 1, 0, 1)")
+        Dim antes = Stock.Principal.ESN
         Stock.Principal.ESN = linea
-        Dim f = Venta.Empezar(d)
-        Venta.Linea(f, d.Productos(0), 1)
-        Assert.True(f.Panel8.Visible)
-        f.TextBox21.Text = "NOEXISTE" : Venta.Validar(f, "TextBox21")
-        Assert.Contains("El  ESN NOEXISTE no existe...", Venta.Popups)
-        f.TextBox21.Text = esn : Venta.Validar(f, "TextBox21")
-        Venta.Llamar(f, "Button4_Click", Nothing, EventArgs.Empty)
-        Assert.False(f.Panel8.Visible)
-        Sesion.Responder(DialogResult.No)
-        Dim cod = Venta.Cobrar(f)
-        Sesion.Responder(DialogResult.OK)
-        Assert.Equal(cod, CLng(Sesion.Consultar("SELECT CODVENTA FROM EQUIPOSSTOCK WHERE ESTADO = 1 AND CODEQUIPO = " & equipo)))
-        Assert.Equal("ESN " & esn, CStr(Stock.Principal.informe.ImpfacturaFenlazo(cod, 0, 0, 0, linea, 0).Tables("Series").Rows(0)("SERIE")))
-        f.Close()
+        Try
+            Dim f = Venta.Empezar(d)
+            Venta.Linea(f, d.Productos(0), 1)
+            Assert.True(f.Panel8.Visible)
+            f.TextBox21.Text = "NOEXISTE" : Venta.Validar(f, "TextBox21")
+            Assert.Contains("El  ESN NOEXISTE no existe...", Venta.Popups)
+            f.TextBox21.Text = esn : Venta.Validar(f, "TextBox21")
+            Venta.Llamar(f, "Button4_Click", Nothing, EventArgs.Empty)
+            Assert.False(f.Panel8.Visible)
+            Sesion.Responder(DialogResult.No)
+            Dim cod = Venta.Cobrar(f)
+            Sesion.Responder(DialogResult.OK)
+            Assert.Equal(cod, CLng(Sesion.Consultar("SELECT CODVENTA FROM EQUIPOSSTOCK WHERE ESTADO = 1 AND CODEQUIPO = " & equipo)))
+            Assert.Equal("ESN " & esn, CStr(Stock.Principal.informe.ImpfacturaFenlazo(cod, 0, 0, 0, linea, 0).Tables("Series").Rows(0)("SERIE")))
+            f.Close()
+        Finally
+            Stock.Principal.ESN = antes
+        End Try
     End Sub
 End Class

@@ -3,32 +3,23 @@ Namespace Global.SentPromociones
     Public Class Promociones
         Public Function CargarPROMOCIONES(ByVal CODIGO As Object, ByVal p2 As Integer, ByVal EmpCodigo As Long, ByVal modo As String) As DataSet
             ' The promotions of the product (modo 0) or of the sub-category (modo 1), in the grid's columns.
-            Dim ds As New DataSet
-            ds.Tables.Add(PP.Tabla("SELECT S.NUMSUCURSAL AS numSUCURSAL, ISNULL(TC.NUMTIPOCLIENTE, '') AS NUMTIPOCLIENTE, ISNULL(SC.NUMSUBCATEGORIA, '') AS NUMSUBCATEGORIA, ISNULL(SC.DESSUBCATEGORIA, '') AS DESSUBCATEGORIA," & _
+            Return BD.ABD.Consulta("SELECT S.NUMSUCURSAL AS numSUCURSAL, ISNULL(TC.NUMTIPOCLIENTE, '') AS NUMTIPOCLIENTE, ISNULL(SC.NUMSUBCATEGORIA, '') AS NUMSUBCATEGORIA, ISNULL(SC.DESSUBCATEGORIA, '') AS DESSUBCATEGORIA," & _
                 " CONVERT(VARCHAR(10), PM.FECHADESDE, 103) AS DESDEFECHA, CONVERT(VARCHAR(10), PM.FECHAHASTA, 103) AS HASTAFECHA, ISNULL(M.NUMMONEDA, '') AS NumMoneda, PM.IMPORTE AS Importe," & _
                 " ISNULL(PR.CODIGOBARRA, '') AS codigobarraREF, ISNULL(PR.DESPRODUCTO, '') AS desproductoREF, ISNULL(SR.NUMSUBCATEGORIA, '') AS NUMSUBCATEGORIAREF, ISNULL(SR.DESSUBCATEGORIA, '') AS DESSUBCATEGORIAREF," & _
                 " PM.CANTIDADPRO AS CantidadPro, PM.PORCENTAJEDESCUENTO AS PorcentajeDescuento, PM.CANTIDADBON AS CantidadBon, PM.CODPROMOCION AS Codpromocion, PM.CANTIDADLIMITE AS CantidadLimite" & _
                 " FROM PROMOCIONES PM INNER JOIN SUCURSAL S ON S.CODSUCURSAL = PM.CODSUCURSAL LEFT JOIN TIPOCLIENTE TC ON TC.CODTIPOCLIENTE = PM.CODTIPOCLIENTE LEFT JOIN PRODUCTOS P ON P.CODPRODUCTO = PM.CODPRODUCTO" & _
                 " LEFT JOIN SUBCATEGORIAPRODUCTO SC ON SC.CODSUBCATEGORIA = " & IIf(Val(modo) = 0, "P.CODSUBCATEGORIA", "PM.CODSUBCATEGORIA") & " LEFT JOIN MONEDA M ON M.CODMONEDA = PM.CODMONEDA" & _
                 " LEFT JOIN PRODUCTOS PR ON PR.CODPRODUCTO = PM.CODPRODUCTOREF LEFT JOIN SUBCATEGORIAPRODUCTO SR ON SR.CODSUBCATEGORIA = PM.CODSUBCATEGORIAREF" & _
-                " WHERE " & Campo(modo) & " = " & Val(CODIGO) & " AND PM.CODEMPRESA = " & EmpCodigo & " ORDER BY PM.FECHADESDE, S.NUMSUCURSAL, PM.CODPROMOCION"))
-            Return ds
+                " WHERE " & Campo(modo) & " = " & Val(CODIGO) & " AND PM.CODEMPRESA = " & EmpCodigo & " ORDER BY PM.FECHADESDE, S.NUMSUCURSAL, PM.CODPROMOCION")
         End Function
         Public Function DsRecorrerCodigo(ByVal EmpCodigo As Long, ByVal modo As String) As DataSet
             ' The products (modo 0) or sub-categories (modo 1) that have promotions.
             Dim c As String = Campo(modo).Replace("PM.", "")
-            Dim ds As New DataSet
-            ds.Tables.Add(PP.Tabla("SELECT DISTINCT " & c & " FROM PROMOCIONES WHERE " & c & " <> 0 AND CODEMPRESA = " & EmpCodigo & " ORDER BY " & c))
-            Return ds
+            Return BD.ABD.Consulta("SELECT DISTINCT " & c & " FROM PROMOCIONES WHERE " & c & " <> 0 AND CODEMPRESA = " & EmpCodigo & " ORDER BY " & c)
         End Function
         Public Function DsRecorrerDescripcion(ByVal CODIGO As Long, ByVal EmpCodigo As Long, ByVal modo As Object) As DataSet
-            Dim ds As New DataSet
-            If Val(modo) = 0 Then
-                ds.Tables.Add(PP.Tabla("SELECT CODPRODUCTO, CODIGOBARRA, DESPRODUCTO, ISNULL(CODIGOORIGINAL, '') AS CODIGOORIGINAL FROM PRODUCTOS WHERE CODPRODUCTO = " & CODIGO & " AND CODEMPRESA = " & EmpCodigo))
-            Else
-                ds.Tables.Add(PP.Tabla("SELECT CODSUBCATEGORIA, NUMSUBCATEGORIA, DESSUBCATEGORIA, '' AS CODIGOORIGINAL FROM SUBCATEGORIAPRODUCTO WHERE CODSUBCATEGORIA = " & CODIGO & " AND CODEMPRESA = " & EmpCodigo))
-            End If
-            Return ds
+            If Val(modo) = 0 Then Return BD.ABD.Consulta("SELECT CODPRODUCTO, CODIGOBARRA, DESPRODUCTO, ISNULL(CODIGOORIGINAL, '') AS CODIGOORIGINAL FROM PRODUCTOS WHERE CODPRODUCTO = " & CODIGO & " AND CODEMPRESA = " & EmpCodigo)
+            Return BD.ABD.Consulta("SELECT CODSUBCATEGORIA, NUMSUBCATEGORIA, DESSUBCATEGORIA, '' AS CODIGOORIGINAL FROM SUBCATEGORIAPRODUCTO WHERE CODSUBCATEGORIA = " & CODIGO & " AND CODEMPRESA = " & EmpCodigo)
         End Function
         Public Function EliminarPROMOCIONES(ByVal CODPROMOCION As Double, ByVal CODIGO As Object, ByVal FECHADESDE As String, ByVal FECHAHASTA As String, ByVal EmpCodigo As Long, ByVal UsuCodigo As Long, ByVal modo As String) As Boolean
             ' The promotion chosen in the grid; without one, those of the code in that period.

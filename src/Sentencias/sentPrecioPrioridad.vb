@@ -24,13 +24,13 @@ Namespace Global.sentPrecioPrioridad
             Return Poner(NUMPRIORIDAD, DESPRIORIDAD, ORDEN, "1", "NULL", "NULL", UsuCodigo, EmpCodigo)
         End Function
         Public Function InsertarNuevo(ByVal NUMPRIORIDAD As String, ByVal DESPRIORIDAD As String, ByVal ORDEN As String, ByVal ORDENANTERIOR As Object, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long, ByVal ESTADO As Object, ByVal FECHADESDE As String, ByVal FECHAHASTA As String) As Boolean
-            Return Poner(NUMPRIORIDAD, DESPRIORIDAD, CLng(Val(ORDEN)), Estado(ESTADO), PP.F(FECHADESDE), PP.F(FECHAHASTA), UsuCodigo, EmpCodigo)
+            Return Poner(NUMPRIORIDAD, DESPRIORIDAD, CLng(Val(ORDEN)), EstadoSql(ESTADO), PP.F(FECHADESDE), PP.F(FECHAHASTA), UsuCodigo, EmpCodigo)
         End Function
         Public Function Modificar(ByVal CODPRIORIDAD As Long, ByVal NUMPRIORIDAD As String, ByVal DESPRIORIDAD As String, ByVal ORDEN As Long, ByVal ORDENANTERIOR As Long, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
             Return Cambiar(CODPRIORIDAD, NUMPRIORIDAD, DESPRIORIDAD, ORDEN, "", UsuCodigo, EmpCodigo)
         End Function
         Public Function ModificarNuevo(ByVal CODPRIORIDAD As Long, ByVal NUMPRIORIDAD As String, ByVal DESPRIORIDAD As String, ByVal ORDEN As String, ByVal ORDENANTERIOR As Object, ByVal ESTADO As Object, ByVal FECHADESDE As String, ByVal FECHAHASTA As String, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
-            Return Cambiar(CODPRIORIDAD, NUMPRIORIDAD, DESPRIORIDAD, CLng(Val(ORDEN)), ", ESTADO = " & Estado(ESTADO) & ", FECHADESDE = " & PP.F(FECHADESDE) & ", FECHAHASTA = " & PP.F(FECHAHASTA), UsuCodigo, EmpCodigo)
+            Return Cambiar(CODPRIORIDAD, NUMPRIORIDAD, DESPRIORIDAD, CLng(Val(ORDEN)), ", ESTADO = " & EstadoSql(ESTADO) & ", FECHADESDE = " & PP.F(FECHADESDE) & ", FECHAHASTA = " & PP.F(FECHAHASTA), UsuCodigo, EmpCodigo)
         End Function
         Public Function NuevoRegistro(ByVal EmpCodigo As Long) As Integer
             ' The last order in use (the number of priorities): a new one goes at most one past it.
@@ -62,7 +62,7 @@ Namespace Global.sentPrecioPrioridad
         End Function
 
         ' ESTADO 0: the priority holds only between its dates ("Habilitado"); 1 (a box never ticked): always.
-        Private Function Estado(ByVal valor As Object) As String
+        Private Function EstadoSql(ByVal valor As Object) As String
             If valor Is Nothing OrElse CStr(valor).Trim = "" Then Return "1"
             Return IIf(Val(valor) = 0, "0", "1")
         End Function
