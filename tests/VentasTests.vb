@@ -141,7 +141,7 @@ Public Module Venta
                     cp & ", '" & cb & "', 'PRODUCTO " & cb & "', 9999, " & codIva & ", 1, 1, 100, 100, 1, 1)")
                 Sql("INSERT INTO PRODUCTOSUCURSAL (CODPRODUCTO, CODSUCURSAL, CANTIDAD, CODEMPRESA) VALUES (" & cp & ", 1, " & existencia & ", 1)")
                 Sql("INSERT INTO PRECIO (CODPRECIO, CODPRODUCTO, CODLISTA, CODMONEDA, CODPRIORIDAD, CODSUCURSAL, PRECIOVENTA, CODEMPRESA) VALUES (" & Cod("PRECIO", "CODPRECIO") & ", " & cp & ", " & CodLista & ", 1, " & _
-                    "(SELECT MIN(CODPRIORIDAD) FROM PRECIOPRIORIDAD WHERE CODEMPRESA = 1), 1, " & precios(i).ToString(Globalization.CultureInfo.InvariantCulture) & ", 1)")
+                    "(SELECT TOP 1 CODPRIORIDAD FROM PRECIOPRIORIDAD WHERE CODEMPRESA = 1 ORDER BY ORDEN, CODPRIORIDAD), 1, " & precios(i).ToString(Globalization.CultureInfo.InvariantCulture) & ", 1)")
                 Productos.Add(cb) : CodProductos.Add(cp)
             Next
         End Sub
