@@ -230,7 +230,7 @@ Public Class PreciosTests
         f.cmdNuevo.PerformClick()
         Dim num = Unico("").Substring(4)
         f.TextBox1.Text = num : f.TextBox2.Text = "TEMPORADA"
-        f.CheckBox1.Checked = True
+        f.CheckBox1.CheckState = CheckState.Checked
         f.Fecha1.Text = "01/12/2031" : f.Fecha2.Text = "31/12/2031"
         f.cmdGrabar.PerformClick()
         Assert.Equal("Registro guardado correctamente", Aviso())
@@ -292,7 +292,7 @@ Public Class PreciosTests
         f.TextBox3.Text = p(1) : f.TextBox12.Text = p(1)
         f.TextBox13.Text = b(1) : f.TextBox14.Text = b(1)
         f.TxtMoneda1.Text = "10" : f.TxtMoneda3.Text = "0"
-        f.CheckBox1.Checked = True
+        f.CheckBox1.CheckState = CheckState.Checked
         Sesion.AlAbrir("frmMensaje", Sub(m) m.DialogResult = DialogResult.Yes)
         f.cmdProceso.PerformClick()
         Assert.Equal("Se han actualizado exitosamente !!", f.WinPopup1.WinPopupMensaje)

@@ -15,12 +15,11 @@ Public Module Sesion
 
     ''' <summary>Company 1, branch 1, the seeded administrator, settings loaded, main window built.</summary>
     Public Sub Iniciar()
-        ' Every test starts as the seeded administrator of company 1, branch 1, whatever the last one changed.
-        Stock.Principal.EmpCodigo = 1
-        Stock.Principal.SucCodigo = 1
-        Stock.Principal.UsuCodigo = 1
-        Stock.Principal.UsuNivel = 1
         If Not iniciada Then
+            Stock.Principal.EmpCodigo = 1
+            Stock.Principal.SucCodigo = 1
+            Stock.Principal.UsuCodigo = 1
+            Stock.Principal.UsuNivel = 1
             Stock.Principal.NumSistemas = Stock.sistemas.Stock
             Stock.Principal.funcion = New Funcion.Funcion
             Stock.Principal.Configuraciones()

@@ -146,6 +146,7 @@ Public Class Session
     Public Db As String            ' as the client spelled it
     Dim LoginDb As String
     Dim PgDb As String
+    Dim CacheKey As String
     Dim Epoch As Integer
     Public Out As New TdsOut()
     Public TranCount As Integer
@@ -189,6 +190,8 @@ Public Class Session
         Using cmd As New NpgsqlCommand("SET datestyle = 'ISO, DMY'", c) : cmd.ExecuteNonQuery() : End Using
         If Pg IsNot Nothing Then Pg.Dispose()
         Pg = c : Db = name : PgDb = PgName(name)
+        ' A database loaded again under the same name has new table oids, so the spelling cache is kept per database oid.
+        Using cmd As New NpgsqlCommand("SELECT oid::text FROM pg_database WHERE datname = current_database()", c) : CacheKey = PgDb & ":" & CStr(cmd.ExecuteScalar()) : End Using
         SyncLock Epochs
             Epochs.TryGetValue(PgDb, Epoch)
         End SyncLock
@@ -700,6 +703,8 @@ Public Class Session
             Dim n = r.GetName(k)
             Dim s As String = Nothing
             If Not spell.TryGetValue(schema(k).TableOID & ":" & schema(k).ColumnAttributeNumber, s) AndAlso Not spell.TryGetValue(n, s) Then s = n
+            ' A column renamed with AS keeps its new name, not the spelling of the table column it comes from.
+            If Not String.Equals(s, n, StringComparison.OrdinalIgnoreCase) Then s = If(spell.TryGetValue(n, s), s, n)
             pgNames.Add(If(n = "?column?", "", s))
         Next
         Dim final = ColumnNames(names, pgNames)
@@ -766,7 +771,7 @@ Public Class Session
     Private Function Spellings() As Dictionary(Of String, String)
         SyncLock NameCache
             Dim d As Dictionary(Of String, String) = Nothing
-            If NameCache.TryGetValue(PgDb, d) Then Return d
+            If NameCache.TryGetValue(CacheKey, d) Then Return d
         End SyncLock
         Dim m As New Dictionary(Of String, String)
         Try
@@ -782,7 +787,7 @@ Public Class Session
         Catch ex As PostgresException
         End Try
         SyncLock NameCache
-            NameCache(PgDb) = m
+            NameCache(CacheKey) = m
         End SyncLock
         Return m
     End Function
@@ -793,7 +798,7 @@ Public Class Session
         Query("INSERT INTO ts_names(tname, lname, spelling) VALUES " & String.Join(", ", l.Select(Function(x) "(" & Lit(table) & ", " & Lit(x.ToLowerInvariant()) & ", " & Lit(x) & ")")) &
               " ON CONFLICT (tname, lname) DO UPDATE SET spelling = EXCLUDED.spelling")
         SyncLock NameCache
-            NameCache.Remove(PgDb)
+            NameCache.Remove(CacheKey)
         End SyncLock
     End Sub
 
@@ -904,7 +909,7 @@ Public Class Session
             Epochs(pgDb) = e + 1
         End SyncLock
         SyncLock NameCache
-            NameCache.Remove(pgDb)
+            For Each k In NameCache.Keys.Where(Function(x) x.StartsWith(pgDb & ":")).ToList() : NameCache.Remove(k) : Next
         End SyncLock
     End Sub
 
@@ -998,7 +1003,7 @@ Public Class Session
         End Select
         Query(sql, Nothing, 0, True)
         SyncLock NameCache
-            NameCache.Remove(PgDb)
+            NameCache.Remove(CacheKey)
         End SyncLock
     End Sub
 
