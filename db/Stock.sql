@@ -1108,14 +1108,14 @@ GO
 -- Precios, costos y promociones (issue 12)
 -- ---------------------------------------------------------------------------------------------
 
--- Order in which price priorities are tried (1 first). ESTADO 1 with FECHADESDE/FECHAHASTA: a
--- priority that only holds between those dates (PrecioPrioridadNuevo).
+-- Order in which price priorities are tried (1 first). ESTADO 0 ("Habilitado" in PrecioPrioridadNuevo):
+-- the priority only holds between FECHADESDE and FECHAHASTA; 1: always.
 CREATE TABLE PRECIOPRIORIDAD (
     CODPRIORIDAD    INT          NOT NULL PRIMARY KEY,
     NUMPRIORIDAD    VARCHAR(10)  NOT NULL,
     DESPRIORIDAD    VARCHAR(100) NOT NULL,
     ORDEN           INT          NOT NULL,
-    ESTADO          INT          NOT NULL DEFAULT 0,
+    ESTADO          INT          NOT NULL DEFAULT 1,
     FECHADESDE      DATETIME     NULL,
     FECHAHASTA      DATETIME     NULL,
     CODUSUARIO      INT          NULL,

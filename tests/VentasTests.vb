@@ -72,6 +72,8 @@ Public Module Venta
         For Each w As Object In New Object() {f.GetType().GetField("_WinPopup1", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(f), Stock.Principal.MDI.WinPopup1}
             If w Is Nothing Then Continue For
             Dim l As Label = CType(w.GetType().GetField("_lblMensaje", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(w), Label)
+            ' Cleared first: a message equal to the last one shown would raise no TextChanged.
+            l.Text = ""
             AddHandler l.TextChanged, Sub(s, e) If l.Text <> "" Then Popups.Add(l.Text)
         Next
         If reloj Is Nothing Then
