@@ -1959,7 +1959,8 @@ CREATE TABLE AJUSTEDETALLE (
     PRIMARY KEY (CODAJUSTE, LINEA)
 )
 GO
-
+-- ==== end AJUSTES ====
+-- ==== INVENTARIO ====
 -- Inventory counts (Inventario, inventariomigr): the counted CANTIDAD of each product at the
 -- branch; the closes (CierreInventario*) set the branch stock from them.
 CREATE TABLE INVENTARIO (
@@ -1995,7 +1996,7 @@ CREATE TABLE INVENTARIODETALLE (
     PRIMARY KEY (CODINVENTARIO, LINEA)
 )
 GO
--- ==== end AJUSTES ====
+-- ==== end INVENTARIO ====
 
 -- ==== INFORMES ====
 -- ---------------------------------------------------------------------------------------------

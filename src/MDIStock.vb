@@ -75,6 +75,12 @@ Public Class MDIStock
     Private Sub AbrirPantalla(ByVal sender As Object, ByVal e As EventArgs)
         Dim partes As String() = CStr(CType(sender, ToolStripMenuItem).Tag).Split("|"c)
         Dim tipo As Type = Me.GetType().Assembly.GetType("Stock." & partes(1), False, True)
+        ' Imágenes is a module, not a screen: it opens the picture window empty, to load and edit a picture.
+        If Not GetType(Form).IsAssignableFrom(tipo) Then
+            Dim img As Image = Nothing, ruta As String = ""
+            Imagenes.MostrarImagen(Color.White, Color.SteelBlue, "Código", "Descripción", "", "", img, ruta)
+            Return
+        End If
         Dim pantalla As Form = CType(Activator.CreateInstance(tipo), Form)
         If partes.Length > 2 Then pantalla.Tag = partes(2)
         pantalla.MdiParent = Me
