@@ -98,4 +98,59 @@ Public Class ImpresionTests
         Assert.Equal("Imprimiendo Ticket Nº 1 ", r.Label7.Text)
         r.Close()
     End Sub
+
+    ''' <summary>Branches s (origin) and s+1, voucher type t, a product and transfers numbered num + 1, 2 … (estado 1: already printed).</summary>
+    Private Shared Sub Transferencias(ByVal t As String, ByVal num As String, ByVal ParamArray estados() As Integer)
+        Dim s As Long = Venta.Cod("SUCURSAL", "CODSUCURSAL"), c As Long = Venta.Cod("TIPOCOMPROBANTE", "CODCOMPROBANTE"), p As Long = Venta.Cod("PRODUCTOS", "CODPRODUCTO")
+        Venta.Sql("INSERT INTO SUCURSAL (CODSUCURSAL, NUMSUCURSAL, DESSUCURSAL, CODEMPRESA) VALUES (" & s & ", '" & t & "', 'ORIGEN', 1), (" & s + 1 & ", '" & t & "D', 'DESTINO', 1)")
+        Venta.Sql("INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, NUMTIPOCOMPRO, DESCOMPROBANTE, CODEMPRESA) VALUES (" & c & ", '" & t & "', 'REMISION', 1)")
+        Venta.Sql("INSERT INTO PRODUCTOS (CODPRODUCTO, CODIGOBARRA, DESPRODUCTO, COSTOPROMEDIO, ULTIMOCOSTO, FECHAINGRESO, CODEMPRESA) VALUES (" & p & ", '" & t & "', 'PRODUCTO " & t & "', 100, 100, GETDATE(), 1)")
+        For i As Integer = 0 To estados.Length - 1
+            Dim tr As Long = Venta.Cod("TRANSFERENCIAS", "CODTRANSFERENCIA")
+            Venta.Sql("INSERT INTO TRANSFERENCIAS (CODTRANSFERENCIA, NUMTRANSFERENCIA, CODSUCURSAL, SUCURSALDESTINO, CODCOMPROBANTE, FECHATRANSFERENCIA, ESTADO, CODEMPRESA) VALUES (" & tr & ", '" & num & i + 1 & "', " & s & ", " & s + 1 & ", " & c & ", GETDATE(), " & estados(i) & ", 1)")
+            Venta.Sql("INSERT INTO TRANSFERENCIASDETALLE (CODTRANSFERENCIA, LINEA, CODPRODUCTO, CANTIDADTRANFERENCIA) VALUES (" & tr & ", 1, " & p & ", " & i + 3 & ")")
+        Next
+    End Sub
+
+    Private Shared Function Abrir(ByVal t As String) As Stock.RangoImpresionTransferencia
+        Dim f = Sesion.Abrir(Of Stock.RangoImpresionTransferencia)()
+        Venta.Escuchar(f)
+        f.TextBox1.Text = t : Venta.Validar(f, "TextBox1")
+        f.TextBox4.Text = t : Venta.Validar(f, "TextBox4")
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub RangoImpresionTransferencia_ImprimeLasNotasDeRemisionDelRango()
+        Dim t = Venta.Nuevo("R"), num = t & "-"
+        Transferencias(t, num, 0, 1, 0)
+        Dim f = Abrir(t)
+        f.TextBox2.Text = num & "1" : f.TextBox3.Text = num & "3"
+        Dim pdfs = Venta.Pdfs().Length
+        Sesion.Responder(DialogResult.Yes)
+        f.cmdImprimir.PerformClick()
+        Assert.Contains("Fueron Cargadas 2 Transferencias", Venta.Popups)
+        Assert.Contains("Esta Transferencia ya fue impresa " & num & "2", Venta.Popups)
+        Assert.Equal("No fueron impresas las Transferencias con número: " & num & "2 ", f.Label14.Text)
+        Dim nota As DataSet = CType(Stock.Principal.reporte, CrystalDecisions.CrystalReports.Engine.ReportDocument).DataSource
+        Assert.Equal(num & "3", nota.Tables("Remision").Rows(0)("NUMTRANSFERENCIA"))
+        Assert.Equal("DESTINO", nota.Tables("Remision").Rows(0)("DESTINO"))
+        Assert.Equal(5D, CDec(nota.Tables("Detalle").Rows(0)("CANTIDAD")))
+        Assert.Contains("PRODUCTO " & t, Venta.TextoPdf(pdfs + 2))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub RangoImpresionTransferencia_SinRangoNiFecha_NoImprime()
+        Dim t = Venta.Nuevo("R")
+        Transferencias(t, t & "-", 0)
+        Dim f = Abrir(t)
+        Stock.Principal.reporte = Nothing
+        Sesion.Responder(DialogResult.Yes)
+        f.cmdImprimir.PerformClick()
+        Assert.Contains("Ingrese un número de comprobante... o una fecha ", Venta.Popups)
+        Assert.Empty(Sesion.Mensajes)
+        Assert.Null(Stock.Principal.reporte)
+        f.Close()
+    End Sub
 End Class
