@@ -84,7 +84,13 @@ Public Class MDIStock
         Dim pantalla As Form = CType(Activator.CreateInstance(tipo), Form)
         If partes.Length > 2 Then pantalla.Tag = partes(2)
         pantalla.MdiParent = Me
+        ' Mono sizes a maximized child from the screen rather than from this window, which puts its
+        ' right-anchored buttons out of reach: such a screen is opened normal and sized to the client area.
+        Dim area As Rectangle = Me.Controls.OfType(Of MdiClient)().First().ClientRectangle
+        Dim ocupaTodo As Boolean = pantalla.WindowState = FormWindowState.Maximized
+        If ocupaTodo Then pantalla.WindowState = FormWindowState.Normal
         pantalla.Show()
+        If ocupaTodo Then pantalla.Bounds = area
     End Sub
 
     Private Sub VerificarModulos_Click(ByVal sender As Object, ByVal e As EventArgs)

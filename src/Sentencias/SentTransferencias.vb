@@ -43,9 +43,9 @@ Namespace Global.SentTransferencias
             Return CDec(BD.ABD.Consulta("SELECT COUNT(*) FROM " & IIf(p2 = 0, "TPYSTOCK", "EQUIPOSSTOCK") & " WHERE ESTADO = 0 AND CODTRANSFERENCIA = " & CODTRANSFERENCIA).Tables(0).Rows(0)(0))
         End Function
         Public Function CargarTarjetas(ByVal codigo As Long, ByVal p2 As String, ByVal p3 As String, ByVal sucursal As Long, ByVal p5 As Integer) As SqlClient.SqlDataReader
-            ' One row per TPY of product codigo numbered p2..p3 in stock at the branch (p5 1: not yet in any transfer).
-            Return BD.ABD.Lector("SELECT CODTPY AS CODIGO, CODPRODUCTO, 1 AS CANTIDAD, NUMPTY AS NUMTPY FROM TPYSTOCK WHERE ESTADO = 0 AND CODPRODUCTO = " & codigo & " AND CODSUCURSAL = " & sucursal & _
-                " AND LEN(NUMPTY) = " & Len(p2) & " AND NUMPTY BETWEEN '" & p2.Replace("'", "''") & "' AND '" & p3.Replace("'", "''") & "'" & IIf(p5 = 1, " AND CODTRANSFERENCIA IS NULL", "") & " ORDER BY NUMPTY")
+            ' The TPYs of product codigo numbered p2..p3 in stock at the branch: one row per TPY, or (p5 1, not yet in any transfer) one row, their count.
+            Return BD.ABD.Lector(IIf(p5 = 1, "SELECT COUNT(*) AS CANTIDAD", "SELECT CODTPY AS CODIGO, CODPRODUCTO, 1 AS CANTIDAD, NUMPTY AS NUMTPY") & " FROM TPYSTOCK WHERE ESTADO = 0 AND CODPRODUCTO = " & codigo & " AND CODSUCURSAL = " & sucursal & _
+                " AND LEN(NUMPTY) = " & Len(p2) & " AND NUMPTY BETWEEN '" & p2.Replace("'", "''") & "' AND '" & p3.Replace("'", "''") & "'" & IIf(p5 = 1, " AND CODTRANSFERENCIA IS NULL", " ORDER BY NUMPTY"))
         End Function
         Public Function CargarTarjetasValidadas(ByVal codigo As Long, ByVal p2 As String, ByVal p3 As String, ByVal CODSUCURSAL As Double) As SqlClient.SqlDataReader
             ' One row: how many TPYs of product codigo numbered p2..p3 are in stock at the branch.
