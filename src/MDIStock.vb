@@ -37,6 +37,9 @@ Public Class MDIStock
         Me.WinPopup1 = New WinPopup.WinPopup
         Me.IsMdiContainer = True
         Me.Text = "Stock"
+        ' As on Windows, an error left unhandled in a screen's event is shown and the program goes on; Mono would end it.
+        RemoveHandler Application.ThreadException, AddressOf ErrorEnPantalla
+        AddHandler Application.ThreadException, AddressOf ErrorEnPantalla
         Me.WindowState = FormWindowState.Maximized
         Me.MainMenuStrip = Me.MenuPrincipal
         Me.MenuPrincipal.LayoutStyle = ToolStripLayoutStyle.Flow
@@ -91,6 +94,10 @@ Public Class MDIStock
         If ocupaTodo Then pantalla.WindowState = FormWindowState.Normal
         pantalla.Show()
         If ocupaTodo Then pantalla.Bounds = area
+    End Sub
+
+    Private Shared Sub ErrorEnPantalla(ByVal sender As Object, ByVal e As Threading.ThreadExceptionEventArgs)
+        MsgBox(e.Exception.Message, MsgBoxStyle.Critical, "Stock")
     End Sub
 
     Private Sub VerificarModulos_Click(ByVal sender As Object, ByVal e As EventArgs)

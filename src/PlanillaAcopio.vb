@@ -575,6 +575,7 @@ Public Class PlanillaAcopio
         Dim i As Integer
         Try
             dtDetalle = SentAcopio.RecorrerDetalle(Val(Me.Label10.Tag))
+            Me.dgDetalle.DataSource = Nothing
             detConci.Rows.Clear()
             For i = 0 To Me.dtDetalle.Rows.Count - 1
                 Me.CodExp = dtDetalle.Rows(i).Item("CODPEDIDO")

@@ -159,4 +159,96 @@ Public Class DevolucionesTests
         Assert.Equal(1, CInt(Sesion.Consultar("SELECT COUNT(*) FROM DEVOLUCION WHERE CODVENTA = " & n)))
         f.Close()
     End Sub
+
+    ' "Aplicación por Factura" (the menu's Tag): a return with no invoice, for a customer who owes, opens the
+    ' customer's receipt prefilled with the credit note; the user applies it to the invoice and saves it.
+    Private Shared Sub PorFactura(Of T As {Form, New})()
+        Sesion.Iniciar()
+        Dim n As Integer = Venta()
+        Sql("INSERT INTO FACTURACOBRAR (CODVENTA, NUMEROCUOTA, CODCLIENTE, CODMONEDA, IMPORTECUOTA, SALDOCUOTA, FECHAVENCIMIENTO, CODEMPRESA) VALUES (" & n & ", 1, " & n & ", 1, 8000, 8000, GETDATE(), 1)")
+        Sql("INSERT INTO TIPOFORMACOBRO (CODFORCOBRO, NUMFORCOBRO, DESFORCOBRO, PRIORIDAD, CAJA, ESTADO, CODEMPRESA) SELECT 4, 'NC', 'NOTA DE CREDITO', 0, 0, 1, 1 WHERE NOT EXISTS (SELECT 1 FROM TIPOFORMACOBRO WHERE NUMFORCOBRO = 'NC')")
+        Dim f As New T
+        f.Tag = "AplicaciónFactura"
+        f.Show()
+        Sesion.Esperar()
+        Assert.Equal("Devolución con Aplicación por Factura", f.Text)
+        Stock.Principal.PERIODO1 = "01/01/2000"
+        Stock.Principal.PERIODO2 = "31/12/2099"
+        CType(C(f, "cmdNuevo"), Button).PerformClick()
+        C(f, "TextBox2").Text = CStr(n) : Llamar(f, "TextBox2_Validated")
+        C(f, "TextBox3").Text = "NC" & n : Llamar(f, "TextBox3_Validated")
+        Llamar(f, "TextBox13_Validated")
+        C(f, "TxtMoneda1").Text = "1" : C(f, "TxtMoneda2").Text = "1"
+        For p As Integer = 1 To 2
+            C(f, "TextBox9").Text = "D" & n + p : Llamar(f, "TextBox9_Validated")
+            C(f, "TxtMoneda3").Text = CStr(4 - p) : C(f, "TxtMoneda4").Text = "1000"
+            CObj(f).agregarDetalle()
+        Next
+        Sesion.Responder(DialogResult.No)
+        Sesion.AlAbrir("frmMensaje", Sub(m) CType(m, Stock.frmMensaje).cmdSi.PerformClick())
+        Sesion.AlAbrir("CobroCliente", Sub(m)
+                                           Dim c = CType(m, Stock.CobroCliente)
+                                           c.TextBox17.Text = "FV" & n : c.TextBox17.Tag = n + 5
+                                           c.TextBox18.Text = "FV-" & n : c.GetType().GetMethod("TextBox18_Validated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, New Object() {c, EventArgs.Empty})
+                                           c.TextBox19.Text = "1" : c.GetType().GetMethod("TextBox19_Validated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, New Object() {c, EventArgs.Empty})
+                                           c.TxtMoneda9.Text = "5000"
+                                           c.AgregarFactura()
+                                           c.Grabar()
+                                           c.Close()
+                                       End Sub)
+        Try
+            CType(C(f, "cmdGrabar"), Button).PerformClick()
+        Catch ex As NullReferenceException When ex.StackTrace.Contains("DataGrid.OnLeave")
+        End Try
+        Assert.Equal(3000D, CDec(Sesion.Consultar("SELECT SALDOCUOTA FROM FACTURACOBRAR WHERE CODVENTA = " & n)))
+        Assert.Equal(5000D, CDec(Sesion.Consultar("SELECT SUM(F.IMPORTECOBRO) FROM COBRANZASFORMACOBRO F INNER JOIN COBRANZAS C ON C.CODCOBRANZA = F.CODCOBRANZA WHERE C.CODCLIENTE = " & n)))
+        Assert.Equal(5000D, CDec(Sesion.Consultar("SELECT TOTALDEVOLUCION FROM DEVOLUCION WHERE CODCLIENTE = " & n)))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub DevolucionPorFactura_AplicaConElCobroDelCliente()
+        PorFactura(Of Stock.Devolucion)()
+    End Sub
+
+    <Fact>
+    Public Sub DevolucionTorvelixPorFactura_AplicaConElCobroDelCliente()
+        PorFactura(Of Stock.DevolucionTORVELIX)()
+    End Sub
+
+    ' DevolucionTORVELIX's own Modificar and Eliminar: a saved return is browsed to, its date changed and
+    ' saved; then deleted, which takes its units out of stock again.
+    <Fact>
+    Public Sub DevolucionTorvelix_ModificaYElimina()
+        Sesion.Iniciar()
+        Dim n As Integer = Venta()
+        Dim f As Stock.DevolucionTORVELIX = Cargar(Sesion.Abrir(Of Stock.DevolucionTORVELIX)(), n)
+        Sesion.Responder(DialogResult.No)
+        Try
+            f.cmdGrabar.PerformClick()
+        Catch ex As NullReferenceException When ex.StackTrace.Contains("DataGrid.OnLeave")
+        End Try
+        Dim cod As Integer = CInt(Sesion.Consultar("SELECT MAX(CODDEVOLUCION) FROM DEVOLUCION WHERE CODVENTA = " & n))
+        f.Ultimo()
+        Assert.Equal(CStr(cod), f.TextBox1.Text)
+        Sesion.AlAbrir("frmMensaje", Sub(m) CType(m, Stock.frmMensaje).cmdSi.PerformClick())
+        Llamar(f, "Modificar")
+        Assert.Equal("&GrabarMod.", f.cmdGrabar.Text)
+        Dim ayer As String = Today.AddDays(-1).ToString("dd/MM/yyyy")
+        f.Fecha1.Text = ayer
+        Try
+            f.cmdGrabar.PerformClick()
+        Catch ex As NullReferenceException When ex.StackTrace.Contains("DataGrid.OnLeave")
+        End Try
+        Assert.Equal(ayer, CStr(Sesion.Consultar("SELECT CONVERT(VARCHAR(10), FECHADEVOLUCION, 103) FROM DEVOLUCION WHERE CODDEVOLUCION = " & cod)))
+        Assert.Equal(2, CInt(Sesion.Consultar("SELECT COUNT(*) FROM DEVOLUCIONDETALLE WHERE CODDEVOLUCION = " & cod)))
+        Assert.Equal(13D, CDec(Sesion.Consultar("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODSUCURSAL = 1 AND CODPRODUCTO = " & n + 1)))
+        f.Ultimo()
+        Sesion.AlAbrir("frmMensaje", Sub(m) CType(m, Stock.frmMensaje).cmdSi.PerformClick())
+        Llamar(f, "Eliminar")
+        Assert.Equal(0, CInt(Sesion.Consultar("SELECT COUNT(*) FROM DEVOLUCION WHERE CODDEVOLUCION = " & cod)))
+        Assert.Equal(0, CInt(Sesion.Consultar("SELECT COUNT(*) FROM DEVOLUCIONDETALLE WHERE CODDEVOLUCION = " & cod)))
+        Assert.Equal(10D, CDec(Sesion.Consultar("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODSUCURSAL = 1 AND CODPRODUCTO = " & n + 2)))
+        f.Close()
+    End Sub
 End Class

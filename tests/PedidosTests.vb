@@ -226,4 +226,30 @@ Public Class PedidosTests
         Assert.Equal(2, CInt(Sesion.Consultar("SELECT COUNT(*) FROM PEDIDODETALLE WHERE CODPEDIDO = " & cod)))
         f.Close()
     End Sub
+
+    ' Browsing the saved sheets: the last one shows its number, delivery man and orders; Primero goes to the first.
+    <Fact>
+    Public Sub PlanillaAcopio_UltimoYPrimeroMuestranLaPlanilla()
+        Sesion.Iniciar()
+        Dim d = Datos()
+        Dim p As Stock.Pedidos = Nothing
+        Dim cod = Pedido(d, p)
+        p.Close()
+        Dim aco = Sig("ACOPIO", "CODACOPIO"), ven = Sig("VENDEDOR", "CODVENDEDOR")
+        BD.ABD.Ejecutar("INSERT INTO VENDEDOR (CODVENDEDOR, NUMVENDEDOR, DESVENDEDOR, CODEMPRESA) VALUES (" & ven & ", 'R" & ven & "', 'REPARTIDOR', 1)")
+        BD.ABD.Ejecutar("INSERT INTO ACOPIO (CODACOPIO, NUMACOPIO, CODCOMPROBANTE, CODSUCURSAL, CODVENDEDOR, FECHAACOPIO, CODEMPRESA) VALUES (" & aco & ", 'A" & aco & "', " & d(1) & ", 1, " & ven & ", '" & Today.ToString("yyyy-MM-dd") & "', 1)")
+        BD.ABD.Ejecutar("INSERT INTO ACOPIODETALLE (CODACOPIO, CODPEDIDO) VALUES (" & aco & ", " & cod & ")")
+        Dim f = Sesion.Abrir(Of Stock.PlanillaAcopio)()
+        Dim conci = CType(f.GetType().GetField("detConci", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).GetValue(f), DataTable)
+        f.VerificarDatos()
+        f.Ultimo()
+        Assert.Equal("A" & aco, f.Label10.Text.Trim)
+        Assert.Equal("R" & ven, f.TextBox7.Text.Trim)
+        Assert.Equal(1, conci.Rows.Count)
+        Assert.Equal(CStr(cod), CStr(conci.Rows(0)("CODPEDIDO")))
+        Assert.True(CBool(conci.Rows(0)("ACOPIO")))
+        f.Primero()
+        Assert.Equal(CLng(Sesion.Consultar("SELECT MIN(CODACOPIO) FROM ACOPIO WHERE CODSUCURSAL = 1")), CLng(f.Label10.Tag))
+        f.Close()
+    End Sub
 End Class

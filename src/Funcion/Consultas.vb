@@ -124,7 +124,8 @@ Namespace Global.Funcion
         ''' <summary>
         ''' The rates of a currency on a day (dd/MM/yyyy; the latest one recorded up to that day):
         ''' table "Table" with one row, COTIZACION1VENTA/COMPRA in the main currency and
-        ''' COTIZACION2VENTA/COMPRA in the second one (MONEDA2). No row when the currency has no rate.
+        ''' COTIZACION2VENTA/COMPRA the rates of the second currency (MONEDA2) that day, 0 without one.
+        ''' No row when the currency has no rate.
         ''' </summary>
         Public Shared Function Moneda_Cotizacion(ByVal empresa As Object, ByVal moneda As Object, ByVal fecha As String) As DataSet
             Dim ds As New DataSet
@@ -136,7 +137,7 @@ Namespace Global.Funcion
             If r1 Is Nothing Then Return ds
             Dim r2 As Decimal() = Tasa(empresa, "NUMMONEDA = (SELECT MONEDA2 FROM CONFIGURACION WHERE CODEMPRESA = " & empresa & ")", fecha)
             If r2 Is Nothing Then r2 = New Decimal() {0, 0}
-            t.Rows.Add(r1(0), r1(1), If(r2(0) = 0, 0D, r1(0) / r2(0)), If(r2(1) = 0, 0D, r1(1) / r2(1)))
+            t.Rows.Add(r1(0), r1(1), r2(0), r2(1))
             Return ds
         End Function
 
