@@ -97,6 +97,9 @@ Public Class MDIStock
     End Sub
 
     Private Shared Sub ErrorEnPantalla(ByVal sender As Object, ByVal e As Threading.ThreadExceptionEventArgs)
+        ' Mono's DataGrid fails when focus leaves it after its data was unbound, which Windows allows: nothing to show.
+        If TypeOf e.Exception Is NullReferenceException AndAlso e.Exception.TargetSite IsNot Nothing AndAlso _
+            e.Exception.TargetSite.DeclaringType Is GetType(DataGrid) AndAlso e.Exception.TargetSite.Name = "OnLeave" Then Exit Sub
         MsgBox(e.Exception.Message, MsgBoxStyle.Critical, "Stock")
     End Sub
 
