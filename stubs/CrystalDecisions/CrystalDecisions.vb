@@ -125,7 +125,8 @@ Namespace CrystalDecisions.CrystalReports.Engine
         ''' (the default printer when empty); startPageN = endPageN = 0 prints every page.</summary>
         Public Sub PrintToPrinter(ByVal nCopies As Integer, ByVal collated As Boolean, ByVal startPageN As Integer, ByVal endPageN As Integer)
             Dim lineas = Me.Lineas(), pos As Integer = 0, pag As Integer = 0
-            Using doc As New PrintDocument, f As New Font(FontFamily.GenericMonospace, 8)
+            Dim f As New Font(FontFamily.GenericMonospace, 8)
+            Using doc As New PrintDocument
                 doc.DocumentName = Me.GetType.Name
                 Dim nombre = PrintOptions.PrinterName, hay = False
                 For Each p As String In PrinterSettings.InstalledPrinters : hay = hay OrElse p = nombre : Next
@@ -141,6 +142,18 @@ Namespace CrystalDecisions.CrystalReports.Engine
                 Next
                 AddHandler doc.PrintPage,
                     Sub(s As Object, e As PrintPageEventArgs)
+                        If pag = 0 Then
+                            ' The widest line shrinks the font to the page, down to 5 points; what still overflows goes on to the next lines.
+                            Dim largo = 1
+                            For Each t As String In lineas : largo = Math.Max(largo, t.Length) : Next
+                            Dim cabe = Function() CInt(Math.Floor(e.MarginBounds.Width * 10 / e.Graphics.MeasureString(New String("M"c, 10), f).Width))
+                            Do While cabe() < largo AndAlso f.Size > 5 : f = New Font(f.FontFamily, f.Size - 0.5F) : Loop
+                            Dim envueltas As New List(Of String), ancho = Math.Max(10, cabe())
+                            For Each t As String In lineas
+                                Do : envueltas.Add(t.Substring(0, Math.Min(ancho, t.Length))) : t = t.Substring(Math.Min(ancho, t.Length)) : Loop While t.Length > 0
+                            Next
+                            lineas = envueltas
+                        End If
                         Dim alto = f.GetHeight(e.Graphics), n = Math.Max(1, CInt(Math.Floor(e.MarginBounds.Height / alto)))
                         If pag = 0 AndAlso startPageN > 1 Then pag = startPageN - 1 : pos = pag * n
                         pag += 1
