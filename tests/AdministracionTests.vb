@@ -4,8 +4,7 @@ Imports System.Windows.Forms
 Public Class AdministracionTests
     ' Runs a screen's own handler (Validated, Click of a label ...), as leaving a box or clicking does.
     Private Shared Sub Llamar(ByVal f As Object, ByVal metodo As String)
-        Dim m = f.GetType().GetMethod(metodo, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance)
-        If m.GetParameters().Length = 0 Then m.Invoke(f, Nothing) Else m.Invoke(f, New Object() {f, EventArgs.Empty})
+        Sesion.Llamar(f, metodo)
         Sesion.Esperar()
     End Sub
 

@@ -6,10 +6,6 @@ Imports System.Windows.Forms
 Public Class AjustesTests
     Private Shared ReadOnly azar As New Random
 
-    Private Shared Sub Sql(ByVal s As String)
-        BD.ABD.Ejecutar(s)
-    End Sub
-
     ''' <summary>Branch n, voucher type n and products n+1..n+3 (barcode "A" + code, line = code), 10 units of each at n; returns n.</summary>
     Private Shared Function Datos() As Integer
         Dim n As Integer = azar.Next(10000, 99999) * 10
@@ -26,10 +22,6 @@ Public Class AjustesTests
     Private Shared Function C(ByVal f As Form, ByVal nombre As String) As Object
         Return f.GetType().GetProperty(nombre, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).GetValue(f)
     End Function
-
-    Private Shared Sub Llamar(ByVal f As Form, ByVal metodo As String)
-        f.GetType().GetMethod(metodo, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).Invoke(f, New Object() {f, EventArgs.Empty})
-    End Sub
 
     ''' <summary>Opens the screen and starts adjustment number n at branch n, en más or en menos, with the lines {product, units}.</summary>
     Private Shared Function Nuevo(Of T As {Form, New})(ByVal n As Integer, ByVal mas As Boolean, ByVal ParamArray lineas()() As Integer) As T
@@ -60,10 +52,6 @@ Public Class AjustesTests
 
     Private Shared Function Existencia(ByVal producto As Integer, ByVal sucursal As Integer) As Decimal
         Return CDec(Sesion.Consultar("SELECT ISNULL(SUM(CANTIDAD), 0) FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = " & producto & " AND CODSUCURSAL = " & sucursal))
-    End Function
-
-    Private Shared Function Contar(ByVal donde As String) As Integer
-        Return CInt(Sesion.Consultar("SELECT COUNT(*) FROM " & donde))
     End Function
 
     ''' <summary>Runs the test with line n+3 as the TPY line and n+2 as the handsets' line.</summary>

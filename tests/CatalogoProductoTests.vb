@@ -41,10 +41,6 @@ Public Class CatalogoProductoTests
         Return Stock.Principal.MDI.WinPopup1.WinPopupMensaje
     End Function
 
-    Friend Shared Function Contar(ByVal sql As String) As Integer
-        Return CInt(Sesion.Consultar("SELECT COUNT(*) FROM " & sql))
-    End Function
-
     ''' <summary>Delete, answering frmMensaje with Yes.</summary>
     Friend Shared Sub Baja(ByVal f As Form)
         Sesion.AlAbrir("frmMensaje", Sub(m) m.DialogResult = DialogResult.Yes)

@@ -4,14 +4,6 @@ Imports System.Reflection
 
 ''' <summary>Customer receipts: a sale with instalments pending, collected through CobroCliente.</summary>
 Public Class CobrosTests
-    Private Shared Function Cod(ByVal tabla As String, ByVal campo As String) As Long
-        Return CLng(Sesion.Consultar("SELECT ISNULL(MAX(" & campo & "), 0) + 1 FROM " & tabla))
-    End Function
-
-    Private Shared Sub Llamar(ByVal f As Object, ByVal metodo As String)
-        f.GetType().GetMethod(metodo, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(f, New Object() {f, EventArgs.Empty})
-    End Sub
-
     ''' <summary>A customer and a credit sale of two instalments of 100000; gives CODVENTA.</summary>
     Private Shared Function Venta(ByRef codCli As Long, ByRef codCompro As Long, ByRef numVenta As String) As Long
         Sesion.Iniciar()

@@ -7,17 +7,6 @@ Imports System.Reflection
 ' authorized in Control de Comisiones and paid by the generation screens. The sellers'
 ' commissions are read from sales less returns. Every test makes its own agents and sellers.
 Public Class ComisionesTests
-    Private Shared Function Nuevo(ByVal tabla As String, ByVal campo As String) As Long
-        Return CLng(Sesion.Consultar("SELECT ISNULL(MAX(" & campo & "), 0) + 1 FROM " & tabla))
-    End Function
-    Friend Shared Sub Sql(ByVal ParamArray sentencias() As String)
-        For Each s In sentencias
-            BD.ABD.Ejecutar(s)
-        Next
-    End Sub
-    Friend Shared Function Llamar(ByVal f As Object, ByVal metodo As String, ParamArray args() As Object) As Object
-        Return f.GetType().GetMethod(metodo, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(f, args)
-    End Function
     Friend Shared Function Campo(ByVal f As Object, ByVal nombre As String) As FieldInfo
         Return f.GetType().GetField(nombre, BindingFlags.NonPublic Or BindingFlags.Instance)
     End Function
@@ -45,7 +34,7 @@ Public Class ComisionesTests
     ''' </summary>
     Friend Shared Function Agente(ByVal apellido As String, Optional ByVal celgiro As String = "", Optional ByVal celmini As String = "", Optional ByVal tipoPago As Integer = 10) As Long
         Sesion.Iniciar()
-        Dim n = Nuevo("PROVEEDOR", "CODPROVEEDOR")
+        Dim n = Cod("PROVEEDOR", "CODPROVEEDOR")
         Sql("INSERT INTO PROVEEDOR (CODPROVEEDOR, NUMPROVEEDOR, APELLIDO, NOMBRE, NUMCEDULA, NUMEROTOL, CELGIRO, CELMINI, NROCUENTA, CODTIPOPAGO, CODEMPRESA) VALUES (" & _
             n & ", 'SA" & n & "', '" & apellido & "', 'JUAN', '" & 4000000 + n & "', 'AG" & n & "', '" & celgiro & "', '" & celmini & "', '77" & n & "', " & tipoPago & ", 1)")
         Return n
@@ -53,9 +42,9 @@ Public Class ComisionesTests
     ''' <summary>The agent's commission invoice of the day: a purchase of a family '500' product.</summary>
     Friend Shared Sub Factura(ByVal agente As Long, ByVal fecha As String, ByVal total As Decimal, Optional ByVal retencion As Decimal = 0)
         If CLng(Sesion.Consultar("SELECT COUNT(*) FROM FAMILIA WHERE NUMFAMILIA = '500' AND CODEMPRESA = 1")) = 0 Then
-            Sql("INSERT INTO FAMILIA (CODFAMILIA, NUMFAMILIA, DESFAMILIA, CODEMPRESA) VALUES (" & Nuevo("FAMILIA", "CODFAMILIA") & ", '500', 'COMISIONES', 1)")
+            Sql("INSERT INTO FAMILIA (CODFAMILIA, NUMFAMILIA, DESFAMILIA, CODEMPRESA) VALUES (" & Cod("FAMILIA", "CODFAMILIA") & ", '500', 'COMISIONES', 1)")
         End If
-        Dim p = Nuevo("PRODUCTOS", "CODPRODUCTO"), c = Nuevo("COMPRAS", "CODCOMPRA")
+        Dim p = Cod("PRODUCTOS", "CODPRODUCTO"), c = Cod("COMPRAS", "CODCOMPRA")
         Sql("INSERT INTO PRODUCTOS (CODPRODUCTO, CODIGOBARRA, DESPRODUCTO, CODFAMILIA, CODEMPRESA) SELECT " & p & ", 'COMI" & p & "', 'COMISION', CODFAMILIA, 1 FROM FAMILIA WHERE NUMFAMILIA = '500' AND CODEMPRESA = 1", _
             "INSERT INTO COMPRAS (CODCOMPRA, NUMCOMPRA, CODCOMPROBANTE, CODSUCURSAL, CODPROVEEDOR, CODMONEDA, FECHACOMPRA, TOTALCOMPRA, TOTALRETENCION, NUMEROTOL, FECGRA, CODEMPRESA) VALUES (" & _
             c & ", 'F" & c & "', 1, 1, " & agente & ", 1, CONVERT(DATETIME, '" & fecha & "', 103), " & total & ", " & retencion & ", 'AG" & agente & "', GETDATE(), 1)", _
@@ -64,7 +53,7 @@ Public Class ComisionesTests
     End Sub
     ''' <summary>A statement of March 2024 (already deactivated) with a line per agent: (agent, authorized, to pay).</summary>
     Friend Shared Function Planilla(ByVal ParamArray lineas()() As Object) As Long
-        Dim op = Nuevo("COMIBAN", "CODOPERACION")
+        Dim op = Cod("COMIBAN", "CODOPERACION")
         Sql("INSERT INTO COMIBAN (CODOPERACION, MES, ANHO, FECHACOMPROBANTESDESDE, FECHACOMPROBANTESHASTA, CODEMPRESA) VALUES (" & op & ", 3, 2024, CONVERT(DATETIME, '01/03/2024', 103), CONVERT(DATETIME, '31/03/2024', 103), 1)")
         For i As Integer = 0 To lineas.Length - 1
             Dim a = lineas(i)(0), ok = If(CBool(lineas(i)(1)), 1, 0)
@@ -73,10 +62,6 @@ Public Class ComisionesTests
         Next
         Return op
     End Function
-    Private Shared Function Valor(ByVal sql As String) As Decimal
-        Return CDec(Sesion.Consultar(sql))
-    End Function
-
 #Region "Sub agentes"
     <Fact>
     Public Sub ControlComisiones_ImportaElExtractoYAutorizaUnaLinea()
@@ -228,10 +213,10 @@ Public Class ComisionesTests
     ''' <summary>Seller 520's range for voucher ANCO, which numbers the advances' payments; its last number.</summary>
     Private Shared Function RangoAnco() As Decimal
         If CLng(Sesion.Consultar("SELECT COUNT(*) FROM VENDEDOR WHERE NUMVENDEDOR = '520' AND CODEMPRESA = 1")) = 0 Then
-            Sql("INSERT INTO VENDEDOR (CODVENDEDOR, NUMVENDEDOR, DESVENDEDOR, CODEMPRESA) VALUES (" & Nuevo("VENDEDOR", "CODVENDEDOR") & ", '520', 'ADELANTOS', 1)")
+            Sql("INSERT INTO VENDEDOR (CODVENDEDOR, NUMVENDEDOR, DESVENDEDOR, CODEMPRESA) VALUES (" & Cod("VENDEDOR", "CODVENDEDOR") & ", '520', 'ADELANTOS', 1)")
         End If
         If CLng(Sesion.Consultar("SELECT COUNT(*) FROM TIPOCOMPROBANTE WHERE NUMTIPOCOMPRO = 'ANCO' AND CODEMPRESA = 1")) = 0 Then
-            Sql("INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, NUMTIPOCOMPRO, DESCOMPROBANTE, CODEMPRESA) VALUES (" & Nuevo("TIPOCOMPROBANTE", "CODCOMPROBANTE") & ", 'ANCO', 'ADELANTO COMISION', 1)")
+            Sql("INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, NUMTIPOCOMPRO, DESCOMPROBANTE, CODEMPRESA) VALUES (" & Cod("TIPOCOMPROBANTE", "CODCOMPROBANTE") & ", 'ANCO', 'ADELANTO COMISION', 1)")
         End If
         Sql("INSERT INTO RANGOVENDEDOR (CODVENDEDOR, CODCOMPROBANTE, RANGO1, RANGO2, ULTIMO, CODEMPRESA) SELECT V.CODVENDEDOR, T.CODCOMPROBANTE, 1, 999999, 100, 1 FROM VENDEDOR V, TIPOCOMPROBANTE T" & _
             " WHERE V.NUMVENDEDOR = '520' AND T.NUMTIPOCOMPRO = 'ANCO' AND V.CODEMPRESA = 1 AND T.CODEMPRESA = 1 AND NOT EXISTS (SELECT 1 FROM RANGOVENDEDOR R WHERE R.CODVENDEDOR = V.CODVENDEDOR AND R.CODCOMPROBANTE = T.CODCOMPROBANTE)")
@@ -239,7 +224,7 @@ Public Class ComisionesTests
     End Function
     ''' <summary>An advance sheet of the day with a line per (agent, amount, mini-load, remittance) authorized as said.</summary>
     Private Shared Function Adelantos(ByVal fecha As String, ByVal ParamArray lineas()() As Object) As Long
-        Dim op = Nuevo("ADELANTOS", "CODOPERACION")
+        Dim op = Cod("ADELANTOS", "CODOPERACION")
         Sql("INSERT INTO ADELANTOS (CODOPERACION, MES, ANHO, FECHAADELANTO, CODEMPRESA) VALUES (" & op & ", 4, 2024, CONVERT(DATETIME, '" & fecha & "', 103), 1)")
         For i As Integer = 0 To lineas.Length - 1
             Sql("INSERT INTO ADELANTOSDETALLE (CODOPERACION, CODSECUENCIA, AGECOD, AGENTE, ADELANTO, FECHAADELANTO, ANHO, MES, ACTIVO, ESTADO, ESTADOMINI, ESTADOGIRO, CODEMPRESA) VALUES (" & _
@@ -292,32 +277,32 @@ Public Class ComisionesTests
     ''' <summary>A seller of supervisor "SUP"+n; returns n.</summary>
     Private Shared Function Vendedor() As Long
         Sesion.Iniciar()
-        Dim n = Nuevo("VENDEDOR", "CODVENDEDOR"), s = Nuevo("SUPERVISORVENTA", "CODSUPERVISOR")
+        Dim n = Cod("VENDEDOR", "CODVENDEDOR"), s = Cod("SUPERVISORVENTA", "CODSUPERVISOR")
         Sql("INSERT INTO SUPERVISORVENTA (CODSUPERVISOR, NUMSUPERVISOR, DESCRIPCION, CODEMPRESA) VALUES (" & s & ", 'SUP" & n & "', 'SUPERVISOR " & n & "', 1)", _
             "INSERT INTO VENDEDOR (CODVENDEDOR, NUMVENDEDOR, DESVENDEDOR, CODSUPERVISOR, CODEMPRESA) VALUES (" & n & ", 'V" & n & "', 'VENDEDOR " & n & "', " & s & ", 1)")
         Return n
     End Function
     ''' <summary>A product of the line (code; 0 none) with the commission %.</summary>
     Private Shared Function Producto(ByVal linea As Long, Optional ByVal comision As Decimal = 0) As Long
-        Dim p = Nuevo("PRODUCTOS", "CODPRODUCTO")
+        Dim p = Cod("PRODUCTOS", "CODPRODUCTO")
         Sql("INSERT INTO PRODUCTOS (CODPRODUCTO, CODIGOBARRA, DESPRODUCTO, CODLINEA, PORCENCOMI, CODEMPRESA) VALUES (" & p & ", 'PV" & p & "', 'ARTICULO " & p & "', " & linea & ", " & comision & ", 1)")
         Return p
     End Function
     Private Shared Function Linea() As Long
-        Dim l = Nuevo("LINEA", "CODLINEA")
+        Dim l = Cod("LINEA", "CODLINEA")
         Sql("INSERT INTO LINEA (CODLINEA, NUMLINEA, DESLINEA, CODEMPRESA) VALUES (" & l & ", 'L" & l & "', 'LINEA " & l & "', 1)")
         Return l
     End Function
     ''' <summary>A sale of the day by the seller: (product, units, amount without IVA) per line.</summary>
     Private Shared Sub Venta(ByVal vendedor As Long, ByVal fecha As String, ByVal ParamArray lineas()() As Object)
-        Dim v = Nuevo("VENTAS", "CODVENTA")
+        Dim v = Cod("VENTAS", "CODVENTA")
         Sql("INSERT INTO VENTAS (CODVENTA, NUMVENTA, CODCOMPROBANTE, CODSUCURSAL, CODCLIENTE, CODVENDEDOR, CODMONEDA, FECHAVENTA, CODEMPRESA) VALUES (" & v & ", 'CV" & v & "', 1, 1, 1, " & vendedor & ", 1, CONVERT(DATETIME, '" & fecha & "', 103), 1)")
         For i As Integer = 0 To lineas.Length - 1
             Sql("INSERT INTO VENTASDETALLE (CODVENTA, LINEA, CODPRODUCTO, CODSUCURSAL, CANTIDADVENTA, EXENTA, PORCENCOMI, CODEMPRESA) SELECT " & v & ", " & i + 1 & ", CODPRODUCTO, 1, " & lineas(i)(1) & ", " & lineas(i)(2) & ", PORCENCOMI, 1 FROM PRODUCTOS WHERE CODPRODUCTO = " & lineas(i)(0))
         Next
     End Sub
     Private Shared Sub Devolucion(ByVal vendedor As Long, ByVal fecha As String, ByVal producto As Long, ByVal cantidad As Decimal, ByVal monto As Decimal)
-        Dim d = Nuevo("DEVOLUCION", "CODDEVOLUCION")
+        Dim d = Cod("DEVOLUCION", "CODDEVOLUCION")
         Sql("INSERT INTO DEVOLUCION (CODDEVOLUCION, NUMDEVOLUCION, CODCOMPROBANTE, CODSUCURSAL, CODCLIENTE, CODVENDEDOR, CODMONEDA, FECHADEVOLUCION, CODEMPRESA) VALUES (" & d & ", 'D" & d & "', 1, 1, 1, " & vendedor & ", 1, CONVERT(DATETIME, '" & fecha & "', 103), 1)", _
             "INSERT INTO DEVOLUCIONDETALLE (CODDEVOLUCION, LINEA, CODPRODUCTO, CANTIDADDEVOLUCION, EXENTA, PORCENCOMI, CODEMPRESA) SELECT " & d & ", 1, CODPRODUCTO, " & cantidad & ", " & monto & ", PORCENCOMI, 1 FROM PRODUCTOS WHERE CODPRODUCTO = " & producto)
     End Sub

@@ -5,39 +5,30 @@ Imports System.Windows.Forms
 ' take the goods out of stock, scanned purchase documents assigned to their purchase, and the
 ' returns' report. Every test makes its own supplier, products and purchase.
 Public Class ComprasTests
-    Private Shared Function Nuevo(ByVal tabla As String, ByVal campo As String) As Long
-        Return CLng(Sesion.Consultar("SELECT ISNULL(MAX(" & campo & "), 0) + 1 FROM " & tabla))
-    End Function
-    Private Shared Sub Sql(ByVal ParamArray s() As String)
-        ComisionesTests.Sql(s)
-    End Sub
-    Private Shared Function Valor(ByVal sql As String) As Decimal
-        Return CDec(Sesion.Consultar(sql))
-    End Function
     Private Shared Sub Validar(ByVal f As Form, ByVal ParamArray cajas() As String)
         For Each c In cajas
-            ComisionesTests.Llamar(f, c & "_Validated", Nothing, EventArgs.Empty)
+            Llamar(f, c & "_Validated", Nothing, EventArgs.Empty)
         Next
     End Sub
 
     ''' <summary>A supplier "PC" + n, the default currency's second rate, a voucher type "C" + n; returns n.</summary>
     Private Shared Function Proveedor() As Long
         Sesion.Iniciar()
-        Dim n = Nuevo("PROVEEDOR", "CODPROVEEDOR")
+        Dim n = Cod("PROVEEDOR", "CODPROVEEDOR")
         Sql("INSERT INTO PROVEEDOR (CODPROVEEDOR, NUMPROVEEDOR, APELLIDO, NOMBRE, CODEMPRESA) VALUES (" & n & ", 'PC" & n & "', 'PROVEEDOR', 'COMPRAS', 1)", _
-            "INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, NUMTIPOCOMPRO, DESCOMPROBANTE, COMPRAS, CODEMPRESA) VALUES (" & Nuevo("TIPOCOMPROBANTE", "CODCOMPROBANTE") & ", 'C" & n & "', 'COMPROBANTE " & n & "', 1, 1)")
+            "INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, NUMTIPOCOMPRO, DESCOMPROBANTE, COMPRAS, CODEMPRESA) VALUES (" & Cod("TIPOCOMPROBANTE", "CODCOMPROBANTE") & ", 'C" & n & "', 'COMPROBANTE " & n & "', 1, 1)")
         If Valor("SELECT COUNT(*) FROM COTIZACION WHERE CODMONEDA = 2") = 0 Then
-            Sql("INSERT INTO COTIZACION (CODCOTIZACION, CODMONEDA, FECHAMOVIMIENTO, VENTA, COBRO, CODEMPRESA) VALUES (" & Nuevo("COTIZACION", "CODCOTIZACION") & ", 2, CONVERT(DATETIME, '01/01/2020', 103), 7000, 7000, 1)")
+            Sql("INSERT INTO COTIZACION (CODCOTIZACION, CODMONEDA, FECHAMOVIMIENTO, VENTA, COBRO, CODEMPRESA) VALUES (" & Cod("COTIZACION", "CODCOTIZACION") & ", 2, CONVERT(DATETIME, '01/01/2020', 103), 7000, 7000, 1)")
         End If
         Return n
     End Function
     ''' <summary>A product "PRC" + code of a line of its own with its cost and 10% IVA, and the stock held in branch 1.</summary>
     Private Shared Function Producto(ByVal costo As Decimal, ByVal stock As Decimal) As Long
-        Dim p = Nuevo("PRODUCTOS", "CODPRODUCTO")
+        Dim p = Cod("PRODUCTOS", "CODPRODUCTO")
         If Valor("SELECT COUNT(*) FROM IVA WHERE PORCENTAJEIVA = 10") = 0 Then
-            Sql("INSERT INTO IVA (CODIVA, NUMIVA, DESIVA, PORCENTAJEIVA, COHEFICIENTE, PRIORIDAD, CODEMPRESA) VALUES (" & Nuevo("IVA", "CODIVA") & ", 'I10', 'IVA 10', 10, 1.1, 0, 1)")
+            Sql("INSERT INTO IVA (CODIVA, NUMIVA, DESIVA, PORCENTAJEIVA, COHEFICIENTE, PRIORIDAD, CODEMPRESA) VALUES (" & Cod("IVA", "CODIVA") & ", 'I10', 'IVA 10', 10, 1.1, 0, 1)")
         End If
-        Dim l = Nuevo("LINEA", "CODLINEA")
+        Dim l = Cod("LINEA", "CODLINEA")
         Sql("INSERT INTO LINEA (CODLINEA, NUMLINEA, DESLINEA, CODEMPRESA) VALUES (" & l & ", 'LC" & l & "', 'LINEA COMPRAS', 1)", _
             "INSERT INTO PRODUCTOS (CODPRODUCTO, CODIGOBARRA, DESPRODUCTO, CODLINEA, CODMONEDA, ULTIMOCOSTO, COSTOPROMEDIO, CODIVA, CODEMPRESA) SELECT " & p & ", 'PRC" & p & "', 'ARTICULO " & p & "', " & l & ", 1, " & costo & ", " & costo & ", MIN(CODIVA), 1 FROM IVA WHERE PORCENTAJEIVA = 10", _
             "INSERT INTO PRODUCTOSUCURSAL (CODPRODUCTO, CODSUCURSAL, CANTIDAD, CODEMPRESA) VALUES (" & p & ", 1, " & stock & ", 1)")
@@ -48,7 +39,7 @@ Public Class ComprasTests
     End Function
     ''' <summary>A purchase of the supplier with voucher "C" + n and number "F" + n: (product, units, cost) per line, exempt of IVA.</summary>
     Private Shared Function Compra(ByVal n As Long, ByVal fecha As String, ByVal ParamArray lineas()() As Object) As Long
-        Dim c = Nuevo("COMPRAS", "CODCOMPRA"), total As Decimal = 0
+        Dim c = Cod("COMPRAS", "CODCOMPRA"), total As Decimal = 0
         For i As Integer = 0 To lineas.Length - 1
             total += CDec(lineas(i)(1)) * CDec(lineas(i)(2))
             Sql("INSERT INTO COMPRASDETALLE (CODCOMPRA, LINEA, CODPRODUCTO, CODSUCURSAL, CANTIDADCOMPRA, COSTOBRUTO, IVA, CODEMPRESA) VALUES (" & c & ", " & i + 1 & ", " & lineas(i)(0) & ", 1, " & lineas(i)(1) & ", " & lineas(i)(2) & ", 0, 1)")
@@ -62,7 +53,7 @@ Public Class ComprasTests
     <Fact>
     Public Sub OrdenCompra_GrabaConElNumeroDelRangoEImprime()
         Dim n = Proveedor(), p = Producto(1100, 0), q = Producto(550, 0)
-        Dim t = Nuevo("TIPOTRANSPORTE", "CODTRANSPORTE")
+        Dim t = Cod("TIPOTRANSPORTE", "CODTRANSPORTE")
         Sql("INSERT INTO TIPOTRANSPORTE (CODTRANSPORTE, NUMTRANSPORTE, DESTRANSPORTE, CODEMPRESA) VALUES (" & t & ", 'T" & t & "', 'CAMION', 1)", _
             "INSERT INTO DETPC (CODEMPRESA, CODSUCURSAL, IP, CODCOMPROBANTE, RANGO1, RANGO2, ULTIMO, IMPRESORA) SELECT 1, 1, '" & Stock.Principal.IpMaquina & "', CODCOMPROBANTE, 1, 999, 41, 'PDF' FROM TIPOCOMPROBANTE WHERE NUMTIPOCOMPRO = 'C" & n & "'")
         Dim f = Sesion.Abrir(Of Stock.OrdenCompra)()
@@ -107,7 +98,7 @@ Public Class ComprasTests
     <Fact>
     Public Sub OrdenCompra_AceptadaNoSeElimina()
         Dim n = Proveedor(), p = Producto(100, 0)
-        Dim o = Nuevo("ORDENCOMPRA", "CODORDENCOMPRA")
+        Dim o = Cod("ORDENCOMPRA", "CODORDENCOMPRA")
         Sql("INSERT INTO ORDENCOMPRA (CODORDENCOMPRA, NUMORDENCOMPRA, CODCOMPROBANTE, CODSUCURSAL, CODPROVEEDOR, CODMONEDA, FECHAORDEN, ESTADO, CODEMPRESA) SELECT " & o & ", '7', CODCOMPROBANTE, 1, " & n & ", 1, GETDATE(), 1, 1 FROM TIPOCOMPROBANTE WHERE NUMTIPOCOMPRO = 'C" & n & "'", _
             "INSERT INTO ORDENCOMPRADETALLE (CODORDENCOMPRA, LINEA, CODPRODUCTO, CANTIDAD, COSTO, CODEMPRESA) VALUES (" & o & ", 1, " & p & ", 1, 100, 1)")
         Dim f = Sesion.Abrir(Of Stock.OrdenCompra)()
@@ -203,7 +194,7 @@ Public Class ComprasTests
     Public Sub DigCompra_AsignaLaImagenALaCompraBuscada()
         Dim n = Proveedor(), p = Producto(100, 0)
         Dim c = Compra(n, Now.ToString("dd/MM/yyyy"), New Object() {p, 1, 100})
-        Dim i = Nuevo("MOVIIMAGENDET", "CODIMAGEN")
+        Dim i = Cod("MOVIIMAGENDET", "CODIMAGEN")
         Dim png As Byte()
         Using b As New Drawing.Bitmap(4, 4), ms As New IO.MemoryStream
             b.Save(ms, Drawing.Imaging.ImageFormat.Png)

@@ -55,7 +55,7 @@ Public Class ContablesTests
         H.Ctl(Of Control)(f, "TextBox2").Text = "ZZ CAMBIADO " & a
         H.Pulsar(f, "cmdGrabar")
         Assert.Equal("Registro Modificado", H.Aviso())
-        Assert.Equal(1, H.Contar(tabla & " WHERE " & numero & " = '" & a & "' AND " & descripcion & " = 'ZZ CAMBIADO " & a & "'"))
+        Assert.Equal(1, Contar(tabla & " WHERE " & numero & " = '" & a & "' AND " & descripcion & " = 'ZZ CAMBIADO " & a & "'"))
         H.Pulsar(f, "cmdUltimo")
         H.Buscar(f, "ZZ CAMBIADO " & a)
         Assert.Equal(a, H.Texto(f, "TextBox1"))
@@ -68,7 +68,7 @@ Public Class ContablesTests
         Assert.Equal(b, H.Texto(f, "TextBox1"))
         H.Baja(f)
         Assert.Equal("Registro Eliminado", H.Aviso())
-        Assert.Equal(0, H.Contar(tabla & " WHERE " & numero & " = '" & b & "'"))
+        Assert.Equal(0, Contar(tabla & " WHERE " & numero & " = '" & b & "'"))
         f.Close()
     End Sub
 #End Region
@@ -90,8 +90,8 @@ Public Class ContablesTests
             Sub(f, a)
                 Assert.Equal("IVA DEBITO", H.Texto(f, "Label8"))
                 Assert.Equal("IVA CREDITO", H.Texto(f, "Label9"))
-                Assert.Equal(1, H.Contar("IVA WHERE NUMIVA = '" & a & "' AND PORCENTAJEIVA = 10 AND COHEFICIENTE = 1.1 AND CUENTADEBE = " & debe(0) & " AND CUENTAHABER = " & haber(0) & " AND PRIORIDAD = 0"))
-                Assert.Equal(1, H.Contar("IVA WHERE PRIORIDAD = 1 AND CODEMPRESA = 1"))
+                Assert.Equal(1, Contar("IVA WHERE NUMIVA = '" & a & "' AND PORCENTAJEIVA = 10 AND COHEFICIENTE = 1.1 AND CUENTADEBE = " & debe(0) & " AND CUENTAHABER = " & haber(0) & " AND PRIORIDAD = 0"))
+                Assert.Equal(1, Contar("IVA WHERE PRIORIDAD = 1 AND CODEMPRESA = 1"))
             End Sub)
     End Sub
 
@@ -144,7 +144,7 @@ Public Class ContablesTests
                 Assert.True(H.Ctl(Of CheckBox)(f, "CheckBox2").Checked)
                 Assert.False(H.Ctl(Of CheckBox)(f, "CheckBox1").Checked)
                 Assert.Equal("VENTAS CONTADO", H.Texto(f, "Label4"))
-                Assert.Equal(1, H.Contar("TIPOCOMPROBANTE WHERE NUMTIPOCOMPRO = '" & a & "' AND VENTAS = 1 AND COMPRAS = 0 AND CONTROLTIMBRADO = 1 AND CODPLANCUENTA = " & cta(0)))
+                Assert.Equal(1, Contar("TIPOCOMPROBANTE WHERE NUMTIPOCOMPRO = '" & a & "' AND VENTAS = 1 AND COMPRAS = 0 AND CONTROLTIMBRADO = 1 AND CODPLANCUENTA = " & cta(0)))
             End Sub)
     End Sub
 
@@ -187,7 +187,7 @@ Public Class ContablesTests
                                       H.Evento(f, "TextBox3_Validated")
                                       Assert.Equal("Código no existe", H.Aviso())
                                   End Sub)
-        Assert.Equal(1, H.Contar("CENTROCOSTO WHERE NUMCENTRO = '" & a & "' AND CODSUCURSAL IS NULL"))
+        Assert.Equal(1, Contar("CENTROCOSTO WHERE NUMCENTRO = '" & a & "' AND CODSUCURSAL IS NULL"))
         f.Close()
     End Sub
 
@@ -209,7 +209,7 @@ Public Class ContablesTests
                                  End Sub)
         Assert.Equal("Registro guardado correctamente", H.Aviso())
         Dim codA As String = CStr(Sesion.Consultar("SELECT CODLISTA FROM TIPOLISTA WHERE NUMLISTA = '" & a & "'"))
-        Assert.Equal(1, H.Contar("TIPOLISTA WHERE NUMLISTA = '" & b & "' AND CODMONEDA = 2 AND CODLISTABASE = " & codA & " AND REDONDEO = 100 AND PORCENTAJE = 15.5"))
+        Assert.Equal(1, Contar("TIPOLISTA WHERE NUMLISTA = '" & b & "' AND CODMONEDA = 2 AND CODLISTABASE = " & codA & " AND REDONDEO = 100 AND PORCENTAJE = 15.5"))
         Assert.Equal(a, H.Texto(f, "TextBox4"))
         Assert.Equal("LISTA " & a, H.Texto(f, "Label6"))
         Dim t As DataTable = H.Informe(f, 1)
@@ -254,7 +254,7 @@ Public Class ContablesTests
         Assert.Equal(cta(0), CStr(H.Ctl(Of Control)(f, "TxtConta1").Tag))
         H.Ctl(Of CheckBox)(f, "CheckBox2").Checked = True
         H.Evento(f, "CmdGrabar1_Click")
-        Assert.Equal(1, H.Contar("TIPOGASTODET WHERE NUMTIPOGASTODET = '" & d & "' AND CODTIPOGASTO = " & cod & " AND CODPLANCUENTA = " & cta(0) & " AND ESTADO = 1"))
+        Assert.Equal(1, Contar("TIPOGASTODET WHERE NUMTIPOGASTODET = '" & d & "' AND CODTIPOGASTO = " & cod & " AND CODPLANCUENTA = " & cta(0) & " AND ESTADO = 1"))
 
         ' Browsing back to the group shows its types.
         H.Pulsar(f, "cmdPrimero")
@@ -276,11 +276,11 @@ Public Class ContablesTests
         Sesion.AlAbrir("frmMensaje", Sub(m) m.DialogResult = DialogResult.Yes)
         H.Evento(f, "CmdBorrar1_Click")
         Assert.Equal("Registro eliminado correctamente", H.Aviso())
-        Assert.Equal(0, H.Contar("TIPOGASTODET WHERE NUMTIPOGASTODET = '" & d & "'"))
+        Assert.Equal(0, Contar("TIPOGASTODET WHERE NUMTIPOGASTODET = '" & d & "'"))
         Sesion.AlAbrir("frmMensaje", Sub(m) m.DialogResult = DialogResult.Yes)
         H.Pulsar(f, "cmdEliminar")
         Assert.Equal("Registro eliminado correctamente", H.Aviso())
-        Assert.Equal(0, H.Contar("TIPOGASTO WHERE NUMTIPOGASTO = '" & g & "'"))
+        Assert.Equal(0, Contar("TIPOGASTO WHERE NUMTIPOGASTO = '" & g & "'"))
         f.Close()
     End Sub
 
@@ -462,7 +462,7 @@ Public Class ContablesTests
             H.Ctl(Of RadioButton)(f, "RadioButton1").Checked = True
             H.Pulsar(f, "cmdGrabar")
             Assert.Equal("Registro guardado correctamente", H.Aviso())
-            Assert.Equal(1, H.Contar("VENTASCONFIG WHERE CODEMPRESA = 2 AND VENCIMIENTOFACTURA = 45 AND SIMCARD = " & lineas(0) & " AND CARGA = " & carga & " AND RANGOCOMPROBANTE = " & factura & " AND CONTROLLIMITE = 1 AND NROTIMBRADO = '12345678'"))
+            Assert.Equal(1, Contar("VENTASCONFIG WHERE CODEMPRESA = 2 AND VENCIMIENTOFACTURA = 45 AND SIMCARD = " & lineas(0) & " AND CARGA = " & carga & " AND RANGOCOMPROBANTE = " & factura & " AND CONTROLLIMITE = 1 AND NROTIMBRADO = '12345678'"))
             Assert.Equal(45L, Stock.Principal.VENCIMIENTOFACTURA)
             Assert.Equal(CLng(lineas(0)), Stock.Principal.SIMCARD)
             Assert.False(f.cmdNuevo.Enabled)
@@ -477,7 +477,7 @@ Public Class ContablesTests
             f.FlatComboBox1.SelectedIndex = 0
             H.Pulsar(f, "cmdGrabar")
             Assert.Equal("Registro Modificado", H.Aviso())
-            Assert.Equal(1, H.Contar("VENTASCONFIG WHERE CODEMPRESA = 2 AND VENCIMIENTOFACTURA = 60 AND MODIFICAPRECIO = 1"))
+            Assert.Equal(1, Contar("VENTASCONFIG WHERE CODEMPRESA = 2 AND VENCIMIENTOFACTURA = 60 AND MODIFICAPRECIO = 1"))
             Assert.Equal(60L, Stock.Principal.VENCIMIENTOFACTURA)
 
             Dim t As DataTable = H.Informe(f, 0)
@@ -488,7 +488,7 @@ Public Class ContablesTests
             Sesion.AlAbrir("frmMensaje", Sub(m) m.DialogResult = DialogResult.Yes)
             H.Pulsar(f, "cmdEliminar")
             Assert.Equal("Registro Eliminado", H.Aviso())
-            Assert.Equal(0, H.Contar("VENTASCONFIG WHERE CODEMPRESA = 2"))
+            Assert.Equal(0, Contar("VENTASCONFIG WHERE CODEMPRESA = 2"))
             Assert.True(f.cmdNuevo.Enabled)
             f.Close()
         Finally
@@ -510,7 +510,7 @@ Public Class ContablesTests
             Next
             H.Pulsar(f, "cmdGrabar")
             Assert.Equal("Especifique Codigo para la Mano de Obra en la Facturación..", H.Aviso())
-            Assert.Equal(0, H.Contar("VENTASCONFIG WHERE CODEMPRESA = 2"))
+            Assert.Equal(0, Contar("VENTASCONFIG WHERE CODEMPRESA = 2"))
             H.Pulsar(f, "cmdCancelar")
             f.Close()
         Finally

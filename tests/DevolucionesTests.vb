@@ -4,10 +4,6 @@ Imports System.Windows.Forms
 Public Class DevolucionesTests
     Private Shared ReadOnly azar As New Random
 
-    Private Shared Sub Sql(ByVal s As String)
-        BD.ABD.Ejecutar(s)
-    End Sub
-
     ' Voiding a return marks it voided and takes its returned units out of the branch's stock.
     <Fact>
     Public Sub AnularDevolucion_MarcaAnuladaYDescuentaStock()
@@ -33,10 +29,6 @@ Public Class DevolucionesTests
         Assert.Equal(7D, CDec(Sesion.Consultar("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODSUCURSAL = 1 AND CODPRODUCTO = " & n + 2)))
         f.Close()
     End Sub
-    Private Shared Sub Llamar(ByVal f As Object, ByVal nombre As String)
-        f.GetType().GetMethod(nombre, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).Invoke(f, If(nombre.Contains("_"), New Object() {f, EventArgs.Empty}, Nothing))
-    End Sub
-
     Private Shared Function C(ByVal f As Object, ByVal nombre As String) As Object
         Const b As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance
         Dim pr = f.GetType().GetProperty(nombre, b)

@@ -18,13 +18,9 @@ Public Class GeografiaTests
         Return Stock.Principal.MDI.WinPopup1.WinPopupMensaje
     End Function
 
-    Private Shared Function Contar(ByVal sql As String) As Integer
-        Return CInt(Sesion.Consultar("SELECT COUNT(*) FROM " & sql))
-    End Function
-
     ''' <summary>Calls a screen's own (private) routine, as its keys and boxes do.</summary>
     Private Shared Sub Llamar(ByVal f As Form, ByVal rutina As String, ByVal ParamArray args() As Object)
-        f.GetType.GetMethod(rutina, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).Invoke(f, args)
+        Sesion.Llamar(f, rutina, args)
         Sesion.Esperar()
     End Sub
 

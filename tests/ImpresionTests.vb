@@ -4,9 +4,9 @@ Imports System.Windows.Forms
 Public Class ImpresionTests
     ''' <summary>A till of branch 1 with its collector; the sales made meanwhile are paid at it.</summary>
     Private Shared Function Caja() As String
-        Dim cob As Long = Venta.Cod("COBRADOR", "CODCOBRADOR"), caj As Long = Venta.Cod("CAJA", "NUMCAJA"), num As String = Venta.Nuevo("K")
-        Venta.Sql("INSERT INTO COBRADOR (CODCOBRADOR, NUMCOBRADOR, DESCOBRADOR, CODEMPRESA) VALUES (" & cob & ", '" & num & "', 'CAJERO " & num & "', 1)")
-        Venta.Sql("INSERT INTO CAJA (NUMCAJA, NUMEROCAJA, DESCAJA, CODCOBRADOR, CODSUCURSAL, CODEMPRESA) VALUES (" & caj & ", '" & num & "', 'CAJA " & num & "', " & cob & ", 1, 1)")
+        Dim cob As Long = Cod("COBRADOR", "CODCOBRADOR"), caj As Long = Cod("CAJA", "NUMCAJA"), num As String = Venta.Nuevo("K")
+        Sql("INSERT INTO COBRADOR (CODCOBRADOR, NUMCOBRADOR, DESCOBRADOR, CODEMPRESA) VALUES (" & cob & ", '" & num & "', 'CAJERO " & num & "', 1)")
+        Sql("INSERT INTO CAJA (NUMCAJA, NUMEROCAJA, DESCAJA, CODCOBRADOR, CODSUCURSAL, CODEMPRESA) VALUES (" & caj & ", '" & num & "', 'CAJA " & num & "', " & cob & ", 1, 1)")
         Stock.Principal.NumCaja = caj
         Return num
     End Function
@@ -101,14 +101,14 @@ Public Class ImpresionTests
 
     ''' <summary>Branches s (origin) and s+1, voucher type t, a product and transfers numbered num + 1, 2 … (estado 1: already printed).</summary>
     Private Shared Sub Transferencias(ByVal t As String, ByVal num As String, ByVal ParamArray estados() As Integer)
-        Dim s As Long = Venta.Cod("SUCURSAL", "CODSUCURSAL"), c As Long = Venta.Cod("TIPOCOMPROBANTE", "CODCOMPROBANTE"), p As Long = Venta.Cod("PRODUCTOS", "CODPRODUCTO")
-        Venta.Sql("INSERT INTO SUCURSAL (CODSUCURSAL, NUMSUCURSAL, DESSUCURSAL, CODEMPRESA) VALUES (" & s & ", '" & t & "', 'ORIGEN', 1), (" & s + 1 & ", '" & t & "D', 'DESTINO', 1)")
-        Venta.Sql("INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, NUMTIPOCOMPRO, DESCOMPROBANTE, CODEMPRESA) VALUES (" & c & ", '" & t & "', 'REMISION', 1)")
-        Venta.Sql("INSERT INTO PRODUCTOS (CODPRODUCTO, CODIGOBARRA, DESPRODUCTO, COSTOPROMEDIO, ULTIMOCOSTO, FECHAINGRESO, CODEMPRESA) VALUES (" & p & ", '" & t & "', 'PRODUCTO " & t & "', 100, 100, GETDATE(), 1)")
+        Dim s As Long = Cod("SUCURSAL", "CODSUCURSAL"), c As Long = Cod("TIPOCOMPROBANTE", "CODCOMPROBANTE"), p As Long = Cod("PRODUCTOS", "CODPRODUCTO")
+        Sql("INSERT INTO SUCURSAL (CODSUCURSAL, NUMSUCURSAL, DESSUCURSAL, CODEMPRESA) VALUES (" & s & ", '" & t & "', 'ORIGEN', 1), (" & s + 1 & ", '" & t & "D', 'DESTINO', 1)")
+        Sql("INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, NUMTIPOCOMPRO, DESCOMPROBANTE, CODEMPRESA) VALUES (" & c & ", '" & t & "', 'REMISION', 1)")
+        Sql("INSERT INTO PRODUCTOS (CODPRODUCTO, CODIGOBARRA, DESPRODUCTO, COSTOPROMEDIO, ULTIMOCOSTO, FECHAINGRESO, CODEMPRESA) VALUES (" & p & ", '" & t & "', 'PRODUCTO " & t & "', 100, 100, GETDATE(), 1)")
         For i As Integer = 0 To estados.Length - 1
-            Dim tr As Long = Venta.Cod("TRANSFERENCIAS", "CODTRANSFERENCIA")
-            Venta.Sql("INSERT INTO TRANSFERENCIAS (CODTRANSFERENCIA, NUMTRANSFERENCIA, CODSUCURSAL, SUCURSALDESTINO, CODCOMPROBANTE, FECHATRANSFERENCIA, ESTADO, CODEMPRESA) VALUES (" & tr & ", '" & num & i + 1 & "', " & s & ", " & s + 1 & ", " & c & ", GETDATE(), " & estados(i) & ", 1)")
-            Venta.Sql("INSERT INTO TRANSFERENCIASDETALLE (CODTRANSFERENCIA, LINEA, CODPRODUCTO, CANTIDADTRANFERENCIA) VALUES (" & tr & ", 1, " & p & ", " & i + 3 & ")")
+            Dim tr As Long = Cod("TRANSFERENCIAS", "CODTRANSFERENCIA")
+            Sql("INSERT INTO TRANSFERENCIAS (CODTRANSFERENCIA, NUMTRANSFERENCIA, CODSUCURSAL, SUCURSALDESTINO, CODCOMPROBANTE, FECHATRANSFERENCIA, ESTADO, CODEMPRESA) VALUES (" & tr & ", '" & num & i + 1 & "', " & s & ", " & s + 1 & ", " & c & ", GETDATE(), " & estados(i) & ", 1)")
+            Sql("INSERT INTO TRANSFERENCIASDETALLE (CODTRANSFERENCIA, LINEA, CODPRODUCTO, CANTIDADTRANFERENCIA) VALUES (" & tr & ", 1, " & p & ", " & i + 3 & ")")
         Next
     End Sub
 

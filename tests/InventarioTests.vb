@@ -4,10 +4,6 @@ Imports System.Windows.Forms
 Public Class InventarioTests
     Private Shared ReadOnly azar As New Random
 
-    Private Shared Sub Sql(ByVal s As String)
-        BD.ABD.Ejecutar(s)
-    End Sub
-
     ''' <summary>A branch n, an inventory voucher and three products (I n+1..n+3) with stock 10, 6 and 5 there; returns n.</summary>
     Private Shared Function Datos() As Integer
         Dim n As Integer = azar.Next(10000, 99999) * 10
@@ -20,10 +16,6 @@ Public Class InventarioTests
         Next
         Return n
     End Function
-
-    Private Shared Sub Llamar(ByVal f As Form, ByVal metodo As String)
-        f.GetType().GetMethod(metodo, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, New Object() {f, EventArgs.Empty})
-    End Sub
 
     ''' <summary>A new count numbered num at branch n (general or partial) with the lines {product, units}.</summary>
     Private Shared Function Cargar(ByVal n As Integer, ByVal num As String, ByVal general As Boolean, ByVal ParamArray lineas()() As Integer) As Stock.Inventario
@@ -46,10 +38,6 @@ Public Class InventarioTests
         Dim f = Cargar(n, num, general, lineas)
         f.cmdGrabar.PerformClick()
         Return f
-    End Function
-
-    Private Shared Function Valor(ByVal sql As String) As Decimal
-        Return CDec(Sesion.Consultar(sql))
     End Function
 
     Private Shared Function Existencia(ByVal producto As Integer, ByVal sucursal As Integer) As Decimal

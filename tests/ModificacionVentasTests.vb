@@ -41,7 +41,7 @@ Public Class ModificacionVentasTests
     Public Sub AutorizarImpresion_HabilitaLaReimpresionDeLoImpreso()
         Dim d As New Venta.Datos
         Dim cod = Venta.Grabada(d)
-        Venta.Sql("UPDATE VENTAS SET ESTADOIMPRESION = 1 WHERE CODVENTA = " & cod)
+        Sql("UPDATE VENTAS SET ESTADOIMPRESION = 1 WHERE CODVENTA = " & cod)
         Dim f = Sesion.Abrir(Of Stock.AutorizarImpresión)()
         Venta.Escuchar(f)
         f.TextBox3.Text = d.Comprobante : Venta.Validar(f, "TextBox3")
@@ -97,20 +97,20 @@ Public Class ModificacionVentasTests
         Dim f = Sesion.Abrir(Of Stock.Ventas_modifica)()
         Venta.Escuchar(f)
         f.TextBox1.Text = cod.ToString
-        Venta.Llamar(f, "AsignarDataBindsBuscar", cod)
+        Llamar(f, "AsignarDataBindsBuscar", cod)
         Assert.Equal(d.Cliente, f.TextBox2.Text)
         Sesion.Responder(DialogResult.Yes)
         f.cmdModificar.PerformClick()
         Assert.Equal("&GrabarMod.", f.cmdGrabar.Text)
-        Venta.Llamar(f, "cmdCobro_Click", Nothing, EventArgs.Empty)
+        Llamar(f, "cmdCobro_Click", Nothing, EventArgs.Empty)
         Venta.Campo(f, "lineaCobro", 0)
-        Venta.Llamar(f, "EliminarFormaCobro")
+        Llamar(f, "EliminarFormaCobro")
         f.TextBox23.Text = "EFE" : Venta.Validar(f, "TextBox23")
         f.TextBox24.Text = "1" : Venta.Validar(f, "TextBox24")
         If Val(f.TxtMoneda29.Text) = 0 Then f.TxtMoneda29.Text = "1"
         f.TxtMoneda28.Text = "30000"
-        Venta.Llamar(f, "cmdAceptaFormaCobro_Click", Nothing, EventArgs.Empty)
-        Venta.Llamar(f, "cmdSalirFormaCobro_Click", Nothing, EventArgs.Empty)
+        Llamar(f, "cmdAceptaFormaCobro_Click", Nothing, EventArgs.Empty)
+        Llamar(f, "cmdSalirFormaCobro_Click", Nothing, EventArgs.Empty)
         If Val(f.TxtMoneda2.Text) = 0 Then f.TxtMoneda2.Text = "1"
         f.cmdGrabar.PerformClick()
         Sesion.Responder(DialogResult.OK)

@@ -4,14 +4,6 @@ Imports System.Reflection
 
 ''' <summary>Supplier payments: a purchase with instalments owed, paid through Paganzas.</summary>
 Public Class PagosTests
-    Private Shared Function Cod(ByVal tabla As String, ByVal campo As String) As Long
-        Return CLng(Sesion.Consultar("SELECT ISNULL(MAX(" & campo & "), 0) + 1 FROM " & tabla))
-    End Function
-
-    Private Shared Sub Llamar(ByVal f As Object, ByVal metodo As String)
-        f.GetType().GetMethod(metodo, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(f, New Object() {f, EventArgs.Empty})
-    End Sub
-
     ''' <summary>A supplier and a purchase of two instalments of 100000; gives CODCOMPRA.</summary>
     Private Shared Function Compra(ByRef codProv As Long, ByRef codCompro As Long, ByRef numCompra As String) As Long
         Sesion.Iniciar()

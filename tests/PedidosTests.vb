@@ -3,21 +3,13 @@ Imports System.Windows.Forms
 
 ''' <summary>Orders (Pedidos) made through their screen, on a customer, list and products of the test's own.</summary>
 Public Class PedidosTests
-    Private Shared Function Sig(ByVal tabla As String, ByVal campo As String) As Long
-        Return CLng(Sesion.Consultar("SELECT ISNULL(MAX(" & campo & "), 0) + 1 FROM " & tabla))
-    End Function
-
-    Private Shared Sub Llamar(ByVal f As Object, ByVal metodo As String)
-        f.GetType().GetMethod(metodo, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).Invoke(f, Nothing)
-    End Sub
-
     ''' <summary>A customer, a voucher type, a price list and two products; returns their codes.</summary>
     Private Shared Function Datos() As Long()
-        Dim cli = Sig("CLIENTES", "CODCLIENTE"), comp = Sig("TIPOCOMPROBANTE", "CODCOMPROBANTE"), lista = Sig("TIPOLISTA", "CODLISTA")
+        Dim cli = Sesion.Cod("CLIENTES", "CODCLIENTE"), comp = Sesion.Cod("TIPOCOMPROBANTE", "CODCOMPROBANTE"), lista = Sesion.Cod("TIPOLISTA", "CODLISTA")
         BD.ABD.Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, NUMCLIENTE, APELLIDO, NOMBRE, CODEMPRESA) VALUES (" & cli & ", 'PC" & cli & "', 'GOMEZ', 'ANA', 1)")
         BD.ABD.Ejecutar("INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, NUMTIPOCOMPRO, DESCOMPROBANTE, CODEMPRESA) VALUES (" & comp & ", 'PE" & comp & "', 'PEDIDO', 1)")
         BD.ABD.Ejecutar("INSERT INTO TIPOLISTA (CODLISTA, NUMLISTA, DESLISTA, CODEMPRESA) VALUES (" & lista & ", 'L" & lista & "', 'LISTA PEDIDO', 1)")
-        Dim p1 = Sig("PRODUCTOS", "CODPRODUCTO")
+        Dim p1 = Sesion.Cod("PRODUCTOS", "CODPRODUCTO")
         BD.ABD.Ejecutar("INSERT INTO PRODUCTOS (CODPRODUCTO, CODIGOBARRA, DESPRODUCTO, CODMONEDA, CODEMPRESA) VALUES (" & p1 & ", 'PB" & p1 & "', 'ARROZ " & p1 & "', 1, 1)")
         BD.ABD.Ejecutar("INSERT INTO PRODUCTOS (CODPRODUCTO, CODIGOBARRA, DESPRODUCTO, CODMONEDA, CODEMPRESA) VALUES (" & p1 + 1 & ", 'PB" & p1 + 1 & "', 'FIDEO " & p1 + 1 & "', 1, 1)")
         Return New Long() {cli, comp, lista, p1, p1 + 1}
@@ -113,7 +105,7 @@ Public Class PedidosTests
         Assert.Contains("GOMEZ", CStr(conci.Rows(0)("CLIENTE")))
         Assert.False(CBool(conci.Rows(0)("ACOPIO")))
         ' The user marks the order, picks delivery man, driver and voucher, and saves the sheet.
-        Dim ven = Sig("VENDEDOR", "CODVENDEDOR"), cho = Sig("CHOFERES", "CODCHOFER")
+        Dim ven = Sesion.Cod("VENDEDOR", "CODVENDEDOR"), cho = Sesion.Cod("CHOFERES", "CODCHOFER")
         BD.ABD.Ejecutar("INSERT INTO VENDEDOR (CODVENDEDOR, NUMVENDEDOR, DESVENDEDOR, CODEMPRESA) VALUES (" & ven & ", 'R" & ven & "', 'REPARTIDOR', 1)")
         BD.ABD.Ejecutar("INSERT INTO CHOFERES (CODCHOFER, NUMCHOFER, DESCHOFER, CODEMPRESA) VALUES (" & cho & ", 'CH" & cho & "', 'CHOFER', 1)")
         BD.ABD.Ejecutar("INSERT INTO DETPC (CODEMPRESA, CODSUCURSAL, IP, CODCOMPROBANTE, RANGO1, RANGO2, ULTIMO) VALUES (1, 1, '" & Stock.Principal.IpMaquina & "', " & d(1) & ", 1, 999, 40)")
@@ -147,7 +139,7 @@ Public Class PedidosTests
         Dim p As Stock.Pedidos = Nothing
         Dim cod = Pedido(d, p)
         p.Close()
-        Dim aco = Sig("ACOPIO", "CODACOPIO")
+        Dim aco = Sesion.Cod("ACOPIO", "CODACOPIO")
         BD.ABD.Ejecutar("INSERT INTO ACOPIO (CODACOPIO, NUMACOPIO, CODCOMPROBANTE, CODSUCURSAL, FECHAACOPIO, CODEMPRESA) VALUES (" & aco & ", 'A" & aco & "', " & d(1) & ", 1, '" & Today.ToString("yyyy-MM-dd") & "', 1)")
         BD.ABD.Ejecutar("INSERT INTO ACOPIODETALLE (CODACOPIO, CODPEDIDO) VALUES (" & aco & ", " & cod & ")")
         Dim f = Sesion.Abrir(Of Stock.PlanillaAcopioReparto)()
@@ -196,7 +188,7 @@ Public Class PedidosTests
         Llamar(f, "Cancelar")
         f.Ultimo()
         Assert.Equal(CStr(cod), f.TextBox1.Text)
-        Dim aco = Sig("ACOPIODETALLE", "CODACOPIO")
+        Dim aco = Sesion.Cod("ACOPIODETALLE", "CODACOPIO")
         BD.ABD.Ejecutar("INSERT INTO ACOPIODETALLE (CODACOPIO, CODPEDIDO) VALUES (" & aco & ", " & cod & ")")
         Llamar(f, "Eliminar")
         Assert.Equal(1, CInt(Sesion.Consultar("SELECT COUNT(*) FROM PEDIDO WHERE CODPEDIDO = " & cod)))
@@ -235,7 +227,7 @@ Public Class PedidosTests
         Dim p As Stock.Pedidos = Nothing
         Dim cod = Pedido(d, p)
         p.Close()
-        Dim aco = Sig("ACOPIO", "CODACOPIO"), ven = Sig("VENDEDOR", "CODVENDEDOR")
+        Dim aco = Sesion.Cod("ACOPIO", "CODACOPIO"), ven = Sesion.Cod("VENDEDOR", "CODVENDEDOR")
         BD.ABD.Ejecutar("INSERT INTO VENDEDOR (CODVENDEDOR, NUMVENDEDOR, DESVENDEDOR, CODEMPRESA) VALUES (" & ven & ", 'R" & ven & "', 'REPARTIDOR', 1)")
         BD.ABD.Ejecutar("INSERT INTO ACOPIO (CODACOPIO, NUMACOPIO, CODCOMPROBANTE, CODSUCURSAL, CODVENDEDOR, FECHAACOPIO, CODEMPRESA) VALUES (" & aco & ", 'A" & aco & "', " & d(1) & ", 1, " & ven & ", '" & Today.ToString("yyyy-MM-dd") & "', 1)")
         BD.ABD.Ejecutar("INSERT INTO ACOPIODETALLE (CODACOPIO, CODPEDIDO) VALUES (" & aco & ", " & cod & ")")

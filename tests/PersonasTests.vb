@@ -57,10 +57,6 @@ Public Class PersonasTests
         Return Stock.Principal.MDI.WinPopup1.WinPopupMensaje
     End Function
 
-    Private Shared Function Contar(ByVal sql As String) As Integer
-        Return CInt(Sesion.Consultar("SELECT COUNT(*) FROM " & sql))
-    End Function
-
     ''' <summary>The report button's data (first table), its viewer closed again.</summary>
     Private Shared Function Informe(ByVal f As Form) As DataTable
         ' The viewer answers a mouse move with a message box ("hola"): the pointer is kept off it.
@@ -113,7 +109,7 @@ Public Class PersonasTests
     End Function
 
     Private Shared Sub Llamar(ByVal f As Form, ByVal metodo As String)
-        f.GetType().GetMethod(metodo, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, Nothing)
+        Sesion.Llamar(f, metodo)
         Sesion.Esperar(30)
     End Sub
 #End Region

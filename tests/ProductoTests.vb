@@ -250,6 +250,7 @@ Public Class ProductoTests
         Dim b As New Stock.BuscarCodigo
         Sesion.AlAbrir("BuscarCodigo", Sub(v)
                                            b.txtBuscar.Text = "GUA"
+                                           Sesion.Esperar()
                                            ' Enter takes the row and closes the active window (there is none under Xvfb).
                                            Dim enter = v.GetType().GetMethod("txtBuscar_KeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                                            Try

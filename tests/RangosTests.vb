@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 
 Public Class RangosTests
     Private Shared Sub Llamar(ByVal f As Object, ByVal metodo As String)
-        f.GetType().GetMethod(metodo, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).Invoke(f, New Object() {f, EventArgs.Empty})
+        Sesion.Llamar(f, metodo)
         Sesion.Esperar()
     End Sub
 
@@ -19,10 +19,6 @@ Public Class RangosTests
 
     Private Shared Function Unico(ByVal prefijo As String) As String
         Return prefijo & Guid.NewGuid().ToString("N").Substring(0, 6).ToUpper()
-    End Function
-
-    Private Shared Function Contar(ByVal sql As String) As Integer
-        Return CInt(Sesion.Consultar("SELECT COUNT(*) FROM " & sql))
     End Function
 
     ' A voucher type of the company with a unique number; gives back that number.

@@ -107,4 +107,33 @@ Public Module Sesion
     Public Function Consultar(ByVal sql As String) As Object
         Return BD.ABD.Consulta(sql).Tables(0).Rows(0)(0)
     End Function
+
+    ''' <summary>The next free code of a table: MAX(campo) + 1.</summary>
+    Public Function Cod(ByVal tabla As String, ByVal campo As String) As Long
+        Return CLng(Consultar("SELECT ISNULL(MAX(" & campo & "), 0) + 1 FROM " & tabla))
+    End Function
+
+    ''' <summary>Runs statements on the program's own connection.</summary>
+    Public Sub Sql(ByVal ParamArray sentencias() As String)
+        For Each s As String In sentencias
+            BD.ABD.Ejecutar(s)
+        Next
+    End Sub
+
+    ''' <summary>How many rows a query's FROM part ("TABLA WHERE …") gives.</summary>
+    Public Function Contar(ByVal donde As String) As Integer
+        Return CInt(Consultar("SELECT COUNT(*) FROM " & donde))
+    End Function
+
+    ''' <summary>The first value of a query, as a number.</summary>
+    Public Function Valor(ByVal sql As String) As Decimal
+        Return CDec(Consultar(sql))
+    End Function
+
+    ''' <summary>Calls a private member of a screen; an event handler called with no arguments gets (f, EventArgs.Empty).</summary>
+    Public Function Llamar(ByVal f As Object, ByVal metodo As String, ByVal ParamArray args() As Object) As Object
+        Dim m = f.GetType().GetMethod(metodo, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance)
+        If args.Length = 0 AndAlso m.GetParameters().Length = 2 Then args = New Object() {f, EventArgs.Empty}
+        Return m.Invoke(f, args)
+    End Function
 End Module

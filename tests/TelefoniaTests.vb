@@ -325,9 +325,6 @@ Public Class TelefoniaTests
         Assert.DoesNotContain(n & "1 ", texto(1))
     End Sub
 
-    Private Shared Function Siguiente(ByVal codigo As String, ByVal tabla As String) As Integer
-        Return CInt(Sesion.Consultar("SELECT ISNULL(MAX(" & codigo & "), 0) + 1 FROM " & tabla))
-    End Function
 
     ' ConsultaESN: the equipment's supplier and purchase, its branch and its adjustment (in less),
     ' on screen and in the report.
@@ -335,11 +332,11 @@ Public Class TelefoniaTests
     Public Sub ConsultaESN_MuestraLaHistoriaDelEquipo()
         Sesion.Iniciar()
         Dim esn = "ESN" & Marca, prod = Producto("Q" & Marca, "EQUIPO PRUEBA")
-        Dim prov = Siguiente("CODPROVEEDOR", "PROVEEDOR"), com = Siguiente("CODCOMPRA", "COMPRAS"), aju = Siguiente("CODAJUSTE", "AJUSTE")
+        Dim prov = Cod("PROVEEDOR", "CODPROVEEDOR"), com = Cod("COMPRAS", "CODCOMPRA"), aju = Cod("AJUSTE", "CODAJUSTE")
         Ejecutar("INSERT INTO PROVEEDOR (CODPROVEEDOR, NUMPROVEEDOR, APELLIDO, NOMBRE, CODEMPRESA) VALUES (" & prov & ", 'PV" & Marca & "', 'TELECEL', 'SA', 1)")
         Ejecutar("INSERT INTO COMPRAS (CODCOMPRA, NUMCOMPRA, CODCOMPROBANTE, CODSUCURSAL, CODPROVEEDOR, CODMONEDA, FECHACOMPRA, CODEMPRESA) VALUES (" & com & ", 'C" & Marca & "', 1, 1, " & prov & ", 1, CONVERT(DATETIME, '02/01/2024', 103), 1)")
         Ejecutar("INSERT INTO AJUSTE (CODAJUSTE, NUMAJUSTE, CODSUCURSAL, FECHAAJUSTE, TIPOAJUSTE, CODEMPRESA) VALUES (" & aju & ", 'AJ" & Marca & "', 1, CONVERT(DATETIME, '10/02/2024', 103), 0, 1)")
-        Ejecutar("INSERT INTO EQUIPOSSTOCK (CODEQUIPO, ESN, CODPRODUCTO, CODSUCURSAL, ESTADO, CODCOMPRA, CODAJUSTE, CODEMPRESA) VALUES (" & Siguiente("CODEQUIPO", "EQUIPOSSTOCK") & ", '" & esn & "', " & prod & ", 1, 1, " & com & ", " & aju & ", 1)")
+        Ejecutar("INSERT INTO EQUIPOSSTOCK (CODEQUIPO, ESN, CODPRODUCTO, CODSUCURSAL, ESTADO, CODCOMPRA, CODAJUSTE, CODEMPRESA) VALUES (" & Cod("EQUIPOSSTOCK", "CODEQUIPO") & ", '" & esn & "', " & prod & ", 1, 1, " & com & ", " & aju & ", 1)")
         Dim f = Sesion.Abrir(Of Stock.ConsultaESN)()
         f.TextBox1.Text = esn
         f.cmdConsultar.PerformClick()
@@ -374,10 +371,10 @@ Public Class TelefoniaTests
     Public Sub ConsultaSimcard_MuestraLaVenta()
         Sesion.Iniciar()
         Dim sim = "SIM" & Marca, prod = Producto("S" & Marca, "CHIP PRUEBA")
-        Dim cli = Siguiente("CODCLIENTE", "CLIENTES"), ven = Siguiente("CODVENTA", "VENTAS")
+        Dim cli = Cod("CLIENTES", "CODCLIENTE"), ven = Cod("VENTAS", "CODVENTA")
         Ejecutar("INSERT INTO CLIENTES (CODCLIENTE, NUMCLIENTE, APELLIDO, NOMBRE, CODEMPRESA) VALUES (" & cli & ", 'CL" & Marca & "', 'GOMEZ', 'ANA', 1)")
         Ejecutar("INSERT INTO VENTAS (CODVENTA, NUMVENTA, CODCOMPROBANTE, CODSUCURSAL, CODCLIENTE, CODMONEDA, FECHAVENTA, CODEMPRESA) VALUES (" & ven & ", 'V" & Marca & "', 1, 1, " & cli & ", 1, CONVERT(DATETIME, '20/03/2024', 103), 1)")
-        Ejecutar("INSERT INTO SIMCCARDSTOCK (CODSIMCARD, NUMSINCARD, CODPRODUCTO, CODSUCURSAL, ESTADO, CODVENTA, CODEMPRESA) VALUES (" & Siguiente("CODSIMCARD", "SIMCCARDSTOCK") & ", '" & sim & "', " & prod & ", 1, 1, " & ven & ", 1)")
+        Ejecutar("INSERT INTO SIMCCARDSTOCK (CODSIMCARD, NUMSINCARD, CODPRODUCTO, CODSUCURSAL, ESTADO, CODVENTA, CODEMPRESA) VALUES (" & Cod("SIMCCARDSTOCK", "CODSIMCARD") & ", '" & sim & "', " & prod & ", 1, 1, " & ven & ", 1)")
         Dim f = Sesion.Abrir(Of Stock.ConsultaSimcard)()
         f.TextBox1.Text = sim
         f.cmdConsultar.PerformClick()
@@ -393,9 +390,9 @@ Public Class TelefoniaTests
     <Fact>
     Public Sub ConsultaTPY_MuestraElAjuste()
         Sesion.Iniciar()
-        Dim tpy = "TPY" & Marca, prod = Producto("T" & Marca, "TPY PRUEBA"), aju = Siguiente("CODAJUSTE", "AJUSTE")
+        Dim tpy = "TPY" & Marca, prod = Producto("T" & Marca, "TPY PRUEBA"), aju = Cod("AJUSTE", "CODAJUSTE")
         Ejecutar("INSERT INTO AJUSTE (CODAJUSTE, NUMAJUSTE, CODSUCURSAL, FECHAAJUSTE, TIPOAJUSTE, CODEMPRESA) VALUES (" & aju & ", 'AT" & Marca & "', 1, CONVERT(DATETIME, '05/04/2024', 103), 1, 1)")
-        Ejecutar("INSERT INTO TPYSTOCK (CODTPY, NUMPTY, CODPRODUCTO, CODSUCURSAL, ESTADO, CODAJUSTE, CODEMPRESA) VALUES (" & Siguiente("CODTPY", "TPYSTOCK") & ", '" & tpy & "', " & prod & ", 1, 0, " & aju & ", 1)")
+        Ejecutar("INSERT INTO TPYSTOCK (CODTPY, NUMPTY, CODPRODUCTO, CODSUCURSAL, ESTADO, CODAJUSTE, CODEMPRESA) VALUES (" & Cod("TPYSTOCK", "CODTPY") & ", '" & tpy & "', " & prod & ", 1, 0, " & aju & ", 1)")
         Dim f As New Stock.ConsultaTPY
         f.Show()
         Sesion.Esperar()

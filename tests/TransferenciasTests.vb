@@ -4,10 +4,6 @@ Imports System.Windows.Forms
 Public Class TransferenciasTests
     Private Shared ReadOnly azar As New Random
 
-    Private Shared Sub Sql(ByVal s As String)
-        BD.ABD.Ejecutar(s)
-    End Sub
-
     ''' <summary>Two branches, a transfer voucher and two products with stock at the first branch; returns the base code n.</summary>
     Private Shared Function Datos() As Integer
         Dim n As Integer = azar.Next(10000, 99999) * 10
@@ -20,10 +16,6 @@ Public Class TransferenciasTests
         Next
         Return n
     End Function
-
-    Private Shared Sub Llamar(ByVal f As Form, ByVal metodo As String)
-        f.GetType().GetMethod(metodo, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).Invoke(f, New Object() {f, EventArgs.Empty})
-    End Sub
 
     ''' <summary>New transfer from n to n+1 with the given lines {product code, units}.</summary>
     Private Shared Function Cargar(ByVal n As Integer, ByVal ParamArray lineas()() As Integer) As Stock.Transferencias

@@ -16,14 +16,6 @@ Public Module Venta
     Public Dias As String = "45"
     Private WithEvents reloj As Timer
 
-    Public Function Cod(ByVal tabla As String, ByVal campo As String) As Long
-        Return CLng(Sesion.Consultar("SELECT ISNULL(MAX(" & campo & "), 0) + 1 FROM " & tabla))
-    End Function
-
-    Public Sub Sql(ByVal sql As String)
-        BD.ABD.Ejecutar(sql)
-    End Sub
-
     ''' <summary>A unique short text for the numbers users type.</summary>
     Public Function Nuevo(ByVal prefijo As String) As String
         Return prefijo & (Cod("VENTAS", "CODVENTA") Mod 100).ToString & Guid.NewGuid.ToString("N").Substring(0, 4).ToUpper
@@ -49,12 +41,6 @@ Public Module Venta
             Sesion.Esperar(200)
         Next
         Return ""
-    End Function
-
-    ''' <summary>Calls a private member of a screen.</summary>
-    Public Function Llamar(ByVal f As Object, ByVal metodo As String, ParamArray args() As Object) As Object
-        Dim m As MethodInfo = f.GetType().GetMethod(metodo, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance)
-        Return m.Invoke(f, args)
     End Function
 
     ''' <summary>Sets a private field of a screen (what a click on a grid row leaves, say).</summary>
@@ -223,13 +209,13 @@ Public Class VentasTests
     <Fact>
     Public Sub Existencias_F7MuestraElStockDelProductoPorSucursal()
         Dim d As New Venta.Datos(New Decimal() {1000}, 8)
-        Dim suc As Long = Venta.Cod("SUCURSAL", "CODSUCURSAL")
-        Venta.Sql("INSERT INTO SUCURSAL (CODSUCURSAL, NUMSUCURSAL, DESSUCURSAL, CODEMPRESA) VALUES (" & suc & ", '" & Venta.Nuevo("S") & "', 'DEPOSITO " & suc & "', 1)")
-        Venta.Sql("INSERT INTO PRODUCTOSUCURSAL (CODPRODUCTO, CODSUCURSAL, CANTIDAD, CODEMPRESA) VALUES (" & d.CodProductos(0) & ", " & suc & ", 5, 1)")
+        Dim suc As Long = Cod("SUCURSAL", "CODSUCURSAL")
+        Sql("INSERT INTO SUCURSAL (CODSUCURSAL, NUMSUCURSAL, DESSUCURSAL, CODEMPRESA) VALUES (" & suc & ", '" & Venta.Nuevo("S") & "', 'DEPOSITO " & suc & "', 1)")
+        Sql("INSERT INTO PRODUCTOSUCURSAL (CODPRODUCTO, CODSUCURSAL, CANTIDAD, CODEMPRESA) VALUES (" & d.CodProductos(0) & ", " & suc & ", 5, 1)")
         Dim f = Venta.Empezar(d)
         f.TextBox9.Text = d.Productos(0) : Venta.Validar(f, "TextBox9")
         Venta.Existencias.Clear()
-        Venta.Llamar(f, "Opciones", f, New KeyEventArgs(Keys.F7))
+        Llamar(f, "Opciones", f, New KeyEventArgs(Keys.F7))
         Dim t As DataTable = Venta.Existencias.Single
         Assert.Equal(3, t.Rows.Count)
         Assert.Equal("DEPOSITO " & suc, t.Rows(1)("Dessucursal"))
@@ -241,8 +227,8 @@ Public Class VentasTests
     <Fact>
     Public Sub VerificarVencimientos_ListaLosLotesPorVencimiento()
         Dim d As New Venta.Datos(New Decimal() {1000})
-        Venta.Sql("INSERT INTO PRODUCTOSUCURSALVENCIMIENTO (CODPRODUCTO, CODSUCURSAL, FECHAVCTO, LOTE, CANTIDAD, CODEMPRESA) VALUES (" & d.CodProductos(0) & ", 1, CONVERT(DATETIME, '30/06/2031', 103), 'L2', 4, 1)")
-        Venta.Sql("INSERT INTO PRODUCTOSUCURSALVENCIMIENTO (CODPRODUCTO, CODSUCURSAL, FECHAVCTO, LOTE, CANTIDAD, CODEMPRESA) VALUES (" & d.CodProductos(0) & ", 1, CONVERT(DATETIME, '31/01/2031', 103), 'L1', 6, 1)")
+        Sql("INSERT INTO PRODUCTOSUCURSALVENCIMIENTO (CODPRODUCTO, CODSUCURSAL, FECHAVCTO, LOTE, CANTIDAD, CODEMPRESA) VALUES (" & d.CodProductos(0) & ", 1, CONVERT(DATETIME, '30/06/2031', 103), 'L2', 4, 1)")
+        Sql("INSERT INTO PRODUCTOSUCURSALVENCIMIENTO (CODPRODUCTO, CODSUCURSAL, FECHAVCTO, LOTE, CANTIDAD, CODEMPRESA) VALUES (" & d.CodProductos(0) & ", 1, CONVERT(DATETIME, '31/01/2031', 103), 'L1', 6, 1)")
         Dim f = Sesion.Abrir(Of Stock.VerificarVencimientos)()
         Dim t As DataTable = CType(f.dGexistencia.DataSource, DataTable)
         Dim mias = t.Select("CODPRODUCTO = " & d.CodProductos(0))
@@ -258,7 +244,7 @@ Public Class VentasTests
         Dim f = Venta.Empezar(d, credito:=True)
         Venta.Linea(f, d.Productos(0), 3)
         Venta.Dias = "45"
-        Venta.Llamar(f, "Opciones", f, New KeyEventArgs(Keys.F11))
+        Llamar(f, "Opciones", f, New KeyEventArgs(Keys.F11))
         Assert.Equal(CDate(f.Fecha1.FechaCadena).AddDays(45), CDate(f.TextBox22.Text))
         f.cmdGrabar.PerformClick()
         f.btAceptar.PerformClick()
@@ -328,10 +314,10 @@ Public Class VentasTests
     <Fact>
     Public Sub Venta_DeUnEquipoPideSuESNYLoSacaDelStock()
         Dim d As New Venta.Datos(New Decimal() {500000})
-        Dim linea As Long = 9000 + Venta.Cod("EQUIPOSSTOCK", "CODEQUIPO")
-        Venta.Sql("UPDATE PRODUCTOS SET CODLINEA = " & linea & " WHERE CODPRODUCTO = " & d.CodProductos(0))
-        Dim equipo As Long = Venta.Cod("EQUIPOSSTOCK", "CODEQUIPO"), esn As String = "ESN" & equipo
-        Venta.Sql("INSERT INTO EQUIPOSSTOCK (CODEQUIPO, ESN, CODPRODUCTO, CODSUCURSAL, ESTADO, CODEMPRESA) VALUES (" & equipo & ", '" & esn & "', " & d.CodProductos(0) & ", 1, 0, 1)")
+        Dim linea As Long = 9000 + Cod("EQUIPOSSTOCK", "CODEQUIPO")
+        Sql("UPDATE PRODUCTOS SET CODLINEA = " & linea & " WHERE CODPRODUCTO = " & d.CodProductos(0))
+        Dim equipo As Long = Cod("EQUIPOSSTOCK", "CODEQUIPO"), esn As String = "ESN" & equipo
+        Sql("INSERT INTO EQUIPOSSTOCK (CODEQUIPO, ESN, CODPRODUCTO, CODSUCURSAL, ESTADO, CODEMPRESA) VALUES (" & equipo & ", '" & esn & "', " & d.CodProductos(0) & ", 1, 0, 1)")
         Dim antes = Stock.Principal.ESN
         Stock.Principal.ESN = linea
         Try
@@ -341,7 +327,7 @@ Public Class VentasTests
             f.TextBox21.Text = "NOEXISTE" : Venta.Validar(f, "TextBox21")
             Assert.Contains("El  ESN NOEXISTE no existe...", Venta.Popups)
             f.TextBox21.Text = esn : Venta.Validar(f, "TextBox21")
-            Venta.Llamar(f, "Button4_Click", Nothing, EventArgs.Empty)
+            Llamar(f, "Button4_Click", Nothing, EventArgs.Empty)
             Assert.False(f.Panel8.Visible)
             Sesion.Responder(DialogResult.No)
             Dim cod = Venta.Cobrar(f)
