@@ -1,16 +1,18 @@
+Imports SentVentas.VS
+
 Namespace Global.SentAcopio
     Public Class Acopio
 
         ''' <summary>The marked orders and the lines stock could not cover.</summary>
         Private Sub Detalle(ByVal tr As SqlClient.SqlTransaction, ByVal cod As Long, ByVal detConci As DataTable, ByVal detNoCubierto As DataTable)
             For Each r As DataRow In detConci.Select("ACOPIO = True", "", DataViewRowState.CurrentRows)
-                SentPedidos.Pedidos.Ejec(tr, "INSERT INTO ACOPIODETALLE (CODACOPIO, CODPEDIDO) VALUES (" & cod & ", " & Val(r("CODPEDIDO")) & ")")
+                Ejec(tr, "INSERT INTO ACOPIODETALLE (CODACOPIO, CODPEDIDO) VALUES (" & cod & ", " & Val(r("CODPEDIDO")) & ")")
             Next
             If detNoCubierto Is Nothing Then Exit Sub
             For Each r As DataRow In detNoCubierto.Select("", "", DataViewRowState.CurrentRows)
-                SentPedidos.Pedidos.Ejec(tr, "INSERT INTO PEDIDONOCUBIERTO (CODACOPIO, CODPEDIDO, CODPRODUCTO, CANTIDADSOLICITADA, CANTIDADSISTEMA, CANTIDADATENDIDA, CANTIDADPENDIENTE, FECHA, ESTADO, OBSERVACION) VALUES (" & cod & ", " & _
-                    Val(r("CodPedido")) & ", " & Val(r("CodProducto")) & ", " & SentPedidos.Pedidos.N(r("CantidadSolicitada")) & ", " & SentPedidos.Pedidos.N(r("CantidadSistema")) & ", " & SentPedidos.Pedidos.N(r("CantidadAtendida")) & ", " & SentPedidos.Pedidos.N(r("CantidadPendiente")) & ", GETDATE(), " & _
-                    SentPedidos.Pedidos.Q(r("Estado")) & ", " & SentPedidos.Pedidos.Q(r("Observacion")) & ")")
+                Ejec(tr, "INSERT INTO PEDIDONOCUBIERTO (CODACOPIO, CODPEDIDO, CODPRODUCTO, CANTIDADSOLICITADA, CANTIDADSISTEMA, CANTIDADATENDIDA, CANTIDADPENDIENTE, FECHA, ESTADO, OBSERVACION) VALUES (" & cod & ", " & _
+                    Val(r("CodPedido")) & ", " & Val(r("CodProducto")) & ", " & NC(r("CantidadSolicitada")) & ", " & NC(r("CantidadSistema")) & ", " & NC(r("CantidadAtendida")) & ", " & NC(r("CantidadPendiente")) & ", GETDATE(), " & _
+                    Q(r("Estado")) & ", " & Q(r("Observacion")) & ")")
             Next
         End Sub
         Public Function CargarVendedores(ByVal EmpCodigo As Long, ByVal sucursalPertenece As Long) As SqlClient.SqlDataReader
@@ -25,30 +27,30 @@ Namespace Global.SentAcopio
                 " WHERE P.CODEMPRESA = " & EmpCodigo & " AND P.CODPEDIDO NOT IN (SELECT A.CODPEDIDO FROM ACOPIODETALLE A WHERE A.CODACOPIO <> " & CODACOPIO & " AND A.CODPEDIDO IS NOT NULL) " & condicion & " ORDER BY P.CODPEDIDO").Tables(0)
         End Function
         Public Function Eliminar(ByVal CODACOPIO As Long, ByVal dtDetalle As DataTable, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long, ByVal NUMACOPIO As String, ByVal CODCOMPROBANTE As Object, ByVal Fecha7 As String) As Boolean
-            Return SentPedidos.Pedidos.Trans(Function(tr)
-                SentPedidos.Pedidos.Ejec(tr, "DELETE FROM ACOPIODETALLE WHERE CODACOPIO = " & CODACOPIO)
-                SentPedidos.Pedidos.Ejec(tr, "DELETE FROM PEDIDONOCUBIERTO WHERE CODACOPIO = " & CODACOPIO)
-                Return SentPedidos.Pedidos.Ejec(tr, "DELETE FROM ACOPIO WHERE CODACOPIO = " & CODACOPIO & " AND CODEMPRESA = " & EmpCodigo) > 0
+            Return Trans(Function(tr)
+                Ejec(tr, "DELETE FROM ACOPIODETALLE WHERE CODACOPIO = " & CODACOPIO)
+                Ejec(tr, "DELETE FROM PEDIDONOCUBIERTO WHERE CODACOPIO = " & CODACOPIO)
+                Return Ejec(tr, "DELETE FROM ACOPIO WHERE CODACOPIO = " & CODACOPIO & " AND CODEMPRESA = " & EmpCodigo) > 0
             End Function) = True
         End Function
         Public Function InsertarAcopio(ByVal CODCOMPROBANTE As Object, ByVal CODSUCURSAL As Object, ByVal IpMaquina As String, ByVal CODVENDEDOR As Object, ByVal FECHAACOPIO As String, ByVal detConci As DataTable, ByVal p7 As String, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long, ByVal CODCHOFER As Object, ByVal detNoCubierto As DataTable) As Boolean
             ' The sheet takes the next number of the voucher's range (DETPC) for this branch and machine.
-            Return SentPedidos.Pedidos.Trans(Function(tr)
-                Dim cod As Long = Val(SentPedidos.Pedidos.Valor(tr, "SELECT ISNULL(MAX(CODACOPIO), 0) + 1 FROM ACOPIO"))
-                Dim rango As String = " WHERE CODCOMPROBANTE = " & Val(CODCOMPROBANTE) & " AND CODSUCURSAL = " & Val(CODSUCURSAL) & " AND IP = " & SentPedidos.Pedidos.Q(IpMaquina) & " AND CODEMPRESA = " & EmpCodigo
-                Dim num As Long = Val(SentPedidos.Pedidos.Valor(tr, "SELECT ISNULL(MAX(ULTIMO), 0) + 1 FROM DETPC" & rango))
-                SentPedidos.Pedidos.Ejec(tr, "UPDATE DETPC SET ULTIMO = " & num & rango)
-                SentPedidos.Pedidos.Ejec(tr, "INSERT INTO ACOPIO (CODACOPIO, NUMACOPIO, CODCOMPROBANTE, CODSUCURSAL, CODVENDEDOR, CODCHOFER, FECHAACOPIO, ESTADO, IPMAQUINA, CODUSUARIO, FECGRA, CODEMPRESA) VALUES (" & cod & ", " & SentPedidos.Pedidos.Q(CStr(num)) & ", " & _
-                    SentPedidos.Pedidos.Nul(CODCOMPROBANTE) & ", " & SentPedidos.Pedidos.Nul(CODSUCURSAL) & ", " & SentPedidos.Pedidos.Nul(CODVENDEDOR) & ", " & SentPedidos.Pedidos.Nul(CODCHOFER) & ", " & SentPedidos.Pedidos.F(FECHAACOPIO) & ", 0, " & SentPedidos.Pedidos.Q(IpMaquina) & ", " & UsuCodigo & ", GETDATE(), " & EmpCodigo & ")")
+            Return Trans(Function(tr)
+                Dim cod As Long = Val(Valor(tr, "SELECT ISNULL(MAX(CODACOPIO), 0) + 1 FROM ACOPIO"))
+                Dim rango As String = " WHERE CODCOMPROBANTE = " & Val(CODCOMPROBANTE) & " AND CODSUCURSAL = " & Val(CODSUCURSAL) & " AND IP = " & Q(IpMaquina) & " AND CODEMPRESA = " & EmpCodigo
+                Dim num As Long = Val(Valor(tr, "SELECT ISNULL(MAX(ULTIMO), 0) + 1 FROM DETPC" & rango))
+                Ejec(tr, "UPDATE DETPC SET ULTIMO = " & num & rango)
+                Ejec(tr, "INSERT INTO ACOPIO (CODACOPIO, NUMACOPIO, CODCOMPROBANTE, CODSUCURSAL, CODVENDEDOR, CODCHOFER, FECHAACOPIO, ESTADO, IPMAQUINA, CODUSUARIO, FECGRA, CODEMPRESA) VALUES (" & cod & ", " & Q(CStr(num)) & ", " & _
+                    SentPedidos.Pedidos.Nul(CODCOMPROBANTE) & ", " & SentPedidos.Pedidos.Nul(CODSUCURSAL) & ", " & SentPedidos.Pedidos.Nul(CODVENDEDOR) & ", " & SentPedidos.Pedidos.Nul(CODCHOFER) & ", " & SentPedidos.Pedidos.F(FECHAACOPIO) & ", 0, " & Q(IpMaquina) & ", " & UsuCodigo & ", GETDATE(), " & EmpCodigo & ")")
                 Detalle(tr, cod, detConci, detNoCubierto)
                 Return True
             End Function) = True
         End Function
         Public Function ModificarAcopio(ByVal CODACOPIO As Object, ByVal detConci As DataTable, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long, ByVal NUMACOPIO As String, ByVal CODCOMPROBANTE As Object, ByVal FECHAACOPIO As String, ByVal detNoCubierto As DataTable) As Boolean
-            Return SentPedidos.Pedidos.Trans(Function(tr)
-                SentPedidos.Pedidos.Ejec(tr, "UPDATE ACOPIO SET FECHAACOPIO = " & SentPedidos.Pedidos.F(FECHAACOPIO) & ", CODUSUARIO = " & UsuCodigo & ", FECGRA = GETDATE() WHERE CODACOPIO = " & Val(CODACOPIO))
-                SentPedidos.Pedidos.Ejec(tr, "DELETE FROM ACOPIODETALLE WHERE CODACOPIO = " & Val(CODACOPIO))
-                SentPedidos.Pedidos.Ejec(tr, "DELETE FROM PEDIDONOCUBIERTO WHERE CODACOPIO = " & Val(CODACOPIO))
+            Return Trans(Function(tr)
+                Ejec(tr, "UPDATE ACOPIO SET FECHAACOPIO = " & SentPedidos.Pedidos.F(FECHAACOPIO) & ", CODUSUARIO = " & UsuCodigo & ", FECGRA = GETDATE() WHERE CODACOPIO = " & Val(CODACOPIO))
+                Ejec(tr, "DELETE FROM ACOPIODETALLE WHERE CODACOPIO = " & Val(CODACOPIO))
+                Ejec(tr, "DELETE FROM PEDIDONOCUBIERTO WHERE CODACOPIO = " & Val(CODACOPIO))
                 Detalle(tr, Val(CODACOPIO), detConci, detNoCubierto)
                 Return True
             End Function) = True
@@ -61,15 +63,15 @@ Namespace Global.SentAcopio
             Return If(IsDBNull(v), "0", CStr(v))
         End Function
         Public Function RecorrerCodigo(ByVal EmpCodigo As Long, ByVal SucCodigo As Long) As DataTable
-            Return SentPedidos.Pedidos.Tabla("SELECT CODACOPIO FROM ACOPIO WHERE CODEMPRESA = " & EmpCodigo & " AND CODSUCURSAL = " & SucCodigo & " ORDER BY CODACOPIO", "CODIGO")
+            Return Tabla("SELECT CODACOPIO FROM ACOPIO WHERE CODEMPRESA = " & EmpCodigo & " AND CODSUCURSAL = " & SucCodigo & " ORDER BY CODACOPIO", "CODIGO")
         End Function
         Public Function RecorrerDescripcion(ByVal CODACOPIO As Long) As DataTable
-            Return SentPedidos.Pedidos.Tabla("SELECT A.CODACOPIO, S.NUMSUCURSAL, A.CODSUCURSAL, S.DESSUCURSAL, TC.NUMTIPOCOMPRO, A.CODCOMPROBANTE, TC.DESCOMPROBANTE, A.NUMACOPIO, CONVERT(VARCHAR(10), A.FECHAACOPIO, 103) AS FECHAACOPIO," & _
+            Return Tabla("SELECT A.CODACOPIO, S.NUMSUCURSAL, A.CODSUCURSAL, S.DESSUCURSAL, TC.NUMTIPOCOMPRO, A.CODCOMPROBANTE, TC.DESCOMPROBANTE, A.NUMACOPIO, CONVERT(VARCHAR(10), A.FECHAACOPIO, 103) AS FECHAACOPIO," & _
                 " A.CODVENDEDOR, V.NUMVENDEDOR, V.DESVENDEDOR, A.CODCHOFER, CH.NUMCHOFER, CH.DESCHOFER FROM ACOPIO A LEFT JOIN SUCURSAL S ON S.CODSUCURSAL = A.CODSUCURSAL LEFT JOIN TIPOCOMPROBANTE TC ON TC.CODCOMPROBANTE = A.CODCOMPROBANTE" & _
                 " LEFT JOIN VENDEDOR V ON V.CODVENDEDOR = A.CODVENDEDOR LEFT JOIN CHOFERES CH ON CH.CODCHOFER = A.CODCHOFER WHERE A.CODACOPIO = " & CODACOPIO, "DESCRIPCION")
         End Function
         Public Function RecorrerDetalle(ByVal CODACOPIO As Long) As DataTable
-            Return SentPedidos.Pedidos.Tabla("SELECT P.CODPEDIDO, P.NUMPEDIDO, CONVERT(VARCHAR(10), P.FECHAPEDIDO, 103) AS FECHAPEDIDO, ISNULL(P.TOTALEXENTA, 0) + ISNULL(P.TOTALGRAVADA, 0) AS TOTALPEDIDO," & _
+            Return Tabla("SELECT P.CODPEDIDO, P.NUMPEDIDO, CONVERT(VARCHAR(10), P.FECHAPEDIDO, 103) AS FECHAPEDIDO, ISNULL(P.TOTALEXENTA, 0) + ISNULL(P.TOTALGRAVADA, 0) AS TOTALPEDIDO," & _
                 " LTRIM(RTRIM(C.NUMCLIENTE) + ' - ' + RTRIM(ISNULL(C.APELLIDO, '')) + ' ' + RTRIM(ISNULL(C.NOMBRE, ''))) AS CLIENTE, ISNULL(V.DESVENDEDOR, '') AS VENDEDOR, 1 AS ACOPIO FROM ACOPIODETALLE A" & _
                 " INNER JOIN PEDIDO P ON P.CODPEDIDO = A.CODPEDIDO LEFT JOIN CLIENTES C ON C.CODCLIENTE = P.CODCLIENTE LEFT JOIN VENDEDOR V ON V.CODVENDEDOR = P.CODVENDEDOR WHERE A.CODACOPIO = " & CODACOPIO & " ORDER BY P.CODPEDIDO", "DETALLE")
         End Function

@@ -1,13 +1,7 @@
+Imports SentVentas.VS
+
 Namespace Global.SentPedidos
     Public Class Pedidos
-        Friend Shared Function Q(ByVal v As Object) As String
-            If v Is Nothing OrElse IsDBNull(v) Then Return "NULL"
-            Return "'" & CStr(v).Replace("'", "''") & "'"
-        End Function
-        Friend Shared Function N(ByVal v As Object) As String
-            If v Is Nothing OrElse IsDBNull(v) OrElse Not IsNumeric(v) Then Return "0"
-            Return CDec(v).ToString(Globalization.CultureInfo.InvariantCulture)
-        End Function
         Friend Shared Function Nul(ByVal v As Object) As String
             If v Is Nothing OrElse IsDBNull(v) OrElse Val(v) = 0 Then Return "NULL"
             Return CStr(CLng(Val(v)))
@@ -17,38 +11,11 @@ Namespace Global.SentPedidos
             If Not Date.TryParseExact(If(fecha, "").Trim, New String() {"dd/MM/yyyy", "d/M/yyyy"}, Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, d) Then d = Date.Today
             Return "'" & d.ToString("yyyy-MM-dd", Globalization.CultureInfo.InvariantCulture) & "'"
         End Function
-        Friend Shared Function Tabla(ByVal sql As String, ByVal nombre As String) As DataTable
-            Dim t As DataTable = BD.ABD.Consulta(sql).Tables(0)
-            t.TableName = nombre
-            Return t
-        End Function
-        Friend Shared Function Valor(ByVal tr As SqlClient.SqlTransaction, ByVal sql As String) As Object
-            Dim v As Object = New SqlClient.SqlCommand(sql, tr.Connection, tr).ExecuteScalar()
-            If v Is Nothing OrElse IsDBNull(v) Then Return 0
-            Return v
-        End Function
-        Friend Shared Function Ejec(ByVal tr As SqlClient.SqlTransaction, ByVal sql As String) As Integer
-            Return New SqlClient.SqlCommand(sql, tr.Connection, tr).ExecuteNonQuery()
-        End Function
-        Friend Shared Function Trans(ByVal trabajo As Func(Of SqlClient.SqlTransaction, Object)) As Object
-            Using cn As SqlClient.SqlConnection = BD.ABD.Conectar()
-                Dim tr As SqlClient.SqlTransaction = cn.BeginTransaction()
-                Try
-                    Dim r As Object = trabajo(tr)
-                    tr.Commit()
-                    Return r
-                Catch ex As Exception
-                    Console.Error.WriteLine("SentPedidos: " & ex.Message)
-                    tr.Rollback()
-                    Return Nothing
-                End Try
-            End Using
-        End Function
         Private Sub Cabecera(ByVal tr As SqlClient.SqlTransaction, ByVal cod As Long, ByVal CODMONEDA As Object, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long, ByVal CODSUCURSAL As Object, ByVal CODCLIENTE As Object, ByVal CODCOMPROBANTE As Object, ByVal num As String, ByVal fecha As String, ByVal cot1 As Object, ByVal cot2 As Object, ByVal exenta As Object, ByVal gravada As Object, ByVal iva As Object, ByVal descuento As Object, ByVal CODVENDEDOR As Object, ByVal TIPOPEDIDO As String, ByVal IpMaquina As String, ByVal tipoprecio As Integer, ByVal DIRENVIO As String, ByVal condicion As Object, ByVal CODLISTA As Object, ByVal modalidad As Integer)
             Ejec(tr, "INSERT INTO PEDIDO (CODPEDIDO, NUMPEDIDO, CODCOMPROBANTE, CODSUCURSAL, CODCLIENTE, CODMONEDA, CODVENDEDOR, CODCONDICIONPAGO, CODLISTA, FECHAPEDIDO, COTIZACION1, COTIZACION2, TOTALEXENTA, TOTALGRAVADA, TOTALIVA," & _
                 " TOTALDESCUENTO, TIPOPEDIDO, TIPOPRECIO, MODALIDADPAGO, DIRENVIO, ESTADO, IPMAQUINA, CODUSUARIO, FECGRA, CODEMPRESA) VALUES (" & cod & ", " & Q(num) & ", " & Nul(CODCOMPROBANTE) & ", " & Nul(CODSUCURSAL) & ", " & _
-                Nul(CODCLIENTE) & ", " & Nul(CODMONEDA) & ", " & Nul(CODVENDEDOR) & ", " & Nul(condicion) & ", " & Nul(CODLISTA) & ", " & F(fecha) & ", " & N(cot1) & ", " & N(cot2) & ", " & N(exenta) & ", " & N(gravada) & ", " & N(iva) & ", " & _
-                N(descuento) & ", " & Q(TIPOPEDIDO) & ", " & tipoprecio & ", " & modalidad & ", " & Q(DIRENVIO) & ", 0, " & Q(IpMaquina) & ", " & UsuCodigo & ", GETDATE(), " & EmpCodigo & ")")
+                Nul(CODCLIENTE) & ", " & Nul(CODMONEDA) & ", " & Nul(CODVENDEDOR) & ", " & Nul(condicion) & ", " & Nul(CODLISTA) & ", " & F(fecha) & ", " & NC(cot1) & ", " & NC(cot2) & ", " & NC(exenta) & ", " & NC(gravada) & ", " & NC(iva) & ", " & _
+                NC(descuento) & ", " & Q(TIPOPEDIDO) & ", " & tipoprecio & ", " & modalidad & ", " & Q(DIRENVIO) & ", 0, " & Q(IpMaquina) & ", " & UsuCodigo & ", GETDATE(), " & EmpCodigo & ")")
         End Sub
         Private Sub Detalle(ByVal tr As SqlClient.SqlTransaction, ByVal cod As Long, ByVal dt As DataTable)
             Dim lin As Integer = 0
@@ -56,9 +23,9 @@ Namespace Global.SentPedidos
                 If Not IsDBNull(r("Eliminado")) AndAlso Val(r("Eliminado")) = 1 Then Continue For
                 lin += 1
                 Ejec(tr, "INSERT INTO PEDIDODETALLE (CODPEDIDO, LINEANUMERO, CODPRODUCTO, CANTIDADPEDIDO, CANTIDADENTREGADA, PRECIOVENTABRUTO, PRECIOVENTANETO, PRECIOVENTALISTA, EXENTA, GRAVADA, IVA, PORIVA, PORDESC, DESCUENTO," & _
-                    " COSTOPROMEDIO, ULTIMOCOSTO, PORCENCOMI, CODLISTA, CODPRODUCTOPROMOCION) VALUES (" & cod & ", " & lin & ", " & Val(r("CodProducto")) & ", " & N(r("Cantidad")) & ", 0, " & N(r("Precioventabruto")) & ", " & _
-                    N(r("Precioventaneto")) & ", " & N(r("Precioventalista")) & ", " & N(r("Exenta")) & ", " & N(r("Gravada")) & ", " & N(r("Iva")) & ", " & N(r("PorIva")) & ", " & N(r("PorDesc")) & ", " & N(r("Descuento")) & ", " & _
-                    N(r("Costopromedio")) & ", " & N(r("UltimoCosto")) & ", " & N(r("Porcencomi")) & ", " & Nul(r("CodLista")) & ", " & Q(If(IsDBNull(r("CodProductoPromocion")), "", r("CodProductoPromocion"))) & ")")
+                    " COSTOPROMEDIO, ULTIMOCOSTO, PORCENCOMI, CODLISTA, CODPRODUCTOPROMOCION) VALUES (" & cod & ", " & lin & ", " & Val(r("CodProducto")) & ", " & NC(r("Cantidad")) & ", 0, " & NC(r("Precioventabruto")) & ", " & _
+                    NC(r("Precioventaneto")) & ", " & NC(r("Precioventalista")) & ", " & NC(r("Exenta")) & ", " & NC(r("Gravada")) & ", " & NC(r("Iva")) & ", " & NC(r("PorIva")) & ", " & NC(r("PorDesc")) & ", " & NC(r("Descuento")) & ", " & _
+                    NC(r("Costopromedio")) & ", " & NC(r("UltimoCosto")) & ", " & NC(r("Porcencomi")) & ", " & Nul(r("CodLista")) & ", " & Q(If(IsDBNull(r("CodProductoPromocion")), "", r("CodProductoPromocion"))) & ")")
             Next
         End Sub
         Public Function Eliminar(ByVal CODPEDIDO As Double, ByVal CODSUCURSAL As Object, ByVal dtDetalle As DataTable, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long, ByVal NUMPEDIDO As String, ByVal CODCOMPROBANTE As Object, ByVal CODMONEDA As Object, ByVal CODCLIENTE As Object, ByVal Importe10 As String, ByVal Importe11 As String, ByVal Importe12 As String, ByVal Fecha13 As String) As Boolean
