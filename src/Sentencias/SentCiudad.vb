@@ -1,4 +1,5 @@
 Imports SentPais.Datos
+Imports SentCatalogo.Catalogo
 
 Namespace Global.SentCiudad
     Public Class Ciudad
@@ -15,13 +16,13 @@ Namespace Global.SentCiudad
         End Function
         ''' <summary>A city that has zones is kept.</summary>
         Public Function Eliminar(ByVal CODCIUDAD As Long, ByVal NUMCIUDAD As String, ByVal DESCIUDAD As String, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
-            Return Ejecutar("DELETE FROM CIUDAD WHERE CODCIUDAD = " & CODCIUDAD & " AND CODEMPRESA = " & EmpCodigo & " AND NOT EXISTS (SELECT 1 FROM ZONA WHERE CODCIUDAD = " & CODCIUDAD & ")")
+            Return Cambiar("DELETE FROM CIUDAD WHERE CODCIUDAD = " & CODCIUDAD & " AND CODEMPRESA = " & EmpCodigo & " AND NOT EXISTS (SELECT 1 FROM ZONA WHERE CODCIUDAD = " & CODCIUDAD & ")")
         End Function
         Public Function Insertar(ByVal NUMCIUDAD As String, ByVal DESCIUDAD As String, ByVal p3 As Object, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
-            Return SentPais.Datos.Insertar("CIUDAD", "CODCIUDAD", "NUMCIUDAD", NUMCIUDAD, "DESCIUDAD, CODDEPARTAMENTO", Q(DESCIUDAD) & ", " & N(p3), UsuCodigo, EmpCodigo)
+            Return Alta("CIUDAD", "CODCIUDAD", "NUMCIUDAD", NUMCIUDAD, "DESCIUDAD, CODDEPARTAMENTO", Q(DESCIUDAD) & ", " & N(p3), UsuCodigo, EmpCodigo)
         End Function
         Public Function Modificar(ByVal CODCIUDAD As Long, ByVal NUMCIUDAD As String, ByVal DESCIUDAD As String, ByVal p4 As Object, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
-            Return Ejecutar("UPDATE CIUDAD SET DESCIUDAD = " & Q(DESCIUDAD) & ", CODDEPARTAMENTO = " & N(p4) & ", CODUSUARIO = " & UsuCodigo & ", FECGRA = GETDATE() WHERE CODCIUDAD = " & CODCIUDAD & " AND CODEMPRESA = " & EmpCodigo)
+            Return Cambiar("UPDATE CIUDAD SET DESCIUDAD = " & Q(DESCIUDAD) & ", CODDEPARTAMENTO = " & N(p4) & ", CODUSUARIO = " & UsuCodigo & ", FECGRA = GETDATE() WHERE CODCIUDAD = " & CODCIUDAD & " AND CODEMPRESA = " & EmpCodigo)
         End Function
     End Class
 End Namespace

@@ -1,4 +1,5 @@
 Imports SentPais.Datos
+Imports SentCatalogo.Catalogo
 
 Namespace Global.SentDepartamento
     Public Class Departamento
@@ -11,13 +12,13 @@ Namespace Global.SentDepartamento
         End Function
         ''' <summary>A department that has cities is kept.</summary>
         Public Function Eliminar(ByVal CODDEPARTAMENTO As Long, ByVal NUMDEPARTAMENTO As String, ByVal DESDEPARTAMENTO As String, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
-            Return Ejecutar("DELETE FROM DEPARTAMENTO WHERE CODDEPARTAMENTO = " & CODDEPARTAMENTO & " AND CODEMPRESA = " & EmpCodigo & " AND NOT EXISTS (SELECT 1 FROM CIUDAD WHERE CODDEPARTAMENTO = " & CODDEPARTAMENTO & ")")
+            Return Cambiar("DELETE FROM DEPARTAMENTO WHERE CODDEPARTAMENTO = " & CODDEPARTAMENTO & " AND CODEMPRESA = " & EmpCodigo & " AND NOT EXISTS (SELECT 1 FROM CIUDAD WHERE CODDEPARTAMENTO = " & CODDEPARTAMENTO & ")")
         End Function
         Public Function Insertar(ByVal NUMDEPARTAMENTO As String, ByVal DESDEPARTAMENTO As String, ByVal p3 As Long, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
-            Return SentPais.Datos.Insertar("DEPARTAMENTO", "CODDEPARTAMENTO", "NUMDEPARTAMENTO", NUMDEPARTAMENTO, "DESDEPARTAMENTO, CODPAIS", Q(DESDEPARTAMENTO) & ", " & p3, UsuCodigo, EmpCodigo)
+            Return Alta("DEPARTAMENTO", "CODDEPARTAMENTO", "NUMDEPARTAMENTO", NUMDEPARTAMENTO, "DESDEPARTAMENTO, CODPAIS", Q(DESDEPARTAMENTO) & ", " & p3, UsuCodigo, EmpCodigo)
         End Function
         Public Function Modificar(ByVal CODDEPARTAMENTO As Long, ByVal NUMDEPARTAMENTO As String, ByVal DESDEPARTAMENTO As String, ByVal p4 As Long, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
-            Return Ejecutar("UPDATE DEPARTAMENTO SET DESDEPARTAMENTO = " & Q(DESDEPARTAMENTO) & ", CODPAIS = " & p4 & ", CODUSUARIO = " & UsuCodigo & ", FECGRA = GETDATE() WHERE CODDEPARTAMENTO = " & CODDEPARTAMENTO & " AND CODEMPRESA = " & EmpCodigo)
+            Return Cambiar("UPDATE DEPARTAMENTO SET DESDEPARTAMENTO = " & Q(DESDEPARTAMENTO) & ", CODPAIS = " & p4 & ", CODUSUARIO = " & UsuCodigo & ", FECGRA = GETDATE() WHERE CODDEPARTAMENTO = " & CODDEPARTAMENTO & " AND CODEMPRESA = " & EmpCodigo)
         End Function
         ''' <summary>The countries for the combo: CODIGO, DESCRIPCION.</summary>
         Public Function Pais(ByVal EmpCodigo As Long) As DataTable

@@ -1,4 +1,5 @@
 Imports SentPais.Datos
+Imports SentCatalogo.Catalogo
 
 Namespace Global.SentSubzonaClientes
     Public Class SubzonaClientes
@@ -9,13 +10,13 @@ Namespace Global.SentSubzonaClientes
             Return Tabla("SELECT NUMSUBZONA, DESSUBZONA FROM SUBZONACLIENTE WHERE CODSUBZONA = " & parametro)
         End Function
         Public Function Eliminar(ByVal p1 As Long, ByVal NUMSUBZONA As String, ByVal DESSUBZONA As String, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
-            Return Ejecutar("DELETE FROM SUBZONACLIENTE WHERE CODSUBZONA = " & p1 & " AND CODEMPRESA = " & EmpCodigo)
+            Return Cambiar("DELETE FROM SUBZONACLIENTE WHERE CODSUBZONA = " & p1 & " AND CODEMPRESA = " & EmpCodigo)
         End Function
         Public Function Insertar(ByVal NUMSUBZONA As String, ByVal DESSUBZONA As String, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
-            Return SentPais.Datos.Insertar("SUBZONACLIENTE", "CODSUBZONA", "NUMSUBZONA", NUMSUBZONA, "DESSUBZONA", Q(DESSUBZONA), UsuCodigo, EmpCodigo)
+            Return Alta("SUBZONACLIENTE", "CODSUBZONA", "NUMSUBZONA", NUMSUBZONA, "DESSUBZONA", Q(DESSUBZONA), UsuCodigo, EmpCodigo)
         End Function
         Public Function Modificar(ByVal p1 As Long, ByVal NUMSUBZONA As String, ByVal DESSUBZONA As String, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
-            Return Ejecutar("UPDATE SUBZONACLIENTE SET DESSUBZONA = " & Q(DESSUBZONA) & ", CODUSUARIO = " & UsuCodigo & ", FECGRA = GETDATE() WHERE CODSUBZONA = " & p1 & " AND CODEMPRESA = " & EmpCodigo)
+            Return Cambiar("UPDATE SUBZONACLIENTE SET DESSUBZONA = " & Q(DESSUBZONA) & ", CODUSUARIO = " & UsuCodigo & ", FECGRA = GETDATE() WHERE CODSUBZONA = " & p1 & " AND CODEMPRESA = " & EmpCodigo)
         End Function
     End Class
 End Namespace

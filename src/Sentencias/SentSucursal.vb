@@ -1,4 +1,5 @@
 Imports SentPais.Datos
+Imports SentCatalogo.Catalogo
 
 Namespace Global.SentSucursal
     Public Class Sucursal
@@ -11,11 +12,11 @@ Namespace Global.SentSucursal
                 " FROM SUCURSAL S LEFT OUTER JOIN SUCURSAL P ON P.CODSUCURSAL = S.CODSUCURSALPERTENECE WHERE S.CODSUCURSAL = " & CODSUCURSAL)
         End Function
         Public Function Eliminar(ByVal CODSUCURSAL As Long, ByVal NUMSUCURSAL As String, ByVal DESSUCURSAL As String, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
-            Return Ejecutar("DELETE FROM SUCURSAL WHERE CODSUCURSAL = " & CODSUCURSAL & " AND CODEMPRESA = " & EmpCodigo & " AND NOT EXISTS (SELECT 1 FROM SUCURSAL WHERE CODSUCURSALPERTENECE = " & CODSUCURSAL & ")" & _
+            Return Cambiar("DELETE FROM SUCURSAL WHERE CODSUCURSAL = " & CODSUCURSAL & " AND CODEMPRESA = " & EmpCodigo & " AND NOT EXISTS (SELECT 1 FROM SUCURSAL WHERE CODSUCURSALPERTENECE = " & CODSUCURSAL & ")" & _
                 " AND NOT EXISTS (SELECT 1 FROM SUCURSALLIMITEPROD WHERE CODSUCURSAL = " & CODSUCURSAL & ") AND NOT EXISTS (SELECT 1 FROM CAJA WHERE CODSUCURSAL = " & CODSUCURSAL & ")")
         End Function
         Public Function Insertar(ByVal NUMSUCURSAL As String, ByVal DESSUCURSAL As String, ByVal CODZONA As Object, ByVal DIRECCION As String, ByVal TELEFONO As String, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long, ByVal CODSUCURSALPERTENECE As Object, ByVal DepositoCentral As Boolean, ByVal ESTADO3 As Integer) As Boolean
-            Return SentPais.Datos.Insertar("SUCURSAL", "CODSUCURSAL", "NUMSUCURSAL", NUMSUCURSAL, "DESSUCURSAL, CODZONA, DIRECCION, TELEFONO, CODSUCURSALPERTENECE, ESTADO2, ESTADO3", _
+            Return Alta("SUCURSAL", "CODSUCURSAL", "NUMSUCURSAL", NUMSUCURSAL, "DESSUCURSAL, CODZONA, DIRECCION, TELEFONO, CODSUCURSALPERTENECE, ESTADO2, ESTADO3", _
                 Q(DESSUCURSAL) & ", " & N(CODZONA) & ", " & Q(DIRECCION) & ", " & Q(TELEFONO) & ", " & N(CODSUCURSALPERTENECE) & ", " & IIf(DepositoCentral, 1, 0) & ", " & N(ESTADO3), UsuCodigo, EmpCodigo)
         End Function
         ''' <summary>The highest campo (a number kept as text) of tabla's rows WHERE CODEMPRESA = condicion (the company and more conditions); 0 when none.</summary>
@@ -24,7 +25,7 @@ Namespace Global.SentSucursal
             Return CLng(dt.Rows(0)(0))
         End Function
         Public Function Modificar(ByVal CODSUCURSAL As Long, ByVal NUMSUCURSAL As String, ByVal DESSUCURSAL As String, ByVal p4 As Object, ByVal DIRECCION As String, ByVal TELEFONO As String, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long, ByVal CODSUCURSALPERTENECE As Object, ByVal DepositoCentral As Boolean, ByVal ESTADO3 As Object) As Boolean
-            Return Ejecutar("UPDATE SUCURSAL SET DESSUCURSAL = " & Q(DESSUCURSAL) & ", CODZONA = " & N(p4) & ", DIRECCION = " & Q(DIRECCION) & ", TELEFONO = " & Q(TELEFONO) & _
+            Return Cambiar("UPDATE SUCURSAL SET DESSUCURSAL = " & Q(DESSUCURSAL) & ", CODZONA = " & N(p4) & ", DIRECCION = " & Q(DIRECCION) & ", TELEFONO = " & Q(TELEFONO) & _
                 ", CODSUCURSALPERTENECE = " & N(CODSUCURSALPERTENECE) & ", ESTADO2 = " & IIf(DepositoCentral, 1, 0) & ", ESTADO3 = " & N(ESTADO3) & ", CODUSUARIO = " & UsuCodigo & ", FECGRA = GETDATE()" & _
                 " WHERE CODSUCURSAL = " & CODSUCURSAL & " AND CODEMPRESA = " & EmpCodigo)
         End Function

@@ -1,4 +1,5 @@
 Imports SentPais.Datos
+Imports SentCatalogo.Catalogo
 
 Namespace Global.SentZona
     Public Class Zona
@@ -14,13 +15,13 @@ Namespace Global.SentZona
         End Function
         ''' <summary>A zone that a branch is in is kept.</summary>
         Public Function Eliminar(ByVal p1 As Long, ByVal p2 As String, ByVal p3 As String, ByVal usucodigo As Long, ByVal empcodigo As Long) As Boolean
-            Return Ejecutar("DELETE FROM ZONA WHERE CODZONA = " & p1 & " AND CODEMPRESA = " & empcodigo & " AND NOT EXISTS (SELECT 1 FROM SUCURSAL WHERE CODZONA = " & p1 & ")")
+            Return Cambiar("DELETE FROM ZONA WHERE CODZONA = " & p1 & " AND CODEMPRESA = " & empcodigo & " AND NOT EXISTS (SELECT 1 FROM SUCURSAL WHERE CODZONA = " & p1 & ")")
         End Function
         Public Function Insertar(ByVal p1 As String, ByVal p2 As String, ByVal p3 As Object, ByVal usucodigo As Long, ByVal empcodigo As Long) As Boolean
-            Return SentPais.Datos.Insertar("ZONA", "CODZONA", "NUMZONA", p1, "DESZONA, CODCIUDAD", Q(p2) & ", " & N(p3), usucodigo, empcodigo)
+            Return Alta("ZONA", "CODZONA", "NUMZONA", p1, "DESZONA, CODCIUDAD", Q(p2) & ", " & N(p3), usucodigo, empcodigo)
         End Function
         Public Function Modificar(ByVal p1 As Long, ByVal p2 As String, ByVal p3 As String, ByVal p4 As Object, ByVal usucodigo As Long, ByVal empcodigo As Long) As Boolean
-            Return Ejecutar("UPDATE ZONA SET DESZONA = " & Q(p3) & ", CODCIUDAD = " & N(p4) & ", CODUSUARIO = " & usucodigo & ", FECGRA = GETDATE() WHERE CODZONA = " & p1 & " AND CODEMPRESA = " & empcodigo)
+            Return Cambiar("UPDATE ZONA SET DESZONA = " & Q(p3) & ", CODCIUDAD = " & N(p4) & ", CODUSUARIO = " & usucodigo & ", FECGRA = GETDATE() WHERE CODZONA = " & p1 & " AND CODEMPRESA = " & empcodigo)
         End Function
     End Class
 End Namespace

@@ -1,4 +1,5 @@
 Imports SentPais.Datos
+Imports SentCatalogo.Catalogo
 
 Namespace Global.sentCircuito
     Public Class sentCircuito
@@ -11,13 +12,13 @@ Namespace Global.sentCircuito
                 " FROM CIRCUITO C LEFT OUTER JOIN CIRCUITORUTA R ON R.CODRUTA = C.CODRUTA WHERE C.CODCIRCUITO = " & parametro)
         End Function
         Public Function Eliminar(ByVal p1 As Long, ByVal NUMCIRCUITO As String, ByVal DESCIRCUITO As String, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
-            Return Ejecutar("DELETE FROM CIRCUITO WHERE CODCIRCUITO = " & p1 & " AND CODEMPRESA = " & EmpCodigo)
+            Return Cambiar("DELETE FROM CIRCUITO WHERE CODCIRCUITO = " & p1 & " AND CODEMPRESA = " & EmpCodigo)
         End Function
         Public Function Insertar(ByVal NUMCIRCUITO As String, ByVal DESCIRCUITO As String, ByVal p3 As Long, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
-            Return SentPais.Datos.Insertar("CIRCUITO", "CODCIRCUITO", "NUMCIRCUITO", NUMCIRCUITO, "DESCIRCUITO, CODRUTA", Q(DESCIRCUITO) & ", " & p3, UsuCodigo, EmpCodigo)
+            Return Alta("CIRCUITO", "CODCIRCUITO", "NUMCIRCUITO", NUMCIRCUITO, "DESCIRCUITO, CODRUTA", Q(DESCIRCUITO) & ", " & p3, UsuCodigo, EmpCodigo)
         End Function
         Public Function Modificar(ByVal p1 As Long, ByVal NUMCIRCUITO As String, ByVal DESCIRCUITO As String, ByVal p4 As Long, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
-            Return Ejecutar("UPDATE CIRCUITO SET DESCIRCUITO = " & Q(DESCIRCUITO) & ", CODRUTA = " & p4 & ", CODUSUARIO = " & UsuCodigo & ", FECGRA = GETDATE() WHERE CODCIRCUITO = " & p1 & " AND CODEMPRESA = " & EmpCodigo)
+            Return Cambiar("UPDATE CIRCUITO SET DESCIRCUITO = " & Q(DESCIRCUITO) & ", CODRUTA = " & p4 & ", CODUSUARIO = " & UsuCodigo & ", FECGRA = GETDATE() WHERE CODCIRCUITO = " & p1 & " AND CODEMPRESA = " & EmpCodigo)
         End Function
     End Class
 End Namespace

@@ -1,4 +1,5 @@
 Imports SentPais.Datos
+Imports SentCatalogo.Catalogo
 
 Namespace Global.sentCotizaciones
     ''' <summary>
@@ -15,15 +16,15 @@ Namespace Global.sentCotizaciones
         End Function
         ''' <summary>The rate of that day, or with no date every rate of the currency.</summary>
         Public Function Eliminar(ByVal CODMONEDA As Long, ByVal NUMMONEDA As String, ByVal Fecha3 As String, ByVal Importe4 As String, ByVal Importe5 As String, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
-            Return Ejecutar("DELETE FROM COTIZACION WHERE CODMONEDA = " & CODMONEDA & " AND CODEMPRESA = " & EmpCodigo & IIf(Fecha3.Trim = "", "", " AND FECHAMOVIMIENTO = " & Dia(Fecha3)))
+            Return Cambiar("DELETE FROM COTIZACION WHERE CODMONEDA = " & CODMONEDA & " AND CODEMPRESA = " & EmpCodigo & IIf(Fecha3.Trim = "", "", " AND FECHAMOVIMIENTO = " & Dia(Fecha3)))
         End Function
         Public Function Insertar(ByVal CODMONEDA As Long, ByVal NUMMONEDA As String, ByVal Fecha3 As String, ByVal Importe4 As String, ByVal Importe5 As String, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
-            Return Ejecutar("INSERT INTO COTIZACION (CODCOTIZACION, CODMONEDA, FECHAMOVIMIENTO, VENTA, COBRO, CODUSUARIO, FECGRA, CODEMPRESA) SELECT (SELECT ISNULL(MAX(CODCOTIZACION), 0) + 1 FROM COTIZACION), " & _
+            Return Cambiar("INSERT INTO COTIZACION (CODCOTIZACION, CODMONEDA, FECHAMOVIMIENTO, VENTA, COBRO, CODUSUARIO, FECGRA, CODEMPRESA) SELECT (SELECT ISNULL(MAX(CODCOTIZACION), 0) + 1 FROM COTIZACION), " & _
                 CODMONEDA & ", " & Dia(Fecha3) & ", " & N(Importe4) & ", " & N(Importe5) & ", " & UsuCodigo & ", GETDATE(), " & EmpCodigo & _
                 " WHERE NOT EXISTS (SELECT 1 FROM COTIZACION WHERE CODMONEDA = " & CODMONEDA & " AND FECHAMOVIMIENTO = " & Dia(Fecha3) & ")")
         End Function
         Public Function Modificar(ByVal CODMONEDA As Object, ByVal NUMMONEDA As String, ByVal Fecha3 As String, ByVal Importe4 As String, ByVal Importe5 As String, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
-            Return Ejecutar("UPDATE COTIZACION SET VENTA = " & N(Importe4) & ", COBRO = " & N(Importe5) & ", CODUSUARIO = " & UsuCodigo & ", FECGRA = GETDATE() WHERE CODMONEDA = " & N(CODMONEDA) & _
+            Return Cambiar("UPDATE COTIZACION SET VENTA = " & N(Importe4) & ", COBRO = " & N(Importe5) & ", CODUSUARIO = " & UsuCodigo & ", FECGRA = GETDATE() WHERE CODMONEDA = " & N(CODMONEDA) & _
                 " AND FECHAMOVIMIENTO = " & Dia(Fecha3) & " AND CODEMPRESA = " & EmpCodigo)
         End Function
         Private Function Dia(ByVal fecha As String) As String

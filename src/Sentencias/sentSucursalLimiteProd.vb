@@ -1,4 +1,5 @@
 Imports SentPais.Datos
+Imports SentCatalogo.Catalogo
 
 Namespace Global.sentSucursalLimiteProd
     ''' <summary>The most of a product (PRODUCTOS) a branch may hold: SUCURSALLIMITEPROD, one row per branch and product.</summary>
@@ -12,16 +13,16 @@ Namespace Global.sentSucursalLimiteProd
                 " WHERE L.CODSUCURSAL = " & CODSUCURSAL & " AND L.CODPRODUCTO = " & CODPRODUCTO)
         End Function
         Public Function Eliminar(ByVal CODSUCURSAL As Long, ByVal DESSUCURSAL As String, ByVal CODPRODUCTO As Long, ByVal DESPRODUCTO As String, ByVal Importe5 As String, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
-            Return Ejecutar("DELETE FROM SUCURSALLIMITEPROD WHERE CODSUCURSAL = " & CODSUCURSAL & " AND CODPRODUCTO = " & CODPRODUCTO & " AND CODEMPRESA = " & EmpCodigo)
+            Return Cambiar("DELETE FROM SUCURSALLIMITEPROD WHERE CODSUCURSAL = " & CODSUCURSAL & " AND CODPRODUCTO = " & CODPRODUCTO & " AND CODEMPRESA = " & EmpCodigo)
         End Function
         ''' <summary>A branch and product that already have a limit are refused.</summary>
         Public Function Insertar(ByVal CODSUCURSAL As Long, ByVal CODPRODUCTO As Long, ByVal Importe3 As String, ByVal DESSUCURSAL As String, ByVal DESPRODUCTO As String, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
             If CODSUCURSAL = 0 OrElse CODPRODUCTO = 0 Then Return False
-            Return Ejecutar("INSERT INTO SUCURSALLIMITEPROD (CODSUCURSAL, CODPRODUCTO, CANTIDADMAXIMA, CODUSUARIO, FECGRA, CODEMPRESA) SELECT " & CODSUCURSAL & ", " & CODPRODUCTO & ", " & N(Importe3) & ", " & UsuCodigo & ", GETDATE(), " & EmpCodigo & _
+            Return Cambiar("INSERT INTO SUCURSALLIMITEPROD (CODSUCURSAL, CODPRODUCTO, CANTIDADMAXIMA, CODUSUARIO, FECGRA, CODEMPRESA) SELECT " & CODSUCURSAL & ", " & CODPRODUCTO & ", " & N(Importe3) & ", " & UsuCodigo & ", GETDATE(), " & EmpCodigo & _
                 " WHERE NOT EXISTS (SELECT 1 FROM SUCURSALLIMITEPROD WHERE CODSUCURSAL = " & CODSUCURSAL & " AND CODPRODUCTO = " & CODPRODUCTO & ")")
         End Function
         Public Function Modificar(ByVal CODSUCURSAL As Long, ByVal DESSUCURSAL As String, ByVal CODPRODUCTO As Long, ByVal DESPRODUCTO As String, ByVal Importe5 As String, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
-            Return Ejecutar("UPDATE SUCURSALLIMITEPROD SET CANTIDADMAXIMA = " & N(Importe5) & ", CODUSUARIO = " & UsuCodigo & ", FECGRA = GETDATE() WHERE CODSUCURSAL = " & CODSUCURSAL & " AND CODPRODUCTO = " & CODPRODUCTO & " AND CODEMPRESA = " & EmpCodigo)
+            Return Cambiar("UPDATE SUCURSALLIMITEPROD SET CANTIDADMAXIMA = " & N(Importe5) & ", CODUSUARIO = " & UsuCodigo & ", FECGRA = GETDATE() WHERE CODSUCURSAL = " & CODSUCURSAL & " AND CODPRODUCTO = " & CODPRODUCTO & " AND CODEMPRESA = " & EmpCodigo)
         End Function
     End Class
 End Namespace
