@@ -41,7 +41,7 @@ Namespace Global.SentAcopio
                 Dim num As Long = Val(Valor(tr, "SELECT ISNULL(MAX(ULTIMO), 0) + 1 FROM DETPC" & rango))
                 Ejec(tr, "UPDATE DETPC SET ULTIMO = " & num & rango)
                 Ejec(tr, "INSERT INTO ACOPIO (CODACOPIO, NUMACOPIO, CODCOMPROBANTE, CODSUCURSAL, CODVENDEDOR, CODCHOFER, FECHAACOPIO, ESTADO, IPMAQUINA, CODUSUARIO, FECGRA, CODEMPRESA) VALUES (" & cod & ", " & Q(CStr(num)) & ", " & _
-                    SentPedidos.Pedidos.Nul(CODCOMPROBANTE) & ", " & SentPedidos.Pedidos.Nul(CODSUCURSAL) & ", " & SentPedidos.Pedidos.Nul(CODVENDEDOR) & ", " & SentPedidos.Pedidos.Nul(CODCHOFER) & ", " & SentPedidos.Pedidos.F(FECHAACOPIO) & ", 0, " & Q(IpMaquina) & ", " & UsuCodigo & ", GETDATE(), " & EmpCodigo & ")")
+                    Nul(CODCOMPROBANTE) & ", " & Nul(CODSUCURSAL) & ", " & Nul(CODVENDEDOR) & ", " & Nul(CODCHOFER) & ", " & SentPedidos.Pedidos.F(FECHAACOPIO) & ", 0, " & Q(IpMaquina) & ", " & UsuCodigo & ", GETDATE(), " & EmpCodigo & ")")
                 Detalle(tr, cod, detConci, detNoCubierto)
                 Return True
             End Function) = True

@@ -1,4 +1,5 @@
 Imports SentOTTelecel
+Imports SentVentas.VS
 
 Namespace Global.SentAjustes
     ''' <summary>
@@ -69,8 +70,8 @@ Namespace Global.SentAjustes
         Public Function Insertar(ByVal CODMONEDA As Object, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long, ByVal CODSUCURSAL As Long, ByVal CODCOMPROBANTE As Object, ByVal NUMAJUSTE As String, ByVal Fecha7 As String, ByVal Importe8 As String, ByVal Importe9 As String, ByVal CODCONCEPTO As Object, ByVal TIPOAJUSTE As String, ByVal Importe12 As String, ByVal detAjustes As DataTable, ByVal IpMaquina As String, ByVal detDsn As DataTable, ByVal detSimcard As DataTable, ByVal detTarjetas As DataTable, ByVal Fecha18 As String) As Long
             Dim cod As Long = Funcion.Funcion.Maximo("CODAJUSTE", "AJUSTE") + 1, mas As Boolean = Val(TIPOAJUSTE) = 1
             Dim sql As New List(Of String) From {"INSERT INTO AJUSTE (CODAJUSTE, NUMAJUSTE, CODSUCURSAL, CODCOMPROBANTE, CODCONCEPTO, CODMONEDA, COTIZACION1, COTIZACION2, FECHAAJUSTE, FECHAVENCIMIENTO," & _
-                " TIPOAJUSTE, TOTALCOSTOAJUSTE, IPMAQUINA, CODUSUARIO, FECGRA, CODEMPRESA) VALUES (" & cod & ", " & Planilla.Texto(NUMAJUSTE) & ", " & CODSUCURSAL & ", " & Nulo(CODCOMPROBANTE) & ", " & _
-                Nulo(CODCONCEPTO) & ", " & Nulo(CODMONEDA) & ", " & Val(Importe8) & ", " & Val(Importe9) & ", " & F(Fecha7) & ", " & F(Fecha18) & ", " & IIf(mas, 1, 0) & ", " & Val(Importe12) & ", " & _
+                " TIPOAJUSTE, TOTALCOSTOAJUSTE, IPMAQUINA, CODUSUARIO, FECGRA, CODEMPRESA) VALUES (" & cod & ", " & Planilla.Texto(NUMAJUSTE) & ", " & CODSUCURSAL & ", " & Nul(CODCOMPROBANTE) & ", " & _
+                Nul(CODCONCEPTO) & ", " & Nul(CODMONEDA) & ", " & Val(Importe8) & ", " & Val(Importe9) & ", " & F(Fecha7) & ", " & F(Fecha18) & ", " & IIf(mas, 1, 0) & ", " & Val(Importe12) & ", " & _
                 Planilla.Texto(IpMaquina) & ", " & UsuCodigo & ", GETDATE(), " & EmpCodigo & ")"}
             If Not Lineas(sql, cod, detAjustes, CODSUCURSAL, mas, EmpCodigo, UsuCodigo) Then Return 0
             Series(sql, cod, mas, CODSUCURSAL, EmpCodigo, UsuCodigo, detDsn, detSimcard, detTarjetas)
@@ -82,8 +83,8 @@ Namespace Global.SentAjustes
         Public Function Modificar(ByVal CODAJUSTE As String, ByVal CODMONEDA As Object, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long, ByVal CODSUCURSAL As Long, ByVal CODCOMPROBANTE As Object, ByVal NUMAJUSTE As String, ByVal Fecha8 As String, ByVal Importe9 As String, ByVal Importe10 As String, ByVal CODCONCEPTO As Object, ByVal TIPOAJUSTE As Object, ByVal Importe13 As String, ByVal detAjustes As DataTable, ByVal Fecha15 As String) As Boolean
             Dim cod As Long = CLng(Val(CODAJUSTE)), mas As Boolean = Val(TIPOAJUSTE & "") = 1, sql As List(Of String) = Revertir(cod, EmpCodigo)
             If sql Is Nothing Then Return False
-            sql.Add("UPDATE AJUSTE SET NUMAJUSTE = " & Planilla.Texto(NUMAJUSTE) & ", CODSUCURSAL = " & CODSUCURSAL & ", CODCOMPROBANTE = " & Nulo(CODCOMPROBANTE) & ", CODCONCEPTO = " & Nulo(CODCONCEPTO) & _
-                ", CODMONEDA = " & Nulo(CODMONEDA) & ", COTIZACION1 = " & Val(Importe9) & ", COTIZACION2 = " & Val(Importe10) & ", FECHAAJUSTE = " & F(Fecha8) & ", FECHAVENCIMIENTO = " & F(Fecha15) & _
+            sql.Add("UPDATE AJUSTE SET NUMAJUSTE = " & Planilla.Texto(NUMAJUSTE) & ", CODSUCURSAL = " & CODSUCURSAL & ", CODCOMPROBANTE = " & Nul(CODCOMPROBANTE) & ", CODCONCEPTO = " & Nul(CODCONCEPTO) & _
+                ", CODMONEDA = " & Nul(CODMONEDA) & ", COTIZACION1 = " & Val(Importe9) & ", COTIZACION2 = " & Val(Importe10) & ", FECHAAJUSTE = " & F(Fecha8) & ", FECHAVENCIMIENTO = " & F(Fecha15) & _
                 ", TIPOAJUSTE = " & IIf(mas, 1, 0) & ", TOTALCOSTOAJUSTE = " & Val(Importe13) & ", CODUSUARIO = " & UsuCodigo & ", FECGRA = GETDATE() WHERE CODAJUSTE = " & cod & " AND CODEMPRESA = " & EmpCodigo)
             Return Lineas(sql, cod, detAjustes, CODSUCURSAL, mas, EmpCodigo, UsuCodigo) AndAlso Planilla.Lote(sql.ToArray)
         End Function
@@ -97,20 +98,6 @@ Namespace Global.SentAjustes
                 " LEFT JOIN PRODUCTOSUCURSAL S ON S.CODPRODUCTO = P.CODPRODUCTO AND S.CODSUCURSAL = " & SucCodigo & " WHERE P.CODPRODUCTO = " & Val(p1 & "") & " AND P.CODEMPRESA = " & EmpCodigo).Tables(0)
         End Function
 
-        Private Shared Function Tabla(ByVal sql As String, ByVal nombre As String) As DataTable
-            Dim t As DataTable = BD.ABD.Consulta(sql).Tables(0)
-            t.TableName = nombre
-            Return t
-        End Function
-        Private Shared Function Nulo(ByVal v As Object) As String
-            Return If(Val(v & "") = 0, "NULL", CLng(Val(v & "")).ToString)
-        End Function
-        ''' <summary>A dd/MM/yyyy date as SQL (NULL when it is none).</summary>
-        Private Shared Function F(ByVal v As Object) As String
-            Dim d As Date
-            If TypeOf v Is Date Then d = v Else If Not Date.TryParseExact((v & "").Trim, "d/M/yyyy", Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, d) Then Return "NULL"
-            Return "CONVERT(DATETIME, '" & d.ToString("dd/MM/yyyy") & "', 103)"
-        End Function
         ''' <summary>The lines of the screen's table and their stock move; False when there is none.</summary>
         Private Shared Function Lineas(ByVal sql As List(Of String), ByVal cod As Long, ByVal det As DataTable, ByVal suc As Long, ByVal mas As Boolean, ByVal emp As Long, ByVal usu As Long) As Boolean
             Dim n As Integer = 0

@@ -2,10 +2,6 @@ Imports SentVentas.VS
 
 Namespace Global.SentPedidos
     Public Class Pedidos
-        Friend Shared Function Nul(ByVal v As Object) As String
-            If v Is Nothing OrElse IsDBNull(v) OrElse Val(v) = 0 Then Return "NULL"
-            Return CStr(CLng(Val(v)))
-        End Function
         Friend Shared Function F(ByVal fecha As String) As String
             Dim d As Date
             If Not Date.TryParseExact(If(fecha, "").Trim, New String() {"dd/MM/yyyy", "d/M/yyyy"}, Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, d) Then d = Date.Today

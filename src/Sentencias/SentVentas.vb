@@ -21,6 +21,11 @@ Namespace Global.SentVentas
             If v Is Nothing OrElse IsDBNull(v) OrElse Not IsNumeric(v) Then Return "0"
             Return CDec(v).ToString(Globalization.CultureInfo.InvariantCulture)
         End Function
+        ''' <summary>A code as T-SQL: NULL when it is empty or 0.</summary>
+        Function Nul(ByVal v As Object) As String
+            If v Is Nothing OrElse IsDBNull(v) OrElse Val(v) = 0 Then Return "NULL"
+            Return CStr(CLng(Val(v)))
+        End Function
         ''' <summary>A date (dd/MM/yyyy) and an optional time of day as a T-SQL literal; NULL when no date.</summary>
         Function F(ByVal fecha As Object, Optional ByVal hora As Object = Nothing) As String
             Dim d, h As Date
