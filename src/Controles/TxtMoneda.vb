@@ -85,6 +85,12 @@ Namespace Global.TxtMoneda
         End Sub
 
         ''' <summary>The screens' handlers see the key first; what they leave unhandled is filtered here.</summary>
+        ' Mono leaves a removed Binding listening to Validating: it pushes the text to a table the box no longer
+        ' shows and, failing, keeps the focus here. Without a binding the event has nothing to do.
+        Protected Overrides Sub OnValidating(ByVal e As CancelEventArgs)
+            If DataBindings.Count > 0 Then MyBase.OnValidating(e)
+        End Sub
+
         Protected Overrides Sub OnKeyPress(ByVal e As System.Windows.Forms.KeyPressEventArgs)
             MyBase.OnKeyPress(e)
             If e.Handled OrElse Char.IsControl(e.KeyChar) OrElse (e.KeyChar >= "0"c AndAlso e.KeyChar <= "9"c) Then Exit Sub
