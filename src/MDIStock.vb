@@ -40,6 +40,8 @@ Public Class MDIStock
         ' As on Windows, an error left unhandled in a screen's event is shown and the program goes on; Mono would end it.
         RemoveHandler Application.ThreadException, AddressOf ErrorEnPantalla
         AddHandler Application.ThreadException, AddressOf ErrorEnPantalla
+        RemoveHandler Application.Idle, AddressOf SinFinalizar
+        AddHandler Application.Idle, AddressOf SinFinalizar
         Me.WindowState = FormWindowState.Maximized
         Me.MainMenuStrip = Me.MenuPrincipal
         Me.MenuPrincipal.LayoutStyle = ToolStripLayoutStyle.Flow
@@ -101,6 +103,30 @@ Public Class MDIStock
         If TypeOf e.Exception Is NullReferenceException AndAlso e.Exception.TargetSite IsNot Nothing AndAlso _
             e.Exception.TargetSite.DeclaringType Is GetType(DataGrid) AndAlso e.Exception.TargetSite.Name = "OnLeave" Then Exit Sub
         MsgBox(e.Exception.Message, MsgBoxStyle.Critical, "Stock")
+    End Sub
+
+    Private Shared ReadOnly vistas As New Runtime.CompilerServices.ConditionalWeakTable(Of Form, Object)
+
+    ' Mono finalizes a window or font left undisposed (a closed dialog) on its finalizer thread, where
+    ' Form.Dispose(False) and GDI+ race this thread and can end the program; Windows does no such work
+    ' there. Each window shown, its controls and their fonts are kept from Mono's finalizer.
+    Private Shared Sub SinFinalizar(ByVal sender As Object, ByVal e As EventArgs)
+        For Each f As Form In Application.OpenForms
+            Dim vista As Object = Nothing
+            If Not vistas.TryGetValue(f, vista) Then
+                vistas.Add(f, f.Text)
+                SinFinalizar(f)
+            End If
+        Next
+    End Sub
+
+    Private Shared Sub SinFinalizar(ByVal c As Control)
+        GC.SuppressFinalize(c)
+        GC.SuppressFinalize(c.Font)
+        GC.SuppressFinalize(c.Font.FontFamily)
+        For Each hijo As Control In c.Controls
+            SinFinalizar(hijo)
+        Next
     End Sub
 
     Private Sub VerificarModulos_Click(ByVal sender As Object, ByVal e As EventArgs)

@@ -212,6 +212,7 @@ Module Principal
 
         Acceso = New Acceso
         Acceso.ShowDialog()
+        Acceso.Dispose()
         ' The settings loads run even if the login was cancelled. They must finish before the
         ' informe fields below copy the company logo and letterhead.
         Configuraciones()

@@ -1,6 +1,37 @@
 Imports System.Windows.Forms
 
 <Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+<Assembly: Cierre>
+
+''' <summary>
+''' Around every test: names the running test in bin/actual.txt (tests/run tells it if the runner dies), and
+''' afterwards disposes the windows the test left open (without their closing events, which may ask), ends the Notepad stand-ins it started, and
+''' lets Mono's finalizers run while no window works.
+''' </summary>
+Public Class CierreAttribute
+    Inherits Xunit.Sdk.BeforeAfterTestAttribute
+
+    Public Overrides Sub Before(ByVal metodo As Reflection.MethodInfo)
+        IO.File.WriteAllText(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "actual.txt"), metodo.DeclaringType.Name & "." & metodo.Name)
+    End Sub
+
+    Public Overrides Sub After(ByVal metodo As Reflection.MethodInfo)
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().Reverse().ToList()
+            If f IsNot Stock.Principal.MDI Then f.Dispose()
+        Next
+        Dim yo As String = Process.GetCurrentProcess().Id.ToString()
+        For Each p As String In IO.Directory.GetDirectories("/proc")
+            Try
+                If IO.File.ReadAllText(p & "/cmdline").Contains("Notepad.exe") AndAlso IO.File.ReadAllText(p & "/stat").Split(")"c)(1).Split(" "c)(2) = yo Then
+                    Process.GetProcessById(CInt(IO.Path.GetFileName(p))).Kill()
+                End If
+            Catch ex As Exception
+            End Try
+        Next
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
+    End Sub
+End Class
 
 ''' <summary>
 ''' What the tests share: the session that Principal.Main leaves after a login, and an answer to
