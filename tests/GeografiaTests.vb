@@ -325,7 +325,7 @@ Public Class GeografiaTests
         Assert.Equal(CInt(m), CInt(f.TextBox1.Tag))
         For Each d As String In New String() {"05/01/2020", "01/01/2020"}
             f.Fecha1.Text = d
-            f.TxtMoneda1.TextoSQL("7000") : f.TxtMoneda2.TextoSQL("6900")
+            f.TxtMoneda1.TextoSQL("6900") : f.TxtMoneda2.TextoSQL("7000")
             Llamar(f, "Volcar2_Click", f.Volcar2, EventArgs.Empty)
         Next
         Assert.Equal("Registro guardado correctamente", Aviso())
@@ -374,5 +374,40 @@ Public Class GeografiaTests
         f.cmdMostrar.PerformClick()
         Assert.Equal("La fecha desde debe ser Menor", Aviso())
         f.Close()
+    End Sub
+
+    ' Cotizacion: a rate typed as Compra 7000 and Venta 7100 shows so under the grid's Compra and Venta
+    ' columns, and RangoMonedaCotizacion reports it as COBRO (buying) 7000 and VENTA (selling) 7100.
+    <Fact>
+    Public Sub Cotizacion_CompraYVentaVuelvenComoSeEscribieron()
+        Dim a = Cod()
+        Nuevo("MONEDA", a)
+        Dim f = Sesion.Abrir(Of Stock.Cotizacion)()
+        Try
+            f.TextBox1.Text = a
+            Llamar(f, "TextBox1_Validated", f.TextBox1, EventArgs.Empty)
+            f.Fecha1.Text = "10/12/2020"
+            f.TxtMoneda1.TextoSQL("7000") : f.TxtMoneda2.TextoSQL("7100")
+            Llamar(f, "Volcar2_Click", f.Volcar2, EventArgs.Empty)
+            Dim fila = CType(f.dgCotizacion.DataSource, DataTable).Rows(0), grilla As New Dictionary(Of String, Object)
+            For Each c As DataGridColumnStyle In f.dgCotizacion.TableStyles(0).GridColumnStyles
+                grilla(c.HeaderText) = fila(c.MappingName)
+            Next
+            Assert.Equal(7000D, CDec(grilla("Compra")))
+            Assert.Equal(7100D, CDec(grilla("Venta")))
+        Finally
+            f.Close() : f.Dispose()
+        End Try
+        Dim r = Sesion.Abrir(Of Stock.RangoMonedaCotizacion)()
+        Try
+            r.FlatComboBox1.Text = a : r.FlatComboBox2.Text = a
+            r.Fecha1.Text = "01/12/2020" : r.Fecha2.Text = "31/12/2020"
+            r.cmdMostrar.PerformClick()
+            Dim t = Reporte("COTIZACION")
+            Assert.Equal(7000D, CDec(t.Rows(0)("COBRO")))
+            Assert.Equal(7100D, CDec(t.Rows(0)("VENTA")))
+        Finally
+            r.Close() : r.Dispose()
+        End Try
     End Sub
 End Class

@@ -49,6 +49,13 @@ Public Class PreciosTests
         Return CDec(Valor("SELECT PRECIOVENTA FROM PRECIO WHERE CODPRODUCTO = " & producto & " AND CODLISTA = " & lista))
     End Function
 
+    ' A purchase of cantidad units of the product into branch 1 on that day.
+    Private Shared Sub Compra(ByVal producto As Object, ByVal fecha As String, ByVal cantidad As Integer)
+        Dim c = CLng(Valor("SELECT ISNULL(MAX(CODCOMPRA), 0) + 1 FROM COMPRAS"))
+        BD.ABD.Ejecutar("INSERT INTO COMPRAS (CODCOMPRA, NUMCOMPRA, CODCOMPROBANTE, CODSUCURSAL, CODPROVEEDOR, CODMONEDA, FECHACOMPRA, CODEMPRESA) VALUES (" & c & ", 'F" & c & "', 0, 1, 0, 1, CONVERT(DATETIME, '" & fecha & "', 103), 1)")
+        BD.ABD.Ejecutar("INSERT INTO COMPRASDETALLE (CODCOMPRA, LINEA, CODPRODUCTO, CODSUCURSAL, CANTIDADCOMPRA, COSTOBRUTO, CODEMPRESA) VALUES (" & c & ", 1, " & producto & ", 1, " & cantidad & ", 1000, 1)")
+    End Sub
+
     Private Shared Function Reporte(ByVal tabla As Integer) As DataTable
         Return CType(Stock.Principal.reporte, CrystalDecisions.CrystalReports.Engine.ReportDocument).DataSource.Tables(tabla)
     End Function
@@ -302,12 +309,13 @@ Public Class PreciosTests
     End Sub
 
     ' Actualizar Costos y Stock: a branch without a stock row gets one, and the product's average
-    ' cost follows its branches' stock.
+    ' cost follows its branches' stock (10 bought in branch 1).
     <Fact>
     Public Sub ActualizarStockValorizado_ActualizaCostosYStock()
         Dim p = Producto()
         Dim s = ProductoTests.Fila("SUCURSAL", "CODSUCURSAL", "NUMSUCURSAL", "DESSUCURSAL")
-        BD.ABD.Ejecutar("UPDATE PRODUCTOSUCURSAL SET CANTIDAD = 10, COSTOPROMEDIO = 1200 WHERE CODPRODUCTO = " & p(0))
+        Compra(p(0), "01/01/2024", 10)
+        BD.ABD.Ejecutar("UPDATE PRODUCTOSUCURSAL SET COSTOPROMEDIO = 1200 WHERE CODPRODUCTO = " & p(0))
         Dim f = Sesion.Abrir(Of Stock.ActualizarStockValorizado)()
         f.TextBox1.Text = p(1) : f.TextBox2.Text = p(1)
         f.TxtMoneda1.Text = "1"
@@ -352,5 +360,32 @@ Public Class PreciosTests
         f.cmdProceso.PerformClick()
         Assert.Equal("El proceso no se ha realizado", Aviso())
         f.Close()
+    End Sub
+
+    ' Actualizar Costos y Stock up to 31/12/2024: each branch's stock becomes what its movements up to
+    ' that day imply. 10 bought into branch 1 on 10/12, 4 of them transferred to another branch on 15/12,
+    ' and 5 bought on 05/01/2025 (after the day) give 6 and 4, from a stock of 0.
+    <Fact>
+    Public Sub ActualizarStockValorizado_RecuentaElStockDeCadaSucursalHastaLaFecha()
+        Dim p = Producto()
+        Dim s = ProductoTests.Fila("SUCURSAL", "CODSUCURSAL", "NUMSUCURSAL", "DESSUCURSAL")
+        Compra(p(0), "10/12/2024", 10)
+        Compra(p(0), "05/01/2025", 5)
+        Dim t = CLng(Valor("SELECT ISNULL(MAX(CODTRANSFERENCIA), 0) + 1 FROM TRANSFERENCIAS"))
+        BD.ABD.Ejecutar("INSERT INTO TRANSFERENCIAS (CODTRANSFERENCIA, NUMTRANSFERENCIA, CODSUCURSAL, SUCURSALDESTINO, FECHATRANSFERENCIA, ESTADO, CODEMPRESA) VALUES (" & t & ", 'T" & t & "', 1, " & s(0) & ", CONVERT(DATETIME, '15/12/2024', 103), 0, 1)")
+        BD.ABD.Ejecutar("INSERT INTO TRANSFERENCIASDETALLE (CODTRANSFERENCIA, LINEA, CODPRODUCTO, CANTIDADTRANFERENCIA) VALUES (" & t & ", 1, " & p(0) & ", 4)")
+        Dim f = Sesion.Abrir(Of Stock.ActualizarStockValorizado)()
+        Try
+            f.TextBox1.Text = p(1) : f.TextBox2.Text = p(1)
+            f.Fecha1.Text = "31/12/2024"
+            f.TxtMoneda1.Text = "1"
+            f.cmdMostrar.PerformClick()
+            Sesion.Esperar()
+            Assert.Contains(Sesion.Mensajes, Function(m) m.StartsWith("El proceso de actualización de Stock y Costos ha concluido"))
+            Assert.Equal(6D, CDec(Valor("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODSUCURSAL = 1 AND CODPRODUCTO = " & p(0))))
+            Assert.Equal(4D, CDec(Valor("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODSUCURSAL = " & s(0) & " AND CODPRODUCTO = " & p(0))))
+        Finally
+            f.Close() : f.Dispose()
+        End Try
     End Sub
 End Class

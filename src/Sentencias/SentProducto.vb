@@ -3,11 +3,37 @@ Namespace Global.SentProducto
     Public Class Producto
         Public txt_error As String
         Public Function ActualizarCostoStock(ByVal Fecha1 As String, ByVal p2 As String, ByVal p3 As String, ByVal p4 As String, ByVal p5 As String, ByVal p6 As String, ByVal p7 As String, ByVal p8 As String, ByVal p9 As String, ByVal p10 As String, ByVal p11 As String, ByVal p12 As String, ByVal Importe13 As String, ByVal p14 As Long, ByVal canDecimales As Integer, ByVal p16 As Boolean, ByVal p17 As Boolean, ByVal Importe18 As Decimal, ByVal PRODUCTO1 As String, ByVal PRODUCTO2 As String, ByVal PRODUCTO3 As String, ByVal condicion As String, ByVal condicionSucursal As String, ByVal p24 As String, ByVal p25 As Boolean, ByVal p26 As Boolean, ByVal p27 As Integer, ByVal EmpCodigo As Long) As Boolean
-            ' For the products (condicion: P, F, L, R) and branches (condicionSucursal: S) in the ranges: a
-            ' branch without a stock row for the product gets one (stock 0); every branch takes the
-            ' product's last cost; and the product's average cost becomes the average of its branches'
-            ' average costs weighted by their stock (kept when no branch in the ranges has stock).
+            ' For the products (condicion: P, F, L, R) and branches (condicionSucursal: S) in the ranges, up to
+            ' the day Fecha1: each branch's stock becomes what its movements imply (Existencia); a branch
+            ' without a stock row for the product gets one; every branch takes the product's last cost; and
+            ' the product's average cost becomes the average of its branches' average costs weighted by
+            ' their stock (kept when no branch in the ranges has stock).
             Try
+                Dim dia As String = PP.F(Fecha1)
+                If dia = "NULL" Then Return False
+                Dim hasta As String = " < DATEADD(DAY, 1, " & dia & ") AND X.CODEMPRESA = " & EmpCodigo
+                ' Every unit moved up to that day, signed as the data classes move the stock: purchases (valid)
+                ' and sales returns (not voided) in, sales (valid) and purchase returns out (purchases, sales and
+                ' purchase returns only of products that keep stock), adjustments in (TIPOAJUSTE 1) or out,
+                ' transfers (not voided) out of the origin and into the destination.
+                Dim movimientos As DataTable = PP.Tabla( _
+                    "SELECT D.CODPRODUCTO, ISNULL(D.CODSUCURSAL, X.CODSUCURSAL) AS CODSUCURSAL, X.FECHACOMPRA AS FECHA, D.CANTIDADCOMPRA AS CANTIDAD FROM COMPRAS X INNER JOIN COMPRASDETALLE D ON D.CODCOMPRA = X.CODCOMPRA" & _
+                    " INNER JOIN PRODUCTOS P ON P.CODPRODUCTO = D.CODPRODUCTO WHERE X.ESTADO = 0 AND P.ACTUALIZARSTOCK = 1 AND X.FECHACOMPRA" & hasta & _
+                    " UNION ALL SELECT D.CODPRODUCTO, D.CODSUCURSAL, X.FECHAVENTA, -D.CANTIDADVENTA FROM VENTAS X INNER JOIN VENTASDETALLE D ON D.CODVENTA = X.CODVENTA" & _
+                    " INNER JOIN PRODUCTOS P ON P.CODPRODUCTO = D.CODPRODUCTO WHERE X.ESTADO = 0 AND P.ACTUALIZARSTOCK = 1 AND X.FECHAVENTA" & hasta & _
+                    " UNION ALL SELECT D.CODPRODUCTO, ISNULL(D.CODSUCURSAL, X.CODSUCURSAL), X.FECHADEVOLUCION, D.CANTIDADDEVOLUCION FROM DEVOLUCION X INNER JOIN DEVOLUCIONDETALLE D ON D.CODDEVOLUCION = X.CODDEVOLUCION" & _
+                    " WHERE X.ESTADO = 0 AND X.FECHADEVOLUCION" & hasta & _
+                    " UNION ALL SELECT D.CODPRODUCTO, D.CODSUCURSAL, X.FECHADEVOLUCION, -D.CANTIDADDEVUELTA FROM DEVOLUCIONCOMPRA X INNER JOIN DEVOLUCIONCOMPRADETALLE D ON D.CODDEVOLUCION = X.CODDEVOLUCION" & _
+                    " INNER JOIN PRODUCTOS P ON P.CODPRODUCTO = D.CODPRODUCTO WHERE P.ACTUALIZARSTOCK = 1 AND X.FECHADEVOLUCION" & hasta & _
+                    " UNION ALL SELECT D.CODPRODUCTO, X.CODSUCURSAL, X.FECHAAJUSTE, CASE WHEN X.TIPOAJUSTE = 1 THEN D.CANTIDADAJUSTE ELSE -D.CANTIDADAJUSTE END FROM AJUSTE X INNER JOIN AJUSTEDETALLE D ON D.CODAJUSTE = X.CODAJUSTE" & _
+                    " WHERE X.FECHAAJUSTE" & hasta & _
+                    " UNION ALL SELECT D.CODPRODUCTO, X.CODSUCURSAL, X.FECHATRANSFERENCIA, -D.CANTIDADTRANFERENCIA FROM TRANSFERENCIAS X INNER JOIN TRANSFERENCIASDETALLE D ON D.CODTRANSFERENCIA = X.CODTRANSFERENCIA" & _
+                    " WHERE X.ESTADO = 0 AND X.FECHATRANSFERENCIA" & hasta & _
+                    " UNION ALL SELECT D.CODPRODUCTO, X.SUCURSALDESTINO, X.FECHATRANSFERENCIA, D.CANTIDADTRANFERENCIA FROM TRANSFERENCIAS X INNER JOIN TRANSFERENCIASDETALLE D ON D.CODTRANSFERENCIA = X.CODTRANSFERENCIA" & _
+                    " WHERE X.ESTADO = 0 AND X.FECHATRANSFERENCIA" & hasta)
+                ' The closed counts (ESTADO 1) up to that day, with their lines (a general count may have none).
+                Dim conteos As DataTable = PP.Tabla("SELECT X.CODSUCURSAL, X.FECHAINVENTARIO, X.TIPOINVENTARIO, D.CODPRODUCTO, D.CANTIDAD FROM INVENTARIO X" & _
+                    " LEFT JOIN INVENTARIODETALLE D ON D.CODINVENTARIO = X.CODINVENTARIO WHERE X.ESTADO = 1 AND X.FECHAINVENTARIO" & hasta)
                 Dim t As DataTable = PP.Tabla("SELECT P.CODPRODUCTO, S.CODSUCURSAL, P.ULTIMOCOSTO, P.COSTOPROMEDIO, PS.CANTIDAD, PS.COSTOPROMEDIO AS COSTOSUCURSAL FROM PRODUCTOS P LEFT JOIN FAMILIA F ON F.CODFAMILIA = P.CODFAMILIA" & _
                     " LEFT JOIN LINEA L ON L.CODLINEA = P.CODLINEA LEFT JOIN RUBRO R ON R.CODRUBRO = P.CODRUBRO INNER JOIN SUCURSAL S ON S.CODEMPRESA = P.CODEMPRESA" & _
                     " LEFT JOIN PRODUCTOSUCURSAL PS ON PS.CODPRODUCTO = P.CODPRODUCTO AND PS.CODSUCURSAL = S.CODSUCURSAL WHERE P.CODEMPRESA = " & EmpCodigo & " " & condicion & " " & condicionSucursal & " ORDER BY P.CODPRODUCTO")
@@ -15,14 +41,15 @@ Namespace Global.SentProducto
                 Dim cantidad As New Dictionary(Of Long, Decimal), valor As New Dictionary(Of Long, Decimal)
                 For Each r As DataRow In t.Rows
                     Dim cod As Long = CLng(r("CODPRODUCTO"))
+                    Dim stock As Decimal = Existencia(cod, CLng(r("CODSUCURSAL")), movimientos, conteos)
                     If IsDBNull(r("CANTIDAD")) Then
-                        sql.Append("INSERT INTO PRODUCTOSUCURSAL (CODPRODUCTO, CODSUCURSAL, CANTIDAD, ULTIMOCOSTO, COSTOPROMEDIO, FECGRA, CODEMPRESA) VALUES (" & cod & ", " & r("CODSUCURSAL") & ", 0, " & _
+                        sql.Append("INSERT INTO PRODUCTOSUCURSAL (CODPRODUCTO, CODSUCURSAL, CANTIDAD, ULTIMOCOSTO, COSTOPROMEDIO, FECGRA, CODEMPRESA) VALUES (" & cod & ", " & r("CODSUCURSAL") & ", " & PP.N(stock) & ", " & _
                             PP.N(r("ULTIMOCOSTO")) & ", " & PP.N(r("COSTOPROMEDIO")) & ", GETDATE(), " & EmpCodigo & ")" & vbCrLf)
                     Else
-                        sql.Append("UPDATE PRODUCTOSUCURSAL SET ULTIMOCOSTO = " & PP.N(r("ULTIMOCOSTO")) & ", FECGRA = GETDATE() WHERE CODPRODUCTO = " & cod & " AND CODSUCURSAL = " & r("CODSUCURSAL") & vbCrLf)
-                        If CDec(r("CANTIDAD")) > 0 Then
-                            cantidad(cod) = If(cantidad.ContainsKey(cod), cantidad(cod), 0D) + CDec(r("CANTIDAD"))
-                            valor(cod) = If(valor.ContainsKey(cod), valor(cod), 0D) + CDec(r("CANTIDAD")) * CDec(r("COSTOSUCURSAL"))
+                        sql.Append("UPDATE PRODUCTOSUCURSAL SET CANTIDAD = " & PP.N(stock) & ", ULTIMOCOSTO = " & PP.N(r("ULTIMOCOSTO")) & ", FECGRA = GETDATE() WHERE CODPRODUCTO = " & cod & " AND CODSUCURSAL = " & r("CODSUCURSAL") & vbCrLf)
+                        If stock > 0 Then
+                            cantidad(cod) = If(cantidad.ContainsKey(cod), cantidad(cod), 0D) + stock
+                            valor(cod) = If(valor.ContainsKey(cod), valor(cod), 0D) + stock * CDec(r("COSTOSUCURSAL"))
                         End If
                     End If
                 Next
@@ -34,6 +61,25 @@ Namespace Global.SentProducto
                 Console.Error.WriteLine("ActualizarCostoStock: " & ex.Message)
                 Return False
             End Try
+        End Function
+        ''' <summary>
+        ''' The stock of a product at a branch that the movements and closed counts give: the latest count
+        ''' of the branch that covers the product (a general one, TIPOINVENTARIO 1, covers every product,
+        ''' 0 for those it did not list; a partial one the products it lists) sets it, as its close did, to
+        ''' what that day's counts list, and the movements of later days add to it. Without a count, all
+        ''' the movements add up.
+        ''' </summary>
+        Private Shared Function Existencia(ByVal cod As Long, ByVal suc As Long, ByVal movimientos As DataTable, ByVal conteos As DataTable) As Decimal
+            Dim desde As Date = Date.MinValue, stock As Decimal = 0
+            For Each c As DataRow In conteos.Select("CODSUCURSAL = " & suc & " AND (TIPOINVENTARIO = 1 OR CODPRODUCTO = " & cod & ")")
+                Dim dia As Date = CDate(c("FECHAINVENTARIO")).Date
+                If dia > desde Then desde = dia : stock = 0
+                If dia = desde AndAlso Not IsDBNull(c("CODPRODUCTO")) AndAlso CLng(c("CODPRODUCTO")) = cod Then stock += CDec(c("CANTIDAD"))
+            Next
+            For Each m As DataRow In movimientos.Select("CODPRODUCTO = " & cod & " AND CODSUCURSAL = " & suc)
+                If CDate(m("FECHA")).Date > desde Then stock += CDec(m("CANTIDAD"))
+            Next
+            Return stock
         End Function
         Public Function CargarPrecio(ByVal CODPRODUCTO As Object, ByVal CANDECIMALESIMPORTE As String, ByVal EmpCodigo As Long, ByVal CODSUCURSAL As Integer) As DataTable
             ' The product's prices in every list (CODSUCURSAL 0: of all branches), by priority; the gross
