@@ -214,6 +214,18 @@ Partial Public Class Transferencias
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Scrolling the grid moves the focus off it: to the product box while saving, else to
+    ''' cmdNuevo.
+    ''' </summary>
+    Private Sub dgDetalle_Scroll(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgDetalle.Scroll
+        If cmdGrabar.Enabled = True Then
+            TextBox6.Focus()
+        Else
+            cmdNuevo.Focus()
+        End If
+    End Sub
+
     Private Sub MakeTotales()
         Dim Total As Decimal
         Dim sumacantidades, Cant, Costo As Decimal
@@ -364,6 +376,43 @@ Partial Public Class Transferencias
         End If
     End Sub
 
+    ''' <summary>
+    ''' The quantity must fit the origin branch's stock (TextBox1.Tag); the line total is then
+    ''' quantity by cost, as txtmoneda4_Validated gives it.
+    ''' </summary>
+    Private Sub TxtMoneda3_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtMoneda3.Validated
+        If cmdGrabar.Enabled = True Then
+            If TxtMoneda3.Text = "" Or TxtMoneda4.Text = "" Then Exit Sub
+            Try
+                dr = SentTransferencias.Producto_Sucursal(Val(TextBox6.Tag), TextBox1.Tag)
+                Dim cantidad1 As Decimal = TxtMoneda3.Text
+                Dim cantidad2 As Decimal
+                If Not dr.HasRows Then
+                    Mensajes("Este producto no tiene existencia en esta Sucursal...Verifique!!!")
+                    TxtMoneda3.Text = ""
+                    TxtMoneda3.Focus()
+                    Exit Sub
+                End If
+                Do While dr.Read
+                    cantidad2 = dr("cantidad")
+                    If cantidad1 > cantidad2 Then
+                        Mensajes("Este producto no tiene suficiente existencia en esta Sucursal, " & "solamente posee " & Math.Round(cantidad2, 0) & " und.")
+                        TxtMoneda3.Text = ""
+                        TxtMoneda3.Focus()
+                        Exit Sub
+                    End If
+                Loop
+            Finally
+                If dr IsNot Nothing Then dr.Close()
+            End Try
+
+            Dim Cantidad, Costo As Decimal
+            Cantidad = TxtMoneda3.Text
+            Costo = TxtMoneda4.Text
+            TxtMoneda5.TextoSQL(Cantidad * Costo)
+        End If
+    End Sub
+
     Private Sub txtmoneda4_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtMoneda4.Validated
         If cmdGrabar.Enabled = True Then
             If TxtMoneda3.Text.Length = 0 Then TxtMoneda3.Text = 0
@@ -426,6 +475,61 @@ Partial Public Class Transferencias
             Case Keys.Down
                 TxtMoneda1.Focus()
         End Select
+    End Sub
+
+    Private Sub Fecha1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Fecha1.KeyDown
+        Select Case e.KeyCode
+            Case Keys.Up
+                TextBox4.Focus()
+            Case Keys.Down
+                TextBox5.Focus()
+        End Select
+    End Sub
+
+    Private Sub txtCotizacion1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtMoneda1.KeyDown
+        Select Case e.KeyCode
+            Case Keys.Up
+                TextBox5.Focus()
+            Case Keys.Down
+                TxtMoneda2.Focus()
+        End Select
+    End Sub
+
+    Private Sub TxtCotizacion2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtMoneda2.KeyDown
+        Select Case e.KeyCode
+            Case Keys.Up
+                TxtMoneda1.Focus()
+            Case Keys.Down
+                TextBox6.Focus()
+        End Select
+    End Sub
+
+    Private Sub TextBox6_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox6.KeyDown
+        Select Case e.KeyCode
+            Case Keys.Up
+                TextBox7.Focus()
+            Case Keys.Down
+                TxtMoneda1.Focus()
+        End Select
+    End Sub
+
+    Private Sub TextBox7_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox7.KeyDown
+        Select Case e.KeyCode
+            Case Keys.Up
+                TextBox6.Focus()
+            Case Keys.Down
+                TxtMoneda3.Focus()
+        End Select
+    End Sub
+
+    Private Sub TextBox7_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox7.KeyPress
+        Dim KeyAscii As Int16 = CShort(Asc(e.KeyChar))
+        If KeyAscii = 13 Then
+            TxtMoneda3.Focus()
+        End If
+        If KeyAscii = 0 Then
+            e.Handled = True
+        End If
     End Sub
 
 #End Region

@@ -299,6 +299,37 @@ Partial Public Class Transferencias
         Me.cmdNuevo.Focus()
     End Sub
     ''' <summary>
+    ''' Keeps the window state ("1" maximised, else "0") and the two gradient colours in
+    ''' ElriVo.xml beside the executable.
+    ''' </summary>
+    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+        Dim Ensamblado As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
+        Dim Fichero As New IO.FileInfo(System.IO.Path.GetDirectoryName(Ensamblado.Location) & "\ElriVo.xml")
+        Dim Documento As New Xml.XmlDocument
+        Documento.XmlResolver = Nothing
+        Documento.Load(Fichero.FullName)
+
+        Dim FilaId As Xml.XmlNode
+        For Each FilaId In Documento("configuration")("Usuario")
+            If FilaId.Name = "add" Then
+                If FilaId.Attributes.GetNamedItem("key").Value = "Transferencias" Then
+                    If WindowState = FormWindowState.Maximized Then
+                        FilaId.Attributes.GetNamedItem("value").Value = "1"
+                    Else
+                        FilaId.Attributes.GetNamedItem("value").Value = "0"
+                    End If
+                End If
+                If FilaId.Attributes.GetNamedItem("key").Value = "TransferenciasColor1" Then
+                    FilaId.Attributes.GetNamedItem("value").Value = Color1
+                End If
+                If FilaId.Attributes.GetNamedItem("key").Value = "TransferenciasColor2" Then
+                    FilaId.Attributes.GetNamedItem("value").Value = Color2
+                End If
+            End If
+        Next
+        Documento.Save(Fichero.FullName)
+    End Sub
+    ''' <summary>
     ''' Rebuilds every grid style on each resize. Exceptions are swallowed, so the styles built
     ''' before a failing one stay applied and the rest are skipped.
     ''' </summary>

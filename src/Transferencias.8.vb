@@ -274,6 +274,24 @@ Partial Public Class Transferencias
         Ultimo()
     End Sub
 
+    ''' <summary>
+    ''' Searches the saved transfers by number (administrators all of the company, other users
+    ''' those whose origin is SucCodigo) and shows the one chosen.
+    ''' </summary>
+    Private Sub cmdBuscar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBuscar.Click
+        Dim condicion As String = "TR.CODEMPRESA = "
+        If UsuNivel <> 1 Then condicion = "TR.CODSUCURSAL = " & SucCodigo & "  AND TR.CODEMPRESA = "
+        MdBuscador.Buscar_Tabla("TRANFERENCIA TR INNER JOIN TIPOCOMPROBANTE T ON TR.CODCOMPROBANTE = T.CODCOMPROBANTE INNER JOIN SUCURSAL S ON TR.CODSUCURSAL = S.CODSUCURSAL INNER JOIN SUCURSAL SU ON TR.SUCURSALDESTINO = SU.CODSUCURSAL", _
+                               "RTRIM(T.DESCOMPROBANTE)", "TR.CODTRANSFERENCIA", "TR.NUMTRANSFERENCIA", "Buscar Transferencias", condicion, "", "", "CONVERT(VARCHAR(10),TR.FECHATRANSFERENCIA,103)", "Fecha", _
+                               "S.DESSUCURSAL", "Origen", "SU.DESSUCURSAL", "Destino", "", "", _
+                               "")
+        If Not MdBuscador.Campo_clave_tablas = 0 Then
+            TextBox8.Text = MdBuscador.Campo_clave_tablas
+            AsignarDataBindsBuscar(Val(TextBox8.Text))
+            CargarDatos = True
+        End If
+    End Sub
+
 
     Private Sub Volcar2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Volcar2.Click
         ' The action name is written into txtFocus before it gets focus, so the value is already

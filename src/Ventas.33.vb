@@ -226,7 +226,7 @@ Partial Public Class Ventas
 
     End Sub
 
-    Private Sub TextBox36_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBox36_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox36.MouseMove
 
     End Sub
 

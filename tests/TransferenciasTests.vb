@@ -63,6 +63,70 @@ Public Class TransferenciasTests
         f.Close()
     End Sub
 
+    ' Buscar lists the saved transfers by their number: the one chosen is shown with its lines.
+    <Fact>
+    Public Sub Transferencia_BuscarMuestraLaGrabadaPorSuNumero()
+        Sesion.Iniciar()
+        Dim n = Datos()
+        Dim f = Cargar(n, {n + 1, 3}, {n + 2, 4})
+        f.cmdGrabar.PerformClick()
+        f.Close() : f.Dispose()
+        Dim cod = CInt(Sesion.Consultar("SELECT CODTRANSFERENCIA FROM TRANSFERENCIAS WHERE NUMTRANSFERENCIA = '001-001-" & n & "'"))
+        Dim b = Sesion.Abrir(Of Stock.Transferencias)()
+        Try
+            Sesion.AlAbrir("BuscadoresGrilla",
+                Sub(g)
+                    Dim buscador = CType(g, Stock.BuscadoresGrilla)
+                    buscador.opCodigo.Checked = True
+                    buscador.TxtBuscar.Text = "001-001-" & n
+                    Sesion.Esperar(1200)
+                    Dim campos() As String = {"Codigo", "NumCodigo", "Descripcion"}
+                    For i As Integer = 0 To 2
+                        buscador.GetType().GetField(campos(i), Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(buscador, buscador.dgResultado.Item(0, i).ToString.Trim)
+                    Next
+                    buscador.GetType().GetField("encontrado", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(buscador, True)
+                    buscador.Close()
+                End Sub)
+            b.cmdBuscar.PerformClick()
+            Assert.Equal(CStr(cod), b.TextBox8.Text)
+            Assert.Equal("001-001-" & n, b.TextBox4.Text)
+            Assert.Equal(2, CType(b.dgDetalle.DataSource, DataTable).Rows.Count)
+        Finally
+            b.Close() : b.Dispose()
+        End Try
+    End Sub
+
+    ' Closing keeps the window state (maximised: "1") and the gradient colours in ElriVo.xml.
+    <Fact>
+    Public Sub Transferencias_AlCerrarGuardaEstadoYColoresEnElriVo()
+        Sesion.Iniciar()
+        Dim ruta = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(Stock.Transferencias).Assembly.Location), "ElriVo.xml")
+        Dim antes = IO.File.ReadAllText(ruta)
+        ' A child of a shown main window, as the menu opens it: here no window manager maximises a
+        ' top-level window, and Mono raises no Closing for a child of a hidden one.
+        Dim padre As New Form With {.IsMdiContainer = True}
+        Try
+            padre.Show()
+            Dim f As New Stock.Transferencias With {.MdiParent = padre}
+            Try
+                f.Show()
+                f.WindowState = FormWindowState.Maximized
+                f.TopLeftColor.Color = Drawing.Color.Gold
+                Sesion.Esperar()
+            Finally
+                f.Close() : f.Dispose()
+            End Try
+            Dim x As New Xml.XmlDocument
+            x.Load(ruta)
+            Assert.Equal("1", x.SelectSingleNode("//Usuario/add[@key='Transferencias']/@value").Value)
+            Assert.Equal("Gold", x.SelectSingleNode("//Usuario/add[@key='TransferenciasColor1']/@value").Value)
+            Assert.Equal("DarkSeaGreen", x.SelectSingleNode("//Usuario/add[@key='TransferenciasColor2']/@value").Value)
+        Finally
+            padre.Close() : padre.Dispose()
+            IO.File.WriteAllText(ruta, antes)
+        End Try
+    End Sub
+
     ' Modifying a saved transfer (a second line added) gives back the old lines' stock and moves
     ' the new lines'.
     <Fact>
