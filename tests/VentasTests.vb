@@ -14,6 +14,8 @@ Public Module Venta
     ''' <summary>The grid data of the stock dialogs (existencias) shown, and the days frmVencimiento is given.</summary>
     Public Existencias As New List(Of DataTable)
     Public Dias As String = "45"
+    ''' <summary>When set, the remitter's data typed into ClienteGirosR (TextBox2, 4, 6, 5).</summary>
+    Public Remitente As String()
     Private WithEvents reloj As Timer
 
     ''' <summary>A unique short text for the numbers users type.</summary>
@@ -73,7 +75,13 @@ Public Module Venta
             If Not f.Visible OrElse Not f.Modal Then Continue For
             Select Case f.GetType().Name
                 Case "ClienteGirosR", "ClienteGiros"
-                    f.DialogResult = DialogResult.OK
+                    If Remitente IsNot Nothing AndAlso TypeOf f Is Stock.ClienteGirosR Then
+                        Dim r = CType(f, Stock.ClienteGirosR)
+                        r.TextBox2.Text = Remitente(0) : r.TextBox4.Text = Remitente(1) : r.TextBox6.Text = Remitente(2) : r.TextBox5.Text = Remitente(3)
+                        r.cmdGrabar.PerformClick()
+                    Else
+                        f.DialogResult = DialogResult.OK
+                    End If
                 Case "existencias"
                     Existencias.Add(CType(CType(f, Stock.existencias).dGexistencia.DataSource, DataTable).Copy)
                     f.Close()
@@ -311,6 +319,39 @@ Public Class VentasTests
         Assert.Equal(DialogResult.OK, f.DialogResult)
         f.Close()
     End Sub
+    ' Mode 3 (Giros) takes only GIRC/RC vouchers. A saved GIRC sale shows its transaction's
+    ' reference (TextBox18), then its receipt asks for the remitter through ClienteGirosR and prints.
+    <Fact>
+    Public Sub VentaGiros_SoloGIRCYElReciboPideElRemitente()
+        Dim d As New Venta.Datos(New Decimal() {50000})
+        Dim f As New Stock.Ventas With {.Tag = "3"}
+        Try
+            f.Show() : Sesion.Esperar()
+            Venta.Escuchar(f)
+            f.cmdNuevo.PerformClick()
+            f.TextBox3.Text = d.Comprobante : Venta.Validar(f, "TextBox3")
+            Assert.Contains(Sesion.Mensajes, Function(m) m.StartsWith("El tipo de comprobante debe ser GIRC o RC"))
+            Assert.Equal("", f.TextBox3.Text)
+            Sql("UPDATE TIPOCOMPROBANTE SET NUMTIPOCOMPRO = 'GIRC' WHERE CODCOMPROBANTE = " & d.CodComprobante)
+            f.TextBox3.Text = "GIRC" : Venta.Validar(f, "TextBox3")
+            f.TextBox7.Text = d.Vendedor : Venta.Validar(f, "TextBox7")
+            f.TextBox2.Text = d.Cliente : Venta.Validar(f, "TextBox2")
+            If Val(f.TxtMoneda2.Text) = 0 Then f.TxtMoneda2.Text = "1"
+            Venta.Linea(f, d.Productos(0), 1)
+            f.TextBox18.Text = "778899"
+            Dim pdfs As Integer = Venta.Pdfs().Length
+            Venta.Remitente = New String() {"ANA GOMEZ", "4567890", "0981222333", "MCAL LOPEZ 100"}
+            Dim cod = Venta.Cobrar(f)
+            Assert.Equal("778899", CStr(Sesion.Consultar("SELECT DIRENVIO FROM VENTAS WHERE CODVENTA = " & cod)))
+            Dim lineas = CType(Stock.Principal.reporte, CrystalDecisions.CrystalReports.Engine.ReportDocument).DataSource.Tables("Ticket")
+            Assert.Contains(lineas.Rows.Cast(Of DataRow), Function(r) CStr(r("LINEA")) = "REMITENTE: ANA GOMEZ 4567890 0981222333 MCAL LOPEZ 100")
+            Assert.Contains("REMITENTE: ANA GOMEZ 4567890", Venta.TextoPdf(pdfs + 1))
+        Finally
+            Venta.Remitente = Nothing
+            f.Close() : f.Dispose()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub Venta_DeUnEquipoPideSuESNYLoSacaDelStock()
         Dim d As New Venta.Datos(New Decimal() {500000})
