@@ -88,6 +88,124 @@ Partial Public Class CobroAutomaticoCliente
         dgformas.DataSource = myDataSet.tables("detFormaCobro")
     End Sub
 
+    ' The payment-line panel (PanelFP): payment form (TextBox51, TIPOFORMACOBRO), its currency
+    ' (TextBox50) and rates, and the amount; Enter walks them and ends on cmdGrabar2.
+    Private Sub TextBox51_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox51.GotFocus
+        MoverLinea(sender, True)
+    End Sub
+    Private Sub TextBox50_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox50.GotFocus
+        MoverLinea(sender, True)
+    End Sub
+    Private Sub TxtMoneda5_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtMoneda5.GotFocus
+        MoverLinea(sender, True)
+    End Sub
+    Private Sub TxtMoneda6_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtMoneda6.GotFocus
+        MoverLinea(sender, True)
+    End Sub
+    Private Sub TxtMoneda4_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtMoneda4.GotFocus
+        MoverLinea(sender, True)
+    End Sub
+
+    Private Sub TextBox51_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox51.KeyPress
+        Dim KeyAscii As Short = Asc(e.KeyChar)
+        If KeyAscii = 13 Then TextBox50.Focus()
+        If KeyAscii = 42 And cmdGrabar.Enabled = True Then
+            Dim ds As New DataSet
+            buscar_tabla("TIPOFORMACOBRO", "DESFORCOBRO", "CODFORCOBRO", "NUMFORCOBRO")
+            TextBox51.DataBindings.Clear()
+            ds.Dispose()
+            ds.Clear()
+            ds = sentFuncion.DsRecorrerTabla("NUMFORCOBRO", "TIPOFORMACOBRO", "CODFORCOBRO", Val(campo_clave_tablas), EmpCodigo)
+            TextBox51.DataBindings.Add(New Binding("Text", ds, "Table.NUMCODIGO"))
+            TextBox51.Text = TextBox51.Text.Trim
+            e.Handled = True
+        End If
+        If KeyAscii = 0 Then e.Handled = True
+    End Sub
+
+    ''' <summary>
+    ''' Looks the typed payment form up in TIPOFORMACOBRO: its code goes to the Tag (0 when it does
+    ''' not exist, and the focus comes back) and its description to TextBox24.
+    ''' </summary>
+    Private Sub TextBox51_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox51.Validated
+        If TextBox51.Text.Length = 0 Then Exit Sub
+        TextBox51.Text = TextBox51.Text.ToUpper
+        TextBox24.Text = ""
+        Dim res As Long
+        res = sentFuncion.Validar_Tabla("CODFORCOBRO", "TIPOFORMACOBRO", "NUMFORCOBRO", TextBox51.Text, EmpCodigo)
+        TextBox51.Tag = res
+        If res = 0 Then
+            Mensaje("Codigo no existe...Verifique!!!")
+            TextBox51.Focus()
+        Else
+            TextBox24.Text = sentFuncion.Descripcion_Tabla("DESFORCOBRO", "TIPOFORMACOBRO", "NUMFORCOBRO", TextBox51.Text, EmpCodigo)
+        End If
+    End Sub
+
+    Private Sub TextBox50_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox50.KeyPress
+        Dim KeyAscii As Short = Asc(e.KeyChar)
+        If KeyAscii = 13 Then TxtMoneda5.Focus()
+        If KeyAscii = 0 Then e.Handled = True
+    End Sub
+
+    ''' <summary>
+    ''' While a receipt is being entered, looks the payment currency up (its code to the Tag, 0 when
+    ''' it does not exist), loads its rates on the receipt date and proposes the part of the
+    ''' receipt not yet paid as the amount.
+    ''' </summary>
+    Private Sub TextBox50_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox50.Validated
+        If Not cmdGrabar.Enabled Then Exit Sub
+        TextBox50.Text = TextBox50.Text.ToUpper
+        TextBox25.Text = ""
+        If TextBox50.Text.Length = 0 Then Exit Sub
+        Dim res As Long
+        res = sentFuncion.Validar_Tabla("CODMONEDA", "MONEDA", "NUMMONEDA", TextBox50.Text, EmpCodigo)
+        TextBox50.Tag = res
+        If res = 0 Then
+            Mensaje("Codigo no existe...Verifique!!!")
+            TextBox50.Focus()
+        Else
+            TextBox25.Text = sentFuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "NUMMONEDA", TextBox50.Text, EmpCodigo)
+            MonedaCotizacion()
+            If Val(TxtMoneda5.TxtMonedaBase) > 0 Then SaldoRecibo()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The rates of the payment currency (TextBox50.Tag) on the receipt date (TextBox9): the
+    ''' buying ones, as the receipt's own rates are by default.
+    ''' </summary>
+    Private Sub MonedaCotizacion()
+        Dim ds As DataSet
+        ds = sentFuncion.Moneda_Cotizacion(EmpCodigo, TextBox50.Tag, TextBox9.Text)
+        If ds.Tables(0).Rows.Count = 0 Then
+            TxtMoneda5.Text = ""
+            TxtMoneda6.Text = ""
+            Mensaje("No existe una cotización cargada para la fecha " & TextBox9.Text & " , por favor ingrese una")
+        Else
+            TxtMoneda5.TextoSQL(ds.Tables(0).Rows(0)("Cotizacion1Compra"))
+            TxtMoneda6.TextoSQL(ds.Tables(0).Rows(0)("Cotizacion2Compra"))
+        End If
+    End Sub
+
+    Private Sub TxtMoneda5_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtMoneda5.KeyPress
+        Dim KeyAscii As Short = Asc(e.KeyChar)
+        If KeyAscii = 13 Then TxtMoneda6.Focus()
+        If KeyAscii = 0 Then e.Handled = True
+    End Sub
+
+    Private Sub TxtMoneda6_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtMoneda6.KeyPress
+        Dim KeyAscii As Short = Asc(e.KeyChar)
+        If KeyAscii = 13 Then TxtMoneda4.Focus()
+        If KeyAscii = 0 Then e.Handled = True
+    End Sub
+
+    Private Sub TxtMoneda4_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtMoneda4.KeyPress
+        Dim KeyAscii As Short = Asc(e.KeyChar)
+        If KeyAscii = 13 Then cmdGrabar2.Focus()
+        If KeyAscii = 0 Then e.Handled = True
+    End Sub
+
     ''' <summary>
     ''' Clears the payment-line inputs; rates and amount go back to "0" and the cheque, card,
     ''' credit-note and free-text fields are hidden again.

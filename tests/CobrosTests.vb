@@ -103,7 +103,7 @@ Public Class CobrosTests
         r.TxtMoneda1.Text = "1" : r.TxtMoneda2.Text = "1"
         r.cmdMostrar.PerformClick()
         Dim ds As DataSet = CType(Stock.Principal.reporte, CrystalDecisions.CrystalReports.Engine.ReportDocument).DataSource
-        Dim filas = ds.Tables(0).Select("NOMBRE = 'JUAN' AND TIPO = 'INGRESO'")
+        Dim filas = ds.Tables(0).Select("NOMBRE = 'JUAN' AND NUMCOMPROBANTE = 'R" & codCli & "' AND TIPO = 'INGRESO'")
         Assert.NotEmpty(filas)
         Assert.Equal(100000D, CDec(filas(filas.Length - 1)("IMPORTEMONEDA")))
         r.Dispose()
@@ -172,5 +172,82 @@ Public Class CobrosTests
         Assert.Equal(1, CType(f.dgFacturas.DataSource, DataTable).Rows.Count)
         Assert.Equal(1, CType(f.dgformas.DataSource, DataTable).Rows.Count)
         f.Dispose()
+    End Sub
+    ''' <summary>
+    ''' The payment line typed in the panel of either collection screen: a wrong form is refused,
+    ''' then EFE and currency 1 are looked up and the panel proposes what the receipt still owes
+    ''' (importe), which cmdGrabar2 takes as the line.
+    ''' </summary>
+    Private Shared Sub FormaTecleada(ByVal f As Form, ByVal importe As Decimal)
+        Dim c = Function(nombre As String) As Object
+                    Return f.Controls.Find(nombre, True)(0)
+                End Function
+        c("TextBox51").Text = "XYZ"
+        Llamar(f, "TextBox51_Validated")
+        Assert.Equal("Codigo no existe...Verifique!!!", c("WinPopup1").WinPopupMensaje)
+        Assert.Equal(0L, CLng(c("TextBox51").Tag))
+        c("TextBox51").Text = "efe"
+        Llamar(f, "TextBox51_Validated")
+        Assert.Equal(1L, CLng(c("TextBox51").Tag))
+        Assert.Equal("EFECTIVO", c("TextBox24").Text)
+        c("TextBox50").Text = "1"
+        Llamar(f, "TextBox50_Validated")
+        Assert.Equal(1L, CLng(c("TextBox50").Tag))
+        Assert.Equal(1D, CDec(c("TxtMoneda5").Text))
+        Assert.Equal(importe, CDec(c("TxtMoneda4").Text))
+        c("cmdGrabar2").PerformClick()
+    End Sub
+
+    ' CobroCliente: the payment typed in the panel is saved as the receipt's payment line.
+    <Fact>
+    Public Sub CobroCliente_FormaDeCobroTecleada()
+        Dim codCli, codCompro As Long, numVenta As String = ""
+        Dim cv = Venta(codCli, codCompro, numVenta)
+        Dim f = Pantalla(codCli, codCompro, "100000")
+        Try
+            Cuota(f, codCompro, numVenta, "1", "100000")
+            FormaTecleada(f, 100000D)
+            f.Grabar()
+            Assert.Equal("Registro guardado correctamente", f.WinPopup1.WinPopupMensaje)
+            Dim cod = CLng(f.TextBox1.Text)
+            Assert.Equal(1, Contar("COBRANZASFACTURA WHERE CODCOBRANZA = " & cod & " AND CODVENTA = " & cv))
+            Assert.Equal(1, Contar("COBRANZASFORMACOBRO WHERE CODCOBRANZA = " & cod & " AND CODFORCOBRO = 1 AND CODMONEDA = 1 AND IMPORTECOBRO = 100000"))
+            Assert.Equal(100000D, Valor("SELECT SUM(SALDOCUOTA) FROM FACTURACOBRAR WHERE CODVENTA = " & cv))
+        Finally
+            f.Close()
+            f.Dispose()
+        End Try
+    End Sub
+
+    ' CobroAutomaticoCliente: the payment typed in the panel is saved with the spread instalments.
+    <Fact>
+    Public Sub CobroAutomatico_FormaDeCobroTecleada()
+        Dim codCli, codCompro As Long, numVenta As String = ""
+        Dim cv = Venta(codCli, codCompro, numVenta)
+        Dim f = Sesion.Abrir(Of Stock.CobroAutomaticoCliente)()
+        Try
+            f.Nuevo()
+            Dim hoy As String = Date.Today.ToString("dd/MM/yyyy")
+            f.TextBox2.Text = "1" : f.TextBox2.Tag = 1
+            f.TextBox3.Text = "C" & codCli : f.TextBox3.Tag = codCli
+            f.TextBox4.Text = "F" & codCompro : f.TextBox4.Tag = codCompro
+            f.TextBox5.Text = "RA" & codCli
+            f.TextBox6.Text = "1" : f.TextBox6.Tag = 1
+            f.TxtMoneda25.Text = "1" : f.TxtMoneda26.Text = "1"
+            f.TextBox9.Text = hoy : f.TextBox30.Text = hoy
+            f.TextBox10.Text = "1"
+            f.TxtMoneda1.Text = "150000"
+            Llamar(f, "TxtMoneda1_Validated")
+            FormaTecleada(f, 150000D)
+            f.Grabar()
+            Assert.Equal("Registro guardado correctamente", f.WinPopup1.WinPopupMensaje)
+            Dim cod = CLng(f.TextBox1.Text)
+            Assert.Equal(2, Contar("COBRANZASFACTURA WHERE CODCOBRANZA = " & cod & " AND CODVENTA = " & cv))
+            Assert.Equal(1, Contar("COBRANZASFORMACOBRO WHERE CODCOBRANZA = " & cod & " AND CODFORCOBRO = 1 AND CODMONEDA = 1 AND IMPORTECOBRO = 150000"))
+            Assert.Equal(50000D, Valor("SELECT SUM(SALDOCUOTA) FROM FACTURACOBRAR WHERE CODVENTA = " & cv))
+        Finally
+            f.Close()
+            f.Dispose()
+        End Try
     End Sub
 End Class
