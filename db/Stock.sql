@@ -2465,6 +2465,45 @@ CREATE TABLE COBRANZASFORMACOBRO (
     PRIMARY KEY (CODCOBRANZA, LINEA)
 )
 GO
+-- Promissory notes (pagarés) a customer signed, collected in CobroCliente as an invoice is:
+-- NUMPAGARE is the number typed with its voucher type (CODCOMPROBANTE), COTIZACION1 its rate;
+-- each instalment keeps in SALDO what is still owed. No screen creates them.
+CREATE TABLE PAGARE (
+    CODPAGARE          INT           NOT NULL PRIMARY KEY,
+    NUMPAGARE          VARCHAR(20)   NOT NULL,
+    CODCOMPROBANTE     INT           NOT NULL,
+    CODCLIENTE         INT           NOT NULL,
+    CODMONEDA          INT           NOT NULL,
+    COTIZACION1        NUMERIC(18,5) NOT NULL DEFAULT 1,
+    CODUSUARIO         INT           NULL,
+    FECGRA             DATETIME      NULL,
+    CODEMPRESA         INT           NOT NULL
+)
+GO
+CREATE TABLE PAGARECUOTAS (
+    CODPAGARE          INT           NOT NULL,
+    NUMEROCUOTA        INT           NOT NULL,
+    IMPORTECUOTA       NUMERIC(18,5) NOT NULL DEFAULT 0,
+    SALDO              NUMERIC(18,5) NOT NULL DEFAULT 0,
+    FECHAVCTO          DATETIME      NOT NULL,
+    CODEMPRESA         INT           NOT NULL,
+    PRIMARY KEY (CODPAGARE, NUMEROCUOTA)
+)
+GO
+-- The note instalments a receipt paid (IMPORTEPAGARE in the note's currency), as COBRANZASFACTURA.
+CREATE TABLE COBRANZASPAGARE (
+    CODCOBRANZA        INT           NOT NULL,
+    LINEA              INT           NOT NULL,
+    CODPAGARE          INT           NOT NULL,
+    NUMEROCUOTA        INT           NOT NULL,
+    CODMONEDADEBITO    INT           NOT NULL,
+    COTIZACION1DEBITO  NUMERIC(18,5) NOT NULL DEFAULT 1,
+    IMPORTEPAGARE      NUMERIC(18,5) NOT NULL DEFAULT 0,
+    IMPORTERECIBO      NUMERIC(18,5) NOT NULL DEFAULT 0,
+    CODEMPRESA         INT           NOT NULL,
+    PRIMARY KEY (CODCOBRANZA, LINEA)
+)
+GO
 GO
 -- ==== end COBROS ====
 

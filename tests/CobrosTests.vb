@@ -250,4 +250,30 @@ Public Class CobrosTests
             f.Dispose()
         End Try
     End Sub
+
+    ' A promissory note's instalment, typed by the note's number, is collected as an invoice's:
+    ' its balance falls, and the receipt shown again lists it.
+    <Fact>
+    Public Sub CobroCliente_CobraCuotaDePagare()
+        Dim codCli, codCompro As Long, numVenta As String = ""
+        Venta(codCli, codCompro, numVenta)
+        Dim cp = Cod("PAGARE", "CODPAGARE")
+        Sql("INSERT INTO PAGARE (CODPAGARE, NUMPAGARE, CODCOMPROBANTE, CODCLIENTE, CODMONEDA, COTIZACION1, CODEMPRESA) VALUES (" & cp & ", 'P" & cp & "', " & codCompro & ", " & codCli & ", 1, 1, 1)",
+            "INSERT INTO PAGARECUOTAS (CODPAGARE, NUMEROCUOTA, IMPORTECUOTA, SALDO, FECHAVCTO, CODEMPRESA) VALUES (" & cp & ", 1, 300000, 300000, DATEADD(DAY, 30, GETDATE()), 1)")
+        Dim f = Pantalla(codCli, codCompro, "120000")
+        Try
+            Cuota(f, codCompro, "P" & cp, "1", "120000")
+            Efectivo(f, "120000")
+            f.Grabar()
+            Assert.Equal("Registro guardado correctamente", f.WinPopup1.WinPopupMensaje)
+            Assert.Equal(180000D, Valor("SELECT SALDO FROM PAGARECUOTAS WHERE CODPAGARE = " & cp & " AND NUMEROCUOTA = 1"))
+            Assert.Equal(1, Contar("COBRANZASPAGARE WHERE CODCOBRANZA = " & f.TextBox1.Text & " AND CODPAGARE = " & cp & " AND IMPORTEPAGARE = 120000"))
+            f.Cancelar()
+            f.Ultimo()
+            Assert.Equal("P" & cp, CType(f.dgFacturas.DataSource, DataTable).Rows(0)("NumVenta"))
+        Finally
+            f.Close()
+            f.Dispose()
+        End Try
+    End Sub
 End Class

@@ -3,7 +3,8 @@ Imports SentVentas.VS
 Namespace Global.SentCobranzas
     ''' <summary>
     ''' Customer receipts: COBRANZAS (header), COBRANZASFACTURA (instalments of FACTURACOBRAR paid,
-    ''' whose SALDOCUOTA goes down by Importe) and COBRANZASFORMACOBRO (how it was paid).
+    ''' whose SALDOCUOTA goes down by Importe), COBRANZASPAGARE (instalments of PAGARECUOTAS, promissory
+    ''' notes, whose SALDO goes down the same way) and COBRANZASFORMACOBRO (how it was paid).
     ''' </summary>
     Public Class Cobranzas
         Const CUOTAS As String = "(SELECT F.*, F.NUMEROCUOTA AS CODNUMEROCUOTA FROM FACTURACOBRAR F) FC"
@@ -20,8 +21,10 @@ Namespace Global.SentCobranzas
                 " WHERE D.CODCOBRANZA = " & Val(CODCOBRANZA) & " AND D.CODEMPRESA = " & EmpCodigo & " ORDER BY D.LINEA")
         End Function
         Public Function Cobranzas_PagareAfectado(ByVal CODCOBRANZA As String, ByVal EmpCodigo As Long) As SqlClient.SqlDataReader
-            ' No promissory notes are kept apart from the invoices: none is ever affected.
-            Return Lector("SELECT CODCOBRANZA FROM COBRANZASFACTURA WHERE 1 = 0")
+            Return Lector("SELECT T.NUMTIPOCOMPRO, T.DESCOMPROBANTE, P.NUMPAGARE, D.CODPAGARE, M.NUMMONEDA AS NUMMONEDADEB, D.CODMONEDADEBITO, D.NUMEROCUOTA AS CODNUMEROCUOTA," & _
+                " D.IMPORTEPAGARE, D.COTIZACION1DEBITO, C.COTIZACION1MR AS COTIZACIONRECIBO, D.IMPORTERECIBO FROM COBRANZASPAGARE D JOIN COBRANZAS C ON C.CODCOBRANZA = D.CODCOBRANZA" & _
+                " JOIN PAGARE P ON P.CODPAGARE = D.CODPAGARE LEFT JOIN TIPOCOMPROBANTE T ON T.CODCOMPROBANTE = P.CODCOMPROBANTE LEFT JOIN MONEDA M ON M.CODMONEDA = D.CODMONEDADEBITO" & _
+                " WHERE D.CODCOBRANZA = " & Val(CODCOBRANZA) & " AND D.CODEMPRESA = " & EmpCodigo & " ORDER BY D.LINEA")
         End Function
         ''' <summary>The customer's instalments with a balance in the receipt's currency, oldest first.</summary>
         Public Function Debitos_Cliente(ByVal CODCLIENTE As Object, ByVal EmpCodigo As Long, ByVal MONEDARECIBO As Object) As SqlClient.SqlDataReader
@@ -47,26 +50,39 @@ Namespace Global.SentCobranzas
                 " LEFT JOIN TIPOCOMPROBANTE T ON T.CODCOMPROBANTE = C.CODCOMPROBANTE LEFT JOIN MONEDA M ON M.CODMONEDA = C.MONEDARECIBO LEFT JOIN COBRADOR CB ON CB.CODCOBRADOR = C.CODCOBRADOR" & _
                 " WHERE C.CODCOBRANZA = " & CLng(CodCobranza) & " AND C.CODEMPRESA = " & EmpCodigo)
         End Function
-        ''' <summary>Deletes a receipt and gives back to each instalment what it had paid.</summary>
+        ''' <summary>Deletes a receipt and gives back to each instalment (invoice or note) what it had paid.</summary>
         Public Function Eliminar(ByVal CODCOBRANZA As String, ByVal detFactura As DataTable) As Boolean
             Dim cod As Long = Val(CODCOBRANZA)
             Return Trans(Function(tr)
                              Ejec(tr, "UPDATE FACTURACOBRAR SET SALDOCUOTA = SALDOCUOTA + (SELECT SUM(D.IMPORTEDEBITO) FROM COBRANZASFACTURA D WHERE D.CODCOBRANZA = " & cod & " AND D.CODVENTA = FACTURACOBRAR.CODVENTA AND D.NUMEROCUOTA = FACTURACOBRAR.NUMEROCUOTA)" & _
                                   " WHERE EXISTS (SELECT 1 FROM COBRANZASFACTURA D WHERE D.CODCOBRANZA = " & cod & " AND D.CODVENTA = FACTURACOBRAR.CODVENTA AND D.NUMEROCUOTA = FACTURACOBRAR.NUMEROCUOTA)")
+                             Ejec(tr, "UPDATE PAGARECUOTAS SET SALDO = SALDO + (SELECT SUM(D.IMPORTEPAGARE) FROM COBRANZASPAGARE D WHERE D.CODCOBRANZA = " & cod & " AND D.CODPAGARE = PAGARECUOTAS.CODPAGARE AND D.NUMEROCUOTA = PAGARECUOTAS.NUMEROCUOTA)" & _
+                                  " WHERE EXISTS (SELECT 1 FROM COBRANZASPAGARE D WHERE D.CODCOBRANZA = " & cod & " AND D.CODPAGARE = PAGARECUOTAS.CODPAGARE AND D.NUMEROCUOTA = PAGARECUOTAS.NUMEROCUOTA)")
                              Ejec(tr, "DELETE FROM COBRANZASFACTURA WHERE CODCOBRANZA = " & cod)
+                             Ejec(tr, "DELETE FROM COBRANZASPAGARE WHERE CODCOBRANZA = " & cod)
                              Ejec(tr, "DELETE FROM COBRANZASFORMACOBRO WHERE CODCOBRANZA = " & cod)
                              Return Ejec(tr, "DELETE FROM COBRANZAS WHERE CODCOBRANZA = " & cod) > 0
                          End Function) = True
         End Function
-        ''' <summary>Saves a receipt with its instalments (their balance goes down) and payment forms; its code, 0 when not saved.</summary>
+        ''' <summary>
+        ''' Saves a receipt with its instalments (their balance goes down; a line whose CodPagare is
+        ''' not 0 is a note's instalment) and payment forms; its code, 0 when not saved.
+        ''' </summary>
         Public Function Insertar_Recibo(ByVal UsuCodigo As Long, ByVal CODSUCURSAL As Long, ByVal EmpCodigo As Long, ByVal CODCOMPROBANTE As Long, ByVal NUMCOMPROBANTE As String, ByVal TIPCOBRO As String, ByVal FECHACOBRO As String, ByVal Importe8 As Object, ByVal MONEDARECIBO As Long, ByVal Importe10 As String, ByVal Importe11 As String, ByVal CODCLIENTE As Object, ByVal CODCOBRADOR As Object, ByVal detFormaCobro As DataTable, ByVal detFactura As DataTable, ByVal detCheque As DataTable, ByVal detTarjeta As DataTable, ByVal detNCredito As DataTable, ByVal detDefinido As DataTable, ByVal cantdecimalRecibo As Integer, ByVal Importe21 As String, ByVal FECHAPROCESO As String, ByVal Importe23 As String) As Long
             Dim r As Object = Trans(Function(tr)
-                Dim cod As Long = Sig(tr, "CODCOBRANZA", "COBRANZAS"), lin As Integer = 0
+                Dim cod As Long = Sig(tr, "CODCOBRANZA", "COBRANZAS"), lin As Integer = 0, linP As Integer = 0
                 Ejec(tr, "INSERT INTO COBRANZAS (CODCOBRANZA, CODSUCURSAL, CODCOMPROBANTE, NUMCOMPROBANTE, TIPCOBRO, FECHACOBRO, FECHAPROCESO, MONEDARECIBO, COTIZACION1MR, COTIZACION2MR," & _
                     " TOTALDESCUENTO, IMPORTERECIBONETO, SALDOMONEDARECIBO, CODCLIENTE, CODCOBRADOR, CODUSUARIO, FECGRA, CODEMPRESA) VALUES (" & cod & ", " & CODSUCURSAL & ", " & CODCOMPROBANTE & ", " & _
                     Q(NUMCOMPROBANTE) & ", " & Q(TIPCOBRO) & ", " & F(FECHACOBRO) & ", " & F(FECHAPROCESO) & ", " & MONEDARECIBO & ", " & NI(Importe10) & ", " & NI(Importe11) & ", " & NI(Importe8) & ", " & _
                     NI(Importe23) & ", " & NI(Importe21) & ", " & Val(CODCLIENTE) & ", " & If(Val(CODCOBRADOR) = 0, "NULL", CStr(Val(CODCOBRADOR))) & ", " & UsuCodigo & ", GETDATE(), " & EmpCodigo & ")")
                 For Each d As DataRow In Filas(detFactura)
+                    If Not IsDBNull(d("CodPagare")) AndAlso Val(d("CodPagare")) <> 0 Then
+                        linP += 1
+                        Ejec(tr, "INSERT INTO COBRANZASPAGARE (CODCOBRANZA, LINEA, CODPAGARE, NUMEROCUOTA, CODMONEDADEBITO, COTIZACION1DEBITO, IMPORTEPAGARE, IMPORTERECIBO, CODEMPRESA) VALUES (" & cod & ", " & linP & ", " & _
+                            Val(d("CodPagare")) & ", " & Val(d("Cuota")) & ", " & Val(d("CodMoneda")) & ", " & NC(d("CotizacionDebito")) & ", " & NC(d("Importe")) & ", " & NC(d("ImpRecibo")) & ", " & EmpCodigo & ")")
+                        Ejec(tr, "UPDATE PAGARECUOTAS SET SALDO = SALDO - " & NC(d("Importe")) & " WHERE CODPAGARE = " & Val(d("CodPagare")) & " AND NUMEROCUOTA = " & Val(d("Cuota")) & " AND CODEMPRESA = " & EmpCodigo)
+                        Continue For
+                    End If
                     lin += 1
                     Ejec(tr, "INSERT INTO COBRANZASFACTURA (CODCOBRANZA, LINEA, CODVENTA, NUMEROCUOTA, CODMONEDADEBITO, COTIZACION1DEBITO, IMPORTEDEBITO, IMPORTERECIBO, CODEMPRESA) VALUES (" & cod & ", " & lin & ", " & _
                         Val(d("CodVenta")) & ", " & Val(d("Cuota")) & ", " & Val(d("CodMoneda")) & ", " & NC(d("CotizacionDebito")) & ", " & NC(d("Importe")) & ", " & NC(d("ImpRecibo")) & ", " & EmpCodigo & ")")
@@ -83,11 +99,16 @@ Namespace Global.SentCobranzas
             End Function)
             Return If(r Is Nothing, 0, CLng(r))
         End Function
+        ''' <summary>Instalment CUOTACONSALDO of note p1 (CODPAGARE): its balance and due date.</summary>
         Public Function PAGARE_CUOTAS(ByVal p1 As Object, ByVal CUOTACONSALDO As String, ByVal EmpCodigo As Long) As DataSet
-            Return BD.ABD.Consulta("SELECT 0 AS CODPAGARE, 0 AS CODNUMEROCUOTA, 0 AS SALDOCUOTA, '' AS FECHAVCTO FROM COBRANZAS WHERE 1 = 0")
+            Return BD.ABD.Consulta("SELECT CODPAGARE, NUMEROCUOTA, SALDO, CONVERT(VARCHAR(10), FECHAVCTO, 103) AS FECHAVCTO FROM PAGARECUOTAS" & _
+                " WHERE CODPAGARE = " & Val(p1) & " AND NUMEROCUOTA = " & Val(CUOTACONSALDO) & " AND CODEMPRESA = " & EmpCodigo)
         End Function
+        ''' <summary>A note's customer, balance, currency and first instalment with a balance, as Ventas_Debitos gives an invoice's.</summary>
         Public Function Pagares(ByVal p1 As Long, ByVal EmpCodigo As Long) As DataSet
-            Return BD.ABD.Consulta("SELECT 0 AS CODPAGARE, 0 AS CODCLIENTE, 0 AS SALDO FROM COBRANZAS WHERE 1 = 0")
+            Return BD.ABD.Consulta("SELECT P.CODCLIENTE, ISNULL((SELECT SUM(SALDO) FROM PAGARECUOTAS WHERE CODPAGARE = P.CODPAGARE), 0) AS SALDOPAGARE, P.CODMONEDA, M.NUMMONEDA," & _
+                " (SELECT MIN(NUMEROCUOTA) FROM PAGARECUOTAS WHERE CODPAGARE = P.CODPAGARE AND SALDO > 0) AS CUOTACONSALDO, P.COTIZACION1 FROM PAGARE P LEFT JOIN MONEDA M ON M.CODMONEDA = P.CODMONEDA" & _
+                " WHERE P.CODPAGARE = " & p1 & " AND P.CODEMPRESA = " & EmpCodigo)
         End Function
         ''' <summary>An invoice's customer, balance, currency and first instalment with a balance.</summary>
         Public Function Ventas_Debitos(ByVal p1 As Long, ByVal EmpCodigo As Long) As DataSet
