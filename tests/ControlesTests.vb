@@ -70,7 +70,7 @@ Public Class ControlesTests
                                caja.Salir()
                                Assert.Equal("1,234,567.50", caja.Text)
                                Assert.Equal(1234567.5D, CDec(caja.Text))
-                               Assert.Equal("1234567.50", caja.TxtMonedaBase)
+                               Assert.Equal("1234567.5", caja.TxtMonedaBase)
                            End Sub)
     End Sub
 
@@ -86,6 +86,21 @@ Public Class ControlesTests
                                caja.TextoSQL(DBNull.Value)
                                Assert.Equal("", caja.Text)
                                Assert.Equal("0", caja.TxtMonedaBase)
+                           End Sub)
+    End Sub
+
+    ' In Paraguay "." groups thousands and "," starts the decimals: the box shows the culture's form,
+    ' which CDec reads, and gives the SQL form without trailing zeros, which Val and SQL read.
+    <Fact>
+    Public Sub Importe_TecleadoEnParaguayDaElTextoEnLaCulturaYLaBaseConPunto()
+        EnCultura("es-PY", Sub()
+                               Dim caja As New Importe With {.TxtMonedaDecimales = "2"}
+                               caja.Teclear("1.234,5")
+                               caja.Salir()
+                               Assert.Equal("1.234,50", caja.Text)
+                               Assert.Equal(1234.5D, CDec(caja.Text))
+                               Assert.Equal("1234.5", caja.TxtMonedaBase)
+                               Assert.Equal(1234.5, Val(caja.TxtMonedaBase))
                            End Sub)
     End Sub
 

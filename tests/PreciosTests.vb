@@ -353,4 +353,25 @@ Public Class PreciosTests
         Assert.Equal("El proceso no se ha realizado", Aviso())
         f.Close()
     End Sub
+
+    ' Actualizar Límite Crédito by 10 % typed and left, so the box shows "10,00": each limit grows
+    ' by a tenth (2.000.000 becomes 2.200.000).
+    <Fact>
+    Public Sub ActualizarLimiteCredito_PorcentajeDejadoEnLaCajaSubeUnDecimo()
+        Sesion.Iniciar()
+        Dim c = ProductoTests.Fila("CLIENTES", "CODCLIENTE", "NUMCLIENTE", "APELLIDO", ", LIMCREDITO", ", 2000000")
+        Dim f = Sesion.Abrir(Of Stock.ActualizarLimiteCredito)()
+        Try
+            f.TextBox1.Text = c(1) : f.TextBox2.Text = c(1)
+            f.FlatRadioButton2.Checked = True
+            f.TxtMoneda2.Text = "10"
+            Sesion.Llamar(f.TxtMoneda2, "OnLeave", EventArgs.Empty)
+            Assert.Equal("10,00", f.TxtMoneda2.Text)
+            Sesion.AlAbrir("frmMensaje", Sub(m) m.DialogResult = DialogResult.Yes)
+            f.cmdProceso.PerformClick()
+            Assert.Equal(2200000D, CDec(Valor("SELECT LIMCREDITO FROM CLIENTES WHERE CODCLIENTE = " & c(0))))
+        Finally
+            f.Close() : f.Dispose()
+        End Try
+    End Sub
 End Class

@@ -408,4 +408,29 @@ Public Class TelefoniaTests
         Assert.Equal(tpy, ds.Tables(0).Rows(0)("NUMERO"))
         Stock.Principal.Ver.Close()
     End Sub
+
+    ' productosprecio: the sheet's price includes the IVA; the price kept is without it, 110.000 at
+    ' IVA 10 % (coefficient 1,1) is kept as 100.000.
+    <Fact>
+    Public Sub ImportarPrecios_GuardaElPrecioSinIva()
+        Sesion.Iniciar()
+        Dim lista = "LISTA IVA " & Marca, b = "V" & Marca
+        Dim cod = Sesion.Cod("PRODUCTOS", "CODPRODUCTO")
+        Ejecutar("INSERT INTO PRODUCTOS (CODPRODUCTO, CODIGOBARRA, CODIGOORIGINAL, DESPRODUCTO, CODIVA, CODEMPRESA) VALUES (" & cod & ", '" & b & "', '" & b & "', 'CON IVA', " & ProductoTests.Catalogo("IVA")(0) & ", 1)")
+        Dim ruta = Libro(Sucursal, False,
+            Fila(6, Nothing, Nothing, Nothing, lista),
+            Fila(6, "CODIGO", "DESCRIPCION", "PRECIO", "PROMOCION", "DESDE", "HASTA"),
+            Fila(6, b, "CON IVA", 110000))
+        Dim f = Sesion.Abrir(Of Stock.productosprecio)()
+        Try
+            Elegir(f, ruta)
+            Sesion.Responder(DialogResult.Yes)
+            f.cmdAceptar.PerformClick()
+            Sesion.Esperar()
+            Dim codlista = Sesion.Consultar("SELECT CODLISTA FROM TIPOLISTA WHERE DESLISTA = '" & lista & "'")
+            Assert.Equal(100000D, CDec(Sesion.Consultar("SELECT PRECIOVENTA FROM PRECIO WHERE CODPRODUCTO = " & cod & " AND CODLISTA = " & codlista & " AND CODSUCURSAL = 1")))
+        Finally
+            f.Close() : f.Dispose()
+        End Try
+    End Sub
 End Class

@@ -6,7 +6,8 @@ Namespace Global.TxtMoneda
     ''' Amount box. It takes digits, one decimal separator (none when TxtMonedaDecimales is 0) and a
     ''' leading minus sign; on leaving, the amount is shown with thousands separators and
     ''' TxtMonedaDecimales decimals. Text is in the current culture, TxtMonedaBase holds the same
-    ''' value in SQL form ("1234.5"), or "0" when the box holds no number.
+    ''' value in SQL form without trailing zeros ("1234.5"; "10" for 10,00), so that a whole amount
+    ''' reads alike to Val, CDec and SQL; "0" when the box holds no number.
     ''' </summary>
     Public Class TxtMoneda
         Inherits System.Windows.Forms.TextBox
@@ -77,7 +78,7 @@ Namespace Global.TxtMoneda
         Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
             Dim numero As Decimal
             If Decimal.TryParse(Text, NumberStyles.Number, CultureInfo.CurrentCulture, numero) Then
-                base = numero.ToString(CultureInfo.InvariantCulture)
+                base = numero.ToString("0.############################", CultureInfo.InvariantCulture)
             Else
                 base = "0"
             End If

@@ -109,13 +109,20 @@ Namespace Global.Funcion
         End Function
 
         ' The last column of a row as text without trailing spaces; "0" for no row or NULL. The
-        ' last, so that a column expression like "'') AS NADA, ISNULL(X, 0" gives X.
+        ' last, so that a column expression like "'') AS NADA, ISNULL(X, 0" gives X. A number comes
+        ' without thousands separators or trailing zeros, so that a whole one reads alike to Val, CDec
+        ' and SQL. Alone in the row it is the column as SQL writes it as text, with a point ("1.1", as
+        ' the screens read it with Val or TextoSQL); after "'') AS NADA," it is the value in the
+        ' culture ("1,1", as they read it with CDec or into a Decimal).
         Private Shared Function Texto(ByVal v As Object()) As String
             If v Is Nothing Then Return "0"
             Dim x As Object = v(v.Length - 1)
             If IsDBNull(x) Then Return "0"
             If TypeOf x Is Boolean Then Return IIf(x, "1", "0")
             If TypeOf x Is TimeSpan Then Return Date.MinValue.Add(x).ToLongTimeString()
+            If TypeOf x Is Decimal OrElse TypeOf x Is Double OrElse TypeOf x Is Single Then
+                Return CDec(x).ToString("0.############################", If(v.Length = 1, Globalization.CultureInfo.InvariantCulture, Globalization.CultureInfo.CurrentCulture))
+            End If
             Return CStr(x).TrimEnd
         End Function
 #End Region

@@ -48,11 +48,12 @@ Namespace Global.sentMantenimientoPrecio
             Return Existe(Val(CODPRODUCTO), CODSUCURSAL, 0, CODMONEDA, CODPRIORIDAD, CODTIPOCLIENTE, EmpCodigo)
         End Function
         Public Function Insertar(ByVal CODPRODUCTO As Long, ByVal CODLISTA As Long, ByVal CODMONEDA As Long, ByVal CODPRIORIDAD As Long, ByVal CODTIPOCLIENTE As Long, ByVal CODSUCURSAL As Long, ByVal PrecioVentaNeto As String, ByVal listabase As String, ByVal porcentaje As String, ByVal redondeo As String, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long, ByVal estado_generacion As Integer, ByVal PrecioVentaNetoPromocion As String, ByVal VIGENCIADESDE As String, ByVal VIGENCIAHASTA As String, ByVal CANTIDADDESDE As String, ByVal CANTIDADHASTA As String) As Boolean
-            ' The amounts come as the screen's text (current culture); the list's rule is kept with the price.
+            ' The amounts come as the screen's text (current culture); the list's rule, kept with the price, as
+            ' its lookup gives it (SQL form).
             Return PP.Cambiar("INSERT INTO PRECIO (CODPRECIO, CODPRODUCTO, CODLISTA, CODMONEDA, CODPRIORIDAD, CODSUCURSAL, CODTIPOCLIENTE, PRECIOVENTA, PRECIOPROMOCION, VIGENCIADESDE, VIGENCIAHASTA, CANTIDADDESDE, CANTIDADHASTA," & _
                 " CODLISTABASE, PORCENTAJE, REDONDEO, ESTADO, CODUSUARIO, FECGRA, CODEMPRESA) SELECT ISNULL(MAX(CODPRECIO), 0) + 1, " & CODPRODUCTO & ", " & CODLISTA & ", " & CODMONEDA & ", " & CODPRIORIDAD & ", " & CODSUCURSAL & ", " & _
                 CODTIPOCLIENTE & ", " & PP.NT(PrecioVentaNeto) & ", " & PP.NT(PrecioVentaNetoPromocion) & ", " & PP.F(VIGENCIADESDE) & ", " & PP.F(VIGENCIAHASTA) & ", " & PP.NT(CANTIDADDESDE) & ", " & PP.NT(CANTIDADHASTA) & ", " & _
-                PP.NT(listabase) & ", " & PP.NT(porcentaje) & ", " & PP.NT(redondeo) & ", " & estado_generacion & ", " & UsuCodigo & ", GETDATE(), " & EmpCodigo & " FROM PRECIO")
+                PP.N(listabase) & ", " & PP.N(porcentaje) & ", " & PP.N(redondeo) & ", " & estado_generacion & ", " & UsuCodigo & ", GETDATE(), " & EmpCodigo & " FROM PRECIO")
         End Function
         Public Function InsertarTelefonia(ByVal CODPRODUCTO As Long, ByVal CODTIPOCLIENTE As Long, ByVal CODMONEDA As Long, ByVal CODPRIORIDAD As Long, ByVal CODSUCURSAL As Long, ByVal PRECIOVENTA As String, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
             Return PP.Cambiar("INSERT INTO PRECIO (CODPRECIO, CODPRODUCTO, CODLISTA, CODMONEDA, CODPRIORIDAD, CODSUCURSAL, CODTIPOCLIENTE, PRECIOVENTA, CODUSUARIO, FECGRA, CODEMPRESA) SELECT ISNULL(MAX(CODPRECIO), 0) + 1, " & _
@@ -60,7 +61,7 @@ Namespace Global.sentMantenimientoPrecio
         End Function
         Public Function Modificar(ByVal CODPRODUCTO As Long, ByVal CODLISTA As Long, ByVal CODMONEDA As Long, ByVal CODPRIORIDAD As Long, ByVal CODSUCURSAL As Long, ByVal CODTIPOCLIENTE As Long, ByVal PrecioVentaNeto As String, ByVal listabase As String, ByVal porcentaje As String, ByVal redondeo As String, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long, ByVal p13 As Integer, ByVal PrecioVentaNetoPromocion As String, ByVal VIGENCIADESDE As String, ByVal VIGENCIAHASTA As String, ByVal CANTIDADDESDE As String, ByVal CANTIDADHASTA As String) As Boolean
             Return PP.Cambiar("UPDATE PRECIO SET PRECIOVENTA = " & PP.NT(PrecioVentaNeto) & ", PRECIOPROMOCION = " & PP.NT(PrecioVentaNetoPromocion) & ", VIGENCIADESDE = " & PP.F(VIGENCIADESDE) & ", VIGENCIAHASTA = " & PP.F(VIGENCIAHASTA) & _
-                ", CANTIDADDESDE = " & PP.NT(CANTIDADDESDE) & ", CANTIDADHASTA = " & PP.NT(CANTIDADHASTA) & ", CODLISTABASE = " & PP.NT(listabase) & ", PORCENTAJE = " & PP.NT(porcentaje) & ", REDONDEO = " & PP.NT(redondeo) & _
+                ", CANTIDADDESDE = " & PP.NT(CANTIDADDESDE) & ", CANTIDADHASTA = " & PP.NT(CANTIDADHASTA) & ", CODLISTABASE = " & PP.N(listabase) & ", PORCENTAJE = " & PP.N(porcentaje) & ", REDONDEO = " & PP.N(redondeo) & _
                 ", CODUSUARIO = " & UsuCodigo & ", FECGRA = GETDATE()" & Donde(CODPRODUCTO, CODSUCURSAL, CODLISTA, CODMONEDA, CODPRIORIDAD, CODTIPOCLIENTE, EmpCodigo))
         End Function
         Public Function ModificarTelefonia(ByVal CODPRODUCTO As Long, ByVal CODTIPOCLIENTE As Long, ByVal CODMONEDA As Long, ByVal CODPRIORIDAD As Long, ByVal CODSUCURSAL As Long, ByVal PRECIOVENTA As String, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long) As Boolean
