@@ -700,10 +700,8 @@ Public Class ProcesoActualizacionPrecio
             TxtMoneda1.Focus()
             Exit Sub
         End If
-        ' Val reads only the leading number, so "", "0", "0.00" and "abc" all count as 0, while
-        ' "12abc" counts as 12. At least one value must be non-zero; when both are non-zero, both
-        ' are passed on.
-        If Val(TxtMoneda1.Text) = 0 And Val(TxtMoneda2.Text) = 0 Then
+        ' At least one value must be non-zero; when both are non-zero, both are passed on.
+        If Val(TxtMoneda1.TxtMonedaBase) = 0 And Val(TxtMoneda2.TxtMonedaBase) = 0 Then
             Mensaje("Por favor, Ingrese un Porcentaje o un Importe fijo a ser Procesado")
             TxtMoneda1.Focus()
             Exit Sub

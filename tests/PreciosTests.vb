@@ -286,7 +286,7 @@ Public Class PreciosTests
         f.Close()
     End Sub
 
-    ' Proceso Actualización de Precio: +10% on a list; with the box ticked the list based on it
+    ' Proceso Actualización de Precio: +0,5% on a list; with the box ticked the list based on it
     ' follows with its own percentage.
     <Fact>
     Public Sub ProcesoActualizacionPrecio_SubeLaListaYSusRelacionadas()
@@ -298,13 +298,13 @@ Public Class PreciosTests
         Dim f = Sesion.Abrir(Of Stock.ProcesoActualizacionPrecio)()
         f.TextBox3.Text = p(1) : f.TextBox12.Text = p(1)
         f.TextBox13.Text = b(1) : f.TextBox14.Text = b(1)
-        f.TxtMoneda1.Text = "10" : f.TxtMoneda3.Text = "0"
+        f.TxtMoneda1.Text = "0,5" : f.TxtMoneda3.Text = "0"
         f.CheckBox1.CheckState = CheckState.Checked
         Sesion.AlAbrir("frmMensaje", Sub(m) m.DialogResult = DialogResult.Yes)
         f.cmdProceso.PerformClick()
         Assert.Equal("Se han actualizado exitosamente !!", f.WinPopup1.WinPopupMensaje)
-        Assert.Equal(1100D, Precio(p(0), b(0)))
-        Assert.Equal(1320D, Precio(p(0), r(0)))
+        Assert.Equal(1005D, Precio(p(0), b(0)))
+        Assert.Equal(1206D, Precio(p(0), r(0)))
         f.Close()
     End Sub
 
@@ -384,6 +384,27 @@ Public Class PreciosTests
             Assert.Contains(Sesion.Mensajes, Function(m) m.StartsWith("El proceso de actualización de Stock y Costos ha concluido"))
             Assert.Equal(6D, CDec(Valor("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODSUCURSAL = 1 AND CODPRODUCTO = " & p(0))))
             Assert.Equal(4D, CDec(Valor("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODSUCURSAL = " & s(0) & " AND CODPRODUCTO = " & p(0))))
+        Finally
+            f.Close() : f.Dispose()
+        End Try
+    End Sub
+
+    ' Actualizar Límite Crédito by 10 % typed and left, so the box shows "10,00": each limit grows
+    ' by a tenth (2.000.000 becomes 2.200.000).
+    <Fact>
+    Public Sub ActualizarLimiteCredito_PorcentajeDejadoEnLaCajaSubeUnDecimo()
+        Sesion.Iniciar()
+        Dim c = ProductoTests.Fila("CLIENTES", "CODCLIENTE", "NUMCLIENTE", "APELLIDO", ", LIMCREDITO", ", 2000000")
+        Dim f = Sesion.Abrir(Of Stock.ActualizarLimiteCredito)()
+        Try
+            f.TextBox1.Text = c(1) : f.TextBox2.Text = c(1)
+            f.FlatRadioButton2.Checked = True
+            f.TxtMoneda2.Text = "10"
+            Sesion.Llamar(f.TxtMoneda2, "OnLeave", EventArgs.Empty)
+            Assert.Equal("10,00", f.TxtMoneda2.Text)
+            Sesion.AlAbrir("frmMensaje", Sub(m) m.DialogResult = DialogResult.Yes)
+            f.cmdProceso.PerformClick()
+            Assert.Equal(2200000D, CDec(Valor("SELECT LIMCREDITO FROM CLIENTES WHERE CODCLIENTE = " & c(0))))
         Finally
             f.Close() : f.Dispose()
         End Try

@@ -249,6 +249,8 @@ Public Class ProductoTests
         Stock.Principal.NombretablaBus = "MONEDA"
         Dim b As New Stock.BuscarCodigo
         Sesion.AlAbrir("BuscarCodigo", Sub(v)
+                                           ' The order another search left in ElriVo.xml may be by code.
+                                           b.ordenDescripcion.Checked = True
                                            b.txtBuscar.Text = "GUA"
                                            Sesion.Esperar()
                                            ' Enter takes the row and closes the active window (there is none under Xvfb).
