@@ -127,7 +127,7 @@ Partial Public Class Ventas
 
                 DeshabilitarBotones()
 
-                If funcion.Validar_Tabla("MODALIDADPAGO", "VENTAS", "CODVENTA", " & venta & ", EmpCodigo) = 0 Then
+                If funcion.Validar_Tabla("MODALIDADPAGO", "VENTAS", "CODVENTA", Val(TextBox1.Text), EmpCodigo) = 0 Then
                     Panel2.Enabled = False
                     TextBox23.Text = funcion.Descripcion_Tabla("NUMFORCOBRO", "TIPOFORMACOBRO", "PRIORIDAD", 1, EmpCodigo)
                     ' The payment panel is shown, and the detail-row buttons are hidden while the

@@ -393,4 +393,57 @@ Public Class ComisionesTests
         End Try
     End Sub
 #End Region
+
+    ' Importar Planilla de Adelantos: the sheet imported and saved, Modificar, a click on the line's
+    ' bank-debit column authorises it (its payment sequence is still 0), Grabar Mod.; then
+    ' GenerarAdelantoSubAgente exports it to the bank and numbers its payment.
+    <Fact>
+    Public Sub PlanillaAdelantos_LineaImportadaSeAutorizaYGenerarAdelantoLaExporta()
+        Sesion.Iniciar()
+        Dim ultimo = RangoAnco()
+        Dim a = Agente("OMICRON")
+        Sql("INSERT INTO CLIENTES (CODCLIENTE, NUMCLIENTE, APELLIDO, CODPROVEEDOR, LIMCREDITO, CODEMPRESA) VALUES (" & Cod("CLIENTES", "CODCLIENTE") & ", 'CA" & a & "', 'OMICRON', " & a & ", 0, 1)")
+        Dim ruta = TelefoniaTests.Libro("ADELANTOS", False, TelefoniaTests.Fila(8, "ZONA", "DESZONA", "AGECOD", "AGENTE", "CEDULA", "INTERB", "ADELANTO", "FECHA"),
+            TelefoniaTests.Fila(8, "01", "CENTRO", "AG" & a, "OMICRON", CStr(4000000 + a), "77" & a, 45000, New Date(2024, 7, 20)))
+        Dim f = Sesion.Abrir(Of Stock.PlanillaAdelantosExcel)()
+        Dim op As Long
+        Try
+            TelefoniaTests.Ctl(f, "cmdNuevo").PerformClick()
+            f.TextBox1.Text = "7" : f.TextBox2.Text = "2024"
+            Sesion.Responder(DialogResult.Yes)
+            Dim dialogo As Form = Nothing
+            Sesion.AlAbrir("PlanillaAdelantos", Sub(d)
+                                                    dialogo = d
+                                                    TelefoniaTests.Elegir(d, ruta)
+                                                    d.BeginInvoke(New MethodInvoker(Sub() TelefoniaTests.Ctl(d, "cmdAceptar").PerformClick()))
+                                                End Sub)
+            Llamar(f, "LinkLabel1_LinkClicked", f.LinkLabel1, New LinkLabelLinkClickedEventArgs(Nothing))
+            dialogo.Dispose()
+            op = CLng(f.TextBox3.Text)
+            TelefoniaTests.Ctl(f, "cmdGrabar").PerformClick()
+            f.cmdUltimo.PerformClick()
+            f.cmdModificar.PerformClick()
+            Dim celda = f.dgdetalle.GetCellBounds(0, 1)
+            Llamar(f, "dgDetalle_MouseUp", f.dgdetalle, New MouseEventArgs(MouseButtons.Left, 1, celda.X + celda.Width \ 2, celda.Y + celda.Height \ 2, 0))
+            TelefoniaTests.Ctl(f, "cmdGrabar").PerformClick()
+            Assert.Equal("Registro Modificado", f.WinPopup1.WinPopupMensaje)
+            Assert.Equal(1D, Valor("SELECT ESTADO FROM ADELANTOSDETALLE WHERE CODOPERACION = " & op & " AND AGECOD = 'AG" & a & "'"))
+        Finally
+            f.Close()
+            f.Dispose()
+        End Try
+        Dim g = Sesion.Abrir(Of Stock.GenerarAdelantoSubAgente)()
+        Try
+            SinDuplicados(g)
+            g.Fecha1.Text = "01/07/2024" : g.Fecha2.Text = "31/07/2024"
+            Dim archivo = GuardarEn(g.dlExportar)
+            g.cmdExcel.PerformClick()
+            Sesion.Esperar(300)
+            Assert.True(IO.File.Exists(archivo))
+            Assert.Equal(ultimo + 1, Valor("SELECT SECUENCIAPAGO FROM ADELANTOSDETALLE WHERE CODOPERACION = " & op & " AND AGECOD = 'AG" & a & "'"))
+        Finally
+            Cerrar(g)
+            g.Dispose()
+        End Try
+    End Sub
 End Class

@@ -119,4 +119,45 @@ Public Class ModificacionVentasTests
         Assert.Equal(2500D, CDec(Sesion.Consultar("SELECT VUELTO FROM VENTAS WHERE CODVENTA = " & cod)))
         f.Close()
     End Sub
+
+    ' Ventas, Modificar of a saved credit sale: VentasTipoIngreso opens with the customer's DEBE line
+    ' and the product's HABER line, Aceptar, and GrabarMod stores both.
+    <Fact>
+    Public Sub Ventas_ModificarUnaVentaCreditoGuardaSusLineasDeIngreso()
+        Dim d As New Venta.Datos(New Decimal() {10000}, limite:=1000000)
+        Dim iva = Cod("IVA", "CODIVA"), centro = Cod("CENTROCOSTO", "CODCENTRO"), ingreso = Cod("TIPOGASTODET", "CODTIPOGASTODET")
+        Sql("INSERT INTO IVA (CODIVA, NUMIVA, DESIVA, PORCENTAJEIVA, COHEFICIENTE, PRIORIDAD, CODEMPRESA) VALUES (" & iva & ", 'G" & iva & "', 'IVA 10', 10, 1.1, 0, 1)",
+            "INSERT INTO CENTROCOSTO (CODCENTRO, NUMCENTRO, DESCENTRO, CODEMPRESA) VALUES (" & centro & ", 'CC" & centro & "', 'CENTRAL', 1)",
+            "INSERT INTO TIPOGASTODET (CODTIPOGASTODET, CODTIPOGASTO, NUMTIPOGASTODET, DESTIPOGASTODET, CODPLANCUENTA, CODEMPRESA) VALUES (" & ingreso & ", 1, 'VM" & ingreso & "', 'VENTA DE MERCADERIAS', 5, 1)",
+            "UPDATE CLIENTES SET CODPLANCUENTA = 3 WHERE CODCLIENTE = " & d.CodCliente,
+            "UPDATE PRODUCTOS SET CODIVA = " & iva & ", CUENTAVENTAPUBLICO = 5, CODCENTRO = " & centro & " WHERE CODPRODUCTO = " & d.CodProductos(0))
+        Dim f = Venta.Empezar(d, credito:=True)
+        Try
+            Venta.Linea(f, d.Productos(0), 1)
+            Llamar(f, "Opciones", f, New KeyEventArgs(Keys.F11))
+            Sesion.Responder(DialogResult.No)
+            f.cmdGrabar.PerformClick()
+            f.btAceptar.PerformClick()
+            Sesion.Esperar()
+            Dim cod As Long = CLng(Val(f.TextBox1.Text))
+            Dim lineas As Integer = 0
+            Sesion.Responder(DialogResult.Yes)
+            Sesion.AlAbrir("VentasTipoIngreso", Sub(t)
+                                                    lineas = CType(t, Stock.VentasTipoIngreso).dtDetalle.Rows.Count
+                                                    CType(t, Stock.VentasTipoIngreso).cmdAceptar.PerformClick()
+                                                End Sub)
+            f.cmdModificar.PerformClick()
+            Assert.Equal(2, lineas)
+            Venta.Escuchar(f)
+            Sesion.Responder(DialogResult.No)
+            f.cmdGrabar.PerformClick()
+            Sesion.Responder(DialogResult.OK)
+            Assert.Contains("Registro Modificado", Venta.Popups)
+            Assert.Equal(11000D, Valor("SELECT IMPORTEGRAVADA FROM VENTASTIPOINGRESO WHERE MOVIMIENTO = 0 AND CODPLANCUENTA = 3 AND CODVENTA = " & cod))
+            Assert.Equal(10000D, Valor("SELECT IMPORTEGRAVADA FROM VENTASTIPOINGRESO WHERE MOVIMIENTO = 1 AND CODPLANCUENTA = 5 AND CODCENTRO = " & centro & " AND CODVENTA = " & cod))
+        Finally
+            f.Close()
+            f.Dispose()
+        End Try
+    End Sub
 End Class

@@ -339,4 +339,91 @@ Public Class VentasTests
             Stock.Principal.ESN = antes
         End Try
     End Sub
+
+    ' F10 in the voucher box: an order of two lines, the second over the stock (asked in
+    ' frmMensajeSiNo, answered SI, invoiced with what there is), is loaded into the sale and saved.
+    <Fact>
+    Public Sub Venta_F10CargaUnPedidoDeDosLineasYLoGraba()
+        Dim d As New Venta.Datos
+        Dim zona = Cod("ZONA", "CODZONA"), ped = Cod("PEDIDO", "CODPEDIDO"), num = Venta.Nuevo("N")
+        Sql("INSERT INTO ZONA (CODZONA, NUMZONA, DESZONA, CODEMPRESA) VALUES (" & zona & ", 'Z" & zona & "', 'CENTRO', 1)",
+            "UPDATE CLIENTES SET CODZONA = " & zona & " WHERE CODCLIENTE = " & d.CodCliente,
+            "INSERT INTO PEDIDO (CODPEDIDO, NUMPEDIDO, CODCOMPROBANTE, CODSUCURSAL, CODCLIENTE, CODMONEDA, CODVENDEDOR, CODLISTA, FECHAPEDIDO, COTIZACION1, COTIZACION2, TOTALEXENTA, TOTALGRAVADA, TOTALIVA, TOTALDESCUENTO, TIPOPEDIDO, ESTADO, CODEMPRESA) VALUES (" &
+                ped & ", '" & num & "', " & d.CodComprobante & ", 1, " & d.CodCliente & ", 1, " & d.CodVendedor & ", " & d.CodLista & ", GETDATE(), 1, 1, 0, 80000, 8000, 0, '', 0, 1)",
+            "INSERT INTO PEDIDODETALLE (CODPEDIDO, LINEANUMERO, CODPRODUCTO, CANTIDADPEDIDO, PRECIOVENTABRUTO, PORCENCOMI) VALUES (" & ped & ", 1, " & d.CodProductos(0) & ", 2, 10000, 0)",
+            "INSERT INTO PEDIDODETALLE (CODPEDIDO, LINEANUMERO, CODPRODUCTO, CANTIDADPEDIDO, PRECIOVENTABRUTO, PORCENCOMI) VALUES (" & ped & ", 2, " & d.CodProductos(1) & ", 12, 5000, 0)")
+        Dim f = Venta.Empezar(d)
+        Dim pregunta As String = ""
+        Stock.Principal.STOCKNEGATIVO = 1
+        Try
+            Sesion.AlAbrir("BuscadoresGrilla", Sub(b)
+                                                   Dim g = CType(b, Stock.BuscadoresGrilla)
+                                                   g.opDescripcion.Checked = True
+                                                   g.TxtBuscar.Text = d.Comprobante & " - " & num
+                                                   Sesion.Esperar(1500)
+                                                   Try
+                                                       Llamar(g, "TxtBuscar_KeyDown", g.TxtBuscar, New KeyEventArgs(Keys.Enter))
+                                                   Catch ex As Reflection.TargetInvocationException When TypeOf ex.InnerException Is NullReferenceException
+                                                       g.Close() ' Form.ActiveForm: under Xvfb the screen behind may keep the focus
+                                                   End Try
+                                               End Sub)
+            Sesion.AlAbrir("frmMensajeSiNo", Sub(q)
+                                                 Dim m = CType(q, Stock.frmMensajeSiNo)
+                                                 pregunta = m.Label35.Text & m.Label1.Text
+                                                 m.TextBox19.Text = "SI"
+                                                 m.btAceptarVe.PerformClick()
+                                             End Sub)
+            Llamar(f, "TextBox3_KeyDown", f.TextBox3, New KeyEventArgs(Keys.F10))
+            Assert.Contains("DESEA FACTURAR DE TODOS MODOS?", pregunta)
+            Assert.Equal(CStr(ped), CStr(f.lblPedido.Tag))
+            Sesion.Responder(DialogResult.No)
+            Dim cod As Long = Venta.Cobrar(f)
+            Sesion.Responder(DialogResult.OK)
+            Assert.Equal(CDec(ped), Valor("SELECT CODPEDIDO FROM VENTAS WHERE CODVENTA = " & cod))
+            Assert.Equal(2D, Valor("SELECT CANTIDADVENTA FROM VENTASDETALLE WHERE LINEA = 1 AND CODVENTA = " & cod))
+            Assert.Equal(10D, Valor("SELECT CANTIDADVENTA FROM VENTASDETALLE WHERE LINEA = 2 AND CODVENTA = " & cod))
+            Assert.Equal(0D, Valor("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODSUCURSAL = 1 AND CODPRODUCTO = " & d.CodProductos(1)))
+        Finally
+            Stock.Principal.STOCKNEGATIVO = 0
+            f.Close()
+            f.Dispose()
+        End Try
+    End Sub
+
+    ' F5 on the sale: the product search lists the products whose description holds what is typed,
+    ' and returns the one picked (the second, moved to with the arrow).
+    <Fact>
+    Public Sub Venta_F5ListaLosProductosYDevuelveElElegido()
+        Dim d As New Venta.Datos
+        Dim marca = Venta.Nuevo("A")
+        Sql("UPDATE PRODUCTOS SET DESPRODUCTO = 'ARROZ " & marca & " BLANCO' WHERE CODPRODUCTO = " & d.CodProductos(0),
+            "UPDATE PRODUCTOS SET DESPRODUCTO = 'ARROZ " & marca & " INTEGRAL' WHERE CODPRODUCTO = " & d.CodProductos(1))
+        Dim f = Venta.Empezar(d)
+        Dim listados As New List(Of String)
+        Try
+            Sesion.AlAbrir("BuscadorF9", Sub(b)
+                                             Dim g = CType(b, Stock.BuscadorF9)
+                                             g.opDescripcion.Checked = True
+                                             g.TxtBuscar.Text = "arroz " & marca.ToLower
+                                             Sesion.Esperar(1500)
+                                             For Each r As DataRow In CType(g.dgResultado.DataSource, DataTable).Rows
+                                                 listados.Add(CStr(r("DESCRIPCION")))
+                                             Next
+                                             Dim tecla = GetType(Stock.BuscadoresGrilla2).GetMethod("TxtBuscar_KeyDown", BindingFlags.NonPublic Or BindingFlags.Instance)
+                                             tecla.Invoke(g, New Object() {g.TxtBuscar, New KeyEventArgs(Keys.Down)})
+                                             Try
+                                                 tecla.Invoke(g, New Object() {g.TxtBuscar, New KeyEventArgs(Keys.Enter)})
+                                             Catch ex As TargetInvocationException When TypeOf ex.InnerException Is NullReferenceException
+                                                 g.Close() ' Form.ActiveForm: under Xvfb the screen behind may keep the focus
+                                             End Try
+                                         End Sub)
+            Llamar(f, "Opciones", f, New KeyEventArgs(Keys.F5))
+            Assert.Equal(New String() {"ARROZ " & marca & " BLANCO", "ARROZ " & marca & " INTEGRAL"}, listados.ToArray)
+            Assert.Equal(CStr(d.CodProductos(1)), Stock.MdBuscador.Campo_clave_tablas)
+            Assert.Equal(d.Productos(1), Stock.MdBuscador.Campo_numero_tablas)
+        Finally
+            f.Close()
+            f.Dispose()
+        End Try
+    End Sub
 End Class

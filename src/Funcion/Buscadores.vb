@@ -59,8 +59,9 @@ Namespace Global.Funcion
             Return t
         End Function
 
-        ''' <summary>The same for BuscadoresGrilla2, whose campos may carry another TOP; a fifth column CAMPO5 holds the voucher type (TC.NUMTIPOCOMPRO) when the search joins TIPOCOMPROBANTE TC.</summary>
+        ''' <summary>The same for BuscadoresGrilla2, whose campos may carry another TOP behind the dialog's own (only the first is kept); a fifth column CAMPO5 holds the voucher type (TC.NUMTIPOCOMPRO) when the search joins TIPOCOMPROBANTE TC.</summary>
         Public Shared Function CargarBuscadorGrilla_Dig(ByVal tabla As String, ByVal campos As String, ByVal numero As String, ByVal descripcion As String, ByVal empresa As String, ByVal columna As Integer, ByVal filtro As String, ByVal agrupar As String, ByVal condicionGrupo As String, ByVal orden As String, ByVal campo1 As String, ByVal campo2 As String, ByVal campo3 As String, ByVal campo4 As String) As DataTable
+            campos = Text.RegularExpressions.Regex.Replace(campos, "(?<=\bTOP\s+\d+\s.*)\bTOP\s+\d+\s+", "", Text.RegularExpressions.RegexOptions.IgnoreCase)
             Dim tipo As String = If((" " & tabla.ToUpper & " ").Contains(" TIPOCOMPROBANTE TC "), "TC.NUMTIPOCOMPRO", "''")
             Dim sql As String = "SELECT " & campos & " AS CODIGO, " & numero & " AS NUMCODIGO, " & descripcion & " AS DESCRIPCION"
             Dim extra() As String = {campo1, campo2, campo3, campo4, tipo}

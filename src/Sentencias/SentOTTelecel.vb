@@ -187,7 +187,9 @@ Namespace Global.SentOTTelecel
     ''' authorized (bank debit, mini-load, remittance); ACTIVO is 1 until the operation is deactivated.
     ''' </summary>
     Public Class OrdenAdelantos
-        Private Const Lineas As String = "SELECT CODOPERACION AS Codoperacion, CODSECUENCIA AS codsecuencia, ESTADO, ESTADOMINI, ESTADOGIRO, AGECOD AS agecod," & _
+        ' A line as the screen reads it: codsecuencia is the payment that paid it (SECUENCIAPAGO, 0 while
+        ' unpaid); CODSECUENCIA, its number in the sheet, is the screen's Lin (the lines in that order).
+        Private Const Lineas As String = "SELECT CODOPERACION AS Codoperacion, SECUENCIAPAGO AS codsecuencia, ESTADO, ESTADOMINI, ESTADOGIRO, AGECOD AS agecod," & _
             " ISNULL(CEDULA, '') AS cedula, ISNULL(INTERB, '') AS interb, ISNULL(NROZONA, '') AS NROZONA, ISNULL(DESZONA, '') AS DESZONA," & _
             " ISNULL(AGENTE, '') AS agente, ISNULL(CONVERT(VARCHAR(10), FECHAADELANTO, 103), '') AS fechaAdelanto, ADELANTO AS adelanto," & _
             " ANHO AS anho, MES AS mes, ACTIVO AS activo FROM ADELANTOSDETALLE"
@@ -251,7 +253,7 @@ Namespace Global.SentOTTelecel
             End If
             Return Planilla.Lote(Linea(CODOPERACION, sec, MES, ANHO, p10, p11, p12, p13, p14, p15, Val(Importe16), Fecha8, UsuCodigo, EmpCodigo))
         End Function
-        ''' <summary>Saves month and year, and the lines the user changed (ModificoUsuario "SI"): authorizations, amount, id and account.</summary>
+        ''' <summary>Saves month and year, and the lines the user changed (ModificoUsuario "SI", found by their number Lin): authorizations, amount, id and account.</summary>
         Public Function ModificarSoloMarcados(ByVal CODOPERACION As String, ByVal EmpCodigo As Long, ByVal UsuCodigo As Long, ByVal MES As String, ByVal ANHO As String, ByVal dtDetalle As DataTable) As Boolean
             Dim sql As New List(Of String)
             sql.Add("UPDATE ADELANTOS SET MES = " & Val(MES) & ", ANHO = " & Val(ANHO) & ", CODUSUARIO = " & UsuCodigo & ", FECGRA = GETDATE() WHERE CODOPERACION = " & Val(CODOPERACION))
@@ -259,7 +261,7 @@ Namespace Global.SentOTTelecel
                 If r.RowState <> DataRowState.Deleted AndAlso r("ModificoUsuario") & "" = "SI" Then
                     sql.Add("UPDATE ADELANTOSDETALLE SET ESTADO = " & Bit(r("CONCILIAR")) & ", ESTADOMINI = " & Bit(r("minicarga")) & ", ESTADOGIRO = " & Bit(r("giros")) & _
                         ", ADELANTO = " & Planilla.Numero(r("adelanto")) & ", CEDULA = " & Planilla.Texto(r("cedula")) & ", INTERB = " & Planilla.Texto(r("interb")) & _
-                        ", MES = " & Val(MES) & ", ANHO = " & Val(ANHO) & ", CODUSUARIO = " & UsuCodigo & ", FECGRA = GETDATE() WHERE CODOPERACION = " & Val(CODOPERACION) & " AND CODSECUENCIA = " & Val(r("codsecuencia") & ""))
+                        ", MES = " & Val(MES) & ", ANHO = " & Val(ANHO) & ", CODUSUARIO = " & UsuCodigo & ", FECGRA = GETDATE() WHERE CODOPERACION = " & Val(CODOPERACION) & " AND CODSECUENCIA = " & Val(r("Lin") & ""))
                 End If
             Next
             Return Planilla.Lote(sql.ToArray)
