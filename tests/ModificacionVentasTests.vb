@@ -125,10 +125,11 @@ Public Class ModificacionVentasTests
     <Fact>
     Public Sub Ventas_ModificarUnaVentaCreditoGuardaSusLineasDeIngreso()
         Dim d As New Venta.Datos(New Decimal() {10000}, limite:=1000000)
-        Dim iva = Cod("IVA", "CODIVA"), centro = Cod("CENTROCOSTO", "CODCENTRO"), ingreso = Cod("TIPOGASTODET", "CODTIPOGASTODET")
+        Dim iva = Cod("IVA", "CODIVA"), centro = Cod("CENTROCOSTO", "CODCENTRO"), grupo = Cod("TIPOGASTO", "CODTIPOGASTO"), ingreso = Cod("TIPOGASTODET", "CODTIPOGASTODET")
         Sql("INSERT INTO IVA (CODIVA, NUMIVA, DESIVA, PORCENTAJEIVA, COHEFICIENTE, PRIORIDAD, CODEMPRESA) VALUES (" & iva & ", 'G" & iva & "', 'IVA 10', 10, 1.1, 0, 1)",
             "INSERT INTO CENTROCOSTO (CODCENTRO, NUMCENTRO, DESCENTRO, CODEMPRESA) VALUES (" & centro & ", 'CC" & centro & "', 'CENTRAL', 1)",
-            "INSERT INTO TIPOGASTODET (CODTIPOGASTODET, CODTIPOGASTO, NUMTIPOGASTODET, DESTIPOGASTODET, CODPLANCUENTA, CODEMPRESA) VALUES (" & ingreso & ", 1, 'VM" & ingreso & "', 'VENTA DE MERCADERIAS', 5, 1)",
+            "INSERT INTO TIPOGASTO (CODTIPOGASTO, NUMTIPOGASTO, DESTIPOGASTO, CODEMPRESA) VALUES (" & grupo & ", 'IV" & grupo & "', 'INGRESOS POR VENTAS', 1)",
+            "INSERT INTO TIPOGASTODET (CODTIPOGASTODET, CODTIPOGASTO, NUMTIPOGASTODET, DESTIPOGASTODET, CODPLANCUENTA, CODEMPRESA) VALUES (" & ingreso & ", " & grupo & ", 'VM" & ingreso & "', 'VENTA DE MERCADERIAS', 5, 1)",
             "UPDATE CLIENTES SET CODPLANCUENTA = 3 WHERE CODCLIENTE = " & d.CodCliente,
             "UPDATE PRODUCTOS SET CODIVA = " & iva & ", CUENTAVENTAPUBLICO = 5, CODCENTRO = " & centro & " WHERE CODPRODUCTO = " & d.CodProductos(0))
         Dim f = Venta.Empezar(d, credito:=True)

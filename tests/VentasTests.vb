@@ -387,10 +387,12 @@ Public Class VentasTests
     Public Sub Venta_F10CargaUnPedidoDeDosLineasYLoGraba()
         Dim d As New Venta.Datos
         Dim zona = Cod("ZONA", "CODZONA"), ped = Cod("PEDIDO", "CODPEDIDO"), num = Venta.Nuevo("N")
+        ' Written here, not by Cargar Pedido: on a branch of its own, so that screen's browsing never meets it.
+        Dim suc = ProductoTests.Fila("SUCURSAL", "CODSUCURSAL", "NUMSUCURSAL", "DESSUCURSAL")(0)
         Sql("INSERT INTO ZONA (CODZONA, NUMZONA, DESZONA, CODEMPRESA) VALUES (" & zona & ", 'Z" & zona & "', 'CENTRO', 1)",
             "UPDATE CLIENTES SET CODZONA = " & zona & " WHERE CODCLIENTE = " & d.CodCliente,
-            "INSERT INTO PEDIDO (CODPEDIDO, NUMPEDIDO, CODCOMPROBANTE, CODSUCURSAL, CODCLIENTE, CODMONEDA, CODVENDEDOR, CODLISTA, FECHAPEDIDO, COTIZACION1, COTIZACION2, TOTALEXENTA, TOTALGRAVADA, TOTALIVA, TOTALDESCUENTO, TIPOPEDIDO, ESTADO, CODEMPRESA) VALUES (" &
-                ped & ", '" & num & "', " & d.CodComprobante & ", 1, " & d.CodCliente & ", 1, " & d.CodVendedor & ", " & d.CodLista & ", GETDATE(), 1, 1, 0, 80000, 8000, 0, '', 0, 1)",
+            "INSERT INTO PEDIDO (CODPEDIDO, NUMPEDIDO, CODCOMPROBANTE, CODSUCURSAL, CODCLIENTE, CODMONEDA, CODVENDEDOR, CODLISTA, FECHAPEDIDO, COTIZACION1, COTIZACION2, TOTALEXENTA, TOTALGRAVADA, TOTALIVA, TOTALDESCUENTO, TIPOPEDIDO, MODALIDADPAGO, ESTADO, CODEMPRESA) VALUES (" &
+                ped & ", '" & num & "', " & d.CodComprobante & ", " & suc & ", " & d.CodCliente & ", 1, " & d.CodVendedor & ", " & d.CodLista & ", GETDATE(), 1, 1, 0, 80000, 8000, 0, '', 0, 0, 1)",
             "INSERT INTO PEDIDODETALLE (CODPEDIDO, LINEANUMERO, CODPRODUCTO, CANTIDADPEDIDO, PRECIOVENTABRUTO, PORCENCOMI) VALUES (" & ped & ", 1, " & d.CodProductos(0) & ", 2, 10000, 0)",
             "INSERT INTO PEDIDODETALLE (CODPEDIDO, LINEANUMERO, CODPRODUCTO, CANTIDADPEDIDO, PRECIOVENTABRUTO, PORCENCOMI) VALUES (" & ped & ", 2, " & d.CodProductos(1) & ", 12, 5000, 0)")
         Dim f = Venta.Empezar(d)
