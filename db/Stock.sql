@@ -957,6 +957,56 @@ INSERT INTO TIPOPAGO (CODTIPOPAGO, NUMTIPOPAGO, DESTIPOPAGO, ESTADO, CODUSUARIO,
 GO
 INSERT INTO TIPOEGRESO (CODTIPOEGRESO, NUMTIPOEGRESO, DESTIPOEGRESO, CODUSUARIO, FECGRA, CODEMPRESA) VALUES (1, '1', 'PAGO A PROVEEDORES', 1, GETDATE(), 1)
 GO
+-- Payment forms of a purchase (ComprasFormaPago): the company's bank accounts (NUMCUENTA at
+-- CODBANCO, in CODMONEDA), their chequebooks per cheque type (the last number issued ULTIMONUMERO,
+-- up to RANGO2), the cheque and debit types, and the withholding vouchers (PAGORETENCION) with the
+-- purchases they withheld from (COMPRASRETENCION).
+CREATE TABLE CUENTABANCARIA (
+    CODBANCO        INT           NOT NULL,
+    NUMCUENTA       VARCHAR(30)   NOT NULL,
+    DESCRIPCION     VARCHAR(100)  NULL,
+    CODMONEDA       INT           NULL,
+    CODEMPRESA      INT           NOT NULL,
+    PRIMARY KEY (CODBANCO, NUMCUENTA, CODEMPRESA)
+)
+GO
+CREATE TABLE CHEQUERA (
+    CODBANCO        INT           NOT NULL,
+    NUMCUENTA       VARCHAR(30)   NOT NULL,
+    CODTIPOCHEQUE   INT           NOT NULL,
+    ULTIMONUMERO    NUMERIC(18,0) NOT NULL DEFAULT 0,
+    RANGO2          NUMERIC(18,0) NOT NULL DEFAULT 0,
+    CODEMPRESA      INT           NOT NULL
+)
+GO
+CREATE TABLE TIPOCHEQUE (
+    CODTIPOCHEQUE   INT           NOT NULL PRIMARY KEY,
+    NUMTIPOCHEQUE   VARCHAR(10)   NOT NULL,
+    DESTIPOCHEQUE   VARCHAR(100)  NOT NULL,
+    CODEMPRESA      INT           NOT NULL
+)
+GO
+CREATE TABLE TIPODEBITO (
+    CODTIPODEBITO   INT           NOT NULL PRIMARY KEY,
+    NUMTIPODEBITO   VARCHAR(10)   NOT NULL,
+    DESTIPODEBITO   VARCHAR(100)  NOT NULL,
+    CODEMPRESA      INT           NOT NULL
+)
+GO
+CREATE TABLE PAGORETENCION (
+    CODRETEN        INT           NOT NULL PRIMARY KEY,
+    CODCOMPROBANTE  INT           NOT NULL,
+    NUMRETEN        VARCHAR(20)   NOT NULL,
+    NROTIMBRADO     VARCHAR(20)   NULL,
+    CODEMPRESA      INT           NOT NULL
+)
+GO
+CREATE TABLE COMPRASRETENCION (
+    CODRETEN        INT           NOT NULL,
+    CODCOMPRA       INT           NOT NULL,
+    PRIMARY KEY (CODRETEN, CODCOMPRA)
+)
+GO
 -- ==== end CONTABLES ====
 
 -- ==== CATPRODUCTO ====
@@ -1920,6 +1970,15 @@ CREATE TABLE TRANSFERENCIAS (
     CODEMPRESA          INT           NOT NULL
 )
 GO
+-- The rubros that the Excel imports write out carry the product line they belong to.
+ALTER TABLE RUBRO ADD CODLINEA INT NULL
+GO
+-- Imported account statements (PlanillaOrdenTrabajo): a row without an operation number takes
+-- the next one above the highest stored.
+CREATE TABLE IMPORTARDATOS (
+    CODOPERACION    INT           NOT NULL PRIMARY KEY
+)
+GO
 -- ==== end TELEFONIA ====
 
 -- ==== AJUSTES ====
@@ -2141,6 +2200,11 @@ GO
 -- Diferencia de Inventario (after the close): the depot's stock that closing a count replaced,
 -- which the inventory close records on each counted line (NULL: not recorded).
 ALTER TABLE INVENTARIODETALLE ADD STOCKANTERIOR NUMERIC(18,4) NULL
+GO
+-- The searches of the reports: products without a lot (LOTE empty) and the supplier's stamp.
+ALTER TABLE PRODUCTOS ADD LOTE VARCHAR(30) NOT NULL DEFAULT ''
+GO
+ALTER TABLE PROVEEDOR ADD NROTIMBRADO VARCHAR(20) NULL
 GO
 -- ==== end INFORMES ====
 
@@ -2465,6 +2529,14 @@ CREATE TABLE COBRANZASFORMACOBRO (
     PRIMARY KEY (CODCOBRANZA, LINEA)
 )
 GO
+-- Promissory notes (CobroCliente): a note's number per voucher type.
+CREATE TABLE PAGARE (
+    CODPAGARE       INT           NOT NULL PRIMARY KEY,
+    NUMPAGARE       VARCHAR(20)   NOT NULL,
+    CODCOMPROBANTE  INT           NOT NULL,
+    CODEMPRESA      INT           NOT NULL
+)
+GO
 GO
 -- ==== end COBROS ====
 
@@ -2539,6 +2611,45 @@ CREATE TABLE PAGONOTACREDITO (
     IMPORTE            NUMERIC(18,5) NOT NULL DEFAULT 0,
     CODEMPRESA         INT           NOT NULL,
     PRIMARY KEY (CODPAGANZAS, CODCOMPRA)
+)
+GO
+-- Payment orders (ORDENPAGO, entered outside the program): the order NROORDEN pays purchase
+-- CODCOMPRA of supplier CODPROVEEDOR (DigCompra_Ultimo finds a purchase by it), with the cheques
+-- (DEBITOS: NUMBOLETA at CODBANCO to NOMBREBENE, due FECHAVENCIMIENTO, ANULADO 1 once voided) it
+-- issued (ORDENPAGOCHEQUE). A cheque already handed over is in CHEQUEEMITIDO or, tied to a
+-- purchase, in COMPRASCHEQUESEMITIDOS.
+CREATE TABLE ORDENPAGO (
+    NROORDEN        NUMERIC(18,0) NOT NULL,
+    CODPROVEEDOR    INT           NOT NULL,
+    CODCOMPRA       INT           NULL,
+    CODEMPRESA      INT           NOT NULL
+)
+GO
+CREATE TABLE DEBITOS (
+    CODDEBITO        INT           NOT NULL PRIMARY KEY,
+    CODBANCO         INT           NOT NULL,
+    NUMBOLETA        VARCHAR(30)   NOT NULL,
+    NOMBREBENE       VARCHAR(100)  NULL,
+    FECHAVENCIMIENTO DATETIME      NULL,
+    ANULADO          INT           NOT NULL DEFAULT 0,
+    CODEMPRESA       INT           NOT NULL
+)
+GO
+CREATE TABLE ORDENPAGOCHEQUE (
+    NROORDEN        NUMERIC(18,0) NOT NULL,
+    CODDEBITO       INT           NOT NULL,
+    CODEMPRESA      INT           NOT NULL
+)
+GO
+CREATE TABLE CHEQUEEMITIDO (
+    NUMEROCHEQUE    VARCHAR(30)   NOT NULL,
+    CODBANCO        INT           NOT NULL,
+    CODEMPRESA      INT           NOT NULL
+)
+GO
+CREATE TABLE COMPRASCHEQUESEMITIDOS (
+    CODCOMPRA       INT           NOT NULL,
+    CODDEBITO       INT           NOT NULL
 )
 GO
 GO
@@ -2650,6 +2761,18 @@ CREATE TABLE PEDIDONOCUBIERTO (
     FECHA               DATETIME       NULL,
     ESTADO              VARCHAR(10)    NULL,
     OBSERVACION         VARCHAR(200)   NULL
+)
+GO
+-- A seller's commission percentage, the ceiling of an order line's commission (Pedidos).
+ALTER TABLE VENDEDOR ADD PORCENCOMI NUMERIC(18,2) NOT NULL DEFAULT 0
+GO
+-- Payment conditions of orders and customers (CODCONDICIONPAGO); PORCENTAJE their surcharge.
+CREATE TABLE CONDICIONPAGO (
+    CODCONDICION    INT           NOT NULL PRIMARY KEY,
+    NUMCONDICION    VARCHAR(10)   NOT NULL,
+    DESCONDICION    VARCHAR(100)  NOT NULL,
+    PORCENTAJE      NUMERIC(18,2) NULL,
+    CODEMPRESA      INT           NOT NULL
 )
 GO
 GO

@@ -235,5 +235,29 @@ Public Class ComprasTests
         Assert.Equal(CDec(c), Valor("SELECT CODCOMPRA FROM MOVIIMAGENMOVI WHERE CODIMAGEN = " & i))
         f.Close()
     End Sub
+
+    ' An order number typed in Digitalizar Compra finds its purchase and the supplier its payment
+    ' order was made to.
+    <Fact>
+    Public Sub DigCompra_EncuentraLaCompraPorElNumeroDeOrden()
+        Dim n = Proveedor(), p = Producto(100, 0)
+        Dim c = Compra(n, Now.ToString("dd/MM/yyyy"), New Object() {p, 1, 100})
+        Dim orden = 90000 + c
+        ' Payment orders come from outside the program: written here.
+        Sql("UPDATE COMPRAS SET NROORDEN = '" & orden & "' WHERE CODCOMPRA = " & c, _
+            "INSERT INTO ORDENPAGO (NROORDEN, CODPROVEEDOR, CODCOMPRA, CODEMPRESA) VALUES (" & orden & ", " & n & ", " & c & ", 1)")
+        Dim f As New Stock.DigCompra_Ultimo
+        Try
+            f.Show()
+            Sesion.Esperar()
+            f.TextBox10.Text = CStr(orden)
+            Validar(f, "TextBox10")
+            Assert.Equal("PC" & n, f.TextBox1.Text)
+            Assert.Equal(CStr(c), CStr(f.TextBox5.Tag))
+            Assert.Equal("F" & n, f.TextBox6.Text)
+        Finally
+            f.Close() : f.Dispose()
+        End Try
+    End Sub
 #End Region
 End Class

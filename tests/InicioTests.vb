@@ -75,6 +75,44 @@ Public Class BuscadorTests
         Stock.MdBuscador.Buscar_Tabla("MONEDA", "DESMONEDA", "CODMONEDA", "NUMMONEDA", "Moneda")
         Assert.Equal("0", Stock.MdBuscador.Campo_clave_tablas)
     End Sub
+
+    ' A first search, with the search option as the program ships it, finds the row by what the
+    ' user types (Pais, "Buscar").
+    <Fact>
+    Public Sub BuscarTabla_PrimeraBusquedaEncuentraLoEscrito()
+        Sesion.Iniciar()
+        ' The settings beside the exe take back the shipped search option, which earlier searches rewrote.
+        Dim carpeta = IO.Path.GetDirectoryName(GetType(Stock.BuscadoresGrilla).Assembly.Location)
+        Dim enviado As New Xml.XmlDocument, actual As New Xml.XmlDocument
+        enviado.Load(IO.Path.Combine(carpeta, "..", "..", "..", "..", "src", "ElriVo.xml"))
+        actual.Load(IO.Path.Combine(carpeta, "ElriVo.xml"))
+        Const clave = "configuration/Usuario/add[@key='BuscarCodigo']/@value"
+        actual.SelectSingleNode(clave).Value = enviado.SelectSingleNode(clave).Value
+        actual.Save(IO.Path.Combine(carpeta, "ElriVo.xml"))
+        Dim cod = Sesion.Cod("PAIS", "CODPAIS")
+        Sesion.Sql("INSERT INTO PAIS (CODPAIS, NUMPAIS, DESPAIS, CODEMPRESA) VALUES (" & cod & ", 'B" & cod & "', 'ZZ BUSQUEDA " & cod & "', 1)")
+        Dim filas As Integer = -1
+        Sesion.AlAbrir("BuscadoresGrilla",
+            Sub(g)
+                Dim buscador = CType(g, Stock.BuscadoresGrilla)
+                buscador.TxtBuscar.Text = "BUSQUEDA " & cod
+                Sesion.Esperar(1500)
+                filas = CType(buscador.dgResultado.DataSource, DataTable).Rows.Count
+                Try
+                    buscador.GetType().GetMethod("TxtBuscar_KeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(buscador, New Object() {buscador.TxtBuscar, New KeyEventArgs(Keys.Enter)})
+                Catch ex As Reflection.TargetInvocationException When TypeOf ex.InnerException Is NullReferenceException
+                    buscador.Close() ' Form.ActiveForm: under Xvfb the screen behind may keep the focus
+                End Try
+            End Sub)
+        Dim f = Sesion.Abrir(Of Stock.Pais)()
+        Try
+            f.cmdBuscar.PerformClick()
+            Assert.Equal(1, filas)
+            Assert.Equal("B" & cod, f.TextBox1.Text)
+        Finally
+            f.Close() : f.Dispose()
+        End Try
+    End Sub
 End Class
 
 Public Class ModulosTests

@@ -16,7 +16,7 @@ Public Class PedidosTests
     End Function
 
     ''' <summary>Fills the header as the user's picks leave it.</summary>
-    Private Shared Sub Cabecera(ByVal f As Stock.Pedidos, ByVal d As Long())
+    Friend Shared Sub Cabecera(ByVal f As Stock.Pedidos, ByVal d As Long())
         f.TextBox2.Text = "PC" & d(0) : f.TextBox2.Tag = d(0)
         f.TextBox3.Text = "PE" & d(1) : f.TextBox3.Tag = d(1)
         f.TextBox4.Text = "1"
@@ -26,7 +26,7 @@ Public Class PedidosTests
     End Sub
 
     ''' <summary>One product line as the entry boxes leave it before it is added.</summary>
-    Private Shared Sub Linea(ByVal f As Stock.Pedidos, ByVal cod As Long, ByVal cantidad As String, ByVal precio As String, ByVal lista As Long)
+    Friend Shared Sub Linea(ByVal f As Stock.Pedidos, ByVal cod As Long, ByVal cantidad As String, ByVal precio As String, ByVal lista As Long)
         f.TextBox9.Text = "PB" & cod : f.TextBox9.Tag = cod
         f.TextBox10.Text = "PRODUCTO " & cod
         f.TextBox5.Tag = lista : f.TextBox5.Text = "L" & lista
@@ -243,5 +243,59 @@ Public Class PedidosTests
         f.Primero()
         Assert.Equal(CLng(Sesion.Consultar("SELECT MIN(CODACOPIO) FROM ACOPIO WHERE CODSUCURSAL = 1")), CLng(f.Label10.Tag))
         f.Close()
+    End Sub
+
+    ' Two orders in a row are offered the range's next numbers (DETPC), one after the other.
+    <Fact>
+    Public Sub CargarPedido_DosSeguidosTomanNumerosConsecutivos()
+        Sesion.Iniciar()
+        Dim d = Datos()
+        BD.ABD.Ejecutar("INSERT INTO DETPC (CODEMPRESA, CODSUCURSAL, IP, CODCOMPROBANTE, RANGO1, RANGO2, ULTIMO) VALUES (1, 1, '" & Stock.Principal.IpMaquina & "', " & d(1) & ", 1, 999, 40)")
+        Dim f = Sesion.Abrir(Of Stock.Pedidos)()
+        Try
+            For Each numero In {"41", "42"}
+                Cabecera(f, d)
+                f.TextBox17.Text = "1" : f.TextBox17.Tag = 1
+                Llamar(f, "TextBox3_Validated")
+                Assert.Equal(numero, f.TextBox4.Text)
+                Linea(f, d(3), "1", "500", d(2))
+                f.cmdGrabar.PerformClick()
+                Sesion.Esperar()
+            Next
+        Finally
+            f.Close() : f.Dispose()
+        End Try
+        Assert.Equal(2, CInt(Sesion.Consultar("SELECT COUNT(*) FROM PEDIDO WHERE CODCOMPROBANTE = " & d(1) & " AND NUMPEDIDO IN ('41', '42')")))
+    End Sub
+
+    ' The seller's commission percentage is offered on the product line and saved with the order.
+    <Fact>
+    Public Sub CargarPedido_LlevaLaComisionDelVendedor()
+        Sesion.Iniciar()
+        Dim d = Datos()
+        Dim ven = Sesion.Cod("VENDEDOR", "CODVENDEDOR")
+        ' No screen sets a seller's commission: it is written here.
+        BD.ABD.Ejecutar("INSERT INTO VENDEDOR (CODVENDEDOR, NUMVENDEDOR, DESVENDEDOR, PORCENCOMI, CODEMPRESA) VALUES (" & ven & ", 'V" & ven & "', 'VENDEDOR', 5, 1)")
+        Dim f = Sesion.Abrir(Of Stock.Pedidos)()
+        Try
+            f.TextBox7.Text = "V" & ven
+            Llamar(f, "TextBox7_Validated")
+            Cabecera(f, d)
+            f.TextBox9.Text = "PB" & d(3)
+            Llamar(f, "TextBox9_Validated")
+            f.TextBox5.Tag = d(2) : f.TextBox5.Text = "L" & d(2)
+            f.TxtMoneda3.Text = "2" : f.TxtMoneda4.Text = "1000"
+            For Each t In New Global.TxtMoneda.TxtMoneda() {f.TxtMoneda5, f.TxtMoneda6, f.TxtMoneda29}
+                t.Text = "0"
+            Next
+            Llamar(f, "MakeDataSet")
+            f.cmdGrabar.PerformClick()
+            Sesion.Esperar()
+        Finally
+            f.Close() : f.Dispose()
+        End Try
+        Dim cod = CLng(Sesion.Consultar("SELECT ISNULL(MAX(CODPEDIDO), 0) FROM PEDIDO WHERE CODCLIENTE = " & d(0)))
+        Assert.Equal(CLng(ven), CLng(Sesion.Consultar("SELECT CODVENDEDOR FROM PEDIDO WHERE CODPEDIDO = " & cod)))
+        Assert.Equal(5D, CDec(Sesion.Consultar("SELECT PORCENCOMI FROM PEDIDODETALLE WHERE CODPEDIDO = " & cod)))
     End Sub
 End Class

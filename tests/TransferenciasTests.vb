@@ -169,4 +169,98 @@ Public Class TransferenciasTests
         Assert.Equal(0, CInt(Sesion.Consultar("SELECT COUNT(*) FROM TRANSFERENCIAS WHERE CODSUCURSAL = " & n)))
         f.Close()
     End Sub
+
+    ' Two transfers in a row are offered the range's next numbers (DETPC), one after the other.
+    <Fact>
+    Public Sub Transferencia_DosSeguidasTomanNumerosConsecutivos()
+        Sesion.Iniciar()
+        Dim n = Datos()
+        Sql("INSERT INTO DETPC (CODEMPRESA, CODSUCURSAL, IP, CODCOMPROBANTE, RANGO1, RANGO2, ULTIMO) VALUES (1, " & n & ", '" & Stock.Principal.IpMaquina & "', " & n & ", 1, 999, 40)")
+        For Each numero In {"41", "42"}
+            Dim f = Cargar(n, {n + 1, 1})
+            Try
+                Llamar(f, "TextBox3_Validated")
+                Assert.Equal(numero, f.TextBox4.Text)
+                f.cmdGrabar.PerformClick()
+            Finally
+                f.Close() : f.Dispose()
+            End Try
+        Next
+        Assert.Equal(2, CInt(Sesion.Consultar("SELECT COUNT(*) FROM TRANSFERENCIAS WHERE CODSUCURSAL = " & n & " AND NUMTRANSFERENCIA IN ('41', '42')")))
+    End Sub
+
+    ' A picking sheet of two orders, saved through its screen, becomes one transfer of the sheet's
+    ' products with the units the two orders asked for, from the delivery man's branch to his depot.
+    <Fact>
+    Public Sub Transferencia_GeneraLaRemisionDeLaPlanillaDeAcopio()
+        Sesion.Iniciar()
+        Dim n = Datos()
+        Dim cli = Sesion.Cod("CLIENTES", "CODCLIENTE"), comp = Sesion.Cod("TIPOCOMPROBANTE", "CODCOMPROBANTE"), lista = Sesion.Cod("TIPOLISTA", "CODLISTA")
+        Sql("INSERT INTO CLIENTES (CODCLIENTE, NUMCLIENTE, APELLIDO, NOMBRE, CODEMPRESA) VALUES (" & cli & ", 'PC" & cli & "', 'ACOPIO', 'CLIENTE', 1)", _
+            "INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, NUMTIPOCOMPRO, DESCOMPROBANTE, CODEMPRESA) VALUES (" & comp & ", 'PE" & comp & "', 'PEDIDO', 1)", _
+            "INSERT INTO TIPOLISTA (CODLISTA, NUMLISTA, DESLISTA, CODEMPRESA) VALUES (" & lista & ", 'L" & lista & "', 'LISTA', 1)", _
+            "UPDATE SUCURSAL SET CODSUCURSALPERTENECE = 1 WHERE CODSUCURSAL = " & n, _
+            "INSERT INTO VENDEDOR (CODVENDEDOR, NUMVENDEDOR, DESVENDEDOR, CODSUCURSALPERTENECE, CODSUCURSALPRODUCTO, CODEMPRESA) VALUES (" & n & ", 'R" & n & "', 'REPARTIDOR', " & n & ", " & n + 1 & ", 1)", _
+            "INSERT INTO CHOFERES (CODCHOFER, NUMCHOFER, DESCHOFER, CODEMPRESA) VALUES (" & n & ", 'CH" & n & "', 'CHOFER', 1)")
+        If CInt(Sesion.Consultar("SELECT COUNT(*) FROM TIPOCOMPROBANTE WHERE NUMTIPOCOMPRO = 'TRA' AND CODEMPRESA = 1")) = 0 Then
+            Sql("INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, NUMTIPOCOMPRO, DESCOMPROBANTE, CODEMPRESA) VALUES (" & Sesion.Cod("TIPOCOMPROBANTE", "CODCOMPROBANTE") & ", 'TRA', 'REMISION', 1)")
+        End If
+        Sql("INSERT INTO DETPC (CODEMPRESA, CODSUCURSAL, IP, CODCOMPROBANTE, RANGO1, RANGO2, ULTIMO) SELECT 1, " & n & ", '" & Stock.Principal.IpMaquina & "', MIN(CODCOMPROBANTE), 1, 999, 0 FROM TIPOCOMPROBANTE WHERE NUMTIPOCOMPRO = 'TRA' AND CODEMPRESA = 1")
+        If CInt(Sesion.Consultar("SELECT COUNT(*) FROM COTIZACION WHERE CODMONEDA = 2")) = 0 Then
+            Sql("INSERT INTO COTIZACION (CODCOTIZACION, CODMONEDA, FECHAMOVIMIENTO, VENTA, COBRO, CODEMPRESA) VALUES (" & Sesion.Cod("COTIZACION", "CODCOTIZACION") & ", 2, CONVERT(DATETIME, '01/01/2020', 103), 7000, 7000, 1)")
+        End If
+        ' Two orders of the customer: 3 and 1 units, then 2 and 4 (order lines name products by the codes PedidosTests types).
+        Sql("UPDATE PRODUCTOS SET CODIGOBARRA = 'PB" & n + 1 & "' WHERE CODPRODUCTO = " & n + 1, "UPDATE PRODUCTOS SET CODIGOBARRA = 'PB" & n + 2 & "' WHERE CODPRODUCTO = " & n + 2)
+        Dim d() As Long = {cli, comp, lista}
+        For Each o In {New Integer() {1, 3, 1}, New Integer() {2, 2, 4}}
+            Dim p = Sesion.Abrir(Of Stock.Pedidos)()
+            Try
+                PedidosTests.Cabecera(p, d)
+                p.TextBox4.Text = CStr(o(0))
+                PedidosTests.Linea(p, n + 1, CStr(o(1)), "100", lista)
+                PedidosTests.Linea(p, n + 2, CStr(o(2)), "100", lista)
+                p.cmdGrabar.PerformClick()
+                Sesion.Esperar()
+            Finally
+                p.Close() : p.Dispose()
+            End Try
+        Next
+        ' The sheet marks both orders and is saved.
+        Dim a = Sesion.Abrir(Of Stock.PlanillaAcopio)()
+        Try
+            a.TextBox2.Text = CStr(n) : a.TextBox2.Tag = n
+            a.TextBox1.Text = "PC" & cli : a.TextBox1.Tag = cli
+            a.TextBox6.Text = Today.ToString("dd/MM/yyyy") : a.TextBox3.Text = Today.ToString("dd/MM/yyyy")
+            a.cmdFiltrar.PerformClick()
+            For fila As Integer = 0 To 1
+                Dim celda = a.dgDetalle.GetCellBounds(fila, 1)
+                Llamar(a, "dgDetalle_MouseUp", a.dgDetalle, New MouseEventArgs(MouseButtons.Left, 1, celda.X + 2, celda.Y + 2, 0))
+            Next
+            a.TextBox7.Text = "R" & n : a.TextBox7.Tag = n
+            a.TextBox8.Text = "CH" & n : a.TextBox8.Tag = n
+            a.TextBox4.Text = "PE" & comp : a.TextBox4.Tag = comp
+            a.Button1.PerformClick()
+            Sesion.Esperar()
+        Finally
+            a.Close() : a.Dispose()
+        End Try
+        Dim aco = CLng(Sesion.Consultar("SELECT ISNULL(MAX(CODACOPIO), 0) FROM ACOPIO WHERE CODVENDEDOR = " & n))
+        Assert.Equal(2, CInt(Sesion.Consultar("SELECT COUNT(DISTINCT CODPEDIDO) FROM ACOPIODETALLE WHERE CODACOPIO = " & aco)))
+        ' Transferencias, "Generar Remisiones a partir de Planilla de Acopio": the sheet is picked and its transfer saved.
+        Stock.Principal.PERIODO1 = "01/01/2000" : Stock.Principal.PERIODO2 = "31/12/2099"
+        Dim numero = CStr(Sesion.Consultar("SELECT NUMACOPIO FROM ACOPIO WHERE CODACOPIO = " & aco)).Trim
+        Dim f = Sesion.Abrir(Of Stock.Transferencias)()
+        Try
+            CatalogoProductoTests.Buscar(f, "PE" & comp & " - " & numero, "Button2")
+            Assert.Contains(Sesion.Mensajes, Function(m) m.Contains("Se detectan 2 artículos diferentes"))
+        Finally
+            f.Close() : f.Dispose()
+        End Try
+        Dim t = CLng(Sesion.Consultar("SELECT ISNULL(MAX(CODTRANSFERENCIA), 0) FROM TRANSFERENCIAS WHERE CODACOPIO = " & aco))
+        Assert.True(t > 0)
+        Assert.Equal(CLng(n + 1), CLng(Sesion.Consultar("SELECT SUCURSALDESTINO FROM TRANSFERENCIAS WHERE CODTRANSFERENCIA = " & t)))
+        Assert.Equal(5D, CDec(Sesion.Consultar("SELECT CANTIDADTRANFERENCIA FROM TRANSFERENCIASDETALLE WHERE CODTRANSFERENCIA = " & t & " AND CODPRODUCTO = " & n + 1)))
+        Assert.Equal(5D, CDec(Sesion.Consultar("SELECT CANTIDADTRANFERENCIA FROM TRANSFERENCIASDETALLE WHERE CODTRANSFERENCIA = " & t & " AND CODPRODUCTO = " & n + 2)))
+        Assert.Equal(5D, Existencia(n + 1, n)) : Assert.Equal(5D, Existencia(n + 2, n + 1))
+    End Sub
 End Class

@@ -3,10 +3,10 @@ Imports SentVentas.VS
 Namespace Global.SentAcopio
     Public Class Acopio
 
-        ''' <summary>The marked orders and the lines stock could not cover.</summary>
+        ''' <summary>The marked orders, one row per product of each with the units ordered, and the lines stock could not cover.</summary>
         Private Sub Detalle(ByVal tr As SqlClient.SqlTransaction, ByVal cod As Long, ByVal detConci As DataTable, ByVal detNoCubierto As DataTable)
             For Each r As DataRow In detConci.Select("ACOPIO = True", "", DataViewRowState.CurrentRows)
-                Ejec(tr, "INSERT INTO ACOPIODETALLE (CODACOPIO, CODPEDIDO) VALUES (" & cod & ", " & Val(r("CODPEDIDO")) & ")")
+                Ejec(tr, "INSERT INTO ACOPIODETALLE (CODACOPIO, CODPEDIDO, CODPRODUCTO, CANTIDAD) SELECT " & cod & ", CODPEDIDO, CODPRODUCTO, SUM(CANTIDADPEDIDO) FROM PEDIDODETALLE WHERE CODPEDIDO = " & Val(r("CODPEDIDO")) & " GROUP BY CODPEDIDO, CODPRODUCTO")
             Next
             If detNoCubierto Is Nothing Then Exit Sub
             For Each r As DataRow In detNoCubierto.Select("", "", DataViewRowState.CurrentRows)
@@ -71,7 +71,7 @@ Namespace Global.SentAcopio
                 " LEFT JOIN VENDEDOR V ON V.CODVENDEDOR = A.CODVENDEDOR LEFT JOIN CHOFERES CH ON CH.CODCHOFER = A.CODCHOFER WHERE A.CODACOPIO = " & CODACOPIO, "DESCRIPCION")
         End Function
         Public Function RecorrerDetalle(ByVal CODACOPIO As Long) As DataTable
-            Return Tabla("SELECT P.CODPEDIDO, P.NUMPEDIDO, CONVERT(VARCHAR(10), P.FECHAPEDIDO, 103) AS FECHAPEDIDO, ISNULL(P.TOTALEXENTA, 0) + ISNULL(P.TOTALGRAVADA, 0) AS TOTALPEDIDO," & _
+            Return Tabla("SELECT DISTINCT P.CODPEDIDO, P.NUMPEDIDO, CONVERT(VARCHAR(10), P.FECHAPEDIDO, 103) AS FECHAPEDIDO, ISNULL(P.TOTALEXENTA, 0) + ISNULL(P.TOTALGRAVADA, 0) AS TOTALPEDIDO," & _
                 " LTRIM(RTRIM(C.NUMCLIENTE) + ' - ' + RTRIM(ISNULL(C.APELLIDO, '')) + ' ' + RTRIM(ISNULL(C.NOMBRE, ''))) AS CLIENTE, ISNULL(V.DESVENDEDOR, '') AS VENDEDOR, 1 AS ACOPIO FROM ACOPIODETALLE A" & _
                 " INNER JOIN PEDIDO P ON P.CODPEDIDO = A.CODPEDIDO LEFT JOIN CLIENTES C ON C.CODCLIENTE = P.CODCLIENTE LEFT JOIN VENDEDOR V ON V.CODVENDEDOR = P.CODVENDEDOR WHERE A.CODACOPIO = " & CODACOPIO & " ORDER BY P.CODPEDIDO", "DETALLE")
         End Function

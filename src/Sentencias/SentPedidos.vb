@@ -32,12 +32,14 @@ Namespace Global.SentPedidos
         End Function
         Public Function Insertar(ByVal CODMONEDA As Object, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long, ByVal CODSUCURSAL As Object, ByVal CODCLIENTE As Object, ByVal CODCOMPROBANTE As Object, ByVal NUMPEDIDO As String, ByVal Fecha8 As String, ByVal Importe9 As String, ByVal Importe10 As String, ByVal Importe11 As Object, ByVal Importe12 As Object, ByVal Importe13 As Object, ByVal Importe14 As String, ByVal p15 As String, ByVal CODVENDEDOR As Object, ByVal p17 As Integer, ByVal TIPOPEDIDO As String, ByVal dtDetalle As DataTable, ByVal IpMaquina As String, ByVal tipoprecio As Integer, ByVal DIRENVIO As String, ByVal IpMaquina2 As String, ByVal p24 As Object, ByVal CODLISTA As Object, ByVal NUMSUCURSAL As String, ByVal p27 As String, ByVal modalidad As Integer) As Long
             ' The number typed is taken unless already used for the voucher type; then the next free one.
+            ' A numeric number moves the machine's range (DETPC.ULTIMO) of the branch on.
             Dim r As Object = Trans(Function(tr)
                 Dim cod As Long = Val(Valor(tr, "SELECT ISNULL(MAX(CODPEDIDO), 0) + 1 FROM PEDIDO"))
                 Dim num As String = If(NUMPEDIDO, "").Trim
                 Do While IsNumeric(num) AndAlso Val(Valor(tr, "SELECT COUNT(*) FROM PEDIDO WHERE NUMPEDIDO = " & Q(num) & " AND CODCOMPROBANTE = " & Val(CODCOMPROBANTE) & " AND CODEMPRESA = " & EmpCodigo)) > 0
                     num = CStr(CLng(num) + 1)
                 Loop
+                If IsNumeric(num) Then Ejec(tr, "UPDATE DETPC SET ULTIMO = " & CLng(num) & " WHERE IP = " & Q(IpMaquina) & " AND CODSUCURSAL = " & Val(CODSUCURSAL) & " AND CODCOMPROBANTE = " & Val(CODCOMPROBANTE) & " AND CODEMPRESA = " & EmpCodigo & " AND ULTIMO < " & CLng(num))
                 Cabecera(tr, cod, CODMONEDA, UsuCodigo, EmpCodigo, CODSUCURSAL, CODCLIENTE, CODCOMPROBANTE, num, Fecha8, Importe9, Importe10, Importe11, Importe12, Importe13, Importe14, CODVENDEDOR, TIPOPEDIDO, IpMaquina, tipoprecio, DIRENVIO, p24, CODLISTA, modalidad)
                 Detalle(tr, cod, dtDetalle)
                 Return cod

@@ -102,13 +102,22 @@ Namespace Global.SentTransferencias
         End Sub
         Public Function Insertar_NUEVOCOPIA(ByVal CODSUCURSAL As Object, ByVal SUCURSALDESTINO As Object, ByVal CODCOMPROBANTE As Object, ByVal NUMTRANSFERENCIA As String, ByVal Fecha5 As String, ByVal CODMONEDA As Object, ByVal Importe7 As String, ByVal Importe8 As String, ByVal EmpCodigo As Long, ByVal UsuCodigo As Long, ByVal detTransferencias As DataTable, ByVal IpMaquina As String, ByVal detTarjeta As DataTable, ByVal detDsn As DataTable, ByVal detSimcard As DataTable, ByVal NumeroSugerido As String, ByVal Importe17 As String, ByVal ASR As Boolean, ByVal REFERENCIA As String, ByVal tim As String, ByVal CODCHOFER As Object, ByVal detNoCubierto As DataTable, ByVal CODCLIENTE As Object, ByVal conAcopio As Long) As Long
             ' Header, lines and the stock move (origin less, destination more) in one batch; returns the new code, 0 on failure.
+            ' The suggested number (the range's next) gives way to the next free one when taken; a numeric
+            ' number moves the machine's range (DETPC.ULTIMO) of the origin branch on.
             Try
                 Dim cod As Long = Global.Funcion.Funcion.Maximo("CODTRANSFERENCIA", "TRANSFERENCIAS") + 1
+                Dim num As String = (NUMTRANSFERENCIA & "").Trim
+                If num = (NumeroSugerido & "").Trim AndAlso IsNumeric(num) Then
+                    Do While CLng(BD.ABD.Consulta("SELECT COUNT(*) FROM TRANSFERENCIAS WHERE NUMTRANSFERENCIA = '" & num & "' AND CODCOMPROBANTE = " & Val(CODCOMPROBANTE) & " AND CODEMPRESA = " & EmpCodigo).Tables(0).Rows(0)(0)) > 0
+                        num = CStr(CLng(num) + 1)
+                    Loop
+                End If
                 Dim sql As New System.Text.StringBuilder()
                 sql.Append("INSERT INTO TRANSFERENCIAS (CODTRANSFERENCIA, NUMTRANSFERENCIA, CODSUCURSAL, SUCURSALDESTINO, CODCOMPROBANTE, CODMONEDA, COTIZACION1, COTIZACION2, FECHATRANSFERENCIA, ESTADO, REFERENCIA, TIMBRADO, CODCHOFER, CODCLIENTE, CODACOPIO, ASR, CODUSUARIO, FECGRA, CODEMPRESA) VALUES (" & _
-                    cod & ", '" & (NUMTRANSFERENCIA & "").Replace("'", "''") & "', " & Val(CODSUCURSAL) & ", " & Val(SUCURSALDESTINO) & ", " & Val(CODCOMPROBANTE) & ", " & Val(CODMONEDA) & ", " & Val(Importe7) & ", " & Val(Importe8) & ", CONVERT(DATETIME, '" & Fecha5 & "', 103), 0, '" & (REFERENCIA & "").Replace("'", "''") & "', '" & (tim & "").Replace("'", "''") & "', " & _
+                    cod & ", '" & num.Replace("'", "''") & "', " & Val(CODSUCURSAL) & ", " & Val(SUCURSALDESTINO) & ", " & Val(CODCOMPROBANTE) & ", " & Val(CODMONEDA) & ", " & Val(Importe7) & ", " & Val(Importe8) & ", CONVERT(DATETIME, '" & Fecha5 & "', 103), 0, '" & (REFERENCIA & "").Replace("'", "''") & "', '" & (tim & "").Replace("'", "''") & "', " & _
                     IIf(Val(CODCHOFER) = 0, "NULL", Val(CODCHOFER)) & ", " & IIf(Val(CODCLIENTE) = 0, "NULL", Val(CODCLIENTE)) & ", " & IIf(conAcopio = 0, "NULL", conAcopio) & ", " & IIf(ASR, 1, 0) & ", " & UsuCodigo & ", GETDATE(), " & EmpCodigo & ")" & vbCrLf)
                 sql.Append(Lineas(cod, detTransferencias, Val(CODSUCURSAL), Val(SUCURSALDESTINO)))
+                If IsNumeric(num) Then sql.Append("UPDATE DETPC SET ULTIMO = " & CLng(num) & " WHERE IP = '" & (IpMaquina & "").Replace("'", "''") & "' AND CODSUCURSAL = " & Val(CODSUCURSAL) & " AND CODCOMPROBANTE = " & Val(CODCOMPROBANTE) & " AND CODEMPRESA = " & EmpCodigo & " AND ULTIMO < " & CLng(num) & vbCrLf)
                 BD.ABD.Ejecutar(sql.ToString)
                 Return cod
             Catch ex As Exception
