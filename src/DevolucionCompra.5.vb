@@ -145,10 +145,10 @@ Partial Public Class DevolucionCompra
         Dim Ultimo2 As Decimal
         Ultimo1 = TxtMoneda17.Text
         Ultimo2 = TxtMoneda21.Text
-        ' With CALCIVA = 1 the divisor and rate depend on whether the line is exempt.
-        ' Otherwise the GravadaM / UltimoCosto pair is always used.
+        ' With CALCIVA = 1 a taxed line takes the GravadaM / UltimoCosto pair (its own rate) and an
+        ' exempt one ExentaM / CostonetoM. Otherwise the GravadaM / UltimoCosto pair is always used.
         If Principal.CALCIVA = 1 Then
-            If TxtMoneda6.Text = "0" Then
+            If TxtMoneda6.Text <> "0" Then
                 DivisorIva = GravadaM
                 PorIva = UltimoCosto
             Else

@@ -83,12 +83,12 @@ Partial Public Class DevolucionTORVELIX
         TxtMoneda12.TextoSQL(TxtMoneda12.Text)
         TxtMoneda17.TextoSQL(TxtMoneda17.Text)
 
-        ' The detail lines are loaded after the header, and the default VAT step runs only when
-        ' Principal.CALCIVA is 1.
-        CargarDetalle()
+        ' The default VAT step (only when Principal.CALCIVA is 1) runs before the detail lines are
+        ' loaded after the header: MakeDataSet divides their taxed lines by its coefficient.
         If Principal.CALCIVA = 1 Then
             IvaPredeterminado()
         End If
+        CargarDetalle()
 
         ' The serial, SIM card and card grids are loaded after the detail lines.
         CargarDsnBinds()

@@ -43,7 +43,7 @@ Partial Public Class Pedidos
         ' capacitacion
 
         If CALCIVA = 1 Then
-            If TxtMoneda6.Text = 0 Then
+            If TxtMoneda6.Text <> 0 Then
                 tasaiva = tasaivaproducto
                 Porcentaiva = Porcentaivamostrar
             Else

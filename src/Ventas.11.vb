@@ -252,6 +252,7 @@ Partial Public Class Ventas
         TxtMoneda25.TextoSQL(TxtMoneda25.Text)
         TxtMoneda27.TextoSQL(TxtMoneda27.Text)
 
+        If CALCIVA = 1 Then IvaPredeterminado()
         If actualizaDetalle = True Then CargarDetalle()
 
         ' This is reset so a count left from the previous invoice cannot select RadioButton2. Any
@@ -266,8 +267,6 @@ Partial Public Class Ventas
             RadioButton1.Checked = True
             RadioButton2.Checked = False
         End If
-
-        If CALCIVA = 1 Then IvaPredeterminado()
 
         CargarFormaCobro()
         CargarCheque()

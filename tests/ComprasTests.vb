@@ -236,4 +236,23 @@ Public Class ComprasTests
         f.Close()
     End Sub
 #End Region
+    ' A purchase taxed at 10% is returned: its line is taken with the purchase's VAT and saved with it.
+    <Fact>
+    Public Sub DevolucionCompra_LineaGravadaGrabaConSuIva()
+        Dim n = Proveedor(), p = Producto(1100, 10)
+        Sql("UPDATE COMPRASDETALLE SET IVA = 10 WHERE CODCOMPRA = " & Compra(n, "05/03/2024", New Object() {p, 3, 1100}))
+        Dim f = Devolver(n, "5" & n)
+        Try
+            Assert.Equal(1, f.dgDetalle.DataSource.Rows.Count)
+            Sesion.Responder(DialogResult.No)
+            f.cmdGrabar.PerformClick()
+            Dim d = Valor("SELECT MAX(CODDEVOLUCION) FROM DEVOLUCIONCOMPRA WHERE NUMDEVOLUCION = '5" & n & "'")
+            Assert.Equal(3000D, Valor("SELECT TOTALGRAVADA FROM DEVOLUCIONCOMPRA WHERE CODDEVOLUCION = " & d))
+            Assert.Equal(300D, Valor("SELECT TOTALIVA FROM DEVOLUCIONCOMPRA WHERE CODDEVOLUCION = " & d))
+            Assert.Equal(7D, Existencia(p))
+        Finally
+            f.Close()
+            f.Dispose()
+        End Try
+    End Sub
 End Class

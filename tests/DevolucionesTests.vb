@@ -243,4 +243,50 @@ Public Class DevolucionesTests
         Assert.Equal(10D, CDec(Sesion.Consultar("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODSUCURSAL = 1 AND CODPRODUCTO = " & n + 2)))
         f.Close()
     End Sub
+    ' A return of a sale taxed at 10% (the default rate) is saved with its VAT, printed, and the screen is left new for the next one.
+    <Fact>
+    Public Sub DevolucionTorvelix_GravadaGrabaImprimeYQuedaParaLaSiguiente()
+        Sesion.Iniciar()
+        Dim n As Integer = Venta()
+        If Valor("SELECT COUNT(*) FROM IVA WHERE PRIORIDAD = 1 AND CODEMPRESA = 1") = 0 Then
+            Sql("INSERT INTO IVA (CODIVA, NUMIVA, DESIVA, PORCENTAJEIVA, COHEFICIENTE, PRIORIDAD, CODEMPRESA) VALUES (" & Cod("IVA", "CODIVA") & ", 'D" & n & "', 'IVA 10', 10, 1.1, 1, 1)")
+        End If
+        Sql("UPDATE PRODUCTOS SET CODIVA = (SELECT MAX(CODIVA) FROM IVA WHERE PRIORIDAD = 1 AND CODEMPRESA = 1) WHERE CODLINEA = " & n, _
+            "UPDATE VENTASDETALLE SET PORIVA = 10, GRAVADA = EXENTA, EXENTA = 0 WHERE CODVENTA = " & n, _
+            "INSERT INTO DETPC (CODEMPRESA, CODSUCURSAL, IP, CODCOMPROBANTE, RANGO1, RANGO2, ULTIMO, IMPRESORA) VALUES (1, 1, '" & Stock.Principal.IpMaquina & "', " & n & ", 1, 9999, 0, 'PDF')")
+        Dim pdfs As Integer = Tests.Venta.Pdfs().Length
+        Dim f = Sesion.Abrir(Of Stock.DevolucionTORVELIX)()
+        Try
+            Cargar(f, n)
+            Sesion.Responder(DialogResult.Yes)
+            Try
+                f.cmdGrabar.PerformClick()
+            Catch ex As NullReferenceException When ex.StackTrace.Contains("DataGrid.OnLeave")
+            End Try
+            Dim cod As Integer = CInt(Sesion.Consultar("SELECT ISNULL(MAX(CODDEVOLUCION), 0) FROM DEVOLUCION WHERE CODVENTA = " & n))
+            Assert.Equal(5000D, Valor("SELECT TOTALGRAVADA FROM DEVOLUCION WHERE CODDEVOLUCION = " & cod))
+            Assert.Equal(454D, Valor("SELECT TOTALIVA FROM DEVOLUCION WHERE CODDEVOLUCION = " & cod))
+            Assert.True(Impresa(pdfs, "FV-" & n), "no PDF of the return of FV-" & n)
+            Assert.True(f.cmdGrabar.Enabled)
+            Assert.Equal("", f.TextBox1.Text)
+            Assert.Equal(0, CType(C(f, "detDevolucion"), DataTable).Rows.Count)
+        Finally
+            f.Close()
+            f.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>Whether a PDF the printer wrote after its first desde holds texto (waits up to 20 s; others print to the same queue).</summary>
+    Private Shared Function Impresa(ByVal desde As Integer, ByVal texto As String) As Boolean
+        For i As Integer = 1 To 40
+            For Each pdf In Tests.Venta.Pdfs().Skip(desde)
+                Dim pr As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf.FullName & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                Dim t As String = pr.StandardOutput.ReadToEnd
+                pr.WaitForExit()
+                If t.Contains(texto) Then Return True
+            Next
+            Sesion.Esperar(500)
+        Next
+        Return False
+    End Function
 End Class

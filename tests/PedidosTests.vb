@@ -244,4 +244,44 @@ Public Class PedidosTests
         Assert.Equal(CLng(Sesion.Consultar("SELECT MIN(CODACOPIO) FROM ACOPIO WHERE CODSUCURSAL = 1")), CLng(f.Label10.Tag))
         f.Close()
     End Sub
+    ' An order of two lines taxed at 10% is saved with their VAT; browsed to, modified and saved again, it keeps it.
+    <Fact>
+    Public Sub CargarPedido_GravadoConservaSuIvaAlModificar()
+        Sesion.Iniciar()
+        Dim d = Datos()
+        Dim iva = Sesion.Cod("IVA", "CODIVA")
+        BD.ABD.Ejecutar("INSERT INTO IVA (CODIVA, NUMIVA, DESIVA, PORCENTAJEIVA, COHEFICIENTE, PRIORIDAD, CODEMPRESA) VALUES (" & iva & ", 'P" & iva & "', 'IVA 10', 10, 1.1, 0, 1)")
+        BD.ABD.Ejecutar("UPDATE PRODUCTOS SET CODIVA = " & iva & " WHERE CODPRODUCTO IN (" & d(3) & ", " & d(4) & ")")
+        Dim f = Sesion.Abrir(Of Stock.Pedidos)()
+        Try
+            Cabecera(f, d)
+            For Each l In New Long()() {New Long() {d(3), 2, 5500}, New Long() {d(4), 3, 4400}}
+                f.TextBox9.Text = "PB" & l(0) : f.TextBox9.Tag = l(0)
+                f.TextBox10.Text = "PRODUCTO " & l(0)
+                f.TextBox5.Tag = d(2) : f.TextBox5.Text = "L" & d(2)
+                f.TxtMoneda3.Text = CStr(l(1)) : f.TxtMoneda4.Text = CStr(l(2))
+                For Each t In New Global.TxtMoneda.TxtMoneda() {f.TxtMoneda5, f.TxtMoneda18, f.TxtMoneda28, f.TxtMoneda29, f.TxtMoneda30}
+                    t.Text = "0"
+                Next
+                f.TxtMoneda19.TextoSQL(10) : f.TxtMoneda20.TextoSQL(1.1D) : f.TxtMoneda6.TextoSQL(l(1) * l(2))
+                Llamar(f, "MakeDataSet")
+            Next
+            f.cmdGrabar.PerformClick()
+            Dim cod = CLng(Sesion.Consultar("SELECT ISNULL(MAX(CODPEDIDO), 0) FROM PEDIDO WHERE CODCLIENTE = " & d(0)))
+            Assert.Equal(22000D, CDec(Sesion.Consultar("SELECT TOTALGRAVADA FROM PEDIDO WHERE CODPEDIDO = " & cod)))
+            Assert.Equal(2200D, CDec(Sesion.Consultar("SELECT TOTALIVA FROM PEDIDO WHERE CODPEDIDO = " & cod)))
+            Sesion.Responder(DialogResult.Yes)
+            Llamar(f, "Cancelar")
+            f.Ultimo()
+            Assert.Equal(CStr(cod), f.TextBox1.Text)
+            Llamar(f, "Modificar")
+            f.cmdGrabar.PerformClick()
+            Assert.Equal(22000D, CDec(Sesion.Consultar("SELECT TOTALGRAVADA FROM PEDIDO WHERE CODPEDIDO = " & cod)))
+            Assert.Equal(2200D, CDec(Sesion.Consultar("SELECT TOTALIVA FROM PEDIDO WHERE CODPEDIDO = " & cod)))
+            Assert.Equal(2200D, CDec(Sesion.Consultar("SELECT SUM(IVA) FROM PEDIDODETALLE WHERE CODPEDIDO = " & cod)))
+        Finally
+            f.Close()
+            f.Dispose()
+        End Try
+    End Sub
 End Class

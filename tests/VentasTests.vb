@@ -339,4 +339,25 @@ Public Class VentasTests
             Stock.Principal.ESN = antes
         End Try
     End Sub
+    ' A saved taxed sale is loaded, a new one started and cancelled: the screen shows the saved sale again with its VAT.
+    <Fact>
+    Public Sub Venta_CargadaYCanceladaVuelveConSuIva()
+        Dim d As New Venta.Datos
+        Dim cod = Venta.Grabada(d)
+        Dim f = Sesion.Abrir(Of Stock.Ventas)()
+        Try
+            f.cmdUltimo.PerformClick()
+            Assert.Equal(CStr(cod), f.TextBox1.Text)
+            f.cmdNuevo.PerformClick()
+            Sesion.Responder(DialogResult.Yes)
+            f.cmdCancelar.PerformClick()
+            f.cmdUltimo.PerformClick()
+            Dim det = CType(f.dgDetalle.DataSource, DataTable)
+            Assert.Equal(2, det.Rows.Count)
+            Assert.Equal(2500D, Math.Round(CDec(det.Rows(0)("Iva")) + CDec(det.Rows(1)("Iva")), 2))
+        Finally
+            f.Close()
+            f.Dispose()
+        End Try
+    End Sub
 End Class
