@@ -87,6 +87,7 @@ Public Class MDIStock
         Dim pantalla As Form = CType(Activator.CreateInstance(tipo), Form)
         If partes.Length > 2 Then pantalla.Tag = partes(2)
         pantalla.MdiParent = Me
+        pantalla.WindowTarget = New Cierre(pantalla)
         ' Mono sizes a maximized child from the screen rather than from this window, which puts its
         ' right-anchored buttons out of reach: such a screen is opened normal and sized to the client area.
         Dim area As Rectangle = Me.Controls.OfType(Of MdiClient)().First().ClientRectangle
@@ -95,6 +96,48 @@ Public Class MDIStock
         pantalla.Show()
         If ocupaTodo Then pantalla.Bounds = area
     End Sub
+
+    ' Mono's Form.WmClose validates every box of a closing screen (ValidateChildren), which runs the handlers written
+    ' for leaving each box: they pull the focus back or fail on an empty box, and the screen stays open. Windows validates
+    ' at most the box with the focus; so while a screen handles WM_CLOSE, only that box and what holds it cause validation.
+    Private Class Cierre
+        Implements IWindowTarget
+        Private ReadOnly pantalla As Form, destino As IWindowTarget
+
+        Public Sub New(ByVal f As Form)
+            pantalla = f
+            destino = f.WindowTarget
+        End Sub
+
+        Public Sub OnHandleChange(ByVal newHandle As IntPtr) Implements IWindowTarget.OnHandleChange
+            destino.OnHandleChange(newHandle)
+        End Sub
+
+        Public Sub OnMessage(ByRef m As Message) Implements IWindowTarget.OnMessage
+            Const WM_CLOSE As Integer = &H10
+            If m.Msg <> WM_CLOSE Then
+                destino.OnMessage(m)
+                Return
+            End If
+            Dim foco As Control = pantalla.ActiveControl
+            Dim otras As List(Of Control) = Cajas(pantalla).Where(Function(c) c.CausesValidation AndAlso c IsNot foco AndAlso Not c.Contains(foco)).ToList()
+            otras.ForEach(Sub(c) c.CausesValidation = False)
+            Try
+                destino.OnMessage(m)
+            Finally
+                otras.ForEach(Sub(c) c.CausesValidation = True)
+            End Try
+        End Sub
+
+        Private Shared Iterator Function Cajas(ByVal padre As Control) As IEnumerable(Of Control)
+            For Each c As Control In padre.Controls
+                Yield c
+                For Each hija As Control In Cajas(c)
+                    Yield hija
+                Next
+            Next
+        End Function
+    End Class
 
     Private Shared Sub ErrorEnPantalla(ByVal sender As Object, ByVal e As Threading.ThreadExceptionEventArgs)
         ' Mono's DataGrid fails when focus leaves it after its data was unbound, which Windows allows: nothing to show.

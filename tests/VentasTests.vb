@@ -340,3 +340,39 @@ Public Class VentasTests
         End Try
     End Sub
 End Class
+
+Public Class VentasCierreTests
+    ' Ventas opened from the main window's menu, a sale saved, then the window's close box (under
+    ' Mono its title button calls Close): the screen closes, with no message.
+    <Fact>
+    Public Sub Venta_GrabadaLaPantallaSeCierraSinMensajes()
+        Dim d As New Venta.Datos
+        Dim mdi As New Stock.MDIStock
+        Try
+            mdi.Show()
+            Dim area = mdi.MainMenuStrip.Items.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = "Ventas")
+            area.DropDownItems.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = "Ventas").PerformClick()
+            Sesion.Esperar()
+            Dim f = CType(mdi.MdiChildren.Single, Stock.Ventas)
+            Venta.Escuchar(f)
+            f.cmdNuevo.PerformClick()
+            f.TextBox3.Text = d.Comprobante : Venta.Validar(f, "TextBox3")
+            f.TextBox7.Text = d.Vendedor : Venta.Validar(f, "TextBox7")
+            f.TextBox2.Text = d.Cliente : Venta.Validar(f, "TextBox2")
+            Venta.Linea(f, d.Productos(0), 2)
+            Sesion.Responder(DialogResult.No)
+            Dim cod = Venta.Cobrar(f)
+            Assert.Equal(1L, CLng(Sesion.Consultar("SELECT COUNT(*) FROM VENTAS WHERE CODVENTA = " & cod)))
+            Sesion.Responder(DialogResult.OK)
+            Venta.Popups.Clear()
+            f.Close()
+            Sesion.Esperar()
+            Assert.True(f.IsDisposed)
+            Assert.Empty(Sesion.Mensajes)
+            Assert.Empty(Venta.Popups)
+        Finally
+            mdi.Close()
+            mdi.Dispose()
+        End Try
+    End Sub
+End Class
