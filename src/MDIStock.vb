@@ -130,16 +130,17 @@ Public Class MDIStock
                 otras.ForEach(Sub(c) c.CausesValidation = True)
             End Try
         End Sub
-
-        Private Shared Iterator Function Cajas(ByVal padre As Control) As IEnumerable(Of Control)
-            For Each c As Control In padre.Controls
-                Yield c
-                For Each hija As Control In Cajas(c)
-                    Yield hija
-                Next
-            Next
-        End Function
     End Class
+
+    ' Every control inside padre, at any depth.
+    Private Shared Iterator Function Cajas(ByVal padre As Control) As IEnumerable(Of Control)
+        For Each c As Control In padre.Controls
+            Yield c
+            For Each hija As Control In Cajas(c)
+                Yield hija
+            Next
+        Next
+    End Function
 
     Private Shared Sub ErrorEnPantalla(ByVal sender As Object, ByVal e As Threading.ThreadExceptionEventArgs)
         ' Mono's DataGrid fails when focus leaves it after its data was unbound, which Windows allows: nothing to show.
@@ -158,17 +159,12 @@ Public Class MDIStock
             Dim vista As Object = Nothing
             If Not vistas.TryGetValue(f, vista) Then
                 vistas.Add(f, f.Text)
-                SinFinalizar(f)
+                For Each c As Control In Cajas(f).Concat({f})
+                    GC.SuppressFinalize(c)
+                    GC.SuppressFinalize(c.Font)
+                    GC.SuppressFinalize(c.Font.FontFamily)
+                Next
             End If
-        Next
-    End Sub
-
-    Private Shared Sub SinFinalizar(ByVal c As Control)
-        GC.SuppressFinalize(c)
-        GC.SuppressFinalize(c.Font)
-        GC.SuppressFinalize(c.Font.FontFamily)
-        For Each hijo As Control In c.Controls
-            SinFinalizar(hijo)
         Next
     End Sub
 
