@@ -227,7 +227,7 @@ TopLeftColor.ColorChanged
     Public Sub Procesar()
         armar_condiciones()
         If FlatRadioButton1.Checked = True Then
-            importes = TxtMoneda1.TxtMonedaBase
+            importes = Val(TxtMoneda1.TxtMonedaBase)
             modo = 0
             If TxtMoneda1.Text = "" Then
                 Mensaje("No ha ingresado un criterio de Actualización")
@@ -235,7 +235,7 @@ TopLeftColor.ColorChanged
                 Exit Sub
             End If
         Else
-            importes = TxtMoneda2.TxtMonedaBase
+            importes = Val(TxtMoneda2.TxtMonedaBase)
             modo = 1
             If TxtMoneda2.Text = "" Then
                 Mensaje("No ha ingresado un criterio de Actualización")

@@ -389,22 +389,22 @@ Public Class PreciosTests
         End Try
     End Sub
 
-    ' Actualizar Límite Crédito by 10 % typed and left, so the box shows "10,00": each limit grows
-    ' by a tenth (2.000.000 becomes 2.200.000).
+    ' Actualizar Límite Crédito by 2,5 % typed and left, so the box shows "2,50": each limit grows
+    ' by that fraction (2.000.000 becomes 2.050.000), neither a hundred nor ten times more.
     <Fact>
-    Public Sub ActualizarLimiteCredito_PorcentajeDejadoEnLaCajaSubeUnDecimo()
+    Public Sub ActualizarLimiteCredito_PorcentajeConDecimalesDejadoEnLaCaja()
         Sesion.Iniciar()
         Dim c = ProductoTests.Fila("CLIENTES", "CODCLIENTE", "NUMCLIENTE", "APELLIDO", ", LIMCREDITO", ", 2000000")
         Dim f = Sesion.Abrir(Of Stock.ActualizarLimiteCredito)()
         Try
             f.TextBox1.Text = c(1) : f.TextBox2.Text = c(1)
             f.FlatRadioButton2.Checked = True
-            f.TxtMoneda2.Text = "10"
+            f.TxtMoneda2.Text = "2,5"
             Sesion.Llamar(f.TxtMoneda2, "OnLeave", EventArgs.Empty)
-            Assert.Equal("10,00", f.TxtMoneda2.Text)
+            Assert.Equal("2,50", f.TxtMoneda2.Text)
             Sesion.AlAbrir("frmMensaje", Sub(m) m.DialogResult = DialogResult.Yes)
             f.cmdProceso.PerformClick()
-            Assert.Equal(2200000D, CDec(Valor("SELECT LIMCREDITO FROM CLIENTES WHERE CODCLIENTE = " & c(0))))
+            Assert.Equal(2050000D, CDec(Valor("SELECT LIMCREDITO FROM CLIENTES WHERE CODCLIENTE = " & c(0))))
         Finally
             f.Close() : f.Dispose()
         End Try
