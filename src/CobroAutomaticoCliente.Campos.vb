@@ -62,7 +62,7 @@ Partial Public Class CobroAutomaticoCliente
     ''' EstadoFP is 2) and shows the table in dgformas.
     ''' </summary>
     Public Sub AgregarFP()
-        If TextBox51.Text.Length = 0 Then
+        If TextBox51.Text.Length = 0 OrElse Val(TextBox51.Tag) = 0 Then
             Call Mensaje("Ingrese Forma de Cobro")
             TextBox51.Focus()
             Exit Sub

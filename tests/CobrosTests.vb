@@ -251,6 +251,25 @@ Public Class CobrosTests
         End Try
     End Sub
 
+    ' A payment form that TIPOFORMACOBRO does not hold is refused by both collection screens: Aceptar adds no line.
+    <Fact>
+    Public Sub Cobros_FormaDeCobroInexistenteNoSeAgrega()
+        Dim a = Sesion.Abrir(Of Stock.CobroAutomaticoCliente)()
+        a.Nuevo() : a.TxtMoneda25.Text = "1"
+        For Each f As Form In New Form() {Pantalla(0, 0, "100000"), a}
+            Dim c = Function(nombre As String) As Object
+                        Return f.Controls.Find(nombre, True)(0)
+                    End Function
+            c("TextBox51").Text = "zzz" : Llamar(f, "TextBox51_Validated")
+            c("TextBox50").Text = "1" : c("TextBox50").Tag = 1
+            c("TxtMoneda5").Text = "1" : c("TxtMoneda6").Text = "1" : c("TxtMoneda4").Text = "100000"
+            c("cmdGrabar2").PerformClick()
+            Assert.Equal("Ingrese Forma de Cobro", c("WinPopup1").WinPopupMensaje)
+            Assert.Null(c("dgformas").DataSource)
+            f.Dispose()
+        Next
+    End Sub
+
     ' A promissory note's instalment, typed by the note's number, is collected as an invoice's:
     ' its balance falls, and the receipt shown again lists it.
     <Fact>
