@@ -519,10 +519,10 @@ Public Class AjustesGirosTigo
                 Dim NumeroFactura As String
 
                 ' The comprobante and the next number are looked up again for every row. The
-                ' number comes from DETPC for this branch, this comprobante and this machine's IP.
+                ' number follows ULTIMO of DETPC for this branch, this comprobante and this machine's IP.
                 CodComprobante = funcion.Validar_Tabla("CODCOMPROBANTE", "TIPOCOMPROBANTE", "NUMTIPOCOMPRO", "TRG", EmpCodigo)
 
-                NumeroFactura = funcion.Descripcion_Tabla("ULTIMO", "DETPC", "CODSUCURSAL = " & Me.TextBox1.Tag & " AND CODCOMPROBANTE = " & CodComprobante & " AND IP", IpMaquina, EmpCodigo)
+                NumeroFactura = Val(funcion.Descripcion_Tabla("ULTIMO", "DETPC", "CODSUCURSAL = " & Me.TextBox1.Tag & " AND CODCOMPROBANTE = " & CodComprobante & " AND IP", IpMaquina, EmpCodigo)) + 1
 
                 NumeroSugerido = NumeroFactura
 
@@ -543,7 +543,7 @@ Public Class AjustesGirosTigo
                 ' in TextBox2 in the second. The summary label below names 1308 as the origin, so
                 ' the two must change together.
                 CodTransferencia = SentTransferencias.Insertar(CodDepDestino, Me.TextBox2.Tag, CodComprobante, NumeroFactura, _
-                Me.Fecha2.FechaCadena, codMoneda, cotizacion1, cotizacion2, EmpCodigo, UsuCodigo, detTransferencias, IpMaquina, dtTarjeta, DtDsn, DtSimcard, NumeroSugerido, Cantidad, False, Observacion)
+                Me.Fecha2.FechaCadena, codMoneda, cotizacion1, cotizacion2, EmpCodigo, UsuCodigo, detTransferencias, IpMaquina, dtTarjeta, DtDsn, DtSimcard, NumeroSugerido, Cantidad, False, Observacion, Me.TextBox1.Tag)
 
                 ' Transfers inserted and linked on earlier rows are kept. In VB the Finally block
                 ' still runs on Exit Sub, so it reports the count reached so far.

@@ -203,6 +203,38 @@ Public Class TransferenciasTests
         f.Close()
     End Sub
 
+    ' Giros Tigo numbers its transfers as Transferencias does, after ULTIMO of the branch's TRG range
+    ' (DETPC), and moves that range on with each one.
+    <Fact>
+    Public Sub GirosTigo_NumeraDelRangoDeLaSucursalYLoMueve()
+        Sesion.Iniciar()
+        Dim n = Datos()
+        If CInt(Sesion.Consultar("SELECT COUNT(*) FROM SUCURSAL WHERE NUMSUCURSAL = '1308'")) = 0 Then
+            Sql("INSERT INTO SUCURSAL (CODSUCURSAL, NUMSUCURSAL, DESSUCURSAL, CODEMPRESA) VALUES (1308, '1308', 'BILLETERA', 1)")
+        End If
+        If CInt(Sesion.Consultar("SELECT COUNT(*) FROM TIPOCOMPROBANTE WHERE NUMTIPOCOMPRO = 'TRG'")) = 0 Then
+            Sql("INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, NUMTIPOCOMPRO, DESCOMPROBANTE, CODEMPRESA) VALUES (" & Sesion.Cod("TIPOCOMPROBANTE", "CODCOMPROBANTE") & ", 'TRG', 'TRANSFERENCIA GIROS', 1)")
+        End If
+        Sql("INSERT INTO DETPC (CODEMPRESA, CODSUCURSAL, IP, CODCOMPROBANTE, RANGO1, RANGO2, ULTIMO) SELECT 1, " & n & ", '" & Stock.Principal.IpMaquina & "', CODCOMPROBANTE, 1, 9999999, " & n & " FROM TIPOCOMPROBANTE WHERE NUMTIPOCOMPRO = 'TRG'")
+        Dim hoy = Now.ToString("dd/MM/yyyy")
+        For v As Integer = 0 To 1
+            Sql("INSERT INTO VENTAS (CODVENTA, NUMVENTA, CODCOMPROBANTE, CODSUCURSAL, CODCLIENTE, CODVENDEDOR, CODMONEDA, FECHAVENTA, TOTALGRAVADA, TOTALIVA, TOTALVENTA, CODEMPRESA) VALUES (" & _
+                n + v & ", '" & n + v & "', " & n & ", " & n & ", 1, 1, 1, CONVERT(DATETIME, '" & hoy & "', 103), 0, 0, 0, 1)")
+            Sql("INSERT INTO VENTASDETALLE (CODVENTA, LINEA, CODPRODUCTO, CODSUCURSAL, CANTIDADVENTA, GRAVADA, IMPORTEIVA, COSTOPROMEDIO, CODEMPRESA) VALUES (" & n + v & ", 1, " & n + 1 & ", " & n & ", 1, 0, 0, 100, 1)")
+        Next
+        Dim f = Sesion.Abrir(Of Stock.AjustesGirosTigo)()
+        f.TextBox1.Text = CStr(n) : Llamar(f, "TextBox1_Validated")
+        f.TextBox2.Text = CStr(n + 1) : Llamar(f, "TextBox2_Validated")
+        f.TextBox4.Text = "RM" & n : Llamar(f, "TextBox4_Validated")
+        f.Fecha1.Text = hoy : f.Fecha2.Text = hoy
+        f.cmdImprimir.PerformClick()
+        For v As Integer = 0 To 1
+            Assert.Equal(CStr(n + 1 + v), CStr(Sesion.Consultar("SELECT T.NUMTRANSFERENCIA FROM VENTAS V INNER JOIN TRANSFERENCIAS T ON T.CODTRANSFERENCIA = V.CODTRANSFERENCIA WHERE V.CODVENTA = " & n + v)).Trim)
+        Next
+        Assert.Equal(n + 2, CInt(Sesion.Consultar("SELECT ULTIMO FROM DETPC WHERE CODSUCURSAL = " & n)))
+        f.Close()
+    End Sub
+
     ' A transfer without a number is refused and writes nothing.
     <Fact>
     Public Sub Transferencia_SinNumero_NoGraba()

@@ -89,8 +89,8 @@ Namespace Global.SentTransferencias
                 " INNER JOIN SUCURSAL S ON S.CODSUCURSAL = ISNULL(V.CODSUCURSALPERTENECE, A.CODSUCURSAL) INNER JOIN SUCURSAL SP ON SP.CODSUCURSAL = V.CODSUCURSALPRODUCTO LEFT JOIN CHOFERES CH ON CH.CODCHOFER = A.CODCHOFER LEFT JOIN USUARIO U ON U.CODUSUARIO = A.CODUSUARIO WHERE D.CODACOPIO = " & p1 & _
                 " GROUP BY D.CODPRODUCTO, S.CODSUCURSAL, S.NUMSUCURSAL, S.DESSUCURSAL, SP.CODSUCURSAL, SP.NUMSUCURSAL, SP.DESSUCURSAL, CH.CODCHOFER, CH.NUMCHOFER, CH.DESCHOFER, U.DESUSUARIO, A.ESTADO, P.CODIGOBARRA, P.DESPRODUCTO, P.CODLINEA, P.CODMONEDA, P.COSTOPROMEDIO, P.ULTIMOCOSTO ORDER BY P.DESPRODUCTO").Tables(0)
         End Function
-        Public Function Insertar(ByVal CodDepDestino As Long, ByVal SUCURSALDESTINO As Long, ByVal CodComprobante As Object, ByVal NumeroFactura As String, ByVal Fecha5 As String, ByVal codMoneda As Long, ByVal cotizacion1 As String, ByVal cotizacion2 As String, ByVal EmpCodigo As Long, ByVal UsuCodigo As Long, ByVal detTransferencias As DataTable, ByVal IpMaquina As String, ByVal dtTarjeta As DataTable, ByVal DtDsn As DataTable, ByVal DtSimcard As DataTable, ByVal NumeroSugerido As String, ByVal Cantidad As String, ByVal ASR As Boolean, ByVal Observacion As String) As Long
-            Return Insertar_NUEVOCOPIA(CodDepDestino, SUCURSALDESTINO, CodComprobante, NumeroFactura, Fecha5, codMoneda, cotizacion1, cotizacion2, EmpCodigo, UsuCodigo, detTransferencias, IpMaquina, dtTarjeta, DtDsn, DtSimcard, NumeroSugerido, Cantidad, ASR, Observacion, "", 0, Nothing, 0, 0)
+        Public Function Insertar(ByVal CodDepDestino As Long, ByVal SUCURSALDESTINO As Long, ByVal CodComprobante As Object, ByVal NumeroFactura As String, ByVal Fecha5 As String, ByVal codMoneda As Long, ByVal cotizacion1 As String, ByVal cotizacion2 As String, ByVal EmpCodigo As Long, ByVal UsuCodigo As Long, ByVal detTransferencias As DataTable, ByVal IpMaquina As String, ByVal dtTarjeta As DataTable, ByVal DtDsn As DataTable, ByVal DtSimcard As DataTable, ByVal NumeroSugerido As String, ByVal Cantidad As String, ByVal ASR As Boolean, ByVal Observacion As String, Optional ByVal SucursalRango As Object = Nothing) As Long
+            Return Insertar_NUEVOCOPIA(CodDepDestino, SUCURSALDESTINO, CodComprobante, NumeroFactura, Fecha5, codMoneda, cotizacion1, cotizacion2, EmpCodigo, UsuCodigo, detTransferencias, IpMaquina, dtTarjeta, DtDsn, DtSimcard, NumeroSugerido, Cantidad, ASR, Observacion, "", 0, Nothing, 0, 0, SucursalRango)
         End Function
         Public Sub Insertar_No_Cubiertos(ByVal detNoCubierto As DataTable)
             Dim sql As String = ""
@@ -100,10 +100,10 @@ Namespace Global.SentTransferencias
             Next
             If sql <> "" Then BD.ABD.Ejecutar(sql)
         End Sub
-        Public Function Insertar_NUEVOCOPIA(ByVal CODSUCURSAL As Object, ByVal SUCURSALDESTINO As Object, ByVal CODCOMPROBANTE As Object, ByVal NUMTRANSFERENCIA As String, ByVal Fecha5 As String, ByVal CODMONEDA As Object, ByVal Importe7 As String, ByVal Importe8 As String, ByVal EmpCodigo As Long, ByVal UsuCodigo As Long, ByVal detTransferencias As DataTable, ByVal IpMaquina As String, ByVal detTarjeta As DataTable, ByVal detDsn As DataTable, ByVal detSimcard As DataTable, ByVal NumeroSugerido As String, ByVal Importe17 As String, ByVal ASR As Boolean, ByVal REFERENCIA As String, ByVal tim As String, ByVal CODCHOFER As Object, ByVal detNoCubierto As DataTable, ByVal CODCLIENTE As Object, ByVal conAcopio As Long) As Long
+        Public Function Insertar_NUEVOCOPIA(ByVal CODSUCURSAL As Object, ByVal SUCURSALDESTINO As Object, ByVal CODCOMPROBANTE As Object, ByVal NUMTRANSFERENCIA As String, ByVal Fecha5 As String, ByVal CODMONEDA As Object, ByVal Importe7 As String, ByVal Importe8 As String, ByVal EmpCodigo As Long, ByVal UsuCodigo As Long, ByVal detTransferencias As DataTable, ByVal IpMaquina As String, ByVal detTarjeta As DataTable, ByVal detDsn As DataTable, ByVal detSimcard As DataTable, ByVal NumeroSugerido As String, ByVal Importe17 As String, ByVal ASR As Boolean, ByVal REFERENCIA As String, ByVal tim As String, ByVal CODCHOFER As Object, ByVal detNoCubierto As DataTable, ByVal CODCLIENTE As Object, ByVal conAcopio As Long, Optional ByVal SucursalRango As Object = Nothing) As Long
             ' Header, lines and the stock move (origin less, destination more) in one batch; returns the new code, 0 on failure.
             ' The suggested number (the range's next) gives way to the next free one when taken; a numeric
-            ' number moves the machine's range (DETPC.ULTIMO) of the origin branch on.
+            ' number moves the machine's range (DETPC.ULTIMO) of the origin branch (or of SucursalRango when given) on.
             Try
                 Dim cod As Long = Global.Funcion.Funcion.Maximo("CODTRANSFERENCIA", "TRANSFERENCIAS") + 1
                 Dim num As String = (NUMTRANSFERENCIA & "").Trim
@@ -117,7 +117,7 @@ Namespace Global.SentTransferencias
                     cod & ", '" & num.Replace("'", "''") & "', " & Val(CODSUCURSAL) & ", " & Val(SUCURSALDESTINO) & ", " & Val(CODCOMPROBANTE) & ", " & Val(CODMONEDA) & ", " & Val(Importe7) & ", " & Val(Importe8) & ", CONVERT(DATETIME, '" & Fecha5 & "', 103), 0, '" & (REFERENCIA & "").Replace("'", "''") & "', '" & (tim & "").Replace("'", "''") & "', " & _
                     IIf(Val(CODCHOFER) = 0, "NULL", Val(CODCHOFER)) & ", " & IIf(Val(CODCLIENTE) = 0, "NULL", Val(CODCLIENTE)) & ", " & IIf(conAcopio = 0, "NULL", conAcopio) & ", " & IIf(ASR, 1, 0) & ", " & UsuCodigo & ", GETDATE(), " & EmpCodigo & ")" & vbCrLf)
                 sql.Append(Lineas(cod, detTransferencias, Val(CODSUCURSAL), Val(SUCURSALDESTINO)))
-                If IsNumeric(num) Then sql.Append("UPDATE DETPC SET ULTIMO = " & CLng(num) & " WHERE IP = '" & (IpMaquina & "").Replace("'", "''") & "' AND CODSUCURSAL = " & Val(CODSUCURSAL) & " AND CODCOMPROBANTE = " & Val(CODCOMPROBANTE) & " AND CODEMPRESA = " & EmpCodigo & " AND ULTIMO < " & CLng(num) & vbCrLf)
+                If IsNumeric(num) Then sql.Append("UPDATE DETPC SET ULTIMO = " & CLng(num) & " WHERE IP = '" & (IpMaquina & "").Replace("'", "''") & "' AND CODSUCURSAL = " & Val(IIf(SucursalRango Is Nothing, CODSUCURSAL, SucursalRango)) & " AND CODCOMPROBANTE = " & Val(CODCOMPROBANTE) & " AND CODEMPRESA = " & EmpCodigo & " AND ULTIMO < " & CLng(num) & vbCrLf)
                 BD.ABD.Ejecutar(sql.ToString)
                 Return cod
             Catch ex As Exception
