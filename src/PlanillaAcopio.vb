@@ -326,13 +326,13 @@ Public Class PlanillaAcopio
         ' Set Grid Header And Selection Colors.
         myTableStyle.SelectionBackColor = Color.SteelBlue
         myTableStyle.HeaderFont = New Font("Microsoft Sans Serif", 8, FontStyle.Bold)
+        'ESTA LINEA ORDENA LA GRILLA SEGUN EL HEADER CLIQUEADO
+        myTableStyle.AllowSorting = False
         ' Add Style to Table Styles Collection.
         Me.dgDetalle.TableStyles.Clear()
         Me.dgDetalle.TableStyles.Add(myTableStyle)
         'ESTA LINEA ES IMPORTANTE!!
         Me.dgDetalle.ReadOnly = True
-        'ESTA LINEA ORDENA LA GRILLA SEGUN EL HEADER CLIQUEADO
-        myTableStyle.AllowSorting = False
     End Sub
     Private Sub TextBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox1.KeyPress
         Dim nKeyAscii As Short = Asc(e.KeyChar)
