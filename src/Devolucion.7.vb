@@ -86,15 +86,15 @@ Partial Public Class Devolucion
                 TxtMoneda12.TextoSQL(TxtMoneda12.Text)
                 TxtMoneda17.TextoSQL(TxtMoneda17.Text)
 
-                ' The detail lines are loaded after the header, because CargarDetalle reads the
-                ' code from TextBox1.
-                CargarDetalle()
-
-
-                ' IvaPredeterminado runs only when CALCIVA is 1.
+                ' IvaPredeterminado runs only when CALCIVA is 1, before the detail lines: MakeDataSet
+                ' divides their taxed lines by its coefficient.
                 If CALCIVA = 1 Then
                     IvaPredeterminado()
                 End If
+
+                ' The detail lines are loaded after the header, because CargarDetalle reads the
+                ' code from TextBox1.
+                CargarDetalle()
 
                 ' Only this path loads the DSN, SIM card and Tpy entries; AsignarDataBindsBuscar
                 ' does not.
@@ -171,11 +171,11 @@ Partial Public Class Devolucion
                 TxtMoneda12.TextoSQL(TxtMoneda12.Text)
                 TxtMoneda17.TextoSQL(TxtMoneda17.Text)
 
-                CargarDetalle()
-
                 If CALCIVA = 1 Then
                     IvaPredeterminado()
                 End If
+
+                CargarDetalle()
 
             End If
         End If

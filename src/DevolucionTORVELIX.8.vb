@@ -165,11 +165,11 @@ Partial Public Class DevolucionTORVELIX
         TxtMoneda12.TextoSQL(TxtMoneda12.Text)
         TxtMoneda17.TextoSQL(TxtMoneda17.Text)
 
-        CargarDetalle()
-
         If Principal.CALCIVA = 1 Then
             IvaPredeterminado()
         End If
+
+        CargarDetalle()
     End Sub
 
     ''' <summary>

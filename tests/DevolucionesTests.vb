@@ -35,8 +35,9 @@ Public Class DevolucionesTests
         Return If(pr IsNot Nothing, pr.GetValue(f, Nothing), f.GetType().GetField(nombre, b).GetValue(f))
     End Function
 
-    ' A customer with a seller whose credit-note range is valid, two products in stock 10 each, and a sale of 3 and 2 of them.
-    Private Shared Function Venta() As Integer
+    ' A customer with a seller whose credit-note range is valid, two products in stock 10 each, and a sale of 3 and 2 of them
+    ' (gravada: taxed at the default rate, 10%).
+    Private Shared Function Venta(Optional ByVal gravada As Boolean = False) As Integer
         Dim n As Integer = azar.Next(10000, 99999) * 10
         Sql("INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, NUMTIPOCOMPRO, DESCOMPROBANTE, CODEMPRESA) VALUES (" & n & ", 'NC" & n & "', 'NOTA CREDITO', 1)")
         Sql("INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, NUMTIPOCOMPRO, DESCOMPROBANTE, CODEMPRESA) VALUES (" & n + 5 & ", 'FV" & n & "', 'FACTURA', 1)")
@@ -50,6 +51,13 @@ Public Class DevolucionesTests
             Sql("INSERT INTO VENTASDETALLE (CODVENTA, LINEA, CODPRODUCTO, CODSUCURSAL, CODMONEDA, CANTIDADVENTA, PRECIOVENTABRUTO, PRECIOVENTANETO, PRECIOVENTALISTA, EXENTA, CODEMPRESA) VALUES (" & _
                 n & ", " & p & ", " & n + p & ", 1, 1, " & 4 - p & ", 1000, 1000, 1000, " & (4 - p) * 1000 & ", 1)")
         Next
+        If gravada Then
+            If Valor("SELECT COUNT(*) FROM IVA WHERE PRIORIDAD = 1 AND CODEMPRESA = 1") = 0 Then
+                Sql("INSERT INTO IVA (CODIVA, NUMIVA, DESIVA, PORCENTAJEIVA, COHEFICIENTE, PRIORIDAD, CODEMPRESA) VALUES (" & Cod("IVA", "CODIVA") & ", 'D" & n & "', 'IVA 10', 10, 1.1, 1, 1)")
+            End If
+            Sql("UPDATE PRODUCTOS SET CODIVA = (SELECT MAX(CODIVA) FROM IVA WHERE PRIORIDAD = 1 AND CODEMPRESA = 1) WHERE CODLINEA = " & n, _
+                "UPDATE VENTASDETALLE SET PORIVA = 10, GRAVADA = EXENTA, EXENTA = 0 WHERE CODVENTA = " & n)
+        End If
         Return n
     End Function
 
@@ -142,7 +150,6 @@ Public Class DevolucionesTests
         Dim n As Integer = Venta()
         Sql("UPDATE VENTAS SET MODALIDADPAGO = 1 WHERE CODVENTA = " & n)
         Sql("INSERT INTO FACTURACOBRAR (CODVENTA, NUMEROCUOTA, CODCLIENTE, CODMONEDA, IMPORTECUOTA, SALDOCUOTA, FECHAVENCIMIENTO, CODEMPRESA) VALUES (" & n & ", 1, " & n & ", 1, 8000, 8000, GETDATE(), 1)")
-        Sql("INSERT INTO TIPOFORMACOBRO (CODFORCOBRO, NUMFORCOBRO, DESFORCOBRO, PRIORIDAD, CAJA, ESTADO, CODEMPRESA) SELECT 4, 'NC', 'NOTA DE CREDITO', 0, 0, 1, 1 WHERE NOT EXISTS (SELECT 1 FROM TIPOFORMACOBRO WHERE NUMFORCOBRO = 'NC')")
         Dim f = Cargar(Sesion.Abrir(Of Stock.Devolucion)(), n)
         Sesion.Responder(DialogResult.No)
         Sesion.AlAbrir("frmMensaje", Sub(m) CType(m, Stock.frmMensaje).cmdSi.PerformClick())
@@ -158,7 +165,6 @@ Public Class DevolucionesTests
         Sesion.Iniciar()
         Dim n As Integer = Venta()
         Sql("INSERT INTO FACTURACOBRAR (CODVENTA, NUMEROCUOTA, CODCLIENTE, CODMONEDA, IMPORTECUOTA, SALDOCUOTA, FECHAVENCIMIENTO, CODEMPRESA) VALUES (" & n & ", 1, " & n & ", 1, 8000, 8000, GETDATE(), 1)")
-        Sql("INSERT INTO TIPOFORMACOBRO (CODFORCOBRO, NUMFORCOBRO, DESFORCOBRO, PRIORIDAD, CAJA, ESTADO, CODEMPRESA) SELECT 4, 'NC', 'NOTA DE CREDITO', 0, 0, 1, 1 WHERE NOT EXISTS (SELECT 1 FROM TIPOFORMACOBRO WHERE NUMFORCOBRO = 'NC')")
         Dim f As New T
         f.Tag = "AplicaciónFactura"
         f.Show()
@@ -247,13 +253,8 @@ Public Class DevolucionesTests
     <Fact>
     Public Sub DevolucionTorvelix_GravadaGrabaImprimeYQuedaParaLaSiguiente()
         Sesion.Iniciar()
-        Dim n As Integer = Venta()
-        If Valor("SELECT COUNT(*) FROM IVA WHERE PRIORIDAD = 1 AND CODEMPRESA = 1") = 0 Then
-            Sql("INSERT INTO IVA (CODIVA, NUMIVA, DESIVA, PORCENTAJEIVA, COHEFICIENTE, PRIORIDAD, CODEMPRESA) VALUES (" & Cod("IVA", "CODIVA") & ", 'D" & n & "', 'IVA 10', 10, 1.1, 1, 1)")
-        End If
-        Sql("UPDATE PRODUCTOS SET CODIVA = (SELECT MAX(CODIVA) FROM IVA WHERE PRIORIDAD = 1 AND CODEMPRESA = 1) WHERE CODLINEA = " & n, _
-            "UPDATE VENTASDETALLE SET PORIVA = 10, GRAVADA = EXENTA, EXENTA = 0 WHERE CODVENTA = " & n, _
-            "INSERT INTO DETPC (CODEMPRESA, CODSUCURSAL, IP, CODCOMPROBANTE, RANGO1, RANGO2, ULTIMO, IMPRESORA) VALUES (1, 1, '" & Stock.Principal.IpMaquina & "', " & n & ", 1, 9999, 0, 'PDF')")
+        Dim n As Integer = Venta(True)
+        Sql("INSERT INTO DETPC (CODEMPRESA, CODSUCURSAL, IP, CODCOMPROBANTE, RANGO1, RANGO2, ULTIMO, IMPRESORA) VALUES (1, 1, '" & Stock.Principal.IpMaquina & "', " & n & ", 1, 9999, 0, 'PDF')")
         Dim pdfs As Integer = Tests.Venta.Pdfs().Length
         Dim f = Sesion.Abrir(Of Stock.DevolucionTORVELIX)()
         Try
@@ -274,6 +275,71 @@ Public Class DevolucionesTests
             f.Close()
             f.Dispose()
         End Try
+    End Sub
+
+    ' Two taxed returns saved on each screen reload with their lines and VAT: by Buscar on a freshly opened screen, and
+    ' after Nuevo and Cancelar by Último and Anterior.
+    <Fact>
+    Public Sub Devoluciones_RecarganTrasCancelar()
+        Recargar(Of Stock.Devolucion)()
+        Recargar(Of Stock.DevolucionTORVELIX)()
+    End Sub
+    Private Shared Sub Recargar(Of T As {Form, New})()
+        Sesion.Iniciar()
+        Dim f As Object = Sesion.Abrir(Of T)()
+        Dim cod(1) As Integer
+        For i As Integer = 0 To 1
+            Dim n As Integer = Venta(True)
+            ' Nuevo is focused first, as a click does: Mono's grid fails to leave once Nuevo has emptied it.
+            CType(C(f, "cmdNuevo"), Button).Focus()
+            Cargar(f, n)
+            Sesion.Responder(DialogResult.No)
+            Try
+                CType(C(f, "cmdGrabar"), Button).PerformClick()
+            Catch ex As NullReferenceException When ex.StackTrace.Contains("DataGrid.OnLeave")
+            End Try
+            cod(i) = CInt(Sesion.Consultar("SELECT MAX(CODDEVOLUCION) FROM DEVOLUCION WHERE CODVENTA = " & n))
+        Next
+        f.Dispose()
+        Dim Ver = Sub(d As Integer)
+                      Assert.Equal(CStr(d), C(f, "TextBox1").Text)
+                      Assert.Equal(2, CType(C(f, "detDevolucion"), DataTable).Rows.Count)
+                      Assert.Equal(Valor("SELECT TOTALIVA FROM DEVOLUCION WHERE CODDEVOLUCION = " & d), Math.Round(CType(C(f, "detDevolucion"), DataTable).Rows.Cast(Of DataRow)().Sum(Function(r) CDec(r("Iva")))))
+                  End Sub
+        f = Sesion.Abrir(Of T)()
+        Try
+            C(f, "TextBox1").Text = CStr(cod(0)) : Llamar(f, "AsignarDataBindsBuscar", CLng(cod(0)))
+            Ver(cod(0))
+            CType(C(f, "cmdNuevo"), Button).Focus()
+            CType(C(f, "cmdNuevo"), Button).PerformClick()
+            Sesion.Responder(DialogResult.Yes)
+            CType(C(f, "cmdCancelar"), Button).PerformClick()
+            f.Ultimo()
+            Ver(cod(1))
+            f.Anterior()
+            Ver(cod(0))
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+
+    ' A return of a cash sale applied as an advance receipt stores that receipt with the NC payment form.
+    <Fact>
+    Public Sub Devoluciones_AplicadaComoReciboConFormaNC()
+        For Each nueva As Func(Of Form) In New Func(Of Form)() {Function() Sesion.Abrir(Of Stock.Devolucion)(), Function() Sesion.Abrir(Of Stock.DevolucionTORVELIX)()}
+            Sesion.Iniciar()
+            Dim n As Integer = Venta()
+            Dim f As Object = Cargar(nueva(), n)
+            Sesion.Responder(DialogResult.No)
+            Sesion.AlAbrir("frmMensaje", Sub(m) CType(m, Stock.frmMensaje).cmdSi.PerformClick())
+            Try
+                CType(C(f, "cmdGrabar"), Button).PerformClick()
+            Catch ex As NullReferenceException When ex.StackTrace.Contains("DataGrid.OnLeave")
+            End Try
+            f.Dispose()
+            Assert.Equal(1, Contar("COBRANZAS C INNER JOIN COBRANZASFORMACOBRO F ON F.CODCOBRANZA = C.CODCOBRANZA INNER JOIN TIPOFORMACOBRO P ON P.CODFORCOBRO = F.CODFORCOBRO" & _
+                                   " WHERE P.NUMFORCOBRO = 'NC' AND F.IMPORTECOBRO = 5000 AND C.CODCLIENTE = " & n))
+        Next
     End Sub
 
     ''' <summary>Whether a PDF the printer wrote after its first desde holds texto (waits up to 20 s; others print to the same queue).</summary>
