@@ -86,9 +86,9 @@ Partial Public Class Pedidos
             dr2 = sentpromociones.ExisteSubCategoriaEnPromocion(codsubcatpromocion, Me.Fecha1.Text, txtcantidadtemp, Me.TextBox5.Tag, Me.TextBox17.Tag, cod_tipo_cliente)
 
 
-            ' No promotion row for the new total quantity means the promotion no longer applies.
-            ' Its generated lines are removed and the discounts recomputed.
-            If Not dr2.HasRows Then
+            ' No promotion row for the new total quantity means the promotion no longer applies: its
+            ' generated lines are removed and the discounts recomputed. No subcategory (0), no promotion.
+            If Not dr2.HasRows And codsubcatpromocion <> 0 Then
 
                 '** elimina solo el renglon/es asignados para promocion
                 Me.dtDetalle.DefaultView.RowFilter = "CodSubCatPromocion = " & codsubcatpromocion & " "
@@ -124,11 +124,10 @@ Partial Public Class Pedidos
                     IVACOMP = 1 + (porIva / 100) 'iva comprendido...
                     cantiauxInicial = 0
                     megaIvaInicial = 1
-                    ' With CALCIVA = 1 and a non-zero gravada, the divisor is 1 and the rate is 0,
-                    ' so prices are not reduced for IVA. In every other case the line's own IVA is
-                    ' used.
+                    ' With CALCIVA = 1 an exempt line (gravada 0) takes divisor 1 and rate 0. In every
+                    ' other case the line's own IVA is used.
                     If Principal.CALCIVA = 1 Then
-                        If CDec(Me.TxtMoneda6.Text) = 0 Then
+                        If CDec(Me.dtDetalle.Rows(x)("Gravada")) <> 0 Then
                             megaIva = IVACOMP
                             cantiaux = porIva
                         Else
@@ -156,10 +155,9 @@ Partial Public Class Pedidos
                         MontoDescuento = ((cantidad * bruto_unitario) * cantidadx) / 100
                         MontoDescuento = Math.Round(MontoDescuento, canDecimales)
 
-                        ' TxtMoneda6 is overwritten below for every matching row. So this test,
-                        ' and the one that picks megaIva, see the value left by the previous
-                        ' matching row, not the form's original gravada.
-                        If Me.TxtMoneda6.Text = 0 Then
+                        ' The line's own gravada, read before it is overwritten below, keeps an
+                        ' exempt line exempt.
+                        If Me.dtDetalle.Rows(x)("Gravada") = 0 Then
                             Exe2 = cantidad * bruto_unitario
                             Gra2 = 0
                             Iva2 = 0

@@ -135,17 +135,13 @@ Partial Public Class Ventas
                                     If ClienteExento <> 1 Then '''Porque si el cliente es Exento No le calcula IVA
                                         If CALCIVA = 1 Then
 
-                                            ' CDbl throws if txtmoneda6 is not numeric. The Catch
-                                            ' below then stops the rest of the clean-up, but
-                                            ' renumbering and totals still run.
-                                            If CDbl(txtmoneda6.Text) = 0 Then '''''
+                                            ' A taxed line takes its own rate; an exempt one base 1
+                                            ' and rate porcDescuentoSKU1 (0).
+                                            If gravada1 <> 0 Then '''''
 
-                                                base = ivaCalculo1    'Y la moneda es 0, => calcula iva por la fórmula
+                                                base = ivaCalculo1    'Y la gravada no es 0, => calcula iva por la fórmula
                                                 montoReal = porcIva1
                                             Else
-                                                ' When CALCIVA = 1 and txtmoneda6 is not zero, the
-                                                ' rate used is porcDescuentoSKU1, which is 0, so the
-                                                ' line's IVA comes out 0.
                                                 base = importeIvaExcluido1  'sino agarra la base = 1
                                                 montoReal = porcDescuentoSKU1
                                             End If

@@ -339,4 +339,46 @@ Public Class PedidosTests
             f.Dispose()
         End Try
     End Sub
+
+    ' Lines 5.500 and 11.000 at 10% and 2.000 exempt, of one subcategory and then of none: deleting
+    ' the first removes that line only, and the others keep their VAT or stay exempt.
+    <Fact>
+    Public Sub CargarPedido_BorrarUnaLineaDejaLasDemasComoEstaban()
+        Sesion.Iniciar()
+        Dim d = Datos()
+        Dim p = Sesion.Cod("PRODUCTOS", "CODPRODUCTO"), precios = New Decimal() {5500, 11000, 2000}
+        For i = p To p + 3
+            BD.ABD.Ejecutar("INSERT INTO PRODUCTOS (CODPRODUCTO, CODIGOBARRA, DESPRODUCTO, CODMONEDA, CODEMPRESA) VALUES (" & i & ", 'PB" & i & "', 'SAL " & i & "', 1, 1)")
+        Next
+        BD.ABD.Ejecutar("UPDATE PRODUCTOS SET CODSUBCATEGORIA = " & 900000 + p & " WHERE CODPRODUCTO IN (" & d(3) & ", " & d(4) & ", " & p & ")")
+        For Each cods In New Long()() {New Long() {d(3), d(4), p}, New Long() {p + 1, p + 2, p + 3}}
+            Dim f = Sesion.Abrir(Of Stock.Pedidos)()
+            Try
+                f.cmdNuevo.PerformClick()
+                Cabecera(f, d)
+                For i = 0 To 2
+                    f.TextBox9.Text = "PB" & cods(i) : f.TextBox9.Tag = cods(i) : f.TextBox10.Text = "PRODUCTO " & cods(i)
+                    f.TextBox5.Tag = d(2) : f.TextBox5.Text = "L" & d(2)
+                    For Each t In New Global.TxtMoneda.TxtMoneda() {f.TxtMoneda18, f.TxtMoneda28, f.TxtMoneda29, f.TxtMoneda30}
+                        t.Text = "0"
+                    Next
+                    f.TxtMoneda3.Text = "1" : f.TxtMoneda4.TextoSQL(precios(i))
+                    f.TxtMoneda19.TextoSQL(If(i = 2, 0, 10)) : f.TxtMoneda20.TextoSQL(If(i = 2, 1D, 1.1D))
+                    f.TxtMoneda5.TextoSQL(If(i = 2, precios(i), 0)) : f.TxtMoneda6.TextoSQL(If(i = 2, 0, precios(i)))
+                    f.agregarDetalle()
+                Next
+                ' The first line clicked, then Borrar and Yes.
+                f.dgDetalle.CurrentRowIndex = 0
+                Llamar(f, "dgDetalle_MouseUp", f.dgDetalle, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+                Sesion.Responder(DialogResult.Yes)
+                Llamar(f, "Borrar2_Click")
+                Dim dt = CType(f.dgDetalle.DataSource, DataTable)
+                Assert.Equal(New Long() {cods(1), cods(2)}, dt.Rows.Cast(Of DataRow).Select(Function(r) CLng(r("CodProducto"))))
+                Assert.Equal(New Decimal() {0, 11000, 1000, 2000, 0, 0}, New Decimal() {dt.Rows(0)("Exenta"), dt.Rows(0)("Gravada"), dt.Rows(0)("Iva"), dt.Rows(1)("Exenta"), dt.Rows(1)("Gravada"), dt.Rows(1)("Iva")})
+            Finally
+                f.Close()
+                f.Dispose()
+            End Try
+        Next
+    End Sub
 End Class

@@ -214,6 +214,37 @@ Public Class VentasTests
         Assert.Contains(numero, Venta.TextoPdf(pdfs + 3))
         f.Close()
     End Sub
+
+    ' A promotion of 3 units of a subcategory at 10 % holds on 2 + 1 units; deleting the 1 drops it:
+    ' the line left and the third product's keep their VAT, and the sale is saved with it.
+    <Fact>
+    Public Sub Venta_BorrarUnaLineaDeLaPromocionDejaLasDemasConSuIva()
+        Dim d As New Venta.Datos(New Decimal() {10000, 5000, 2000})
+        Dim subcat = 900000 + d.CodProductos(0)
+        Sql("UPDATE PRODUCTOS SET CODSUBCATEGORIA = " & subcat & " WHERE CODPRODUCTO IN (" & d.CodProductos(0) & ", " & d.CodProductos(1) & ")",
+            "INSERT INTO PROMOCIONES (CODPROMOCION, CODSUBCATEGORIA, CODSUCURSAL, CODTIPOCLIENTE, FECHADESDE, FECHAHASTA, CANTIDADPRO, PORCENTAJEDESCUENTO, CODEMPRESA) VALUES (" &
+            Cod("PROMOCIONES", "CODPROMOCION") & ", " & subcat & ", 1, 0, CONVERT(DATETIME, '01/01/2020', 103), CONVERT(DATETIME, '31/12/2030', 103), 3, 10, 1)")
+        Dim f = Venta.Empezar(d)
+        Try
+            Venta.Linea(f, d.Productos(0), 2)
+            Venta.Linea(f, d.Productos(1), 1)
+            Venta.Linea(f, d.Productos(2), 1)
+            Dim det = CType(f.dgDetalle.DataSource, DataTable)
+            Assert.Equal(1800D, CDec(det.Rows(0)("Iva")))
+            ' A click on the second line, then Borrar and Yes.
+            Dim celda = f.dgDetalle.GetCellBounds(1, 0)
+            Llamar(f, "dgDetalle_MouseUp", f.dgDetalle, New MouseEventArgs(MouseButtons.Left, 1, celda.X + 2, celda.Y + 2, 0))
+            Sesion.Responder(DialogResult.Yes)
+            Llamar(f, "Borrar2_Click")
+            Assert.Equal(New Decimal() {2000, 200}, det.Rows.Cast(Of DataRow).Select(Function(r) Math.Round(CDec(r("Iva")), 2)))
+            Sesion.Responder(DialogResult.No)
+            Assert.Equal(2200D, Sesion.Valor("SELECT TOTALIVA FROM VENTAS WHERE CODVENTA = " & Venta.Cobrar(f)))
+        Finally
+            Sesion.Responder(DialogResult.OK)
+            f.Close()
+            f.Dispose()
+        End Try
+    End Sub
     <Fact>
     Public Sub Existencias_F7MuestraElStockDelProductoPorSucursal()
         Dim d As New Venta.Datos(New Decimal() {1000}, 8)
