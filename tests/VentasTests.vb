@@ -383,6 +383,42 @@ Public Class VentasTests
         End Try
     End Sub
 
+    ' A client with no shipping address (DIRENVIO NULL) leaves TextBox18 empty, so a GIRC sale of
+    ' mode 3 asks the transaction's reference, stores it as the sale's DIRENVIO and prints it.
+    <Fact>
+    Public Sub VentaGiros_ClienteSinDireccionPideLaReferenciaYLaImprime()
+        Dim d As New Venta.Datos(New Decimal() {50000})
+        Sql("UPDATE TIPOCOMPROBANTE SET NUMTIPOCOMPRO = 'G' + CAST(CODCOMPROBANTE AS VARCHAR(10)) WHERE NUMTIPOCOMPRO = 'GIRC'", _
+            "UPDATE TIPOCOMPROBANTE SET NUMTIPOCOMPRO = 'GIRC' WHERE CODCOMPROBANTE = " & d.CodComprobante)
+        Dim f As New Stock.Ventas With {.Tag = "3"}
+        Try
+            f.Show() : Sesion.Esperar()
+            Venta.Escuchar(f)
+            f.cmdNuevo.PerformClick()
+            f.TextBox3.Text = "GIRC" : Venta.Validar(f, "TextBox3")
+            f.TextBox7.Text = d.Vendedor : Venta.Validar(f, "TextBox7")
+            f.TextBox2.Text = d.Cliente : Venta.Validar(f, "TextBox2")
+            Assert.Equal("", f.TextBox18.Text)
+            If Val(f.TxtMoneda2.Text) = 0 Then f.TxtMoneda2.Text = "1"
+            Venta.Linea(f, d.Productos(0), 1)
+            Dim pdfs As Integer = Venta.Pdfs().Length
+            ' The InputBox is a plain Form: the reference typed, then OK.
+            Sesion.AlAbrir("Form", Sub(b)
+                                       b.Controls.OfType(Of TextBox).Single.Text = "REF4455"
+                                       b.DialogResult = DialogResult.OK
+                                   End Sub)
+            Dim cod = Venta.Cobrar(f)
+            Dim ref = CStr(Sesion.Consultar("SELECT DIRENVIO FROM VENTAS WHERE CODVENTA = " & cod))
+            Assert.Equal("NºREF.TRANS.: REF4455", ref.ToUpper)
+            Dim lineas = CType(Stock.Principal.reporte, CrystalDecisions.CrystalReports.Engine.ReportDocument).DataSource.Tables("Ticket")
+            Assert.Contains(lineas.Rows.Cast(Of DataRow), Function(r) CStr(r("LINEA")) = ref)
+            Assert.Contains("REF4455", Venta.TextoPdf(pdfs + 1))
+        Finally
+            Sql("UPDATE TIPOCOMPROBANTE SET NUMTIPOCOMPRO = '" & d.Comprobante & "' WHERE CODCOMPROBANTE = " & d.CodComprobante)
+            f.Close() : f.Dispose()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub Venta_DeUnEquipoPideSuESNYLoSacaDelStock()
         Dim d As New Venta.Datos(New Decimal() {500000})
@@ -556,44 +592,6 @@ Public Class VentasCierreTests
         Finally
             mdi.Close()
             mdi.Dispose()
-        End Try
-    End Sub
-End Class
-
-Public Class VentasGirosTests
-    ' A client with no shipping address (DIRENVIO NULL) leaves TextBox18 empty, so a GIRC sale of
-    ' mode 3 asks the transaction's reference, stores it as the sale's DIRENVIO and prints it.
-    <Fact>
-    Public Sub VentaGiros_ClienteSinDireccionPideLaReferenciaYLaImprime()
-        Dim d As New Venta.Datos(New Decimal() {50000})
-        Sql("UPDATE TIPOCOMPROBANTE SET NUMTIPOCOMPRO = 'G' + CAST(CODCOMPROBANTE AS VARCHAR(10)) WHERE NUMTIPOCOMPRO = 'GIRC'", _
-            "UPDATE TIPOCOMPROBANTE SET NUMTIPOCOMPRO = 'GIRC' WHERE CODCOMPROBANTE = " & d.CodComprobante)
-        Dim f As New Stock.Ventas With {.Tag = "3"}
-        Try
-            f.Show() : Sesion.Esperar()
-            Venta.Escuchar(f)
-            f.cmdNuevo.PerformClick()
-            f.TextBox3.Text = "GIRC" : Venta.Validar(f, "TextBox3")
-            f.TextBox7.Text = d.Vendedor : Venta.Validar(f, "TextBox7")
-            f.TextBox2.Text = d.Cliente : Venta.Validar(f, "TextBox2")
-            Assert.Equal("", f.TextBox18.Text)
-            If Val(f.TxtMoneda2.Text) = 0 Then f.TxtMoneda2.Text = "1"
-            Venta.Linea(f, d.Productos(0), 1)
-            Dim pdfs As Integer = Venta.Pdfs().Length
-            ' The InputBox is a plain Form: the reference typed, then OK.
-            Sesion.AlAbrir("Form", Sub(b)
-                                       b.Controls.OfType(Of TextBox).Single.Text = "REF4455"
-                                       b.DialogResult = DialogResult.OK
-                                   End Sub)
-            Dim cod = Venta.Cobrar(f)
-            Dim ref = CStr(Sesion.Consultar("SELECT DIRENVIO FROM VENTAS WHERE CODVENTA = " & cod))
-            Assert.Equal("NºREF.TRANS.: REF4455", ref.ToUpper)
-            Dim lineas = CType(Stock.Principal.reporte, CrystalDecisions.CrystalReports.Engine.ReportDocument).DataSource.Tables("Ticket")
-            Assert.Contains(lineas.Rows.Cast(Of DataRow), Function(r) CStr(r("LINEA")) = ref)
-            Assert.Contains("REF4455", Venta.TextoPdf(pdfs + 1))
-        Finally
-            Sql("UPDATE TIPOCOMPROBANTE SET NUMTIPOCOMPRO = '" & d.Comprobante & "' WHERE CODCOMPROBANTE = " & d.CodComprobante)
-            f.Close() : f.Dispose()
         End Try
     End Sub
 End Class
