@@ -205,6 +205,10 @@ Partial Public Class Ventas
                 End If
 
                 TextBox18.Text = funcion.Descripcion_Tabla("DIRENVIO", "CLIENTES", "NUMCLIENTE", TextBox2.Text, EmpCodigo)
+                ' A "0" address is treated as no address, so a giro asks its reference.
+                If TextBox18.Text = "0" Then
+                    TextBox18.Text = ""
+                End If
                 ClienteExento = funcion.Descripcion_Tabla("CLIENTEEXENTO", "CLIENTES", "NUMCLIENTE", TextBox2.Text.Trim(), EmpCodigo)
             End If
         End If

@@ -279,8 +279,8 @@ Partial Public Class Ventas
             End If
 
 
-            ' Only the end date is enforced. Without a start date the range check is skipped
-            ' entirely.
+            ' Only the end date is enforced. A missing start date comes as "0", so the check
+            ' runs then too.
             If DESDE <> "" Then
                 If hasta <> "" Then
                     If Fecha1.FechaCadena > hasta Then

@@ -335,6 +335,24 @@ Public Class VentasTests
         f.Close()
     End Sub
 
+    ' A price priority without start date whose end date is past is refused on the sale.
+    <Fact>
+    Public Sub Venta_PrioridadSinFechaDesdeYVencidaSeRechaza()
+        Dim d As New Venta.Datos
+        Dim num = Venta.Nuevo("R")
+        Sql("INSERT INTO PRECIOPRIORIDAD (CODPRIORIDAD, NUMPRIORIDAD, DESPRIORIDAD, ORDEN, ESTADO, FECHAHASTA, CODEMPRESA) VALUES (" & Cod("PRECIOPRIORIDAD", "CODPRIORIDAD") & ", '" & num & "', 'VENCIDA', 99, 0, CONVERT(DATETIME, '01/01/2020', 103), 1)")
+        Dim f = Venta.Empezar(d)
+        Try
+            f.TextBox9.Text = d.Productos(0) : Venta.Validar(f, "TextBox9")
+            f.TextBox43.Text = num : Venta.Validar(f, "TextBox43")
+            Assert.Contains("Prioridad fuera del rango de fecha..", Venta.Popups)
+            Assert.NotEqual(num, f.TextBox43.Text)
+        Finally
+            f.Close()
+            f.Dispose()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub ClienteGirosR_PideTodosLosDatosDelRemitente()
         Dim f = Sesion.Abrir(Of Stock.ClienteGirosR)()

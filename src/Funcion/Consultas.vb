@@ -38,17 +38,16 @@ Namespace Global.Funcion
         End Function
 
         ''' <summary>
-        ''' The column as text without trailing spaces, "0" when no row is found or it is a NULL
-        ''' number, "" when it is a NULL text. The
+        ''' The column as text without trailing spaces, "0" when no row is found or it is NULL. The
         ''' expression goes between parentheses, so "APELLIDO) + ' ' + RTRIM(NOMBRE" is valid, and
         ''' the last column of the row is the one returned.
         ''' </summary>
         Public Shared Function Descripcion_Tabla(ByVal campo As String, ByVal tabla As String, ByVal condicion As String, Optional ByVal valor As Object = "", Optional ByVal empresa As Object = "") As String
-            Return Texto(Fila("SELECT (" & campo & ") FROM " & tabla & Donde(condicion, valor) & " AND CODEMPRESA = " & empresa, True))
+            Return Texto(Fila("SELECT (" & campo & ") FROM " & tabla & Donde(condicion, valor) & " AND CODEMPRESA = " & empresa))
         End Function
 
         Public Shared Function Descripcion_Tabla_sin_Empresa(ByVal campo As String, ByVal tabla As String, ByVal condicion As String, ByVal valor As Object) As String
-            Return Texto(Fila("SELECT (" & campo & ") FROM " & tabla & Donde(condicion, valor), True))
+            Return Texto(Fila("SELECT (" & campo & ") FROM " & tabla & Donde(condicion, valor)))
         End Function
 
         ''' <summary>
@@ -59,7 +58,7 @@ Namespace Global.Funcion
             Dim p() As String = tabla.Replace(",", " ").Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
             Dim primera As String = p(0)
             If p.Length > 1 AndAlso Array.IndexOf(New String() {"INNER", "LEFT", "RIGHT", "FULL", "CROSS", "JOIN", "WHERE"}, p(1).ToUpper) < 0 Then primera = p(1)
-            Return Texto(Fila("SELECT (" & campo & ") FROM " & tabla & Donde(condicion, valor) & " AND " & primera & ".CODEMPRESA = " & empresa, True))
+            Return Texto(Fila("SELECT (" & campo & ") FROM " & tabla & Donde(condicion, valor) & " AND " & primera & ".CODEMPRESA = " & empresa))
         End Function
 
         ''' <summary>A numeric column as Decimal, 0 when there is none.</summary>

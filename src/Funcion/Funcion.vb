@@ -85,15 +85,13 @@ Namespace Global.Funcion
 
 #Region "Acceso a los datos"
         ' The first row of a query, or Nothing when it brings none. An SQL error is written to the
-        ' error output and counts as no row, as a lookup that finds nothing. With textoVacio, a NULL
-        ' text in the last column comes as "".
-        Private Shared Function Fila(ByVal sql As String, Optional ByVal textoVacio As Boolean = False) As Object()
+        ' error output and counts as no row, as a lookup that finds nothing.
+        Private Shared Function Fila(ByVal sql As String) As Object()
             Try
                 Using dr As SqlDataReader = ABD.Lector(sql)
                     If dr.Read Then
                         Dim v(dr.FieldCount - 1) As Object
                         dr.GetValues(v)
-                        If textoVacio AndAlso IsDBNull(v(v.Length - 1)) AndAlso dr.GetFieldType(v.Length - 1) Is GetType(String) Then v(v.Length - 1) = ""
                         Return v
                     End If
                 End Using
@@ -110,7 +108,7 @@ Namespace Global.Funcion
             Return v(0)
         End Function
 
-        ' The last column of a row as text without trailing spaces; "0" for no row or a NULL number. The
+        ' The last column of a row as text without trailing spaces; "0" for no row or NULL. The
         ' last, so that a column expression like "'') AS NADA, ISNULL(X, 0" gives X. A number comes
         ' without thousands separators or trailing zeros, so that a whole one reads alike to Val, CDec
         ' and SQL. Alone in the row it is the column as SQL writes it as text, with a point ("1.1", as
