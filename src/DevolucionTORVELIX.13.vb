@@ -217,7 +217,7 @@ Partial Public Class DevolucionTORVELIX
         objCobro.TextBox4.Text = Me.TextBox3.Text
         objCobro.TextBox4.Tag = Me.TextBox3.Tag
         objCobro.Label11.Text = Me.Label20.Text
-        objCobro.TextBox5.Text = Me.TextBox4.Text
+        objCobro.TextBox5.Text = Me.Label61.Text
         objCobro.TextBox9.Text = Me.Fecha1.FechaCadena
         objCobro.TextBox30.Text = Me.Fecha1.FechaCadena
         objCobro.TextBox6.Text = Me.TextBox6.Text
@@ -287,7 +287,7 @@ Partial Public Class DevolucionTORVELIX
         objCobro.TextBox4.Text = Me.TextBox3.Text
         objCobro.TextBox4.Tag = Me.TextBox3.Tag
         objCobro.Label11.Text = Me.Label20.Text
-        objCobro.TextBox5.Text = Me.TextBox4.Text
+        objCobro.TextBox5.Text = Me.Label61.Text
         objCobro.TextBox9.Text = Me.Fecha1.FechaCadena
         objCobro.TextBox30.Text = Me.Fecha1.FechaCadena
         objCobro.TextBox6.Text = Me.TextBox6.Text
@@ -359,7 +359,7 @@ Partial Public Class DevolucionTORVELIX
         objCobro.TextBox4.Text = Me.TextBox3.Text
         objCobro.TextBox4.Tag = Me.TextBox3.Tag
         objCobro.Label11.Text = Me.Label20.Text
-        objCobro.TextBox5.Text = Me.TextBox4.Text
+        objCobro.TextBox5.Text = Me.Label61.Text
         objCobro.TextBox9.Text = Me.Fecha1.FechaCadena
         objCobro.TextBox30.Text = Me.Fecha1.FechaCadena
         objCobro.TextBox6.Text = Me.TextBox6.Text
@@ -425,7 +425,7 @@ Partial Public Class DevolucionTORVELIX
         objCobro.TextBox4.Text = Me.TextBox3.Text
         objCobro.TextBox4.Tag = Me.TextBox3.Tag
         objCobro.Label11.Text = Me.Label20.Text
-        objCobro.TextBox5.Text = Me.TextBox4.Text
+        objCobro.TextBox5.Text = Me.Label61.Text
         objCobro.TextBox9.Text = Me.Fecha1.FechaCadena
         objCobro.TextBox30.Text = Me.Fecha1.FechaCadena
         objCobro.TextBox6.Text = Me.TextBox6.Text

@@ -342,6 +342,32 @@ Public Class DevolucionesTests
         Next
     End Sub
 
+    ' A DevolucionTORVELIX return applied as a receipt carries the return's number, so Eliminar refuses it once reloaded.
+    <Fact>
+    Public Sub DevolucionTorvelix_AplicadaNoSeElimina()
+        Sesion.Iniciar()
+        Dim n As Integer = Venta()
+        Dim f As Stock.DevolucionTORVELIX = Cargar(Sesion.Abrir(Of Stock.DevolucionTORVELIX)(), n)
+        Try
+            Sesion.Responder(DialogResult.No)
+            Sesion.AlAbrir("frmMensaje", Sub(m) CType(m, Stock.frmMensaje).cmdSi.PerformClick())
+            Try
+                f.cmdGrabar.PerformClick()
+            Catch ex As NullReferenceException When ex.StackTrace.Contains("DataGrid.OnLeave")
+            End Try
+            Dim cod As Integer = CInt(Sesion.Consultar("SELECT MAX(CODDEVOLUCION) FROM DEVOLUCION WHERE CODVENTA = " & n))
+            f.Ultimo()
+            Sesion.Responder(DialogResult.Yes)
+            Llamar(f, "Eliminar")
+            Assert.Equal("Esta Devolución no se puede eliminar porque ya fue aplicada.", f.WinPopup1.WinPopupMensaje)
+            Assert.Equal(1, Contar("DEVOLUCION WHERE CODDEVOLUCION = " & cod))
+            Assert.Equal(13D, Valor("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODSUCURSAL = 1 AND CODPRODUCTO = " & n + 1))
+        Finally
+            f.Close()
+            f.Dispose()
+        End Try
+    End Sub
+
     ''' <summary>Whether a PDF the printer wrote after its first desde holds texto (waits up to 20 s; others print to the same queue).</summary>
     Private Shared Function Impresa(ByVal desde As Integer, ByVal texto As String) As Boolean
         For i As Integer = 1 To 40
