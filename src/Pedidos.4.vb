@@ -43,6 +43,9 @@ Partial Public Class Pedidos
             'Indicando la justificacion en la observacion
 
             Me.dtDetalle.Rows(dgDetalle.CurrentRowIndex).Delete()
+            ' The grid is released while its view (DefaultView) is filtered below, as in MakeDataSet;
+            ' the end of this sub binds it again.
+            Me.dgDetalle.DataSource = Nothing
 
             '**** DESCUENTO TEMPORAL X RANGO DE CANTIDAD<-----------------
             'la eliminacion sera siempre de un producto 'simple'

@@ -179,6 +179,10 @@ Partial Public Class Pedidos
             dr2 = sentpromociones.ExisteSubCategoriaEnPromocion(subcategoriaproducto, Fecha1.Text, cantidadacumulada, TextBox5.Tag, TextBox17.Tag, cod_tipo_cliente)
 
             'eliminar los productos bonificados
+            ' The grid shows DefaultView: filtered to no line it would be left on row -1, where Mono's
+            ' DataGrid fails and then ignores every change of row. It is released here; agregarDetalle
+            ' and CargarDetalle bind it again.
+            dgDetalle.DataSource = Nothing
             dtDetalle.DefaultView.RowFilter = "CodProductopromocion = " & TextBox9.Tag & " "
             maxfila = dtDetalle.DefaultView.Count - 1
             For n = 0 To maxfila
@@ -531,7 +535,8 @@ Partial Public Class Pedidos
 
 
                     Else
-                        If dr2.HasRows = False And modsubcat = 2 Then
+                        ' No subcategory (0), no promotion: its filter would take every ordinary line.
+                        If dr2.HasRows = False And modsubcat = 2 And subcategoriaproducto <> 0 Then
                             dtDetalle.DefaultView.RowFilter = "CodSubCatPromocion = " & subcategoriaproducto & " "
                             maxfila = dtDetalle.DefaultView.Count - 1
 

@@ -224,7 +224,8 @@ Partial Public Class Pedidos
             Dt = sentPedidos.RecorrerDetalle(Val(TextBox1.Text))
             limpiarDetalle()
             ' Existing lines are removed first, so reloading replaces the detail instead of
-            ' appending to it.
+            ' appending to it. The grid is released first, as in limpiar (see MakeDataSet).
+            dgDetalle.DataSource = Nothing
             dtDetalle.Rows.Clear()
 
             ' Order matters. Every entry field is set before MakeDataSet runs and cleared only

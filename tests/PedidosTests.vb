@@ -381,4 +381,68 @@ Public Class PedidosTests
             End Try
         Next
     End Sub
+
+    ''' <summary>Lines of these products added through the screen's own path (agregarDetalle, as Enter on the price does).</summary>
+    Private Shared Sub Agregar(ByVal f As Stock.Pedidos, ByVal lista As Long, ByVal ParamArray cods() As Long)
+        For Each c In cods
+            f.TextBox9.Text = "PB" & c : f.TextBox9.Tag = c : f.TextBox10.Text = "PRODUCTO " & c
+            f.TextBox5.Tag = lista : f.TextBox5.Text = "L" & lista
+            f.TxtMoneda3.Text = "1" : f.TxtMoneda4.Text = "1000" : f.TxtMoneda20.Text = "1"
+            For Each t In New Global.TxtMoneda.TxtMoneda() {f.TxtMoneda5, f.TxtMoneda6, f.TxtMoneda18, f.TxtMoneda28, f.TxtMoneda29, f.TxtMoneda30}
+                t.Text = "0"
+            Next
+            f.agregarDetalle()
+        Next
+    End Sub
+
+    ''' <summary>A click on the line: mouse down and up on its first cell, through the grid's own handlers.</summary>
+    Private Shared Sub Clic(ByVal f As Stock.Pedidos, ByVal fila As Integer)
+        Dim celda = f.dgDetalle.GetCellBounds(fila, 1)
+        Dim e As New MouseEventArgs(MouseButtons.Left, 1, celda.X + 2, celda.Y + 2, 0)
+        Llamar(f.dgDetalle, "OnMouseDown", e)
+        Llamar(f.dgDetalle, "OnMouseUp", e)
+    End Sub
+
+    ' Three lines, the third clicked and deleted: lines 1 and 2 are left (the grid's current row
+    ' used to stay on line 1 under Mono once a second line was added).
+    <Fact>
+    Public Sub CargarPedido_ClicEnLaTerceraLineaYBorrarDejaLas2Primeras()
+        Sesion.Iniciar()
+        Dim d = Datos()
+        BD.ABD.Ejecutar("INSERT INTO PRODUCTOS (CODPRODUCTO, CODIGOBARRA, DESPRODUCTO, CODMONEDA, CODEMPRESA) VALUES (" & d(4) + 1 & ", 'PB" & d(4) + 1 & "', 'SAL', 1, 1)")
+        Dim f = Sesion.Abrir(Of Stock.Pedidos)()
+        Try
+            Cabecera(f, d)
+            Agregar(f, d(2), d(3), d(4), d(4) + 1)
+            Clic(f, 2)
+            Assert.Equal("PB" & d(4) + 1, f.TextBox9.Text)
+            Sesion.Responder(DialogResult.Yes)
+            Llamar(f, "Borrar2_Click")
+            Dim dt = CType(f.dgDetalle.DataSource, DataTable)
+            Assert.Equal(New Long() {d(3), d(4)}, dt.Rows.Cast(Of DataRow).Select(Function(r) CLng(r("CodProducto"))))
+        Finally
+            f.Close()
+            f.Dispose()
+        End Try
+    End Sub
+
+    ' Products without subcategory: line 1 clicked, quantity 3, Enter changes that line only.
+    <Fact>
+    Public Sub CargarPedido_CambiarUnaLineaSinSubcategoriaDejaLasDemas()
+        Sesion.Iniciar()
+        Dim d = Datos()
+        Dim f = Sesion.Abrir(Of Stock.Pedidos)()
+        Try
+            Cabecera(f, d)
+            Agregar(f, d(2), d(3), d(4))
+            Clic(f, 0)
+            f.TxtMoneda3.Text = "3"
+            f.agregarDetalle()
+            Dim dt = CType(f.GetType().GetField("dtDetalle", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), DataTable)
+            Assert.Equal(New String() {"PB" & d(3) & " 3", "PB" & d(4) & " 1"}, dt.Rows.Cast(Of DataRow).Select(Function(r) r("Codigo") & " " & CDec(r("Cantidad"))))
+        Finally
+            f.Close()
+            f.Dispose()
+        End Try
+    End Sub
 End Class
