@@ -153,12 +153,14 @@ Public Class MDIStock
 
     ' Mono finalizes a window or font left undisposed (a closed dialog) on its finalizer thread, where
     ' Form.Dispose(False) and GDI+ race this thread and can end the program; Windows does no such work
-    ' there. Each window shown, its controls and their fonts are kept from Mono's finalizer.
+    ' there. Each window shown, its controls and their fonts are kept from Mono's finalizer; and each window
+    ' that a screen shows itself (a dialog) closes as the screens of the menu do (Cierre).
     Private Shared Sub SinFinalizar(ByVal sender As Object, ByVal e As EventArgs)
         For Each f As Form In Application.OpenForms
             Dim vista As Object = Nothing
             If Not vistas.TryGetValue(f, vista) Then
                 vistas.Add(f, f.Text)
+                If Not TypeOf f.WindowTarget Is Cierre Then f.WindowTarget = New Cierre(f)
                 For Each c As Control In Cajas(f).Concat({f})
                     GC.SuppressFinalize(c)
                     GC.SuppressFinalize(c.Font)

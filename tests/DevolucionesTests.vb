@@ -159,17 +159,14 @@ Public Class DevolucionesTests
         f.Close()
     End Sub
 
-    ' "Aplicación por Factura" (the menu's Tag): a return with no invoice, for a customer who owes, opens the
-    ' customer's receipt prefilled with the credit note; the user applies it to the invoice and saves it.
-    Private Shared Sub PorFactura(Of T As {Form, New})()
-        Sesion.Iniciar()
-        Dim n As Integer = Venta()
+    ' The screen as the menu's "Devolución con Aplicación por Factura" opens it, with a return of sale n's products keyed
+    ' without the invoice, for its customer, who owes its first instalment (8000).
+    Private Shared Function SinFactura(Of T As {Form, New})(ByVal n As Integer) As Form
         Sql("INSERT INTO FACTURACOBRAR (CODVENTA, NUMEROCUOTA, CODCLIENTE, CODMONEDA, IMPORTECUOTA, SALDOCUOTA, FECHAVENCIMIENTO, CODEMPRESA) VALUES (" & n & ", 1, " & n & ", 1, 8000, 8000, GETDATE(), 1)")
         Dim f As New T
         f.Tag = "AplicaciónFactura"
         f.Show()
         Sesion.Esperar()
-        Assert.Equal("Devolución con Aplicación por Factura", f.Text)
         Stock.Principal.PERIODO1 = "01/01/2000"
         Stock.Principal.PERIODO2 = "31/12/2099"
         CType(C(f, "cmdNuevo"), Button).PerformClick()
@@ -182,6 +179,53 @@ Public Class DevolucionesTests
             C(f, "TxtMoneda3").Text = CStr(4 - p) : C(f, "TxtMoneda4").Text = "1000"
             CObj(f).agregarDetalle()
         Next
+        Return f
+    End Function
+
+    ' A return applied by Factura as the user does it in the receipt: Débitos, the instalment keyed and added with Enter,
+    ' Grabar, and the receipt closed (its close box calls Close): it closes, and the return finishes and is saved.
+    <Fact>
+    Public Sub DevolucionesPorFactura_CobroCerradoPorElUsuario()
+        For Each abrir As Func(Of Integer, Form) In New Func(Of Integer, Form)() {AddressOf SinFactura(Of Stock.Devolucion), AddressOf SinFactura(Of Stock.DevolucionTORVELIX)}
+            Sesion.Iniciar()
+            Dim n As Integer = Venta()
+            Dim f As Form = abrir(n)
+            Dim abierto As Boolean
+            Sesion.Responder(DialogResult.No)
+            Sesion.AlAbrir("frmMensaje", Sub(m) CType(m, Stock.frmMensaje).cmdSi.PerformClick())
+            Sesion.AlAbrir("CobroCliente", Sub(m)
+                                               Dim c = CType(m, Stock.CobroCliente)
+                                               ' The program waits for input before the user acts (the first Application.Idle since the receipt showed).
+                                               Application.RaiseIdle(EventArgs.Empty)
+                                               c.cmdDebitos.PerformClick()
+                                               c.TextBox17.Text = "FV" & n : Llamar(c, "TextBox17_Validated")
+                                               c.TextBox18.Text = "FV-" & n : Llamar(c, "TextBox18_Validated")
+                                               c.TextBox19.Text = "1" : Llamar(c, "TextBox19_Validated")
+                                               c.TxtMoneda9.Text = "5000" : Llamar(c, "TxtMoneda9_KeyPress", c.TxtMoneda9, New KeyPressEventArgs(ChrW(13)))
+                                               c.cmdGrabar.PerformClick()
+                                               c.Close()
+                                               abierto = c.Visible
+                                               ' Left open, it is ended as Windows would have closed it, so that the run goes on.
+                                               If abierto Then c.DialogResult = DialogResult.Cancel
+                                           End Sub)
+            Try
+                CType(C(f, "cmdGrabar"), Button).PerformClick()
+            Catch ex As NullReferenceException When ex.StackTrace.Contains("DataGrid.OnLeave")
+            End Try
+            f.Dispose()
+            Assert.False(abierto, f.GetType().Name & ": CobroCliente stayed open")
+            Assert.Equal(3000D, Valor("SELECT SALDOCUOTA FROM FACTURACOBRAR WHERE CODVENTA = " & n))
+            Assert.Equal(5000D, Valor("SELECT TOTALDEVOLUCION FROM DEVOLUCION WHERE CODCLIENTE = " & n))
+        Next
+    End Sub
+
+    ' "Aplicación por Factura" (the menu's Tag): a return with no invoice, for a customer who owes, opens the
+    ' customer's receipt prefilled with the credit note; the user applies it to the invoice and saves it.
+    Private Shared Sub PorFactura(Of T As {Form, New})()
+        Sesion.Iniciar()
+        Dim n As Integer = Venta()
+        Dim f As Form = SinFactura(Of T)(n)
+        Assert.Equal("Devolución con Aplicación por Factura", f.Text)
         Sesion.Responder(DialogResult.No)
         Sesion.AlAbrir("frmMensaje", Sub(m) CType(m, Stock.frmMensaje).cmdSi.PerformClick())
         Sesion.AlAbrir("CobroCliente", Sub(m)
