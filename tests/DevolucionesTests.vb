@@ -258,6 +258,17 @@ Public Class DevolucionesTests
         PorFactura(Of Stock.DevolucionTORVELIX)()
     End Sub
 
+    ' Saves the TORVELIX return typed for sale n and browses back to it (Último); gives its code.
+    Private Shared Function GrabarYVolver(ByVal f As Stock.DevolucionTORVELIX, ByVal n As Integer) As Integer
+        Try
+            f.cmdGrabar.PerformClick()
+        Catch ex As NullReferenceException When ex.StackTrace.Contains("DataGrid.OnLeave")
+        End Try
+        Dim cod As Integer = CInt(Sesion.Consultar("SELECT MAX(CODDEVOLUCION) FROM DEVOLUCION WHERE CODVENTA = " & n))
+        f.Ultimo()
+        Return cod
+    End Function
+
     ' DevolucionTORVELIX's own Modificar and Eliminar: a saved return is browsed to, its date changed and
     ' saved; then deleted, which takes its units out of stock again.
     <Fact>
@@ -266,12 +277,7 @@ Public Class DevolucionesTests
         Dim n As Integer = Venta()
         Dim f As Stock.DevolucionTORVELIX = Cargar(Sesion.Abrir(Of Stock.DevolucionTORVELIX)(), n)
         Sesion.Responder(DialogResult.No)
-        Try
-            f.cmdGrabar.PerformClick()
-        Catch ex As NullReferenceException When ex.StackTrace.Contains("DataGrid.OnLeave")
-        End Try
-        Dim cod As Integer = CInt(Sesion.Consultar("SELECT MAX(CODDEVOLUCION) FROM DEVOLUCION WHERE CODVENTA = " & n))
-        f.Ultimo()
+        Dim cod As Integer = GrabarYVolver(f, n)
         Assert.Equal(CStr(cod), f.TextBox1.Text)
         Sesion.AlAbrir("frmMensaje", Sub(m) CType(m, Stock.frmMensaje).cmdSi.PerformClick())
         Llamar(f, "Modificar")
@@ -395,12 +401,7 @@ Public Class DevolucionesTests
         Try
             Sesion.Responder(DialogResult.No)
             Sesion.AlAbrir("frmMensaje", Sub(m) CType(m, Stock.frmMensaje).cmdSi.PerformClick())
-            Try
-                f.cmdGrabar.PerformClick()
-            Catch ex As NullReferenceException When ex.StackTrace.Contains("DataGrid.OnLeave")
-            End Try
-            Dim cod As Integer = CInt(Sesion.Consultar("SELECT MAX(CODDEVOLUCION) FROM DEVOLUCION WHERE CODVENTA = " & n))
-            f.Ultimo()
+            Dim cod As Integer = GrabarYVolver(f, n)
             Sesion.Responder(DialogResult.Yes)
             Llamar(f, "Eliminar")
             Assert.Equal("Esta Devolución no se puede eliminar porque ya fue aplicada.", f.WinPopup1.WinPopupMensaje)

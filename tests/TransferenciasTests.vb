@@ -171,27 +171,33 @@ Public Class TransferenciasTests
         a.Close()
     End Sub
 
-    ' Each sale of the Giros branch not yet transferred becomes a transfer from depot 1308 to the
-    ' chosen branch, and the sale is marked with it; "Eliminar" undoes it and frees the sale.
-    <Fact>
-    Public Sub GirosTigo_GeneraYEliminaTransferencias()
-        Sesion.Iniciar()
-        Dim n = Datos()
+    ' Giros Tigo run as a user does it for today's sales of branch n: from depot 1308 (made if missing) to branch n + 1.
+    Private Shared Function Generar(ByVal n As Integer, ByVal hoy As String) As Stock.AjustesGirosTigo
         If CInt(Sesion.Consultar("SELECT COUNT(*) FROM SUCURSAL WHERE NUMSUCURSAL = '1308'")) = 0 Then
             Sql("INSERT INTO SUCURSAL (CODSUCURSAL, NUMSUCURSAL, DESSUCURSAL, CODEMPRESA) VALUES (1308, '1308', 'BILLETERA', 1)")
         End If
-        Dim hoy = Now.ToString("dd/MM/yyyy")
-        For v As Integer = 0 To 1
-            Sql("INSERT INTO VENTAS (CODVENTA, NUMVENTA, CODCOMPROBANTE, CODSUCURSAL, CODCLIENTE, CODVENDEDOR, CODMONEDA, FECHAVENTA, TOTALGRAVADA, TOTALIVA, TOTALVENTA, CODEMPRESA) VALUES (" & _
-                n + v & ", '" & n + v & "', " & n & ", " & n & ", 1, 1, 1, CONVERT(DATETIME, '" & hoy & "', 103), 0, 0, 0, 1)")
-            Sql("INSERT INTO VENTASDETALLE (CODVENTA, LINEA, CODPRODUCTO, CODSUCURSAL, CANTIDADVENTA, GRAVADA, IMPORTEIVA, COSTOPROMEDIO, CODEMPRESA) VALUES (" & n + v & ", 1, " & n + 1 + v & ", " & n & ", " & 2 + v & ", 0, 0, 100, 1)")
-        Next
         Dim f = Sesion.Abrir(Of Stock.AjustesGirosTigo)()
         f.TextBox1.Text = CStr(n) : Llamar(f, "TextBox1_Validated")
         f.TextBox2.Text = CStr(n + 1) : Llamar(f, "TextBox2_Validated")
         f.TextBox4.Text = "RM" & n : Llamar(f, "TextBox4_Validated")
         f.Fecha1.Text = hoy : f.Fecha2.Text = hoy
         f.cmdImprimir.PerformClick()
+        Return f
+    End Function
+
+    ' Each sale of the Giros branch not yet transferred becomes a transfer from depot 1308 to the
+    ' chosen branch, and the sale is marked with it; "Eliminar" undoes it and frees the sale.
+    <Fact>
+    Public Sub GirosTigo_GeneraYEliminaTransferencias()
+        Sesion.Iniciar()
+        Dim n = Datos()
+        Dim hoy = Now.ToString("dd/MM/yyyy")
+        For v As Integer = 0 To 1
+            Sql("INSERT INTO VENTAS (CODVENTA, NUMVENTA, CODCOMPROBANTE, CODSUCURSAL, CODCLIENTE, CODVENDEDOR, CODMONEDA, FECHAVENTA, TOTALGRAVADA, TOTALIVA, TOTALVENTA, CODEMPRESA) VALUES (" & _
+                n + v & ", '" & n + v & "', " & n & ", " & n & ", 1, 1, 1, CONVERT(DATETIME, '" & hoy & "', 103), 0, 0, 0, 1)")
+            Sql("INSERT INTO VENTASDETALLE (CODVENTA, LINEA, CODPRODUCTO, CODSUCURSAL, CANTIDADVENTA, GRAVADA, IMPORTEIVA, COSTOPROMEDIO, CODEMPRESA) VALUES (" & n + v & ", 1, " & n + 1 + v & ", " & n & ", " & 2 + v & ", 0, 0, 100, 1)")
+        Next
+        Dim f = Generar(n, hoy)
         Assert.StartsWith("Cantidad de Transferencias generadas : 2", f.Label7.Text)
         Dim t = Sesion.Consultar("SELECT CODTRANSFERENCIA FROM VENTAS WHERE CODVENTA = " & n + 1)
         Assert.Equal(1308, CInt(Sesion.Consultar("SELECT CODSUCURSAL FROM TRANSFERENCIAS WHERE CODTRANSFERENCIA = " & t)))
@@ -209,9 +215,6 @@ Public Class TransferenciasTests
     Public Sub GirosTigo_NumeraDelRangoDeLaSucursalYLoMueve()
         Sesion.Iniciar()
         Dim n = Datos()
-        If CInt(Sesion.Consultar("SELECT COUNT(*) FROM SUCURSAL WHERE NUMSUCURSAL = '1308'")) = 0 Then
-            Sql("INSERT INTO SUCURSAL (CODSUCURSAL, NUMSUCURSAL, DESSUCURSAL, CODEMPRESA) VALUES (1308, '1308', 'BILLETERA', 1)")
-        End If
         If CInt(Sesion.Consultar("SELECT COUNT(*) FROM TIPOCOMPROBANTE WHERE NUMTIPOCOMPRO = 'TRG'")) = 0 Then
             Sql("INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, NUMTIPOCOMPRO, DESCOMPROBANTE, CODEMPRESA) VALUES (" & Sesion.Cod("TIPOCOMPROBANTE", "CODCOMPROBANTE") & ", 'TRG', 'TRANSFERENCIA GIROS', 1)")
         End If
@@ -222,12 +225,7 @@ Public Class TransferenciasTests
                 n + v & ", '" & n + v & "', " & n & ", " & n & ", 1, 1, 1, CONVERT(DATETIME, '" & hoy & "', 103), 0, 0, 0, 1)")
             Sql("INSERT INTO VENTASDETALLE (CODVENTA, LINEA, CODPRODUCTO, CODSUCURSAL, CANTIDADVENTA, GRAVADA, IMPORTEIVA, COSTOPROMEDIO, CODEMPRESA) VALUES (" & n + v & ", 1, " & n + 1 & ", " & n & ", 1, 0, 0, 100, 1)")
         Next
-        Dim f = Sesion.Abrir(Of Stock.AjustesGirosTigo)()
-        f.TextBox1.Text = CStr(n) : Llamar(f, "TextBox1_Validated")
-        f.TextBox2.Text = CStr(n + 1) : Llamar(f, "TextBox2_Validated")
-        f.TextBox4.Text = "RM" & n : Llamar(f, "TextBox4_Validated")
-        f.Fecha1.Text = hoy : f.Fecha2.Text = hoy
-        f.cmdImprimir.PerformClick()
+        Dim f = Generar(n, hoy)
         For v As Integer = 0 To 1
             Assert.Equal(CStr(n + 1 + v), CStr(Sesion.Consultar("SELECT T.NUMTRANSFERENCIA FROM VENTAS V INNER JOIN TRANSFERENCIAS T ON T.CODTRANSFERENCIA = V.CODTRANSFERENCIA WHERE V.CODVENTA = " & n + v)).Trim)
         Next
