@@ -235,7 +235,7 @@ Partial Public Class Ventas
             End If
             Dim stra As String = "NºREF.TRANS.: "
 StartCheck:
-            If TextBox18.Text = stra Then
+            If TextBox18.Text.ToUpper = stra Then
                 Dim Valor As String = ""
                 Valor = InputBox("Ingrese el Nro de Referencia de la Transaccion")
                 TextBox18.Text = "NºRef.Trans.: " + Valor
@@ -251,7 +251,7 @@ StartCheck:
             End If
             Dim stra As String = "NºOPERACION.: "
 StartCheck2:
-            If TextBox18.Text = stra Then
+            If TextBox18.Text.ToUpper = stra Then
                 Dim Valor As String = ""
                 Valor = InputBox("Ingrese el Nro de Operación")
                 TextBox18.Text = "NºOperacion.: " + Valor

@@ -283,7 +283,7 @@ Partial Public Class Ventas
             ' runs then too.
             If DESDE <> "" Then
                 If hasta <> "" Then
-                    If Fecha1.FechaCadena > hasta Then
+                    If Fecha1.FechaDate > Date.ParseExact(hasta, "dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture) Then
                         Me.Mensajes("Prioridad fuera del rango de fecha..")
                         TextBox43.Text = ""
                         TextBox43.Focus()

@@ -335,18 +335,26 @@ Public Class VentasTests
         f.Close()
     End Sub
 
-    ' A price priority without start date whose end date is past is refused on the sale.
+    ' A price priority without start date is refused on a sale dated after its end date, and taken
+    ' on one dated before it: the dates are compared as dates, not as dd/mm/yyyy text.
     <Fact>
     Public Sub Venta_PrioridadSinFechaDesdeYVencidaSeRechaza()
         Dim d As New Venta.Datos
-        Dim num = Venta.Nuevo("R")
-        Sql("INSERT INTO PRECIOPRIORIDAD (CODPRIORIDAD, NUMPRIORIDAD, DESPRIORIDAD, ORDEN, ESTADO, FECHAHASTA, CODEMPRESA) VALUES (" & Cod("PRECIOPRIORIDAD", "CODPRIORIDAD") & ", '" & num & "', 'VENCIDA', 99, 0, CONVERT(DATETIME, '01/01/2020', 103), 1)")
+        Dim vencida = Venta.Nuevo("R"), vigente = Venta.Nuevo("R")
+        For Each p In New String()() {New String() {vencida, "20/11/2026"}, New String() {vigente, "10/01/2027"}}
+            Sql("INSERT INTO PRECIOPRIORIDAD (CODPRIORIDAD, NUMPRIORIDAD, DESPRIORIDAD, ORDEN, ESTADO, FECHAHASTA, CODEMPRESA) VALUES (" & Cod("PRECIOPRIORIDAD", "CODPRIORIDAD") & ", '" & p(0) & "', 'PRIORIDAD', 99, 0, CONVERT(DATETIME, '" & p(1) & "', 103), 1)")
+        Next
         Dim f = Venta.Empezar(d)
         Try
+            f.Fecha1.Text = "15/12/2026"
             f.TextBox9.Text = d.Productos(0) : Venta.Validar(f, "TextBox9")
-            f.TextBox43.Text = num : Venta.Validar(f, "TextBox43")
+            f.TextBox43.Text = vencida : Venta.Validar(f, "TextBox43")
             Assert.Contains("Prioridad fuera del rango de fecha..", Venta.Popups)
-            Assert.NotEqual(num, f.TextBox43.Text)
+            Assert.NotEqual(vencida, f.TextBox43.Text)
+            Venta.Popups.Clear()
+            f.TextBox43.Text = vigente : Venta.Validar(f, "TextBox43")
+            Assert.DoesNotContain("Prioridad fuera del rango de fecha..", Venta.Popups)
+            Assert.Equal(vigente, f.TextBox43.Text)
         Finally
             f.Close()
             f.Dispose()
@@ -420,12 +428,17 @@ Public Class VentasTests
             If Val(f.TxtMoneda2.Text) = 0 Then f.TxtMoneda2.Text = "1"
             Venta.Linea(f, d.Productos(0), 1)
             Dim pdfs As Integer = Venta.Pdfs().Length
-            ' The InputBox is a plain Form: the reference typed, then OK.
-            Sesion.AlAbrir("Form", Sub(b)
-                                       b.Controls.OfType(Of TextBox).Single.Text = "REF4455"
-                                       b.DialogResult = DialogResult.OK
-                                   End Sub)
+            ' The InputBox is a plain Form: first left empty, so it is asked again; then the reference typed, then OK.
+            Dim respuestas As New Queue(Of String)(New String() {"", "REF4455"})
+            Dim responder As Action(Of Form) = Nothing
+            responder = Sub(b)
+                            b.Controls.OfType(Of TextBox).Single.Text = respuestas.Dequeue()
+                            b.DialogResult = DialogResult.OK
+                            If respuestas.Count > 0 Then Sesion.AlAbrir("Form", responder)
+                        End Sub
+            Sesion.AlAbrir("Form", responder)
             Dim cod = Venta.Cobrar(f)
+            Assert.Empty(respuestas)
             Dim ref = CStr(Sesion.Consultar("SELECT DIRENVIO FROM VENTAS WHERE CODVENTA = " & cod))
             Assert.Equal("NºREF.TRANS.: REF4455", ref.ToUpper)
             Dim lineas = CType(Stock.Principal.reporte, CrystalDecisions.CrystalReports.Engine.ReportDocument).DataSource.Tables("Ticket")
