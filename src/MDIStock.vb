@@ -45,11 +45,12 @@ Public Class MDIStock
         Me.WindowState = FormWindowState.Maximized
         Me.MainMenuStrip = Me.MenuPrincipal
         Me.MenuPrincipal.LayoutStyle = ToolStripLayoutStyle.Flow
+        ' An item without a font of its own gets a new one from Mono each time it is measured or painted: all share the menu's.
         For Each area As String() In Menus
-            Dim grupo As New ToolStripMenuItem(area(0))
+            Dim grupo As New ToolStripMenuItem(area(0)) With {.Font = Me.MenuPrincipal.Font}
             For i As Integer = 1 To area.Length - 1
                 Dim partes As String() = area(i).Split("|"c)
-                Dim item As New ToolStripMenuItem(partes(0))
+                Dim item As New ToolStripMenuItem(partes(0)) With {.Font = Me.MenuPrincipal.Font}
                 ' Two screens of an area with the same title are told apart by their class.
                 For Each otro As ToolStripItem In grupo.DropDownItems
                     If otro.Text = partes(0) Then item.Text = partes(0) & " (" & partes(1) & ")"
@@ -59,7 +60,7 @@ Public Class MDIStock
                 grupo.DropDownItems.Add(item)
             Next
             If area(0).StartsWith("Administraci") Then
-                Dim modulos As New ToolStripMenuItem("Verificar Módulos")
+                Dim modulos As New ToolStripMenuItem("Verificar Módulos") With {.Font = Me.MenuPrincipal.Font}
                 AddHandler modulos.Click, AddressOf VerificarModulos_Click
                 grupo.DropDownItems.Add(modulos)
             End If
@@ -153,8 +154,9 @@ Public Class MDIStock
 
     ' Mono finalizes a window or font left undisposed (a closed dialog) on its finalizer thread, where
     ' Form.Dispose(False) and GDI+ race this thread and can end the program; Windows does no such work
-    ' there. Each window shown, its controls and their fonts are kept from Mono's finalizer; and each window
-    ' that a screen shows itself (a dialog) closes as the screens of the menu do (Cierre).
+    ' there. Each window shown, its controls and their fonts, also those given later, are kept from Mono's
+    ' finalizer; what its building left behind (a font replaced by another) is finalized here, while this
+    ' thread waits; and each window that a screen shows itself (a dialog) closes as the screens of the menu do (Cierre).
     Private Shared Sub SinFinalizar(ByVal sender As Object, ByVal e As EventArgs)
         For Each f As Form In Application.OpenForms
             Dim vista As Object = Nothing
@@ -163,11 +165,18 @@ Public Class MDIStock
                 If Not TypeOf f.WindowTarget Is Cierre Then f.WindowTarget = New Cierre(f)
                 For Each c As Control In Cajas(f).Concat({f})
                     GC.SuppressFinalize(c)
-                    GC.SuppressFinalize(c.Font)
-                    GC.SuppressFinalize(c.Font.FontFamily)
+                    FuenteNueva(c, EventArgs.Empty)
+                    AddHandler c.FontChanged, AddressOf FuenteNueva
                 Next
+                GC.Collect()
+                GC.WaitForPendingFinalizers()
             End If
         Next
+    End Sub
+
+    Private Shared Sub FuenteNueva(ByVal sender As Object, ByVal e As EventArgs)
+        GC.SuppressFinalize(CType(sender, Control).Font)
+        GC.SuppressFinalize(CType(sender, Control).Font.FontFamily)
     End Sub
 
     Private Sub VerificarModulos_Click(ByVal sender As Object, ByVal e As EventArgs)
