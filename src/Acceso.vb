@@ -406,19 +406,19 @@ Partial Public Class Acceso
                     End If
                 End If
                 If xmlNode.Attributes.GetNamedItem("key").Value = "AccesoColor1" Then
-                    ' Color.FromName gives a colour with all-zero ARGB when the name is unknown.
-                    Me.TopLeftColor.Color = Color.FromName(xmlNode.Attributes.GetNamedItem("value").Value.ToString)
+                    ' ColorGuardado gives all-zero ARGB for a name that is neither known nor hex.
+                    Me.TopLeftColor.Color = ColorGuardado(xmlNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If xmlNode.Attributes.GetNamedItem("key").Value = "AccesoColor2" Then
-                    Me.BottomRightColor.Color = Color.FromName(xmlNode.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(xmlNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
     End Sub
 
     Sub AccesoGuardar()
-        ' For a named colour, Name is its name, so it reads back through FromName. A custom colour
-        ' yields a hex string, which FromName does not recognise.
+        ' For a named colour, Name is its name, which ColorGuardado reads back. A custom colour
+        ' yields a hex string, which ColorGuardado reads back as an ARGB value.
         color1 = TopLeftColor.Color.Name.ToString
         color2 = BottomRightColor.Color.Name.ToString
 

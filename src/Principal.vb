@@ -405,6 +405,17 @@ Module Principal
         End If
     End Sub
 
+    ''' <summary>
+    ''' A colour that a screen saved as its Color.Name: a known colour's name, or the ARGB hex digits that
+    ''' Name gives for any other colour.
+    ''' </summary>
+    Public Function ColorGuardado(ByVal nombre As String) As Color
+        Dim argb As Integer
+        Dim c As Color = Color.FromName(nombre)
+        If Not c.IsKnownColor AndAlso Integer.TryParse(nombre, Globalization.NumberStyles.HexNumber, Globalization.CultureInfo.InvariantCulture, argb) Then c = Color.FromArgb(argb)
+        Return c
+    End Function
+
 
     Public Sub Configuraciones()
 
