@@ -5,6 +5,7 @@ Imports System.Xml
 Imports System.Windows.Forms
 Imports System.ComponentModel
 Imports System.Reflection
+Imports System.Globalization
 
 Public Class AccesoAdministrador : Inherits System.Windows.Forms.Form
     Dim veces As Int32 = 1
@@ -261,10 +262,10 @@ Public Class AccesoAdministrador : Inherits System.Windows.Forms.Form
                     End If
                 End If
                 If node.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    Me.TopLeftColor.Color = Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If node.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    Me.BottomRightColor.Color = Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If
@@ -363,6 +364,7 @@ Public Class AccesoAdministrador : Inherits System.Windows.Forms.Form
             ' Level 1 marks an administrator. Any other level closes the form with NivelDevuelto
             ' 0.
             If UsuNivel = 1 Then
+                Acceso = True
                 NivelDevuelto = 1
                 Me.Close()
             Else
