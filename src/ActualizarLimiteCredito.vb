@@ -61,7 +61,7 @@ TopLeftColor.ColorChanged
     ''' <summary>
     ''' Reads ElriVo.xml from the assembly's folder. Entries under configuration/Usuario are keyed
     ''' by the form name. The plain key holds "1" for maximized and anything else for normal, and
-    ''' the keys ending in Color1 and Color2 hold names for Color.FromName. The file and these nodes
+    ''' the keys ending in Color1 and Color2 hold names for ColorGuardado. The file and these nodes
     ''' must exist, or loading throws.
     ''' </summary>
     Private Sub Configuraciones()
@@ -87,14 +87,16 @@ TopLeftColor.ColorChanged
                 End If
 
                 If (nodoApp.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1") Then
-                    Me.TopLeftColor.Color = System.Drawing.Color.FromName(nodoApp.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(nodoApp.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
                 If (nodoApp.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2") Then
-                    Me.BottomRightColor.Color = System.Drawing.Color.FromName(nodoApp.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(nodoApp.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
+        Color1 = Me.TopLeftColor.Color.Name.ToString
+        Color2 = Me.BottomRightColor.Color.Name.ToString
     End Sub
     ''' <summary>
     ''' Writes back only keys that already exist in the file; missing keys are not added. Any state
@@ -123,7 +125,7 @@ TopLeftColor.ColorChanged
                 End If
 
                 If (nodoApp.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1") Then
-                    ' Color1 and Color2 are set only in ColorChanged.
+                    ' Color1 and Color2 are set in Configuraciones and ColorChanged.
                     nodoApp.Attributes.GetNamedItem("value").Value = Me.Color1
                 End If
 
