@@ -26,7 +26,7 @@ Public Class ActualizarStockValorizado
         Me.Refresh()
 
         ' Color.Name is what gets stored; Configuraciones turns it back into a colour with
-        ' Color.FromName.
+        ' ColorGuardado.
         Me.Color1 = Me.TopLeftColor.Color.Name.ToString()
         Me.Color2 = Me.BottomRightColor.Color.Name.ToString()
     End Sub
@@ -79,10 +79,10 @@ Public Class ActualizarStockValorizado
                     End If
                 End If
                 If configElement.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(CStr(configElement.Attributes.GetNamedItem("value").Value.ToString))
+                    TopLeftColor.Color = ColorGuardado(CStr(configElement.Attributes.GetNamedItem("value").Value.ToString))
                 End If
                 If configElement.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(CStr(configElement.Attributes.GetNamedItem("value").Value.ToString))
+                    BottomRightColor.Color = ColorGuardado(CStr(configElement.Attributes.GetNamedItem("value").Value.ToString))
                 End If
             End If
         Next
@@ -225,11 +225,11 @@ Public Class ActualizarStockValorizado
             TxtMoneda1.TextoSQL(dtCotizacion.Rows(0)("COTIZACION1VENTA"))
 
         Catch ex As Exception
-
+            TxtMoneda1.Text = ""
         Finally
             ' The warning names the date used for the lookup, so a missing rate can be entered for
             ' that exact day.
-            If CDbl(TxtMoneda1.Text) = 0 Or TxtMoneda1.Text = "" Then
+            If TxtMoneda1.Text = "" OrElse CDbl(TxtMoneda1.Text) = 0 Then
                 Mensaje("No existe una cotización cargada para la fecha " & Me.Fecha1.FechaCadena & " , por favor ingrese una")
             End If
         End Try
@@ -781,6 +781,7 @@ Public Class ActualizarStockValorizado
 
     Private Sub Fecha1_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Fecha1.Validated
         Mensaje(Fecha1.Mensaje)
+        MonedaCotizacion()
 
     End Sub
 
@@ -841,6 +842,11 @@ Public Class ActualizarStockValorizado
                 TextBox2.Focus()
                 Return False
             End If
+        End If
+        If TxtMoneda1.Text = "" Then
+            Mensaje("No existe una cotización cargada para la fecha " & Me.Fecha1.FechaCadena & " , por favor ingrese una")
+            TxtMoneda1.Focus()
+            Return False
         End If
         Return True
     End Function
