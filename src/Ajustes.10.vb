@@ -97,13 +97,12 @@ Partial Public Class Ajustes
 
             AuxCantidadTotal = 0
 
-            ' A range is rejected when its first or last serial falls inside a range already
+            ' A range is rejected when it overlaps a range already
             ' entered for the same product. Codes compare as strings, which follows numeric order
             ' only when both have the same number of digits.
             For j = 0 To detTarjetas.Rows.Count - 1
 
-                If ((TextBox5.Text.Trim >= detTarjetas.Rows(j)("DesdeCodigo") And TextBox5.Text.Trim <= detTarjetas.Rows(j)("HastaCodigo")) _
-                    Or (TextBox20.Text.Trim >= detTarjetas.Rows(j)("DesdeCodigo") And TextBox20.Text.Trim <= detTarjetas.Rows(j)("HastaCodigo"))) _
+                If (TextBox5.Text.Trim <= detTarjetas.Rows(j)("HastaCodigo") And TextBox20.Text.Trim >= detTarjetas.Rows(j)("DesdeCodigo")) _
                   And (EstadoDetalle8 = 0) And detTarjetas.Rows(j)("CodProducto") = TextBox9.Tag Then
                     Principal.Mensaje("El Rango ingresado no es válido...", WinPopup1)
                     TextBox5.Focus()
@@ -219,8 +218,7 @@ Partial Public Class Ajustes
 
             For j = 0 To detTarjetas.Rows.Count - 1
 
-                If ((TextBox5.Text.Trim >= detTarjetas.Rows(j)("DesdeCodigo") And TextBox5.Text.Trim <= detTarjetas.Rows(j)("HastaCodigo")) _
-                    Or (TextBox20.Text.Trim >= detTarjetas.Rows(j)("DesdeCodigo") And TextBox20.Text.Trim <= detTarjetas.Rows(j)("HastaCodigo"))) _
+                If (TextBox5.Text.Trim <= detTarjetas.Rows(j)("HastaCodigo") And TextBox20.Text.Trim >= detTarjetas.Rows(j)("DesdeCodigo")) _
                   And (EstadoDetalle8 = 0) And detTarjetas.Rows(j)("CodProducto") = TextBox9.Tag Then
                     Principal.Mensaje("El Rango ingresado no es válido...", WinPopup1)
                     TextBox5.Focus()
@@ -332,7 +330,7 @@ Partial Public Class Ajustes
                 End If
 
                 CodigoAux = CodigoAux.Trim & CStr(Uno).Trim
-                detTarjetas.Rows(Linea_8 - 1)("CodProducto") = TextBox5.Tag
+                detTarjetas.Rows(Linea_8 - 1)("CodProducto") = TextBox9.Tag
                 detTarjetas.Rows(Linea_8 - 1)("NumTpy") = TextBox5.Text
                 detTarjetas.Rows(Linea_8 - 1)("Cantidad") = contador
                 detTarjetas.Rows(Linea_8 - 1)("CantidadTotal") = CantidadAux
