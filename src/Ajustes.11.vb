@@ -40,7 +40,7 @@ Partial Public Class Ajustes
                     Next
                 End If
                 desde = desde.Trim & desdeNum.ToString.Trim
-                detTarjetas.Rows(Linea_8 - 1).Item("CodProducto") = TextBox5.Tag
+                detTarjetas.Rows(Linea_8 - 1).Item("CodProducto") = TextBox9.Tag
                 detTarjetas.Rows(Linea_8 - 1).Item("NumTpy") = TextBox5.Text
                 ' The range count includes both ends: 50 to 120 gives 71 cards.
                 detTarjetas.Rows(Linea_8 - 1).Item("Cantidad") = CDec(Val(TextBox20.Text.Trim) - Val(TextBox5.Text.Trim)) + 1
@@ -181,7 +181,7 @@ Partial Public Class Ajustes
         ' dates are filled.
         If Not Fecha2.Text = "  /  /    " And Not Fecha1.Text = "  /  /    " Then
             If Fecha2.Text = "" Then
-                fechaVence = ""
+                Exit Sub
             Else
                 fechaVence = Fecha2.Text
             End If
@@ -200,8 +200,8 @@ Partial Public Class Ajustes
                 Mensaje("La fecha de vencimiento es hoy", WinPopup1)
             End If
             If cant_dias < 0 Then
-                ' cant_dias is negative here, so the message shows a negative count.
-                Mensaje("Pasarón " & cant_dias & " días del vencimiento", WinPopup1)
+                ' cant_dias is negative here, so the message shows its absolute value.
+                Mensaje("Pasarón " & Math.Abs(cant_dias) & " días del vencimiento", WinPopup1)
             End If
         End If
     End Sub
@@ -246,6 +246,7 @@ Partial Public Class Ajustes
             dgTarjeta.DataSource = detTarjetas
             LineaPos = detTarjetas.Rows.Count - 1
             Dim dc As New System.Windows.Forms.DataGridCell(LineaPos, 0)
+            dgTarjeta.CurrentCell = dc
         Else
             dgTarjeta.DataSource = Nothing
         End If
