@@ -69,10 +69,10 @@ Partial Public Class Ajustes
                     End If
                 End If
                 If item.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(item.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(item.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If item.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(item.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(item.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -470,6 +470,7 @@ Partial Public Class Ajustes
     ''' </summary>
     Public Sub agregarNuevoDetalle()
         limpiarDetalle()
+        EstadoDetalle = 0
         Me.TextBox9.Focus()
     End Sub
     Private Sub CargarLinea()
@@ -496,8 +497,10 @@ Partial Public Class Ajustes
             Mensaje("El codigo ingresado no existe", WinPopup1)
             Me.TextBox9.Focus()
         ElseIf Me.TxtMoneda3.Text = "" Then
+            txtFocus.Text = "nolimpia"
             Exit Sub
         ElseIf Me.TxtMoneda4.Text = "" Then
+            txtFocus.Text = "nolimpia"
             Exit Sub
         ElseIf Me.TxtMoneda3.Text = 0 Then
             Mensaje("Ingrese la cantidad", WinPopup1)
