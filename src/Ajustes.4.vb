@@ -166,6 +166,7 @@ Partial Public Class Ajustes
                 End If
             End If
         Next
+        Me.detDsn.DefaultView.RowFilter = ""
 
 
         'Simcard
@@ -183,6 +184,7 @@ Partial Public Class Ajustes
                 End If
             End If
         Next
+        Me.detSimcard.DefaultView.RowFilter = ""
 
         ' The button caption chooses the action: exactly "&Grabar" inserts, and any other caption
         ' modifies the current voucher.
