@@ -250,7 +250,11 @@ Partial Public Class Ajustes
                 TxtMoneda18.TextoSQL(TxtMoneda18.Text)
                 TxtMoneda19.TextoSQL(TxtMoneda19.Text)
 
-                If TextBox10.Tag <> TextBox6.Tag Then
+                If TextBox10.Tag <> TextBox6.Tag AndAlso (Me.TxtMoneda15.Text.Length = 0 OrElse TxtMoneda1.Text.Length = 0 OrElse CDec(TxtMoneda1.Text) = 0) Then
+                    Principal.Mensaje("No existe una cotización cargada para la fecha " & Fecha1.FechaCadena & " , por favor ingrese una", WinPopup1)
+                    limpiarDetalle()
+                    TextBox9.Focus()
+                ElseIf TextBox10.Tag <> TextBox6.Tag Then
                     costo = Me.TxtMoneda18.Text
                     cotiproducto = Me.TxtMoneda15.Text
                     cotizacion = TxtMoneda1.Text
