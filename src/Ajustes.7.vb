@@ -10,7 +10,7 @@ Partial Public Class Ajustes
         If msj.DialogResult = Windows.Forms.DialogResult.Yes Then
             If nomImpresora = "" Then
                 Mensaje("No ha seleccionado una impresora", WinPopup1)
-
+                msj.Dispose()
                 Exit Sub
             Else
 
@@ -25,6 +25,7 @@ Partial Public Class Ajustes
         reporte.SetDataSource(impcomprobante)
         reporte.PrintOptions.PrinterName = printerName
         reporte.PrintToPrinter(1, False, 0, 0)
+        reporte.Dispose()
 
     End Sub
 
@@ -527,7 +528,7 @@ Partial Public Class Ajustes
                 Linea = Linea_7 - 1
 
                 detSimcard.Rows(Linea).Delete()
-                EstadoDetalle7 = 1
+                EstadoDetalle7 = 0
                 Linea_7 = 0
 
                 For i As Integer = 0 To detSimcard.Rows.Count - 1
