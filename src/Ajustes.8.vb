@@ -101,7 +101,8 @@ Partial Public Class Ajustes
 
     Private Sub CargarLineaTarjetas()
 
-        TextBox5.Tag = detTarjetas.Rows(Linea_8 - 1).Item("CodProducto")
+        Panel1.Tag = detTarjetas.Rows(Linea_8 - 1).Item("CodProducto")
+        TextBox5.Tag = detTarjetas.Rows(Linea_8 - 1).Item("CodTpy")
         TextBox5.Text = detTarjetas.Rows(Linea_8 - 1).Item("DesdeCodigo")
         TextBox20.Text = detTarjetas.Rows(Linea_8 - 1).Item("HastaCodigo")
         TextBox5.Focus()
@@ -133,6 +134,7 @@ Partial Public Class Ajustes
             Exit Sub
         Else
             Dim i As Integer
+            detSimcard.DefaultView.RowFilter = ""
             If RadioButton2.Checked = True Then
 
                 For i = 0 To detSimcard.Rows.Count - 1
@@ -197,6 +199,7 @@ Partial Public Class Ajustes
             Exit Sub
         Else
             Dim i As Integer
+            detTarjetas.DefaultView.RowFilter = ""
             If RadioButton2.Checked = True Then
                 For i = 0 To detTarjetas.Rows.Count - 1
 
