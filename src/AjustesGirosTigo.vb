@@ -97,9 +97,9 @@ Public Class AjustesGirosTigo
                     If xNode.Attributes.GetNamedItem("value").Value = "1" Then Me.WindowState = FormWindowState.Maximized Else Me.WindowState = FormWindowState.Normal
                 End If
 
-                If xNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then Me.TopLeftColor.Color = System.Drawing.Color.FromName(xNode.Attributes.GetNamedItem("value").Value.ToString)
+                If xNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then Me.TopLeftColor.Color = ColorGuardado(xNode.Attributes.GetNamedItem("value").Value.ToString)
 
-                If xNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then Me.BottomRightColor.Color = System.Drawing.Color.FromName(xNode.Attributes.GetNamedItem("value").Value.ToString)
+                If xNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then Me.BottomRightColor.Color = ColorGuardado(xNode.Attributes.GetNamedItem("value").Value.ToString)
 
             End If
 
@@ -475,6 +475,9 @@ Public Class AjustesGirosTigo
 
         Observacion = Me.TextBox1.Text & " - " & Me.Label2.Text
 
+        ' An empty destination box means no destination was chosen.
+        If Me.TextBox2.Text.Trim.Length = 0 Then Me.TextBox2.Tag = Nothing
+
         ' This must match the number shown in Label7 after generation. If the lookup finds no
         ' branch, the result is 0.
         CodDepDestino = funcion.Validar_Tabla("CODSUCURSAL", "SUCURSAL", "NUMSUCURSAL", "1308", EmpCodigo)
@@ -574,6 +577,7 @@ Public Class AjustesGirosTigo
                 Mensaje("Fueron Cargadas " & Me.Cont & " Transferencias", Nothing)
                 Me.Label7.Text = "Cantidad de Transferencias generadas : " & Me.Cont & ". El Depósito de Origen es el 1308 - Billetera Unica  "
             End If
+            If Not rs Is Nothing Then rs.Close()
         End Try
     End Sub
 
@@ -632,6 +636,7 @@ Public Class AjustesGirosTigo
         Dim NumTransferencia As String
 
         Me.Cont = 0
+        If Me.TextBox2.Text.Trim.Length = 0 Then Me.TextBox2.Tag = Nothing
 
         ' The delete search gets the raw dates and tags directly and does not use ArmarCondicion.
         rs = SentTransferencias.RecuperarGiros(Me.TextBox1.Tag, Me.TextBox2.Tag, Me.Fecha1.FechaCadena, Me.Fecha2.FechaCadena, Me.TextBox4.Tag)
@@ -697,6 +702,7 @@ Public Class AjustesGirosTigo
                 Mensaje("Fueron Recuperadas " & Me.Cont & " Transferencias", Nothing)
                 Me.Label7.Text = "Cantidad de Transferencias eliminadas : " & Me.Cont & " "
             End If
+            If Not rs Is Nothing Then rs.Close()
 
         End Try
 
