@@ -9,6 +9,8 @@ Partial Public Class AjustesNuevo
         'Definiendo las columnas del detalle
         Dim col1 As New DataColumn("Lin", GetType(Long))
         Dim col2 As New DataColumn("CodProducto", GetType(String))
+        Dim col3 As New DataColumn("CodTpy", GetType(String))
+        Dim col4 As New DataColumn("Descripcion", GetType(String))
         Dim col6 As New DataColumn("NumTpy", GetType(String))
         Dim col7 As New DataColumn("Cantidad", GetType(String))
         Dim col8 As New DataColumn("CantidadTotal", GetType(String))
@@ -23,6 +25,8 @@ Partial Public Class AjustesNuevo
         'Agregando Columnas a las Clases
         detTarjetas.Columns.Add(col1)
         detTarjetas.Columns.Add(col2)
+        detTarjetas.Columns.Add(col3)
+        detTarjetas.Columns.Add(col4)
         detTarjetas.Columns.Add(col6)
         detTarjetas.Columns.Add(col7)
         detTarjetas.Columns.Add(col8)
@@ -205,9 +209,10 @@ Partial Public Class AjustesNuevo
 #Region " CARGAR LINEA TPY "
     Private Sub CargarLineaTarjetas()
 
-        TextBox5.Tag = detTarjetas.Rows(Linea_8 - 1).Item("CodProducto")
-        TextBox5.Text = detTarjetas.Rows(Linea_8 - 1).Item("DesdeCodigo")
-        TextBox20.Text = detTarjetas.Rows(Linea_8 - 1).Item("HastaCodigo")
+        Panel1.Tag = detTarjetas.Rows(Linea_8 - 1).Item("CodProducto")
+        TextBox5.Tag = detTarjetas.Rows(Linea_8 - 1).Item("CodTpy")
+        TextBox5.Text = detTarjetas.Rows(Linea_8 - 1).Item("DesdeCodigo").ToString()
+        TextBox20.Text = detTarjetas.Rows(Linea_8 - 1).Item("HastaCodigo").ToString()
         TextBox5.Focus()
         EstadoDetalle8 = 2
     End Sub
@@ -234,17 +239,19 @@ Partial Public Class AjustesNuevo
         End If
         If RadioButton2.Checked = True Then
             For i As Integer = 0 To detSimcard.Rows.Count - 1 Step 1
-                If TextBox19.Tag = detSimcard.Rows(i).Item("CodSimcard") Then
+                If TextBox19.Tag = detSimcard.Rows(i).Item("CodSimcard") And Not (EstadoDetalle7 = 2 And i = Linea_7 - 1) Then
                     Principal.Mensaje("SIMCARD ya fue cargado en el detalle...", WinPopup1)
                     TextBox19.Focus()
+                    detSimcard.DefaultView.RowFilter = ""
                     Exit Sub
                 End If
             Next
         Else
             For i As Integer = 0 To detSimcard.Rows.Count - 1 Step 1
-                If TextBox19.Text = detSimcard.Rows(i).Item("NUMSIMCARD") Then
+                If TextBox19.Text = detSimcard.Rows(i).Item("NUMSIMCARD") And Not (EstadoDetalle7 = 2 And i = Linea_7 - 1) Then
                     Principal.Mensaje("SIMCARD ya fue cargado en el detalle...", WinPopup1)
                     TextBox19.Focus()
+                    detSimcard.DefaultView.RowFilter = ""
                     Exit Sub
                 End If
             Next
@@ -253,6 +260,7 @@ Partial Public Class AjustesNuevo
         If TextBox19.Text.Trim.Length > 0 And TextBox19.Text.Trim.Length < 10 Then
             Principal.Mensaje("El número de serie debe tener 10 digitos...", WinPopup1)
             TextBox19.Focus()
+            detSimcard.DefaultView.RowFilter = ""
             Exit Sub
         End If
 
@@ -285,17 +293,19 @@ Partial Public Class AjustesNuevo
 
         If RadioButton2.Checked = True Then
             For i As Integer = 0 To detTarjetas.Rows.Count - 1
-                If TextBox5.Tag = detTarjetas.Rows(i).Item("CodTpy") Then
+                If TextBox5.Tag = detTarjetas.Rows(i).Item("CodTpy") And Not (EstadoDetalle8 = 2 And i = Linea_8 - 1) Then
                     Principal.Mensaje("TPY ya fue cargado en el detalle...", WinPopup1)
                     TextBox5.Focus()
+                    detTarjetas.DefaultView.RowFilter = ""
                     Exit Sub
                 End If
             Next
         Else
             For i As Integer = 0 To detTarjetas.Rows.Count - 1
-                If TextBox5.Text = detTarjetas.Rows(i).Item("NUMTPY") Then
+                If TextBox5.Text = detTarjetas.Rows(i).Item("NUMTPY") And Not (EstadoDetalle8 = 2 And i = Linea_8 - 1) Then
                     Principal.Mensaje("TPY ya fue cargado en el detalle...", WinPopup1)
                     TextBox5.Focus()
+                    detTarjetas.DefaultView.RowFilter = ""
                     Exit Sub
                 End If
             Next
