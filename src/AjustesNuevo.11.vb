@@ -59,12 +59,12 @@ Partial Public Class AjustesNuevo
                     If TextBox20.Text.Length > 0 Then
                         Dim NumPtyTmp As String = ""
                         For tpy As Int64 = Val(TextBox5.Text) To CDec(TextBox20.Text)
-                            NumPtyTmp = funcion.Validar_Tabla("NUMPTY", "TPYSTOCK", "NUMPTY = '" & tpy & "'  AND ESTADO = 0 AND CODPRODUCTO = " & TextBox9.Tag & " ----", "", EmpCodigo)
+                            NumPtyTmp = funcion.Validar_Tabla("NUMPTY", "TPYSTOCK", "NUMPTY = '" & tpy.ToString.PadLeft(TextBox5.Text.Trim.Length, "0"c) & "'  AND ESTADO = 0 AND CODPRODUCTO = " & TextBox9.Tag & " ----", "", EmpCodigo)
                             If NumPtyTmp <> "0" Then
                                 Mensaje("El número de TPY " & NumPtyTmp & " ya existe en su stock")
                                 Dim flagpty As Int64 = tpy - 1
-                                If funcion.Validar_Tabla("NUMPTY", "TPYSTOCK", "NUMPTY = '" & flagpty & "' AND ESTADO = 0 AND CODPRODUCTO = " & TextBox9.Tag & " ----", "", EmpCodigo) = "0" Then
-                                    TextBox20.Text = flagpty
+                                If funcion.Validar_Tabla("NUMPTY", "TPYSTOCK", "NUMPTY = '" & flagpty.ToString.PadLeft(TextBox5.Text.Trim.Length, "0"c) & "' AND ESTADO = 0 AND CODPRODUCTO = " & TextBox9.Tag & " ----", "", EmpCodigo) = "0" Then
+                                    TextBox20.Text = flagpty.ToString.PadLeft(TextBox5.Text.Trim.Length, "0"c)
                                 Else
                                     TextBox20.Text = ""
                                     TextBox5.Focus()
