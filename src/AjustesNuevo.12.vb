@@ -311,7 +311,7 @@ Partial Public Class AjustesNuevo
                 TextoDesde = TextoDesde.Trim + CStr(Desde).Trim
 
                 ' Linea_8 is 1-based, hence the -1.
-                detTarjetas.Rows(Linea_8 - 1).Item("CodProducto") = TextBox5.Tag
+                detTarjetas.Rows(Linea_8 - 1).Item("CodProducto") = TextBox9.Tag
                 detTarjetas.Rows(Linea_8 - 1).Item("NumTpy") = TextBox5.Text
                 detTarjetas.Rows(Linea_8 - 1).Item("Cantidad") = contador
                 detTarjetas.Rows(Linea_8 - 1).Item("CantidadTotal") = CantidadAux
@@ -400,6 +400,7 @@ Partial Public Class AjustesNuevo
         Dim TableTemp As New DataTable
 
         If Me.TextBox9.Tag = 0 Then
+            Return "No existen Números de TPY´S en el rango ingresado....Verifique!!!"
         Else
             dr = SentTransferencias.CargarTarjetas(codigo, desde.Trim, hasta.Trim, sucursal, 1)
             If Not dr.HasRows Then
