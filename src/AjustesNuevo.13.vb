@@ -33,7 +33,7 @@ Partial Public Class AjustesNuevo
                     Next
                 End If
                 Numero = Numero.Trim + CStr(TarjetaD).Trim
-                detTarjetas.Rows(Linea_8 - 1).Item("CodProducto") = TextBox5.Tag
+                detTarjetas.Rows(Linea_8 - 1).Item("CodProducto") = TextBox9.Tag
                 detTarjetas.Rows(Linea_8 - 1).Item("NumTpy") = TextBox5.Text
                 ' The range is inclusive at both ends: start 150 and end 199 give 199 - 150 + 1 =
                 ' 50 cards.
@@ -176,7 +176,7 @@ Partial Public Class AjustesNuevo
             Dim cant As Integer
             Dim mFechaVenc As Date
             If Fecha2.Text = "" Then
-                mFechaVenc = ""
+                Exit Sub
             Else
                 mFechaVenc = Fecha2.Text
             End If
@@ -188,7 +188,7 @@ Partial Public Class AjustesNuevo
             If cant > 1 Then Mensaje("faltan " & cant & " días para el vencimiento", WinPopup1)
             If cant = 1 Then Mensaje("Mañana es la fecha de vencimiento", WinPopup1)
             If cant = 0 Then Mensaje("La fecha de vencimiento es hoy", WinPopup1)
-            If cant < 0 Then Mensaje("Pasarón " & cant & " días del vencimiento", WinPopup1)
+            If cant < 0 Then Mensaje("Pasarón " & -cant & " días del vencimiento", WinPopup1)
         End If
     End Sub
 #End Region
@@ -340,6 +340,7 @@ Partial Public Class AjustesNuevo
             Mensaje("Debe cargar una Fecha de Vencimiento!!", WinPopup1)
 
             Fecha3.Focus()
+            Exit Sub
         Else
             If Fecha3.ReadOnly = True Then Fecha3.Text = ""
         End If
@@ -411,7 +412,7 @@ Partial Public Class AjustesNuevo
     ''' the number of its serials in detDsn.
     ''' </summary>
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        SeleccionarDirectorio()
+        If Not SeleccionarDirectorio() Then Exit Sub
         LeerArchivoT()
         Dim j As Long = 0
         If detAjustes.Rows.Count = 0 Then j = 1
@@ -428,6 +429,7 @@ Partial Public Class AjustesNuevo
                         ' first row, because removing it shifts the row indexes.
                         If detDsn.DefaultView.Count = 0 Then
                             EliminarDetalleSinSerie()
+                            detDsn.DefaultView.RowFilter = ""
                             j = 0
                             If detAjustes.Rows.Count = 0 Then j = 1
                             Exit For
@@ -467,6 +469,7 @@ Partial Public Class AjustesNuevo
         Dim objL As Object 'firma la variable del objeto
         Dim j As Integer
         ' Late-bound Excel automation, so Excel must be installed on the machine.
+        On Error GoTo ManejoError
         objExcel = CreateObject("Excel.Application") ' instancia el objeto
         With objExcel
             ' Turning off DisplayAlerts keeps Excel dialogs from blocking the automation.
