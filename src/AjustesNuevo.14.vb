@@ -31,6 +31,7 @@ Partial Public Class AjustesNuevo
                             If uno.Trim.Length > 25 Then
                                 uno = Funcion.Cadenas.Truncar(uno, 25)
                             End If
+                            uno = uno.Replace("'", "`")
                         End If
                         If IsDBNull(detalleS.Rows(i)(1)) Then
                             dos = ""
