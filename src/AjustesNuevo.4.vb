@@ -21,7 +21,7 @@ Partial Public Class AjustesNuevo
     BottomRightColor.ColorChanged
         Me.Refresh()
         ' Name is stored because Configuraciones turns the saved text back into a colour with
-        ' Color.FromName.
+        ' ColorGuardado, which also reads the hex code of a colour with no known name.
         Me.Color1 = Me.TopLeftColor.Color.Name.ToString
         Me.Color2 = Me.BottomRightColor.Color.Name.ToString
     End Sub
@@ -103,12 +103,12 @@ Partial Public Class AjustesNuevo
                 End If
                 If oXmlNode.Attributes.GetNamedItem("key").Value.ToString = Me.Name.ToString & "Color1" Then
                     Me.TopLeftColor.Color = _
-                    System.Drawing.Color.FromName _
+                    ColorGuardado _
                     (oXmlNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If oXmlNode.Attributes.GetNamedItem("key").Value.ToString = Me.Name.ToString & "Color2" Then
                     Me.BottomRightColor.Color = _
-                    System.Drawing.Color.FromName _
+                    ColorGuardado _
                     (oXmlNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
@@ -581,6 +581,8 @@ Partial Public Class AjustesNuevo
 #End Region
 
     Public Sub agregarNuevoDetalle()
+        Me.Linea = 0
+        EstadoDetalle = 0
         limpiarDetalle()
         TextBox9.Focus()
     End Sub
