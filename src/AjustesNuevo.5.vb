@@ -37,6 +37,7 @@ Partial Public Class AjustesNuevo
                 Mensaje("Ingrese la Fecha de Vencimiento", WinPopup1)
                 txtFocus.Text = "nolimpia"
                 Fecha3.Focus()
+                Exit Sub
             End If
         End If
 
