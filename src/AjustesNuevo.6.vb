@@ -148,6 +148,7 @@ Partial Public Class AjustesNuevo
                     dgDetalle.Select(m)
                     Exit Sub
                 End If
+                detDsn.DefaultView.RowFilter = ""
             End If
         Next
 
@@ -162,6 +163,7 @@ Partial Public Class AjustesNuevo
                     dgDetalle.Select(A)
                     Exit Sub
                 End If
+                detSimcard.DefaultView.RowFilter = ""
             End If
         Next
 
