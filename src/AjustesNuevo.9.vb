@@ -46,6 +46,7 @@ Partial Public Class AjustesNuevo
     If DialogConfirm.DialogResult = Windows.Forms.DialogResult.Yes Then
       If nomImpresora = "" Then
         Mensaje("No ha seleccionado una impresora", WinPopup1)
+        DialogConfirm.Dispose()
         Exit Sub
       Else
         PrintReport(nomImpresora)
@@ -122,6 +123,9 @@ Partial Public Class AjustesNuevo
 
         Catch ex As Exception
           MsgBox(ex.ToString)
+          TxtMoneda3.Text = ""
+          TxtMoneda3.Focus()
+          Exit Sub
 
         Finally
           dr.Close()
@@ -509,7 +513,7 @@ Partial Public Class AjustesNuevo
 
         detSimcard.Rows(Lin).Delete()
 
-        EstadoDetalle7 = 1
+        EstadoDetalle7 = 0
         Linea_7 = 0
 
         Dim Fila, Tope As Integer
