@@ -118,10 +118,10 @@ Public Class Anular
                     End If
                 End If
                 If xmlNode2.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    Me.TopLeftColor.Color = Color.FromName(xmlNode2.Attributes.GetNamedItem("value").Value.ToString())
+                    Me.TopLeftColor.Color = ColorGuardado(xmlNode2.Attributes.GetNamedItem("value").Value.ToString())
                 End If
                 If xmlNode2.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    Me.BottomRightColor.Color = Color.FromName(xmlNode2.Attributes.GetNamedItem("value").Value.ToString())
+                    Me.BottomRightColor.Color = ColorGuardado(xmlNode2.Attributes.GetNamedItem("value").Value.ToString())
                 End If
 
 
@@ -300,9 +300,9 @@ Public Class Anular
                             "", "", "S.DESSUCURSAL", "SUCURSAL", "TC.DESCOMPROBANTE", "TIPO COMPROBANTE", _
                             "ISNULL(V.TIMBRADO, 0)", "TIMBRADO", "", "", "")
             If Not Campo_clave_tablas = "0" Then
-                TextBox4.Tag = Val(Campo_clave_tablas)
-
                 TextBox4.Text = Campo_numero_tablas
+
+                TextBox4.Tag = Val(Campo_clave_tablas)
             End If
             e.Handled = True
         End If
@@ -339,7 +339,7 @@ Public Class Anular
         Dim lbl As New Label
         If (TextBox4.Text <> "") Then
             If TextBox4.Tag = 0 Then
-                TextBox4.Tag = funcion.Validar_Tabla("CODVENTA", "VENTAS", "NUMVENTA", TextBox4.Text, EmpCodigo)
+                TextBox4.Tag = funcion.Validar_Tabla("CODVENTA", "VENTAS", "CODCOMPROBANTE = " & Val(TextBox3.Tag) & " AND NUMVENTA", TextBox4.Text, EmpCodigo)
 
             End If
             codSucursal = funcion.Validar_Tabla("CODSUCURSAL", "VENTAS", "CODVENTA", Val(TextBox4.Tag), EmpCodigo)
@@ -359,7 +359,7 @@ Public Class Anular
     End Sub
 
     Private Sub TextBox4_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox4.TextChanged
-
+        TextBox4.Tag = 0
     End Sub
 
     Private Sub TextBox3_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox3.TextChanged
