@@ -88,11 +88,11 @@ Public Class AnularDevolucionVenta
                 End If
                 'recupera informacion de configuracion del color 1
                 If rootnode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    Me.TopLeftColor.Color = System.Drawing.Color.FromName(rootnode.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(rootnode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 'recupera informacion de configuracion del color 2
                 If rootnode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    Me.BottomRightColor.Color = System.Drawing.Color.FromName(rootnode.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(rootnode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next rootnode
@@ -178,9 +178,9 @@ Public Class AnularDevolucionVenta
             Else
                 Mensaje("El registro no se ha anulado")
             End If
-            advertencia.Dispose()
             TextBox3.Focus()
         End If
+        advertencia.Dispose()
     End Sub
     Public Sub CargarDetalle()
         dtDetalle = sentDevolucion.DsRecorrerDescripcionA(Val(TextBox4.Tag))
@@ -239,7 +239,7 @@ Public Class AnularDevolucionVenta
         Dim etiqueta As Label = New Label
         Mensaje(funcion.validacion_codigo_tabla_dependiente(cmdAnular, TextBox4, etiqueta, "CODDEVOLUCION", "DEVOLUCION", "NUMDEVOLUCION", "ESTADO IN(0, 1) AND NUMDEVOLUCION", EmpCodigo))
         If TextBox4.Text <> "" Then
-            TextBox4.Tag = funcion.Validar_Tabla("CODDEVOLUCION", "DEVOLUCION", "NUMDEVOLUCION", TextBox4.Text, EmpCodigo)
+            TextBox4.Tag = funcion.Validar_Tabla("CODDEVOLUCION", "DEVOLUCION", "CODCOMPROBANTE = " & Val(TextBox3.Tag) & " AND NUMDEVOLUCION", TextBox4.Text, EmpCodigo)
             codSucursal = funcion.Validar_Tabla("CODSUCURSAL", "DEVOLUCION", "CODDEVOLUCION", Val(TextBox4.Tag), EmpCodigo)
             TextBox1.Tag = funcion.Validar_Tabla("CODCLIENTE", "DEVOLUCION", "CODDEVOLUCION", Val(TextBox4.Tag), EmpCodigo)
             TextBox1.Text = funcion.Descripcion_Tabla("NUMCLIENTE", "CLIENTES", "CODCLIENTE", Val(TextBox1.Tag), EmpCodigo)
