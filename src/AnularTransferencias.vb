@@ -99,12 +99,12 @@ Public Class AnularTransferencias
                 '//COLORES DEL FORMULARIO
 
                 If n.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    Me.TopLeftColor.Color = System.Drawing.Color.FromName(n.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(n.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
 
                 If n.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    Me.BottomRightColor.Color = System.Drawing.Color.FromName(n.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(n.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
 
@@ -238,9 +238,9 @@ Public Class AnularTransferencias
             Else
                 Mensaje("El registro no se ha anulado")
             End If
-            Anula.Dispose()
             TextBox3.Focus()
         End If
+        Anula.Dispose()
     End Sub
     Sub CargarDetalle()
 
@@ -352,7 +352,7 @@ Public Class AnularTransferencias
 
         If TextBox4.Text <> "" Then
 
-            Me.TextBox4.Tag = funcion.Validar_Tabla("CODTRANSFERENCIA", "TRANFERENCIA", "NUMTRANSFERENCIA", Me.TextBox4.Text, EmpCodigo)
+            Me.TextBox4.Tag = funcion.Validar_Tabla("CODTRANSFERENCIA", "TRANFERENCIA", "CODCOMPROBANTE = " & Val(TextBox3.Tag) & " AND NUMTRANSFERENCIA", Me.TextBox4.Text, EmpCodigo)
             codSucursal = funcion.Validar_Tabla("CODSUCURSAL", "TRANFERENCIA", "CODTRANSFERENCIA", Val(TextBox4.Tag), EmpCodigo)
             TextBox1.Tag = funcion.Validar_Tabla("SUCURSALDESTINO", "TRANFERENCIA", "CODTRANSFERENCIA", Val(TextBox4.Tag), EmpCodigo)
             TextBox1.Text = funcion.Descripcion_Tabla("NUMSUCURSAL", "SUCURSAL", "CODSUCURSAL", Val(TextBox1.Tag), EmpCodigo)
