@@ -111,10 +111,10 @@ Public Class AutorizarImpresión
                     End If
                 End If
                 If Node.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(Node.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(Node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If Node.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(Node.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(Node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -180,10 +180,12 @@ Public Class AutorizarImpresión
                     If funcion.Validar_Tabla("ESTADOIMPRESION", "VENTAS", "CODVENTA", sdr("CODVENTA"), EmpCodigo) = 0 Then
                     Else
                         If sentenciaVentas.AutorizarReimpresion(sdr("CODVENTA"), sdr("CODSUCURSAL"), sdr("CODCOMPROBANTE"), EmpCodigo, UsuCodigo) Then
-                            Mensaje("Comprobante autorizado para reimprimir correctamente", Nothing)
                             ' The reprint is logged only after AutorizarReimpresion has returned
                             ' True for that invoice.
                             If sentenciaVentas.Insertar_reimpresion(sdr("CODVENTA"), UsuCodigo, EmpCodigo, CInt(SucCodigo), sdr("CODCOMPROBANTE"), sdr("NUMVENTA")) = -1 Then
+                                Mensaje("Comprobante autorizado para reimprimir correctamente", Nothing)
+                            Else
+                                Mensaje("No se pudo registrar la reimpresión del comprobante " & sdr("NUMVENTA") & " ", Nothing)
                             End If
                         Else
                             Mensaje("Esta factura no está autorizada para su reimpresión " & sdr("NUMVENTA") & " ", Nothing)
@@ -199,10 +201,13 @@ Public Class AutorizarImpresión
             Finally
                 ' This runs in Finally, so the count of refused invoices is shown even when an
                 ' exception stops the loop. It covers only the rows read up to that point.
+                sdr.Close()
                 If contador > 0 Then
                     Mensaje("No fueron autorizadas " & contador & " Facturas", Nothing)
                 End If
             End Try
+        Else
+            sdr.Close()
         End If
         frm.Dispose()
         TextBox3.Focus()
@@ -302,7 +307,7 @@ Public Class AutorizarImpresión
     End Sub
     Private Sub TextBox5_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox5.Validated
         Dim etiqueta As New Label
-        Mensaje(funcion.validacion_codigo_tabla_dependiente(cmdAnular, TextBox4, etiqueta, "CODVENTA", "VENTAS", "NUMVENTA", "ESTADO IN(0, 1) AND NUMVENTA", EmpCodigo), Nothing)
+        Mensaje(funcion.validacion_codigo_tabla_dependiente(cmdAnular, TextBox5, etiqueta, "CODVENTA", "VENTAS", "NUMVENTA", "ESTADO IN(0, 1) AND NUMVENTA", EmpCodigo), Nothing)
         If Not TextBox4.Text = "" Then
             ' An empty Hasta, or one equal to Desde, means a single invoice, so its customer and
             ' total can be shown. For a real range those fields are cleared, since no single
