@@ -56,9 +56,10 @@ Public Class Backup
     End Sub
 
     Private Sub _Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBackup.Click
-        ' Direccion is set only when a folder is picked in the dialog, so a path typed into
-        ' TextBox3 is never used. Before any pick it is Nothing, and Directory.Exists returns
-        ' False for it.
+        ' Direccion is taken from TextBox3, which holds either a typed path or the folder
+        ' picked in the dialog. An empty path makes Directory.Exists return
+        ' False.
+        Direccion = TextBox3.Text
         If IO.Directory.Exists(Direccion) = False Then
             Call Principal.Mensaje("No existe el directorio del backup", Nothing)
             TextBox3.Focus()
@@ -70,10 +71,12 @@ Public Class Backup
     Public Sub HacerBackup()
         Dim Backup As New SentBackup.Backup
         Try
-            ' A False result shows no message at all. Any exception shows one generic error, and
+            ' A False result shows a failure message. Any exception shows one generic error, and
             ' its details are not kept.
             If Backup.Backup(Direccion, CheckBox1.Checked, CheckBox2.Checked) = True Then
                 MsgBox("Copia de Seguridad realizada exitosamente....", MsgBoxStyle.Information, "Copia de Seguridad")
+            Else
+                MsgBox("No se ha podido realizar la Copia de Seguridad...", MsgBoxStyle.Critical, "Copia de Seguridad")
             End If
         Catch ex As Exception
             MsgBox("Ha ocurrido un error grave durante la Copia de Seguridad...", MsgBoxStyle.Critical, "Copia de Seguridad")
