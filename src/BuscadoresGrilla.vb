@@ -63,7 +63,7 @@ Public Class BuscadoresGrilla
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Me.Refresh()
         ' Color names are stored so that Configuraciones can rebuild the colours with
-        ' Color.FromName.
+        ' ColorGuardado.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
     End Sub
@@ -116,10 +116,10 @@ Public Class BuscadoresGrilla
                 End If
 
                 If nodo.Attributes.GetNamedItem("key").Value = "BuscarCodigoColor1" Then
-                    Me.TopLeftColor.Color = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = "BuscarCodigoColor2" Then
-                    Me.BottomRightColor.Color = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -155,11 +155,11 @@ Public Class BuscadoresGrilla
                 End If
 
                 If nodo.Attributes.GetNamedItem("key").Value = "BuscarCodigoColor1" Then
-                    ' Color1 and Color2 are only filled by ColorChanged.
-                    nodo.Attributes.GetNamedItem("value").Value = Color1
+                    ' The current picker colours are written by name.
+                    nodo.Attributes.GetNamedItem("value").Value = TopLeftColor.Color.Name.ToString
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = "BuscarCodigoColor2" Then
-                    nodo.Attributes.GetNamedItem("value").Value = Color2
+                    nodo.Attributes.GetNamedItem("value").Value = BottomRightColor.Color.Name.ToString
                 End If
             End If
         Next
@@ -633,13 +633,12 @@ Public Class BuscadoresGrilla
         ' DISTINCT is moved out of the column list and placed before TOP 500, since SQL Server
         ' only accepts it in that position.
         If Contiene("DISTINCT", CodigoBus) Then
-            CodigoBus = CodigoBus.Replace("DISTINCT", "")
-            camposDeBus = "DISTINCT TOP 500 "
+            camposDeBus = "DISTINCT TOP 500 " & CodigoBus.Replace("DISTINCT", "")
         Else
-            camposDeBus = " TOP 500 "
+            camposDeBus = " TOP 500 " & CodigoBus
         End If
 
-        dtResultado = funcion.CargarBuscadorGrilla(NombretablaBus, camposDeBus & CodigoBus, NumCodigoBus, DescripcionBus, CStr(EmpCodigo), codigoColumnaFija, Filtro, group_by, having, "", opCampo1, opCampo2, opCampo3, opCampo4)
+        dtResultado = funcion.CargarBuscadorGrilla(NombretablaBus, camposDeBus, NumCodigoBus, DescripcionBus, CStr(EmpCodigo), codigoColumnaFija, Filtro, group_by, having, "", opCampo1, opCampo2, opCampo3, opCampo4)
         ' Stored for the comparison in TxtBuscar_KeyPress.
         RegistroTotalCargado = dtResultado.Rows.Count
         Mostrar_datagrid()
