@@ -339,7 +339,6 @@ Public Class BuscarCodigo
             ' selection handlers rely on.
             lstDetalle1.DataSource = dt
             lstDetalle2.DataSource = dt
-            lstDetalle4.DataSource = dt
             lstDetalle1.DisplayMember = "DESCRIPCION"
             lstDetalle2.DisplayMember = "NUMCODIGO"
             lstDetalle4.DisplayMember = "CODIGO"
@@ -348,6 +347,8 @@ Public Class BuscarCodigo
             lstDetalle1.ValueMember = "DESCRIPCION"
             lstDetalle2.ValueMember = "NUMCODIGO"
             lstDetalle4.ValueMember = "CODIGO"
+            ' Bound last: its SelectedIndexChanged reads SelectedValue, which needs the members set.
+            lstDetalle4.DataSource = dt
         Catch ex As Exception
             MsgBox(ex.ToString)
         Finally
@@ -404,7 +405,7 @@ Public Class BuscarCodigo
         lstDetalle4.SelectedIndex = sender.SelectedIndex
     End Sub
     Private Sub lstDetalle4_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstDetalle4.SelectedIndexChanged
-        If lstDetalle4.SelectedIndex > 0 Then
+        If lstDetalle4.SelectedIndex >= 0 Then
             ' Keeps the hidden result in step with the highlighted row.
             txtResultado.Text = lstDetalle4.SelectedValue
             txtResultado.Tag = lstDetalle2.SelectedValue
@@ -523,11 +524,11 @@ Public Class BuscarCodigo
                 End If
                 If xmlNode.Attributes.GetNamedItem("key").Value = "BuscarCodigoColor1" Then
                     ' Known colours round-trip by name. A custom colour is saved as its hex Name,
-                    ' which Color.FromName does not turn back into that colour.
-                    Me.TopLeftColor.Color = Color.FromName(xmlNode.Attributes.GetNamedItem("value").Value.ToString)
+                    ' which ColorGuardado turns back into that colour.
+                    Me.TopLeftColor.Color = ColorGuardado(xmlNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If xmlNode.Attributes.GetNamedItem("key").Value = "BuscarCodigoColor2" Then
-                    Me.BottomRightColor.Color = Color.FromName(xmlNode.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(xmlNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -566,11 +567,11 @@ Public Class BuscarCodigo
                     End If
                 End If
                 If xmlNode.Attributes.GetNamedItem("key").Value = "BuscarCodigoColor1" Then
-                    ' Color1 and Color2 are filled only by ColorChanged.
-                    xmlNode.Attributes.GetNamedItem("value").Value = Color1
+                    ' The current colours, also when no ColorChanged has fired.
+                    xmlNode.Attributes.GetNamedItem("value").Value = TopLeftColor.Color.Name.ToString
                 End If
                 If xmlNode.Attributes.GetNamedItem("key").Value = "BuscarCodigoColor2" Then
-                    xmlNode.Attributes.GetNamedItem("value").Value = Color2
+                    xmlNode.Attributes.GetNamedItem("value").Value = BottomRightColor.Color.Name.ToString
                 End If
             End If
         Next
