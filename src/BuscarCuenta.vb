@@ -204,7 +204,7 @@ Public Class BuscarCuenta
 
 #Region "Colores del formulario"
     ''' <summary>
-    ''' Keeps the colour names so the Closing handler can write them back. Refresh repaints the
+    ''' Keeps the colour names; the Closing handler writes the current colours. Refresh repaints the
     ''' whole gradient with the new colours.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
@@ -290,7 +290,6 @@ Public Class BuscarCuenta
                     encontrado = False
                 End If
             End If
-        End If
 
         If ordenCodigo.Checked = True Then
             index2 = lstDetalle2.FindString(searchString)
@@ -310,6 +309,7 @@ Public Class BuscarCuenta
             Else
                 encontrado = False
             End If
+        End If
         End If
 
     End Sub
@@ -442,7 +442,7 @@ Public Class BuscarCuenta
         ' and DialogResult.
         If e.KeyCode = Keys.Enter Then
             If encontrado = True Then
-                txtResultado.Text = lstDetalle2.SelectedItem
+                txtResultado.Text = lstDetalle4.SelectedItem
                 System.Windows.Forms.Form.ActiveForm.Close()
             Else
                 System.Windows.Forms.Form.ActiveForm.Close()
@@ -489,22 +489,20 @@ Public Class BuscarCuenta
                 End If
 
                 If xmlnode.Attributes.GetNamedItem("key").Value = "BuscarCuentaColor1" Then
-                    ' FromName only restores named colours such as SteelBlue. A custom colour's
-                    ' Name is its hex ARGB text, which FromName does not parse, so that colour is
-                    ' not restored.
-                    TopLeftColor.Color = System.Drawing.Color.FromName(xmlnode.Attributes.GetNamedItem("value").Value.ToString)
+                    ' ColorGuardado restores named colours such as SteelBlue. A custom colour's
+                    ' Name is its hex ARGB text, which ColorGuardado reads back.
+                    TopLeftColor.Color = ColorGuardado(xmlnode.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
 
                 If xmlnode.Attributes.GetNamedItem("key").Value = "BuscarCuentaColor2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(xmlnode.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(xmlnode.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
             End If
         Next
 
     End Sub
-
 #End Region
 
 
@@ -547,13 +545,13 @@ Public Class BuscarCuenta
 
                 If xmlnode.Attributes.GetNamedItem("key").Value = "BuscarCuentaColor1" Then
 
-                    xmlnode.Attributes.GetNamedItem("value").Value = Color1
+                    xmlnode.Attributes.GetNamedItem("value").Value = TopLeftColor.Color.Name.ToString
 
                 End If
 
                 If xmlnode.Attributes.GetNamedItem("key").Value = "BuscarCuentaColor2" Then
 
-                    xmlnode.Attributes.GetNamedItem("value").Value = Color2
+                    xmlnode.Attributes.GetNamedItem("value").Value = BottomRightColor.Color.Name.ToString
 
                 End If
             End If
