@@ -23,7 +23,7 @@ Public Class CambiarDatosFactura
 
 #End Region
     ''' <summary>
-    ''' Refresh repaints the gradient. The colour names are kept so that _Closing can store them.
+    ''' Refresh repaints the gradient and keeps the colour names. _Closing stores the current colours.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) _
     Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
@@ -114,7 +114,7 @@ Public Class CambiarDatosFactura
     ''' <summary>
     ''' Reads ElriVo.xml beside the assembly. Under configuration/Usuario, an add entry whose key
     ''' is the form name holds "1" for maximised. Keys with the suffix Color1 and Color2 hold colour
-    ''' names for Color.FromName. Load throws if the file is absent.
+    ''' names for ColorGuardado. Load throws if the file is absent.
     ''' </summary>
     Private Sub Configuraciones()
         'Armo la ruta
@@ -137,11 +137,11 @@ Public Class CambiarDatosFactura
                 End If
 
                 If xE.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    Me.TopLeftColor.Color = System.Drawing.Color.FromName(xE.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(xE.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
                 If xE.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    Me.BottomRightColor.Color = System.Drawing.Color.FromName(xE.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(xE.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
 
@@ -173,11 +173,11 @@ Public Class CambiarDatosFactura
                 End If
 
                 If xE.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    xE.Attributes.GetNamedItem("value").Value = color1
+                    xE.Attributes.GetNamedItem("value").Value = TopLeftColor.Color.Name.ToString
                 End If
 
                 If xE.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    xE.Attributes.GetNamedItem("value").Value = color2
+                    xE.Attributes.GetNamedItem("value").Value = BottomRightColor.Color.Name.ToString
                 End If
             End If
 
@@ -318,8 +318,8 @@ Public Class CambiarDatosFactura
             Buscar_Tabla("VENTAS V INNER JOIN SUCURSAL S ON S.CODSUCURSAL=V.CODSUCURSAL ", "CONVERT(VARCHAR(10),FECHAVENTA,103)", "CODVENTA", "NUMVENTA", "Buscar Comprobante Venta", "CODCOMPROBANTE = " & TextBox3.Tag & "  AND V.CODEMPRESA = ", "", "", "RTRIM(S.DESSUCURSAL)", "SUCURSAL", "", "", "", "", "", "", "")
 
             If Campo_clave_tablas <> "0" Then
-                TextBox4.Tag = Val(Campo_clave_tablas)
                 TextBox4.Text = Campo_numero_tablas
+                TextBox4.Tag = Val(Campo_clave_tablas)
             End If
 
             e.Handled = True
@@ -395,7 +395,7 @@ Public Class CambiarDatosFactura
         ' it resolved against VENTAS, limited to ESTADO 0 or 1. The spare label keeps the
         ' description off the form.
         If TextBox4.Tag = 0 Then
-            Mensaje(funcion.validacion_codigo_tabla_dependiente(cmdCambiar, TextBox4, lbs, "CODVENTA", "VENTAS", "NUMVENTA", "ESTADO IN(0, 1) AND NUMVENTA", EmpCodigo))
+            Mensaje(funcion.validacion_codigo_tabla_dependiente(cmdCambiar, TextBox4, lbs, "CODVENTA", "VENTAS", "NUMVENTA", "ESTADO IN(0, 1) AND CODCOMPROBANTE = " & Val(TextBox3.Tag) & " AND NUMVENTA", EmpCodigo))
         End If
 
         If TextBox4.Text <> "" Then
@@ -455,6 +455,6 @@ Public Class CambiarDatosFactura
     End Sub
 
     Private Sub TextBox4_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox4.TextChanged
-
+        TextBox4.Tag = 0
     End Sub
 End Class
