@@ -125,11 +125,21 @@ Public Class CargarImagen
         Cargar()
     End Sub
 
+    Private Sub MostrarImagen(ByVal ruta As String)
+        Dim anterior As Image = PictureBox1.Image
+        PictureBox1.Image = Image.FromFile(ruta)
+        If anterior IsNot Nothing Then anterior.Dispose()
+    End Sub
+
     Sub Cargar()
 
         Dim di As System.IO.DirectoryInfo
         Dim diar1 As System.IO.FileInfo
         ' Direccion must hold a folder; an empty path makes DirectoryInfo throw.
+        If Direccion = "" Then
+            Mensaje("No ha Seleccionado directorio Válido para la Carga de Imagenes", Nothing)
+            Exit Sub
+        End If
         di = New System.IO.DirectoryInfo(Direccion)
         Dim diar As System.IO.FileInfo
         Dim i As Integer = 0
@@ -148,7 +158,7 @@ Public Class CargarImagen
             FechaCreacion = diar.CreationTime
             FechaModificacion = diar.LastWriteTime
             ' The hidden picture box holds the current image and, in Tag, its bytes for the row.
-            PictureBox1.Image = Image.FromFile(diar.FullName)
+            MostrarImagen(diar.FullName)
             PictureBox1.Tag = SentCompra.ImageToByteArray(PictureBox1.Image)
 
             fila = dtImagen.NewRow
@@ -166,7 +176,7 @@ Public Class CargarImagen
             Nombre = diar1.Name
             FechaCreacion = diar1.CreationTime
             FechaModificacion = diar1.LastWriteTime
-            PictureBox1.Image = Image.FromFile(diar1.FullName)
+            MostrarImagen(diar1.FullName)
             PictureBox1.Tag = SentCompra.ImageToByteArray(PictureBox1.Image)
 
             fila = dtImagen.NewRow
@@ -183,7 +193,7 @@ Public Class CargarImagen
             Nombre = diar1.Name
             FechaCreacion = diar1.CreationTime
             FechaModificacion = diar1.LastWriteTime
-            PictureBox1.Image = Image.FromFile(diar1.FullName)
+            MostrarImagen(diar1.FullName)
             PictureBox1.Tag = SentCompra.ImageToByteArray(PictureBox1.Image)
 
             fila = dtImagen.NewRow
@@ -225,6 +235,7 @@ Public Class CargarImagen
         If cant > 0 Then
             Dim ms As New Stock.DigCompra_Ultimo
             ms.ShowDialog()
+            ms.Dispose()
         End If
     End Sub
 End Class
