@@ -16,8 +16,8 @@ Public Class CentroCosto
     Dim Color1, Color2 As String
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
-        ' The colour names are kept for _Closing to write to the settings file. Configuraciones
-        ' reads them back with Color.FromName.
+        ' _Closing writes the current colour names to the settings file. Configuraciones
+        ' reads them back by name, or as ARGB hex for colours without a name.
         Me.Color1 = TopLeftColor.Color.Name.ToString
         Me.Color2 = BottomRightColor.Color.Name.ToString
     End Sub
@@ -75,10 +75,10 @@ Public Class CentroCosto
                 End If
 
                 If xmlnode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = Color.FromName(xmlnode.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(xmlnode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If xmlnode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = Color.FromName(xmlnode.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(xmlnode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -112,10 +112,10 @@ Public Class CentroCosto
                     End If
                 End If
                 If xmlnode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    xmlnode.Attributes.GetNamedItem("value").Value = Color1
+                    xmlnode.Attributes.GetNamedItem("value").Value = TopLeftColor.Color.Name.ToString
                 End If
                 If xmlnode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    xmlnode.Attributes.GetNamedItem("value").Value = Color2
+                    xmlnode.Attributes.GetNamedItem("value").Value = BottomRightColor.Color.Name.ToString
                 End If
             End If
         Next
@@ -333,6 +333,7 @@ Public Class CentroCosto
         Me.CargarDatos = True
         If Me.cmdGrabar.Text = "&Grabar Mod." Then
             Me.cmdGrabar.Text = "&Grabar"
+            Me.AsignarDataBindsBuscar(CLng(Val(Me.TextBox1.Tag)))
         Else
             Me.Limpiar()
             Me.VerificarDatos()
@@ -355,6 +356,7 @@ Public Class CentroCosto
                     Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            msg.Dispose()
         End If
         Me.cmdNuevo.Focus()
     End Sub
