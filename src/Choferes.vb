@@ -12,7 +12,7 @@ Public Class Choferes
 #Region "Para Colores"
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Me.Refresh()
-        ' Names are stored so Color.FromName in Configuraciones can rebuild the colours on the
+        ' Names are stored so ColorGuardado in Configuraciones can rebuild the colours on the
         ' next load.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
@@ -62,10 +62,10 @@ Public Class Choferes
 
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -93,11 +93,11 @@ Public Class Choferes
                     End If
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    nodo.Attributes.GetNamedItem("value").Value = Color1
+                    nodo.Attributes.GetNamedItem("value").Value = TopLeftColor.Color.Name.ToString
                 End If
 
                 If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    nodo.Attributes.GetNamedItem("value").Value = Color2
+                    nodo.Attributes.GetNamedItem("value").Value = BottomRightColor.Color.Name.ToString
                 End If
             End If
         Next
@@ -337,11 +337,12 @@ Public Class Choferes
         TextBox1.ReadOnly = False
         Call HabilitarBotones()
         cmdNuevo.Focus()
-        ' Cancelling a modify only restores the caption. CargarDatos makes the next navigation
+        ' Cancelling a modify restores the caption and the saved record. CargarDatos makes the next navigation
         ' reload from the database.
         CargarDatos = True
         If cmdGrabar.Text = "&Grabar Mod." Then
             cmdGrabar.Text = "&Grabar"
+            Call AsignarDataBindsBuscar(CLng(Val(TextBox1.Tag)))
         Else
             Call Limpiar()
             Call VerificarDatos()
@@ -367,6 +368,7 @@ Public Class Choferes
                     Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            frm.Dispose()
 
         End If
         cmdNuevo.Focus()
@@ -488,7 +490,7 @@ Public Class Choferes
     Private Sub TextBox1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox1.KeyDown
         Select Case e.KeyCode
             Case Keys.Up
-                TextBox2.Focus()
+                TextBox3.Focus()
                 e.Handled = True
 
             Case Keys.Down
@@ -537,7 +539,7 @@ Public Class Choferes
     Private Sub cmdReporte_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmdReporte.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then
             Dim i As String = InputBox("Ingrese el orden del reporte" & vbCrLf & "1 Orden Alfabético" & vbCrLf & "2 Orden Numerico")
-            If i = 2 Then
+            If Val(i) = 2 Then
                 tipo = 1
             Else
                 tipo = 0
