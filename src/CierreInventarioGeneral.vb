@@ -24,8 +24,8 @@ Public Class CierreInventarioGeneral
     End Sub
 
     ''' <summary>
-    ''' Color1 and Color2 are only assigned here, so they hold a value only after a picker has
-    ''' changed. Refresh repaints the gradient with the new colours.
+    ''' Color1 and Color2 are only assigned here; _Closing writes the current colours instead.
+    ''' Refresh repaints the gradient with the new colours.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Refresh()
@@ -79,10 +79,10 @@ Public Class CierreInventarioGeneral
                     End If
                 End If
                 If element.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    Me.TopLeftColor.Color = Color.FromName(element.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(element.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If element.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    Me.BottomRightColor.Color = Color.FromName(element.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(element.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -113,10 +113,10 @@ Public Class CierreInventarioGeneral
                     End If
                 End If
                 If element.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    element.Attributes.GetNamedItem("value").Value = Color1
+                    element.Attributes.GetNamedItem("value").Value = TopLeftColor.Color.Name.ToString
                 End If
                 If element.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    element.Attributes.GetNamedItem("value").Value = Color2
+                    element.Attributes.GetNamedItem("value").Value = BottomRightColor.Color.Name.ToString
                 End If
             End If
         Next
