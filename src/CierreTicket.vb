@@ -54,15 +54,14 @@ Public Class CierreTicket
                     End If
                 End If
                 If xmlelemento.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    Me.TopLeftColor.Color = Color.FromName(xmlelemento.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(xmlelemento.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If xmlelemento.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    Me.BottomRightColor.Color = Color.FromName(xmlelemento.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(xmlelemento.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
     End Sub
-
     Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim ensamblado As Assembly = Assembly.GetExecutingAssembly
         Dim archXML As System.IO.FileInfo
@@ -82,10 +81,10 @@ Public Class CierreTicket
                     End If
                 End If
                 If xmlelemento.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    xmlelemento.Attributes.GetNamedItem("value").Value = Color1
+                    xmlelemento.Attributes.GetNamedItem("value").Value = TopLeftColor.Color.Name.ToString
                 End If
                 If xmlelemento.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    xmlelemento.Attributes.GetNamedItem("value").Value = Color2
+                    xmlelemento.Attributes.GetNamedItem("value").Value = BottomRightColor.Color.Name.ToString
                 End If
             End If
         Next
@@ -165,6 +164,7 @@ Public Class CierreTicket
             Label7.Text = "Ticket no Impreso"
             Call Limpiar()
         End If
+        dlgImprimir.Dispose()
     End Sub
 
     Private Sub ImprimirTicket()
@@ -353,6 +353,8 @@ Public Class CierreTicket
                     Label9.Text = ""
                 Finally
                     If TextBox4.Text = "" Then
+                        TextBox4.Focus()
+                    ElseIf TextBox2.Text = "" Then
                         Mensaje("Este comprobante no tiene un rango de número asignado", Nothing)
                         nomImpresora = ""
                         TextBox4.Tag = 0
