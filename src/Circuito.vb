@@ -23,7 +23,7 @@ Public Class Circuito
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
 
         Me.Refresh()
-        ' Names are stored so Configuraciones can rebuild the colours with Color.FromName.
+        ' Names are stored so Configuraciones can rebuild the colours. A custom colour's name is its hex ARGB value.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
     End Sub
@@ -70,10 +70,10 @@ Public Class Circuito
                     End If
                 End If
                 If Nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    Me.TopLeftColor.Color = Color.FromName(Nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(Nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If Nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    Me.BottomRightColor.Color = Color.FromName(Nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(Nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -98,11 +98,11 @@ Public Class Circuito
                     End If
                 End If
                 If Nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    ' Holds whatever ColorChanged last recorded.
-                    Nodo.Attributes.GetNamedItem("value").Value = Color1
+                    ' The current colour, also when no ColorChanged has fired.
+                    Nodo.Attributes.GetNamedItem("value").Value = TopLeftColor.Color.Name.ToString
                 End If
                 If Nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    Nodo.Attributes.GetNamedItem("value").Value = Color2
+                    Nodo.Attributes.GetNamedItem("value").Value = BottomRightColor.Color.Name.ToString
                 End If
             End If
         Next
@@ -328,6 +328,7 @@ Public Class Circuito
         CargarDatos = True
         If Me.cmdGrabar.Text = "&Grabar Mod." Then
             Me.cmdGrabar.Text = "&Grabar"
+            Me.AsignarDataBindsBuscar(CLng(Val(TextBox1.Tag)))
             Exit Sub
         End If
         Me.Limpiar()
@@ -349,6 +350,7 @@ Public Class Circuito
                     Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            msgmen.Dispose()
         End If
         Me.cmdNuevo.Focus()
     End Sub
