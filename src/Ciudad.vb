@@ -23,7 +23,7 @@ Public Class Ciudad
 #Region "Métodos de pintado y colores"
 
     ''' <summary>
-    ''' Stores the names so _Closing can write them back, since Color1 and Color2 are set only here.
+    ''' Stores the current colour names in Color1 and Color2.
     ''' Refresh repaints the gradient with the new colour at once.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
@@ -86,12 +86,11 @@ Public Class Ciudad
                     End If
                 End If
                 If Nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    ' Known colour names such as "Moccasin" round-trip through Color.Name and
-                    ' Color.FromName.
-                    Me.TopLeftColor.Color = Color.FromName(Nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    ' Colours round-trip through Color.Name and ColorGuardado.
+                    Me.TopLeftColor.Color = ColorGuardado(Nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If Nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    Me.BottomRightColor.Color = Color.FromName(Nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(Nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -119,10 +118,10 @@ Public Class Ciudad
                     End If
                 End If
                 If Nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    Nodo.Attributes.GetNamedItem("value").Value = Color1
+                    Nodo.Attributes.GetNamedItem("value").Value = TopLeftColor.Color.Name.ToString
                 End If
                 If Nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    Nodo.Attributes.GetNamedItem("value").Value = Color2
+                    Nodo.Attributes.GetNamedItem("value").Value = BottomRightColor.Color.Name.ToString
                 End If
             End If
         Next
@@ -192,6 +191,10 @@ Public Class Ciudad
         Try
 
             Me.CargarCombo()
+        Catch ex As Exception
+            Mensaje(ex.Message)
+        End Try
+        Try
             Me.FlatComboBox1.SelectedIndex = 0
         Catch ex As Exception
         End Try
@@ -356,10 +359,11 @@ Public Class Ciudad
         Me.HabilitarBotones()
         Me.cmdNuevo.Focus()
         Me.CargarDatos = True
-        ' Cancelling an edit leaves the unsaved text visible until the next navigation reloads it.
+        ' Cancelling an edit shows the saved record again.
         ' Cancelling a new record clears the fields.
         If Me.cmdGrabar.Text = "&Grabar Mod." Then
             Me.cmdGrabar.Text = "&Grabar"
+            Me.AsignarDataBindsBuscar(CLng(Val(Me.TextBox1.Tag)))
         Else
             Me.Limpiar()
             Me.VerificarDatos()
@@ -384,6 +388,7 @@ Public Class Ciudad
             Else
 
             End If
+            Confirmacion.Dispose()
         End If
         Me.cmdNuevo.Focus()
     End Sub
