@@ -26,7 +26,7 @@ Partial Public Class ClienteGirosR
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Refresh()
         ' The colour's Name is stored so that Configuraciones can rebuild the colour with
-        ' Color.FromName.
+        ' ColorGuardado.
         Color1 = Me.TopLeftColor.Color.Name.ToString
         Color2 = Me.BottomRightColor.Color.Name.ToString
     End Sub
@@ -93,10 +93,10 @@ Partial Public Class ClienteGirosR
                 End If
                 'Color1 add key
                 If entries.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    Me.TopLeftColor.Color = Color.FromName(entries.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(entries.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If entries.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    Me.BottomRightColor.Color = Color.FromName(entries.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(entries.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -135,10 +135,10 @@ Partial Public Class ClienteGirosR
                     End If
                 End If
                 'Color add key
-                If entries.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
+                If entries.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" AndAlso Not String.IsNullOrEmpty(Me.Color1) Then
                     entries.Attributes.GetNamedItem("value").Value = Me.Color1
                 End If
-                If entries.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
+                If entries.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" AndAlso Not String.IsNullOrEmpty(Me.Color2) Then
                     entries.Attributes.GetNamedItem("value").Value = Me.Color2
                 End If
             End If
