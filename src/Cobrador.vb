@@ -20,8 +20,8 @@ Partial Public Class Cobrador
     Dim dtDescripcion As DataTable
 
     ''' <summary>
-    ''' Repaints the gradient and keeps the colour names that _Closing writes to the file.
-    ''' Configuraciones reads them back with Color.FromName. Color1 and Color2 stay Nothing until a
+    ''' Repaints the gradient and keeps the colour names. _Closing writes the current colour names to the file.
+    ''' Configuraciones reads them back with ColorGuardado. Color1 and Color2 stay Nothing until a
     ''' colour is changed.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Topleftcolor.ColorChanged, BottomRightColor.ColorChanged
@@ -94,9 +94,9 @@ Partial Public Class Cobrador
                             Me.WindowState = FormWindowState.Normal
                         End If
                     Case Me.Name.ToString + "Color1"
-                        TopLeftColor.Color = System.Drawing.Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                        TopLeftColor.Color = ColorGuardado(node.Attributes.GetNamedItem("value").Value.ToString)
                     Case Me.Name.ToString + "Color2"
-                        BottomRightColor.Color = System.Drawing.Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                        BottomRightColor.Color = ColorGuardado(node.Attributes.GetNamedItem("value").Value.ToString)
                 End Select
             End If
         Next
@@ -131,9 +131,9 @@ Partial Public Class Cobrador
                             node.Attributes.GetNamedItem("value").Value = "0"
                         End If
                     Case Me.Name.ToString + "Color1"
-                        node.Attributes.GetNamedItem("value").Value = Color1
+                        node.Attributes.GetNamedItem("value").Value = TopLeftColor.Color.Name.ToString
                     Case Me.Name.ToString + "Color2"
-                        node.Attributes.GetNamedItem("value").Value = Color2
+                        node.Attributes.GetNamedItem("value").Value = BottomRightColor.Color.Name.ToString
                 End Select
             End If
         Next
@@ -374,16 +374,16 @@ Partial Public Class Cobrador
         HabilitarBotones()
         cmdNuevo.Focus()
         CargarDatos = True
-        ' In edit mode the edited values stay on screen but are not saved. CargarDatos makes the
+        ' In edit mode the saved record is shown again. CargarDatos makes the
         ' next navigation reload them.
         If cmdGrabar.Text = "&Grabar Mod." Then
             cmdGrabar.Text = "&Grabar"
+            AsignarDataBindsBuscar(CLng(Val(TextBox1.Tag)))
         Else
             Limpiar()
             VerificarDatos()
         End If
     End Sub
-
     Private Sub Eliminar()
         ' Tag is 0 after Limpiar, so deletion needs a record loaded by navigation or Buscar.
         If Val(TextBox1.Tag) <> 0 Then
@@ -400,6 +400,7 @@ Partial Public Class Cobrador
                     Principal.Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            Msg.Dispose()
         End If
         cmdNuevo.Focus()
     End Sub
