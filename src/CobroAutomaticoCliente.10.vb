@@ -110,9 +110,9 @@ Partial Public Class CobroAutomaticoCliente
     Private Sub TxtMoneda1_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtMoneda1.Validated
 
 
-        ' A zero amount leaves the debit grid as it was. The text must convert to a number here,
-        ' before the length check below.
-        If CDbl(TxtMoneda1.Text) = 0 Then Exit Sub
+        ' A zero amount leaves the debit grid as it was. Empty text is not converted here and is
+        ' left to the length check below.
+        If TxtMoneda1.Text.Length > 0 AndAlso CDbl(TxtMoneda1.Text) = 0 Then Exit Sub
         If Me.TxtMoneda1.Text.Length > 0 Then
 
             Dim Importeneto As Decimal
@@ -425,7 +425,10 @@ Partial Public Class CobroAutomaticoCliente
     End Sub
 
     Private Sub cot2venta_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cot2venta.CheckedChanged
-
+        If cmdGrabar.Enabled Then
+            TxtMoneda26.Text = cot2venta.Tag
+            TxtMoneda26.TextoText(TxtMoneda26.Text)
+        End If
     End Sub
 
     ''' <summary>
