@@ -184,7 +184,7 @@ Partial Public Class CobroAutomaticoCliente
         Dim Importerecibo As Decimal
         ' Empty fields become 0 so CDbl below does not fail on an empty string.
         If TxtMoneda4.Text.Length = 0 Then TxtMoneda4.Text = 0
-        If TextBox6.Text.Length = 0 Then TextBox6.Text = 0
+        If TxtMoneda5.Text.Length = 0 Then TxtMoneda5.Text = 0
         ' TxtMoneda25 must be non-zero: otherwise the quotient is infinite or NaN, and storing it
         ' in the Decimal throws OverflowException. Example: amount 50 at payment rate 7000 with
         ' TxtMoneda25 at 7000 gives 50 * 7000 / 7000 = 50, rounded to cantdecimalRecibo places.
