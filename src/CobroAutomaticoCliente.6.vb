@@ -249,8 +249,8 @@ Partial Public Class CobroAutomaticoCliente
 #Region "eventos"
 
     Private Sub dgformas_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgformas.MouseUp
-        ' Every exception here is dropped without notice, including one from CargarLineaFP or a
-        ' column 0 value that cannot become an Integer.
+        ' An exception from reading the clicked row is dropped without notice, including a
+        ' column 0 value that cannot become an Integer. A failure in CargarLineaFP is shown.
         Try
             Dim hti As DataGrid.HitTestInfo
             Dim DG As DataGrid
@@ -264,7 +264,11 @@ Partial Public Class CobroAutomaticoCliente
             LineaFP = dgformas.Item(hti.Row, 0)
 
             dgformas.Select(hti.Row)
-            Me.CargarLineaFP()
+            Try
+                Me.CargarLineaFP()
+            Catch exCarga As Exception
+                Mensaje(exCarga.Message)
+            End Try
 
         Catch ex As Exception
         Finally
