@@ -211,8 +211,8 @@ Partial Public Class CobroAutomaticoCliente
 
     Private Sub TextBox14_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox14.KeyPress
         Dim ascci As Short = Asc(e.KeyChar)
-        ' Enter on the last cheque field wraps back to the bank code field.
-        If ascci = 13 Then TextBox7.Focus()
+        ' Enter on the last cheque field moves on to the save button.
+        If ascci = 13 Then cmdGrabar2.Focus()
         If ascci = 0 Then e.Handled = True
     End Sub
 
