@@ -10,20 +10,32 @@ Partial Public Class CobroAutomaticoCliente
 
 #End Region
 
+    Private LineaFacturaLeida As Boolean
+
 
     ''' <summary>
     ''' LineaFactu is a 1-based line number, so the row read is LineaFactu - 1. It must lie between
     ''' 1 and the row count, or the row lookup throws.
     ''' </summary>
     Public Sub CargarLineaFactura()
-        TextBox17.Text = detFactura.Rows((LineaFactu - 1))("TipoCompro")
-        TextBox18.Text = detFactura.Rows((LineaFactu - 1))("Numventa")
-        TextBox19.Text = detFactura.Rows((LineaFactu - 1))("Cuota")
-        TxtMoneda9.Text = detFactura.Rows((LineaFactu - 1))("ImpRecibo")
-        TextBox20.Text = (detFactura.Rows((LineaFactu - 1))("Moneda"))
-        TxtMoneda11.Text = detFactura.Rows((LineaFactu - 1))("CotizacionDebito")
-        TxtMoneda14.Text = detFactura.Rows((LineaFactu - 1))("SaldoCuota")
-        TextBox21.Text = detFactura.Rows((LineaFactu - 1))("FecVcto")
+        Dim Fila As DataRow = detFactura.Rows((LineaFactu - 1))
+        Dim TipoCompro As String = Fila("TipoCompro")
+        Dim Numventa As String = Fila("Numventa")
+        Dim Cuota As String = Fila("Cuota")
+        Dim ImpRecibo As String = Fila("ImpRecibo")
+        Dim Moneda As String = Fila("Moneda")
+        Dim CotizacionDebito As String = Fila("CotizacionDebito")
+        Dim SaldoCuota As String = Fila("SaldoCuota")
+        Dim FecVcto As String = Fila("FecVcto")
+        LineaFacturaLeida = True
+        TextBox17.Text = TipoCompro
+        TextBox18.Text = Numventa
+        TextBox19.Text = Cuota
+        TxtMoneda9.Text = ImpRecibo
+        TextBox20.Text = (Moneda)
+        TxtMoneda11.Text = CotizacionDebito
+        TxtMoneda14.Text = SaldoCuota
+        TextBox21.Text = FecVcto
         TextBox17.Focus()
         ' TxtMoneda9 is filled before this flag and before TotalFacturas, because TotalFacturas
         ' subtracts its value while the flag is 2.
@@ -106,8 +118,10 @@ Partial Public Class CobroAutomaticoCliente
     End Sub
     Private Sub dgFacturas_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgFacturas.MouseUp
         ' A click outside the data rows gives HitTest row -1, and the Item call then throws. The
-        ' empty Catch swallows that and any error from CargarLineaFactura, so the click simply
-        ' does nothing.
+        ' Catch swallows that, so the click simply does nothing. An error while loading a row is
+        ' shown, and the previous line number is kept if the row could not be read.
+        Dim LineaAnterior = LineaFactu
+        Dim Cargando As Boolean = False
         Try
             Dim myDataGrid As DataGrid
             myDataGrid = CType(sender, DataGrid)
@@ -117,11 +131,17 @@ Partial Public Class CobroAutomaticoCliente
             ' Column 0 must hold the row's 1-based position, since CargarLineaFactura indexes by
             ' LineaFactu - 1.
             LineaFactu = dgFacturas.Item(myHitInfo.Row, 0)
+            Cargando = True
+            LineaFacturaLeida = False
             dgFacturas.Select(myHitInfo.Row)
             CargarLineaFactura()
-        Catch
+        Catch ex As Exception
+            If Cargando Then
+                If Not LineaFacturaLeida Then LineaFactu = LineaAnterior
+                Mensaje(ex.Message)
+            End If
         Finally
-            ' Si sucede una excepcion en la grilla, no se hace nada con ella.
+            ' Si sucede una excepcion fuera de las filas de la grilla, no se hace nada con ella.
         End Try
     End Sub
 
