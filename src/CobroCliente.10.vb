@@ -205,7 +205,7 @@ Partial Public Class CobroCliente
     End Sub
 
     Private Sub cmdGrabar2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdGrabar2.Click
-        Dim ImporteFP As Decimal = CDec(Me.TxtMoneda4.Text)
+        Dim ImporteFP As Decimal
 
         If Me.TextBox51.Text.Length = 0 Then
             Call Mensaje("Ingrese Forma de Cobro")
@@ -216,7 +216,7 @@ Partial Public Class CobroCliente
         ElseIf Me.TxtMoneda4.Text.Length = 0 Then
             Call Mensaje("Ingrese Importe de Forma de Cobro")
             Me.TxtMoneda4.Focus()
-        ElseIf ImporteFP = 0 Then
+        ElseIf CDec(Me.TxtMoneda4.Text) = 0 Then
             Call Mensaje("Ingrese Importe de Forma de Cobro")
             Me.TxtMoneda4.Focus()
         ElseIf Me.TxtMoneda5.Text.Length = 0 Then
@@ -587,16 +587,16 @@ Partial Public Class CobroCliente
         Call MoverLineaDeb(sender, True)
     End Sub
     ''' <summary>
-    ''' Converts the entered amount with the factor TxtMoneda11 / TxtMoneda25 and rounds to the
+    ''' Converts the entered amount with the factor TxtMoneda25 / TxtMoneda11 and rounds to the
     ''' decimals of the installment currency. Unlike the load step, the conversion always applies.
-    ''' An amount of 300 with 2 and 3 gives 200.
+    ''' An amount of 300 with TxtMoneda11 = 3 and TxtMoneda25 = 2 gives 200.
     ''' </summary>
     Private Sub CalcularImporteFactura()
         Dim Imp_Decimal As Integer
 
         Imp_Decimal = DecimalMoneda(Me.TextBox20.Tag)
 
-        Me.TxtMoneda13.Text = System.Math.Round(CDbl(Me.TxtMoneda9.Text) * CDbl(Me.TxtMoneda11.Text) / CDbl(Me.TxtMoneda25.Text), Imp_Decimal)
+        Me.TxtMoneda13.Text = System.Math.Round(CDbl(Me.TxtMoneda9.Text) * CDbl(Me.TxtMoneda25.Text) / CDbl(Me.TxtMoneda11.Text), Imp_Decimal)
         Me.TxtMoneda13.TextoSQL(Me.TxtMoneda13.Text)
         Me.TxtMoneda13.TextoText(Me.TxtMoneda13.Text)
     End Sub
