@@ -86,12 +86,12 @@ Partial Public Class CobroCliente
 
                 End If
                 If Nodo.Attributes.GetNamedItem("key").Value = "CobranzasColor1" Then
-                    ' Colour values are names for Color.FromName, the same form ColorChanged
+                    ' Colour values are names for ColorGuardado, the same form ColorChanged
                     ' stores through Color.Name.
-                    Me.TopLeftColor.Color = System.Drawing.Color.FromName(Nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(Nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If Nodo.Attributes.GetNamedItem("key").Value = "CobranzasColor2" Then
-                    Me.BottomRightColor.Color = System.Drawing.Color.FromName(Nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(Nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
 
@@ -439,7 +439,7 @@ Partial Public Class CobroCliente
                 Control.ForeColor = System.Drawing.Color.FromArgb(Funcion.ColorRed(Principal.CONCOLOR2), Funcion.ColorGreen(Principal.CONCOLOR2), Funcion.ColorBlue(Principal.CONCOLOR2))
             End If
             If Control.GetType().Name = "CheckBox" Then
-                Control.Font = New System.Drawing.Font("Microsoft Sans Serif", tamanoFuente1, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
+                Control.Font = New System.Drawing.Font("Microsoft Sans Serif", tamanoFuente4, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
                 Control.ForeColor = System.Drawing.Color.FromArgb(Funcion.ColorRed(Principal.CONCOLOR4), Funcion.ColorGreen(Principal.CONCOLOR4), Funcion.ColorBlue(Principal.CONCOLOR4))
             End If
             If Control.GetType().Name = "Button" Then
@@ -481,7 +481,7 @@ Partial Public Class CobroCliente
         MoverLineaDeb(Me, False)
         Call Texto()
         Configuraciones()
-        codMonedaPrincipal = sentFuncion.Descripcion_Tabla("DECIMALES", "MONEDA", "NUMMONEDA", Principal.MONEDA1, Principal.EmpCodigo)
+        codMonedaPrincipal = sentFuncion.Descripcion_Tabla("CODMONEDA", "MONEDA", "NUMMONEDA", Principal.MONEDA1, Principal.EmpCodigo)
         candecimalMonedaPrincipal = DecimalMoneda(codMonedaPrincipal)
         Me.cmdNuevo.Focus()
     End Sub
