@@ -180,9 +180,9 @@ Partial Public Class CobroCliente
                 Exit Sub
             End If
         End If
-        ' The duplicate check runs only when a code is already shown. Validar_Tabla's result is
+        ' The duplicate check runs only in new mode when a code is already shown. Validar_Tabla's result is
         ' compared with the typed code, so an equal value means the code is taken.
-        If TextBox1.Text.Length <> 0 Then
+        If TextBox1.Text.Length <> 0 AndAlso Me.cmdGrabar.Text = "&Grabar" Then
             If sentFuncion.Validar_Tabla("CODCOBRANZA", "COBRANZAS", "CODCOBRANZA", TextBox1.Text, Principal.EmpCodigo) = TextBox1.Text Then
                 Mensaje("Comprobante ya Existe")
                 Exit Sub
@@ -245,6 +245,7 @@ Partial Public Class CobroCliente
                 Mensaje("Registro No fue Eliminado")
             End If
         End If
+        m.Dispose()
     End Sub
     Public Overloads Sub Primero()
         VerificarDatos()
