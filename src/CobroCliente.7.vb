@@ -304,13 +304,18 @@ Partial Public Class CobroCliente
             SimboloMonedaRecibo = Descripcion_Tabla("SIMBOLO", "MONEDA", "NUMMONEDA", TextBox6.Text, EmpCodigo)
             Label12.Text = rubro
             Label59.Text = "Cotización1 " & SimboloMonedaRecibo
-            Label25.Text = Label25.Text & " " & SimboloMonedaRecibo
-            label30.Text = label30.Text & " " & SimboloMonedaRecibo
-            Label14.Text = Label14.Text & " " & SimboloMonedaRecibo
+            PonerSimbolo(Label25)
+            PonerSimbolo(label30)
+            PonerSimbolo(Label14)
             MonedaCotizacionRecibo()
 
             cantdecimalRecibo = DecimalMoneda(TextBox6.Tag)
         End If
+    End Sub
+
+    Private Sub PonerSimbolo(ByVal lbl As Label)
+        If lbl.Tag Is Nothing Then lbl.Tag = lbl.Text
+        lbl.Text = CStr(lbl.Tag) & " " & SimboloMonedaRecibo
     End Sub
 
 
@@ -471,9 +476,10 @@ Partial Public Class CobroCliente
 
         Dim nimporte As Decimal
 
-        If TxtMoneda4.Text.Length = 0 Then
+        If TxtMoneda4.Text.Length = 0 OrElse Not IsNumeric(TxtMoneda4.Text) Then
             Mensaje("Ingrese Importe")
             TxtMoneda4.Focus()
+            Exit Sub
         End If
 
         nimporte = TxtMoneda4.Text
