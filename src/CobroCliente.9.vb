@@ -101,6 +101,7 @@ Partial Public Class CobroCliente
             ds = New DataSet
             i = LineaFactu - 1
             detFactura.Rows(i).Delete()
+            LineaFactu = 0
             For i = 0 To detFactura.Rows.Count - 1
                 detFactura.Rows(i).Item("Lin") = i + 1
             Next
@@ -423,9 +424,8 @@ Partial Public Class CobroCliente
             If BuscarCodigo.DialogResult = Windows.Forms.DialogResult.OK Then
                 Dim param As parametros
                 param = BuscarCodigo.ResultadoBusqueda
-                TextBox18.Tag = param.CodBuscar
-                TextBox18.Text = sentFuncion.Descripcion_Tabla("NUMTIPOCOMPRO", "TIPOCOMPROBANTE", "CODCOMPROBANTE", TextBox18.Tag, EmpCodigo)
-                TextBox23.Text = sentFuncion.Descripcion_Tabla("DESCOMPROBANTE", "TIPOCOMPROBANTE", "CODCOMPROBANTE", TextBox18.Tag, EmpCodigo)
+                TextBox19.Text = sentFuncion.Descripcion_Tabla("NUMTIPOCOMPRO", "TIPOCOMPROBANTE", "CODCOMPROBANTE", param.CodBuscar, EmpCodigo)
+                TextBox23.Text = sentFuncion.Descripcion_Tabla("DESCOMPROBANTE", "TIPOCOMPROBANTE", "CODCOMPROBANTE", param.CodBuscar, EmpCodigo)
             End If
             BuscarCodigo.Dispose()
             e.Handled = True
