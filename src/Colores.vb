@@ -55,7 +55,7 @@ Public Class Colores
 
         Me.Refresh()
         ' These names are what _Closing stores under the Color1 and Color2 keys. Configuraciones
-        ' reads them back with Color.FromName.
+        ' reads them back by name, or as ARGB hex for colours without a known name.
         Me.Color1 = TopLeftColor.Color.Name.ToString
         Me.Color2 = BottomRightColor.Color.Name.ToString
 
@@ -119,11 +119,11 @@ Public Class Colores
                 End If
 
                 If xNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    Me.TopLeftColor.Color = System.Drawing.Color.FromName(xNode.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(xNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
                 If xNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    Me.BottomRightColor.Color = System.Drawing.Color.FromName(xNode.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(xNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If
@@ -458,6 +458,7 @@ Public Class Colores
                     Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            result.Dispose()
 
         End If
 
