@@ -58,10 +58,10 @@ Partial Public Class ComprasFormaPago
                 If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString Then
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = "CompraColor1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = "CompraColor2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -86,10 +86,10 @@ Partial Public Class ComprasFormaPago
             If nodo.Name = "add" Then
                 If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString Then
                 End If
-                If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
+                If nodo.Attributes.GetNamedItem("key").Value = "CompraColor1" Then
                     nodo.Attributes.GetNamedItem("value").Value = Color1
                 End If
-                If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
+                If nodo.Attributes.GetNamedItem("key").Value = "CompraColor2" Then
                     nodo.Attributes.GetNamedItem("value").Value = Color2
                 End If
             End If
