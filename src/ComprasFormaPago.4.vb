@@ -134,10 +134,15 @@ Partial Public Class ComprasFormaPago
         Dim i As Integer
         Dim Tot1 As Decimal
 
-        ' This sums IMPORTE as stored, with no rate conversion or rounding, unlike the total
-        ' rebuilt in EliminarDetalleFormaPago. A line whose IMPORTE is DBNull makes CDec fail.
+        ' This converts and rounds each line the same way as the total rebuilt in
+        ' EliminarDetalleFormaPago. A line whose IMPORTE is DBNull makes CDec fail.
+        If (Principal.funcion.Descripcion_Tabla("DECIMALES", "MONEDA", "NUMMONEDA", NumMoneda, CStr(Principal.EmpCodigo))) = 0 Then
+            canDecimalesRedondeoFormaPago = 0
+        Else
+            canDecimalesRedondeoFormaPago = Principal.CANDECIMALESIMPORTE
+        End If
         For i = 1 To detFormaPago.Rows.Count
-            Tot1 = Tot1 + CDec(detFormaPago.Rows(i - 1).Item("IMPORTE"))
+            Tot1 = Tot1 + Math.Round((CDec(detFormaPago.Rows(i - 1).Item("IMPORTE")) * CDec(detFormaPago.Rows(i - 1).Item("Cotizacion1"))) / CDec(TxtMonedaC1.Text), canDecimalesRedondeoFormaPago)
         Next
         TxtTotalFormaPago.TextoSQL(CStr(Tot1))
 
@@ -421,8 +426,8 @@ Partial Public Class ComprasFormaPago
             KeyAscii = 0
         Else
             ' This inserts the separators as the date is typed. After two and after five
-            ' characters, any key but backspace appends "/". Example: keys 0,1,0,2 give "01/02".
-            If KeyAscii <> 8 And (TextBox28.Text.Length = 2 Or TextBox28.Text.Length = 5) Then
+            ' characters, any key but backspace, "/" or Enter appends "/". Example: keys 0,1,0,2 give "01/02".
+            If KeyAscii <> 8 And KeyAscii <> 47 And KeyAscii <> 13 And (TextBox28.Text.Length = 2 Or TextBox28.Text.Length = 5) Then
                 TextBox28.AppendText("/")
             End If
             If KeyAscii = 13 Then
