@@ -262,7 +262,7 @@ Partial Public Class ComprasFormaPago
         Catch
         Finally
             If TxtMoneda36.Text.Length = 0 Then
-                Mensaje("No existe una cotización cargada para la fecha " & Fecha1.FechaCadena & " , por favor ingrese una", WinPopup1)
+                Mensaje("No existe una cotización cargada para la fecha " & Fecha2.FechaCadena & " , por favor ingrese una", WinPopup1)
             End If
         End Try
     End Sub
