@@ -7,6 +7,8 @@ Partial Public Class ComprasFormaPago
     ''' </summary>
     Private Sub dgFormaPago_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgFormaPago.MouseUp
         Dim a As Integer
+        Dim importePrevio As Decimal
+        Dim cargando As Boolean = False
 
         If modificar = 0 Then
             cmdAceptar.Focus()
@@ -23,6 +25,8 @@ Partial Public Class ComprasFormaPago
                     ' A click outside any row gives Row -1. The code below then throws, and the
                     ' Catch puts back the previous lineaPago.
                     a = lineaPago
+                    importePrevio = importeIngresado
+                    cargando = True
                     lineaPago = hti.Row
                     dgFormaPago.Select(hti.Row)
 
@@ -105,7 +109,13 @@ Partial Public Class ComprasFormaPago
                     cmdEliminaFormaPago.Enabled = True
                 End If
             Catch ex As Exception
-                lineaPago = a
+                If cargando Then
+                    lineaPago = a
+                    modificarFormaPago = False
+                    importeIngresado = importePrevio
+                    CalcularVuelto()
+                    TxtImporteIngresado.TextoSQL(importeIngresado)
+                End If
             Finally
                 TextBox5.Focus()
             End Try
