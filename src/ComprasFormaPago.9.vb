@@ -56,9 +56,6 @@ Partial Public Class ComprasFormaPago
         If k = 42 Then
             Mensaje(Fecha4.Mensaje, WinPopup1)
         End If
-        If k = 42 Then
-            Mensaje(Fecha4.Mensaje, WinPopup1)
-        End If
     End Sub
 
     Private Sub TextBox6_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox6.Validated
