@@ -95,10 +95,10 @@ Partial Public Class ComprasTipoGasto
         For Each nodo In xml.Item("configuration").Item("Usuario")
             If nodo.Name = "add" Then
                 If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next nodo
@@ -420,7 +420,7 @@ Partial Public Class ComprasTipoGasto
                 TxtMoneda2.Focus()
                 e.Handled = True
             Case Keys.Down
-                TextBox1.Focus()
+                TextBox17.Focus()
                 e.Handled = True
         End Select
     End Sub
@@ -788,8 +788,8 @@ Partial Public Class ComprasTipoGasto
                 If dtDetalle.Rows(i).Item("CODPLANCUENTA") = TxtConta1.Tag And _
                     dtDetalle.Rows(i).Item("CODTIPOGASTO") = TextBox1.Tag And _
                         dtdetalle.rows(i).item("CODSUCURSAL") = Val(TextBox17.tag) and _
-                        dgDetalle.IsSelected(dgDetalle.CurrentRowIndex) and _
-                        dtDetalle.Rows(i).Item("CODCENTRO") = TextBox2.Tag = False Then 'TextBox2.Tag = CENTRO DE COSTO
+                        Not (dgDetalle.IsSelected(dgDetalle.CurrentRowIndex) And i = dgDetalle.CurrentRowIndex) and _
+                        dtDetalle.Rows(i).Item("CODCENTRO") = TextBox2.Tag Then 'TextBox2.Tag = CENTRO DE COSTO
 
                     Mensaje("La Sucursal, el Tipo de Gasto y la Cuenta  ya pertenece al detalle", WinPopup1)
                     ' On rejection the expense type, account and amounts are cleared; the branch,
@@ -939,7 +939,11 @@ Partial Public Class ComprasTipoGasto
         If ComboBox1.Tag = 0 Then
             CantT1Debe = TotalExentaDebe - CantAVariarExentaDebe + CDec(TxtMoneda1.Text)
             CantT2Debe = TotalGravadaDebe - CantAVariarGravadaDebe + CDec(TxtMoneda2.Text)
+            CantT1Haber = TotalExentaHaber - CantAVariarExentaHaber
+            CantT2Haber = TotalGravadaHaber - CantAVariarGravadaHaber
         Else
+            CantT1Debe = TotalExentaDebe - CantAVariarExentaDebe
+            CantT2Debe = TotalGravadaDebe - CantAVariarGravadaDebe
             CantT1Haber = TotalExentaHaber - CantAVariarExentaHaber + CDec(TxtMoneda1.Text)
             CantT2Haber = TotalGravadaHaber - CantAVariarGravadaHaber + CDec(TxtMoneda2.Text)
         End If
