@@ -16,7 +16,7 @@ Public Class Concepto
 
     ''' <summary>
     ''' The colour names are kept as strings so that _Closing can write them to the settings file,
-    ''' and Configuraciones reads them back with Color.FromName.
+    ''' and Configuraciones reads them back with ColorGuardado.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As System.Object, ByVal e As EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Refresh()
@@ -88,12 +88,12 @@ Public Class Concepto
 
                 If XmlNodoRaiz.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
 
-                    Me.TopLeftColor.Color = Color.FromName(XmlNodoRaiz.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(XmlNodoRaiz.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
                 If XmlNodoRaiz.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
 
-                    Me.BottomRightColor.Color = Color.FromName(XmlNodoRaiz.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(XmlNodoRaiz.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
             End If
@@ -375,6 +375,9 @@ Public Class Concepto
                 ' and moves to the last row of the new list.
                 If Me.cmdGrabar.Text = "&Grabar Mod." Then
                     Me.cmdGrabar.Text = "&Grabar"
+                    ' Rows already loaded hold the edited record, so they are kept and
+                    ' navigation continues from the current position.
+                    If dtCodigo.Rows.Count > 0 Then Me.CargarDatos = False
                 Else
                     Call Limpiar()
                     Call VerificarDatos()
@@ -393,6 +396,7 @@ Public Class Concepto
         Me.CargarDatos = True
         If Me.cmdGrabar.Text = "&Grabar Mod." Then
             Me.cmdGrabar.Text = "&Grabar"
+            Call AsignarDataBindsBuscar(CLng(Val(Me.TextBox1.Tag)))
         Else
             Call Limpiar()
             Call VerificarDatos()
@@ -419,6 +423,7 @@ Public Class Concepto
                     Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            msg.Dispose()
         End If
         Me.cmdNuevo.Focus()
     End Sub
