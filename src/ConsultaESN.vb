@@ -78,11 +78,11 @@ Public Class ConsultaESN
                 End If
 
                 If node.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
                 If node.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If
@@ -206,11 +206,13 @@ Public Class ConsultaESN
     End Sub
 
     Private Sub consultardatos()
-        TextBox1.Tag = funcion.Validar_Tabla("CODEQUIPO", "EQUIPOSSTOCK", "ESN", TextBox1.Text.Replace("'", "''") + "'--", EmpCodigo)
+        TextBox1.Tag = funcion.Validar_Tabla("CODEQUIPO", "EQUIPOSSTOCK", "ESN", TextBox1.Text.Replace("'", "''"), EmpCodigo)
         If TextBox1.Tag > 0 Then
             dr = sentconsultar.drequipos(TextBox1.Tag)
             If dr.HasRows = True Then
                 llenardatos()
+            Else
+                dr.Close()
             End If
         End If
     End Sub
@@ -554,7 +556,7 @@ Public Class ConsultaESN
 
     Private Sub TextBox1_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.Validated
         If TextBox1.Text.Trim.Length > 0 Then
-            If funcion.Validar_Tabla("CODEQUIPO", "EQUIPOSSTOCK", "ESN = '" + TextBox1.Text.Replace("'", "''") + "'----", "", EmpCodigo) = 0 Then
+            If funcion.Validar_Tabla("CODEQUIPO", "EQUIPOSSTOCK", "ESN", TextBox1.Text.Replace("'", "''"), EmpCodigo) = 0 Then
                 Mensaje("Número de ESN no existe...", Nothing)
                 TextBox1.Focus()
             Else
