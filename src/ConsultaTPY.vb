@@ -74,10 +74,10 @@ Public Class ConsultaTPY
                     End If
                 End If
                 If oXMLNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString() & "Color1" Then
-                    TopLeftColor.Color = Color.FromName(oXMLNode.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(oXMLNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If oXMLNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString() & "Color2" Then
-                    BottomRightColor.Color = Color.FromName(oXMLNode.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(oXMLNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -204,13 +204,17 @@ Public Class ConsultaTPY
         End If
     End Sub
     Private Sub consultardatos()
-        Me.TextBox1.Tag = funcion.Validar_Tabla("CODTPY", "TPYSTOCK", "NUMPTY", Me.TextBox1.Text.Replace("'", "''") & "'--", CStr(EmpCodigo))
+        Me.TextBox1.Tag = funcion.Validar_Tabla("CODTPY", "TPYSTOCK", "NUMPTY", Me.TextBox1.Text.Replace("'", "''"), CStr(EmpCodigo))
 
         If Me.TextBox1.Tag > 0 Then
             dr = Me.sentconsultar.drconsulta(CLng(Me.TextBox1.Tag))
-            If dr.HasRows = True Then
-                Call llenardatos()
-            End If
+            Try
+                If dr.HasRows = True Then
+                    Call llenardatos()
+                End If
+            Finally
+                If Not dr.IsClosed Then dr.Close()
+            End Try
         End If
     End Sub
     Private Sub llenardatos()
@@ -454,7 +458,7 @@ Public Class ConsultaTPY
                 TextBox1.Focus()
                 e.Handled = True
             Case Keys.Down
-                TextBox4.Focus()
+                Fecha1.Focus()
                 e.Handled = True
         End Select
     End Sub
@@ -544,7 +548,7 @@ Public Class ConsultaTPY
     '----------------------------------------------------
     Private Sub TextBox1_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.Validated
         If Me.TextBox1.Text.Trim.Length > 0 Then
-            If funcion.Validar_Tabla("CODTPY", "TPYSTOCK", "NUMPTY = '" & Me.TextBox1.Text.Replace("'", "''") & "'----", "", CStr(EmpCodigo)) = 0 Then
+            If funcion.Validar_Tabla("CODTPY", "TPYSTOCK", "NUMPTY", Me.TextBox1.Text.Replace("'", "''"), CStr(EmpCodigo)) = 0 Then
                 Mensaje("Número de Tpy no existe...", Nothing)
                 Me.TextBox1.Focus()
             Else
