@@ -22,7 +22,7 @@ Public Class ControlCargaAjustes
         Refresh() ' Trigger a repaint when the user selects a color
 
         ' The names are kept so _Closing can write them to the file and Configuraciones can read
-        ' them back with Color.FromName.
+        ' them back with ColorGuardado.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
 
@@ -107,11 +107,11 @@ Public Class ControlCargaAjustes
                 End If
 
                 If node.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = Drawing.Color.FromName((node.Attributes.GetNamedItem("value").Value.ToString))
+                    TopLeftColor.Color = ColorGuardado((node.Attributes.GetNamedItem("value").Value.ToString))
                 End If
 
                 If node.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = Drawing.Color.FromName((node.Attributes.GetNamedItem("value").Value.ToString))
+                    BottomRightColor.Color = ColorGuardado((node.Attributes.GetNamedItem("value").Value.ToString))
                 End If
             End If
         Next
@@ -1150,7 +1150,7 @@ Public Class ControlCargaAjustes
 
         Catch ex As Exception
         Finally
-            If CType(TxtMoneda1.Text, Double) = 0 Or TxtMoneda1.Text = "" Then
+            If TxtMoneda1.Text = "" OrElse CType(TxtMoneda1.Text, Double) = 0 Then
                 Mensaje("No existe una cotización cargada para la fecha " & Fecha2.FechaCadena & " , por favor ingrese una")
             End If
 
