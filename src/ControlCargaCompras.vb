@@ -15,7 +15,7 @@ Public Class ControlCargaCompras
 	Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
 		' Repaint with the new colours, and keep their names to write back on closing.
 		Me.Refresh()
-		' For named colours, Color.Name gives a name such as "Moccasin", which Color.FromName
+		' For named colours, Color.Name gives a name such as "Moccasin", which ColorGuardado
 		' reads back in Configuraciones.
 		Color1 = TopLeftColor.Color.Name.ToString
 		Color2 = BottomRightColor.Color.Name.ToString
@@ -69,10 +69,10 @@ Public Class ControlCargaCompras
 
 				End If
 				If element.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-					TopLeftColor.Color = Color.FromName(element.Attributes.GetNamedItem("value").Value.ToString)
+					TopLeftColor.Color = ColorGuardado(element.Attributes.GetNamedItem("value").Value.ToString)
 				End If
 				If element.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-					BottomRightColor.Color = Color.FromName(element.Attributes.GetNamedItem("value").Value.ToString)
+					BottomRightColor.Color = ColorGuardado(element.Attributes.GetNamedItem("value").Value.ToString)
 				End If
 			End If
 		Next element
@@ -487,7 +487,7 @@ Public Class ControlCargaCompras
 		Dim tecla As Int16 = Asc(e.KeyChar)
 
 		If tecla = 13 Then TextBox19.Focus()
-		If tecla = 42 Then Mensaje(Fecha1.Mensaje, Nothing)
+		If tecla = 42 Then Mensaje(Fecha2.Mensaje, Nothing)
 	End Sub
 	Private Sub TextBox19_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox19.KeyPress
 		Dim tecla As Int16 = Asc(e.KeyChar)
