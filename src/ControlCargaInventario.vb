@@ -39,7 +39,7 @@ Public Class ControlCargaInventario
         'Cause the form to update
         Me.Refresh()
         ' Color.Name gives the known-colour name, e.g. Moccasin, which Configuraciones reads back
-        ' with Color.FromName.
+        ' with ColorGuardado.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
     End Sub
@@ -112,10 +112,10 @@ Public Class ControlCargaInventario
                     End If
                 End If
                 If el2.Attributes.GetNamedItem("key").Value = Name.ToString & "Color1" Then
-                    TopLeftColor.Color = Color.FromName(el2.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(el2.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If el2.Attributes.GetNamedItem("key").Value = Name.ToString & "Color2" Then
-                    Me.BottomRightColor.Color = Color.FromName(el2.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(el2.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -484,7 +484,7 @@ Public Class ControlCargaInventario
             TextBox19.Focus()
         End If
         If KeyAscii = 42 Then
-            Mensaje(Fecha1.Mensaje, Nothing)
+            Mensaje(Fecha2.Mensaje, Nothing)
         End If
     End Sub
     Private Sub TextBox19_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox19.KeyPress
