@@ -125,12 +125,11 @@ Public Class ControlHechauka
                     End If
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = "PlanillaOrdenTrabajoColor1" Then
-                    ' Colours are stored by name, so only names that Color.FromName recognises
-                    ' give the intended colour.
-                    Me.TopLeftColor.Color = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    ' Colours are stored by Color.Name and read back through ColorGuardado.
+                    Me.TopLeftColor.Color = ColorGuardado(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = "PlanillaOrdenTrabajoColor2" Then
-                    Me.BottomRightColor.Color = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If
@@ -155,6 +154,7 @@ Public Class ControlHechauka
 
         Finally
             If Not b Is Nothing Then
+                b.Dispose()
             End If
         End Try
     End Sub
@@ -191,11 +191,9 @@ Public Class ControlHechauka
             Label3.Enabled = True
             Fecha1.Enabled = True
             Fecha2.Enabled = True
-            ' Join makes the UI thread wait until the sheet list has been read, so the click
+            ' The sheet list is read on the UI thread, so the click
             ' finishes only after the combo is filled.
-            Dim hiloOtroT As New System.Threading.Thread(AddressOf LeerOtroT)
-            hiloOtroT.Start()
-            hiloOtroT.Join()
+            LeerOtroT()
             Me.Refresh()
         End If
         FlatComboBox1.Focus()
@@ -234,6 +232,7 @@ Public Class ControlHechauka
         Dim MyBooks As Object
         Dim MySheets As Object
         Dim A As Integer
+        On Error GoTo ErrLeer
         MyXls = CreateObject("Excel.Application")
         ' Alerts are off so that Quit does not stop to ask about the open workbook.
         MyXls.DisplayAlerts = False
@@ -259,6 +258,7 @@ Public Class ControlHechauka
         FlatComboBox1.SelectedIndex = 0
         Exit Sub
 
+ErrLeer:
         MsgBox(Err.Description)
         On Error Resume Next
         ' Cierra Excel
@@ -385,6 +385,7 @@ Public Class ControlHechauka
         iva10_sis = 0
         total_exenta_txt = 0
         total_exenta_sis = 0
+        monto_total_cab = Nothing
 
         ' Concatenating onto an unassigned String treats it as empty, so when nothing is missing
         ' the report section is just blank.
@@ -629,8 +630,7 @@ Public Class ControlHechauka
                     miDiferencia = Math.Abs(totalTXT - CDec(dt.Rows(j)(12)))
                 End If
                 ' monto_total_cab is a field set only by header rows. A sheet without one is
-                ' compared against the value left from an earlier run, or zero on the first run,
-                ' and an empty value makes CDec throw.
+                ' compared against zero, and an empty value makes CDec throw.
                 TvTOTAL = Math.Abs(CDec(monto_total_cab) - total_sistema)
 
                 ' Differences are absolute, so the report does not say which side is higher.
@@ -672,9 +672,12 @@ Public Class ControlHechauka
                 file.Close()
 
             Catch ex As Exception
-                ' A write failure is only logged to the debug output, and Notepad is still started
-                ' on the path.
+                ' A write failure is logged and shown, the stream is closed, and Notepad is not
+                ' started.
                 System.Diagnostics.Debug.WriteLine(ex.ToString)
+                If file IsNot Nothing Then file.Close()
+                MsgBox(ex.ToString)
+                Exit Sub
             End Try
 
             Dim reporte As Integer
@@ -758,9 +761,8 @@ Public Class ControlHechauka
     Private Sub TextBox1_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.Validated
         directorio = TextBox1.Text
         If directorio <> "" Then
-            Dim hiloOtroT As New System.Threading.Thread(AddressOf LeerOtroT)
-            hiloOtroT.Start()
-            hiloOtroT.Join()
+            FlatComboBox1.Items.Clear()
+            LeerOtroT()
             Me.Refresh()
         End If
         FlatComboBox1.Focus()
