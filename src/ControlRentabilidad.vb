@@ -2,6 +2,7 @@ Imports MdBuscador
 Imports System.IO
 Imports System.Xml
 Imports System.ComponentModel
+Imports System.Globalization
 
 ''' <summary>
 ''' Report filter form. It validates the ranges, builds SQL filter fragments, gets the data through
@@ -98,12 +99,12 @@ Public Class ControlRentabilidad
                     End If
                 End If
                 If NODO.Attributes.GetNamedItem("key").Value = Me.Name.ToString() & "Color1" Then
-                    ' Color.FromName maps known colour names back. A custom colour's Name is its
-                    ' hex value, which FromName does not turn back into that colour.
-                    TopLeftColor.Color = System.Drawing.Color.FromName(NODO.Attributes.GetNamedItem("value").Value.ToString())
+                    ' ColorGuardado maps known colour names back. A custom colour's Name is its
+                    ' hex value, which ColorGuardado turns back into that colour.
+                    TopLeftColor.Color = ColorGuardado(NODO.Attributes.GetNamedItem("value").Value.ToString())
                 End If
                 If NODO.Attributes.GetNamedItem("key").Value = Me.Name.ToString() & "Color2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(NODO.Attributes.GetNamedItem("value").Value.ToString())
+                    BottomRightColor.Color = ColorGuardado(NODO.Attributes.GetNamedItem("value").Value.ToString())
                 End If
             End If
         Next
@@ -329,7 +330,7 @@ Public Class ControlRentabilidad
             TextBox19.Focus()
         End If
         If KeyAscii = 42 Then
-            Call Mensaje(Fecha1.Mensaje, Nothing)
+            Call Mensaje(Fecha2.Mensaje, Nothing)
         End If
     End Sub
     Private Sub Fecha3_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Fecha3.KeyDown
@@ -371,7 +372,7 @@ Public Class ControlRentabilidad
             TxtConta1.Focus()
         End If
         If KeyAscii = 42 Then
-            Call Mensaje(Fecha3.Mensaje, Nothing)
+            Call Mensaje(Fecha4.Mensaje, Nothing)
         End If
     End Sub
 
@@ -701,12 +702,11 @@ Public Class ControlRentabilidad
             If SentInformes.InsertaDwRenta(dsPrincipal, UsuCodigo, EmpCodigo) = True Then
                 dsPrincipal.Clear()
                 dsPrincipal.Dispose()
-                ' After the summary insert succeeds, dsPrincipal is replaced by the detailed data,
-                ' which is saved as the detail rows. From then on the cache holds the detailed
-                ' set.
-                dsPrincipal = SentInformes.infControlRentabilidadDetalladisimo(AppPath, EmpCodigo, EmpDescripcion, TextBox19.Tag, Label12.Text, TxtMoneda1.Text, canDecimales, TextBox1.Text, Label18.Text, TextBox2.Text, Label30.Text, Label10.Text, Label14.Text, Fecha1.FechaCadena, Fecha2.FechaCadena, condiciones, condicionesVentas, ckFechaTitulo, IVentas, TipoFormato, _
+                ' After the summary insert succeeds, the detailed data is fetched and saved as
+                ' the detail rows. The cache keeps only its emptied summary tables.
+                Dim dsDetalle As DataSet = SentInformes.infControlRentabilidadDetalladisimo(AppPath, EmpCodigo, EmpDescripcion, TextBox19.Tag, Label12.Text, TxtMoneda1.Text, canDecimales, TextBox1.Text, Label18.Text, TextBox2.Text, Label30.Text, Label10.Text, Label14.Text, Fecha1.FechaCadena, Fecha2.FechaCadena, condiciones, condicionesVentas, ckFechaTitulo, IVentas, TipoFormato, _
                                       TipoDetalleGasto, condicionesDebitos, Fecha3.FechaCadena, Fecha4.FechaCadena, TipoDiv, Total)
-                If SentInformes.InsertaDwRentaDetalles(dsPrincipal, UsuCodigo, EmpCodigo) = True Then
+                If SentInformes.InsertaDwRentaDetalles(dsDetalle, UsuCodigo, EmpCodigo) = True Then
                     MsgBox("Datos guardados...")
                 End If
             Else
@@ -1168,10 +1168,11 @@ Public Class ControlRentabilidad
         If dsPrincipal.Tables.Count = 0 Then
             MsgBox("No existe proceso anterior de recaudo de datos!!... Click en Mostrar para procesar, Luego Click en Guardar Datos...", MsgBoxStyle.Critical)
         Else
-            ' If Validaciones then fails, GuardaDw stays 1, and the next Mostrar saves instead of
-            ' showing until Limpiar or Button1 resets it.
+            ' If Validaciones then fails, GuardaDw is reset below, so the next Mostrar shows the
+            ' report.
             GuardaDw = 1
             cmdMostrar_Click(Nothing, Nothing)
+            GuardaDw = 0
         End If
     End Sub
 
