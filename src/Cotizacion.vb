@@ -20,7 +20,7 @@ Public Class Cotizacion
 
     Private Sub ColorChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
-        ' Colour names are stored so Configuraciones can rebuild them with Color.FromName.
+        ' Colour names are stored so Configuraciones can rebuild them by name or from their ARGB hex.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
     End Sub
@@ -94,10 +94,10 @@ Public Class Cotizacion
                     End If
                 End If
                 If myNode.Attributes.GetNamedItem("key").Value() = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(myNode.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(myNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If myNode.Attributes.GetNamedItem("key").Value() = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(myNode.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(myNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If
@@ -304,6 +304,7 @@ Public Class Cotizacion
                         Mensaje("Registro no fue Eliminado")
                     End If
                 End If
+                formMens.Dispose()
             End If
             AgregarNuevaCotizacion()
         End If
@@ -672,9 +673,9 @@ Public Class Cotizacion
                 End If
             End If
         End If
-        ' Only one rate is allowed per currency and date. This check runs before both the insert
-        ' and the modify branch.
-        If funcion.Validar_Tabla("CODMONEDA", "COTIZACION", "CODMONEDA = " & Val(TextBox1.Tag) & " AND FECHAMOVIMIENTO", Fecha1.FechaCadena, CStr(EmpCodigo)) > 0 Then
+        ' Only one rate is allowed per currency and date. This check runs before the insert
+        ' branch only, since a modified row keeps its own date.
+        If estadoDetalle <> 2 AndAlso funcion.Validar_Tabla("CODMONEDA", "COTIZACION", "CODMONEDA = " & Val(TextBox1.Tag) & " AND FECHAMOVIMIENTO", Fecha1.FechaCadena, CStr(EmpCodigo)) > 0 Then
             Mensaje("Ya existe una cotización en esta fecha")
             Fecha1.Focus()
             Exit Sub
