@@ -35,6 +35,7 @@ Public Class DataGridImagenColumn
         ' Remueve el control temporario del grid
         ' ------------------------------------------------
         picture.Bounds = Rectangle.Empty
+        RemoveHandler picture.BackgroundImageChanged, AddressOf PictureBackgroundImageChanged
         AddHandler picture.BackgroundImageChanged, AddressOf PictureBackgroundImageChanged
 
         ' With no pending change, nothing is written back to the row.
@@ -114,7 +115,9 @@ Public Class DataGridImagenColumn
         ' handle reading a null value
         ' ---------------------------------
         Try
-            g.DrawImage(Image.FromStream(MemoryFile), RectangleF.FromLTRB(rect.X, rect.Y, rect.Right, rect.Bottom))
+            Using img As Image = Image.FromStream(MemoryFile)
+                g.DrawImage(img, RectangleF.FromLTRB(rect.X, rect.Y, rect.Right, rect.Bottom))
+            End Using
         Catch ex As Exception
             ' Empty or undecodable bytes make Image.FromStream throw, so such rows show "NO"
             ' instead.
