@@ -32,6 +32,7 @@ Public Class DataGridTextMultiColumn
         ' Removes the temporary control from the grid
         ' ------------------------------------------------
         textbox.Bounds = Rectangle.Empty
+        RemoveHandler textbox.TextChanged, AddressOf TextChanged
         AddHandler textbox.TextChanged, AddressOf TextChanged
 
         ' With no pending change, nothing is written back to the row.
@@ -96,7 +97,7 @@ Public Class DataGridTextMultiColumn
         ' DBNull is turned into Nothing, so CStr gives an empty string and null cells draw as
         ' blank.
         If IsDBNull(valor) Then valor = Nothing
-        textbox.Text = CStr(valor)
+        Dim texto As String = CStr(valor)
         Dim rect As New Rectangle(bounds.X, bounds.Y, bounds.Width, bounds.Height)
 
         ' Give us some room to breath...
@@ -115,7 +116,7 @@ Public Class DataGridTextMultiColumn
         Try
             ' Drawing into a layout rectangle makes GDI+ wrap the text at word breaks and clip
             ' whatever does not fit.
-            g.DrawString(textbox.Text, DataGridTableStyle.DataGrid.Font, foreBrush, RectangleF.FromLTRB(rect.X, rect.Y, rect.Right, rect.Bottom))
+            g.DrawString(texto, DataGridTableStyle.DataGrid.Font, foreBrush, RectangleF.FromLTRB(rect.X, rect.Y, rect.Right, rect.Bottom))
         Catch ex As Exception
 
         End Try
