@@ -75,13 +75,13 @@ Public Class DescuentoClienteProducto
                     If nodHijo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
 
 
-                        TopLeftColor.Color = System.Drawing.Color.FromName(nodHijo.Attributes.GetNamedItem("value").Value.ToString)
+                        TopLeftColor.Color = ColorGuardado(nodHijo.Attributes.GetNamedItem("value").Value.ToString)
                      
                     End If
                     If nodHijo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
 
 
-                        BottomRightColor.Color = System.Drawing.Color.FromName(nodHijo.Attributes.GetNamedItem("value").Value.ToString)
+                        BottomRightColor.Color = ColorGuardado(nodHijo.Attributes.GetNamedItem("value").Value.ToString)
                      
                     End If
                 End If
@@ -98,6 +98,8 @@ Public Class DescuentoClienteProducto
         Dim oXml As New Xml.XmlDocument
         oXml.XmlResolver = Nothing
         oXml.Load(fi.FullName)
+        Color1 = TopLeftColor.Color.Name.ToString
+        Color2 = BottomRightColor.Color.Name.ToString
         With oXml
             ' Only entries already in the file are updated. A key that is absent is never created,
             ' so that setting is not kept.
@@ -423,6 +425,7 @@ Public Class DescuentoClienteProducto
                     Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            frmMsg.Dispose()
 
         End If
 
