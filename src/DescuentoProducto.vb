@@ -23,7 +23,7 @@ Public Class DescuentoProducto
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         ' Repaints with the new colours at once.
         Me.Refresh()
-        ' Colours are kept as names because Configuraciones restores them with Color.FromName.
+        ' Colours are kept as names because Configuraciones restores them with ColorGuardado.
         Me.Color1 = Me.TopLeftColor.Color.Name.ToString
         Me.Color2 = Me.BottomRightColor.Color.Name.ToString
     End Sub
@@ -83,10 +83,10 @@ Public Class DescuentoProducto
                     End If
                 End If
                 If node.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    Me.TopLeftColor.Color = Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString())
+                    Me.TopLeftColor.Color = ColorGuardado(node.Attributes.GetNamedItem("value").Value.ToString())
                 End If
                 If node.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    Me.BottomRightColor.Color = Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString())
+                    Me.BottomRightColor.Color = ColorGuardado(node.Attributes.GetNamedItem("value").Value.ToString())
                 End If
             End If
         Next
@@ -336,6 +336,7 @@ Public Class DescuentoProducto
         CargarDatos = True
         If cmdGrabar.Text = "&Grabar Mod." Then
             cmdGrabar.Text = "&Grabar"
+            AsignarDataBindsBuscar(CLng(Val(TextBox1.Tag)))
         Else
             Limpiar()
             VerificarDatos()
@@ -358,6 +359,7 @@ Public Class DescuentoProducto
                     Mensaje("Registro no fue Eliminado", Nothing)
                 End If
             End If
+            msg.Dispose()
 
         End If
         cmdNuevo.Focus()
