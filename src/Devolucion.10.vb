@@ -46,7 +46,9 @@ Partial Public Class Devolucion
                 If TextBox19.Tag = 0 Then
                     Mensajes("Este producto ya está INACTIVO...")
                     TextBox9.Text = ""
+                    LimpiarDetalle()
                     TextBox9.Focus()
+                    Exit Sub
                 End If
 
 
