@@ -19,7 +19,7 @@ Partial Public Class Devolucion
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
         If KeyAscii = 13 Then TextBox9.Focus()
         If KeyAscii = 42 Then
-            MdBuscador.Buscar_Tabla("VENTAS", "CONVERT(VARCHAR(10),FECHAVENTA,103)", "CODVENTA", "NUMVENTA", "Buscar Comprobante Venta", "CODCLIENTE = " & TextBox2.Tag & " AND CODCOMPROBANTE = " & TextBox8.Tag & " AND CODEMPRESA = ", "", "", "", "", "", "", "", "", "", "", "")
+            MdBuscador.Buscar_Tabla("VENTAS", "CONVERT(VARCHAR(10),FECHAVENTA,103)", "CODVENTA", "NUMVENTA", "Buscar Comprobante Venta", "CODCLIENTE = " & Val(TextBox2.Tag) & " AND CODCOMPROBANTE = " & Val(TextBox8.Tag) & " AND CODEMPRESA = ", "", "", "", "", "", "", "", "", "", "", "")
             If MdBuscador.Campo_clave_tablas <> "0" Then
                 TextBox7.Tag = Val(MdBuscador.Campo_clave_tablas)
                 TextBox7.Text = MdBuscador.Campo_numero_tablas
@@ -228,8 +228,8 @@ Partial Public Class Devolucion
                         WindowState = FormWindowState.Normal
                     End If
                 End If
-                If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString() & "Color1" Then TopLeftColor.Color = Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString())
-                If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString() & "Color2" Then BottomRightColor.Color = Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString())
+                If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString() & "Color1" Then TopLeftColor.Color = ColorGuardado(nodo.Attributes.GetNamedItem("value").Value.ToString())
+                If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString() & "Color2" Then BottomRightColor.Color = ColorGuardado(nodo.Attributes.GetNamedItem("value").Value.ToString())
             End If
         Next
     End Sub
@@ -318,20 +318,25 @@ Partial Public Class Devolucion
         frmInforme.MyCrystalReportViewer1.ReportSource = rpt
         frmInforme.WindowState = FormWindowState.Maximized
         frmInforme.ShowDialog()
+        frmInforme.Dispose()
     End Sub
 
     Private Sub PrintReport(ByVal printerName As String)
         Dim margins As PageMargins
         Dim rpt As New Reportes.impDevolucion
-        margins = rpt.PrintOptions.PageMargins
-        margins.bottomMargin = 350
-        margins.leftMargin = 350
-        margins.rightMargin = 350
-        margins.topMargin = 350
-        rpt.PrintOptions.ApplyPageMargins(margins)
-        rpt.SetDataSource(ImpDevolucion())
-        rpt.PrintOptions.PrinterName = printerName
-        rpt.PrintToPrinter(1, False, 0, 0)
+        Try
+            margins = rpt.PrintOptions.PageMargins
+            margins.bottomMargin = 350
+            margins.leftMargin = 350
+            margins.rightMargin = 350
+            margins.topMargin = 350
+            rpt.PrintOptions.ApplyPageMargins(margins)
+            rpt.SetDataSource(ImpDevolucion())
+            rpt.PrintOptions.PrinterName = printerName
+            rpt.PrintToPrinter(1, False, 0, 0)
+        Finally
+            rpt.Dispose()
+        End Try
     End Sub
 
     Public Function ImpDevolucion() As Data.DataSet
