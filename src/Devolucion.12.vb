@@ -24,6 +24,7 @@ Partial Public Class Devolucion
                 Dim msj As New frmMensaje()
                 msj.lblMensaje.Text = "Aplicará esta devolución en Cuenta Corriente"
                 msj.ShowDialog()
+                msj.Dispose()
                 If (msj.DialogResult = System.Windows.Forms.DialogResult.Yes) Then
                     saldofactura()
                     ' With no open balance on the invoice, the whole return becomes a receipt on
@@ -84,6 +85,7 @@ Partial Public Class Devolucion
                 Dim msj As New frmMensaje()
                 msj.lblMensaje.Text = "Se genera Recibo de Anticipo por esta factura contado?"
                 msj.ShowDialog()
+                msj.Dispose()
                 If (msj.DialogResult = System.Windows.Forms.DialogResult.Yes) Then
                     Dim importe As Decimal = TxtMoneda12.Text
                     If aplicaReciboaCuenta(importe) Then
@@ -101,6 +103,7 @@ Partial Public Class Devolucion
             Dim msj As New frmMensaje()
             msj.lblMensaje.Text = "Aplicará esta devolución en Cuenta Corriente"
             msj.ShowDialog()
+            msj.Dispose()
             If (msj.DialogResult = System.Windows.Forms.DialogResult.Yes) Then
                 saldocliente()
                 ' With no account balance, the whole amount becomes a receipt on account. The
@@ -131,7 +134,7 @@ Partial Public Class Devolucion
                             End If
                         End If
                     Else
-                        Dim importe As Decimal = totalsaldo
+                        Dim importe As Decimal = totalsaldo / CDec(TxtMoneda1.Text)
                         If Me.Tag = "AplicaciónFactura" Then
                             If aplicaCuentaCorriente(importe) Then
                                 Dim dolar As Decimal = TxtMoneda1.Text
@@ -251,8 +254,8 @@ Partial Public Class Devolucion
 
         ' The collector is found through the seller number in TextBox13.
         c.TextBox10.Tag = funcion.Validar_Tabla("CODCOBRADOR", "VENDEDOR", "NUMVENDEDOR", TextBox13.Text, EmpCodigo)
-        c.TextBox10.Text = funcion.Descripcion_Tabla("NUMCOBRADOR", "COBRADOR", "CODCOBRADOR", TextBox10.Tag, EmpCodigo)
-        c.Label16.Text = funcion.Descripcion_Tabla("RTRIM(DESCOBRADOR)", "COBRADOR", "CODCOBRADOR", TextBox10.Tag, EmpCodigo)
+        c.TextBox10.Text = funcion.Descripcion_Tabla("NUMCOBRADOR", "COBRADOR", "CODCOBRADOR", c.TextBox10.Tag, EmpCodigo)
+        c.Label16.Text = funcion.Descripcion_Tabla("RTRIM(DESCOBRADOR)", "COBRADOR", "CODCOBRADOR", c.TextBox10.Tag, EmpCodigo)
 
         c.TextBox26.Visible = True
         c.TextBox27.Visible = True
@@ -266,7 +269,9 @@ Partial Public Class Devolucion
 
         ' Success is read from TextBox1 after the dialog closes. Val gives 0 for empty or
         ' non-numeric text, so closing without saving counts as a failure.
-        If Val(c.TextBox1.Text) > 0 Then
+        Dim grabado As Boolean = Val(c.TextBox1.Text) > 0
+        c.Dispose()
+        If grabado Then
             Return True
         Else
             Return False
@@ -332,8 +337,8 @@ Partial Public Class Devolucion
 
 
         c.TextBox10.Tag = funcion.Validar_Tabla("CODCOBRADOR", "VENDEDOR", "NUMVENDEDOR", TextBox13.Text, EmpCodigo)
-        c.TextBox10.Text = funcion.Descripcion_Tabla("NUMCOBRADOR", "COBRADOR", "CODCOBRADOR", TextBox10.Tag, EmpCodigo)
-        c.Label16.Text = funcion.Descripcion_Tabla("RTRIM(DESCOBRADOR)", "COBRADOR", "CODCOBRADOR", TextBox10.Tag, EmpCodigo)
+        c.TextBox10.Text = funcion.Descripcion_Tabla("NUMCOBRADOR", "COBRADOR", "CODCOBRADOR", c.TextBox10.Tag, EmpCodigo)
+        c.Label16.Text = funcion.Descripcion_Tabla("RTRIM(DESCOBRADOR)", "COBRADOR", "CODCOBRADOR", c.TextBox10.Tag, EmpCodigo)
 
         c.TextBox26.Visible = True
         c.TextBox27.Visible = True
@@ -352,7 +357,9 @@ Partial Public Class Devolucion
         ' above.
         c.Grabar()
 
-        If Val(c.TextBox1.Text) > 0 Then
+        Dim grabado As Boolean = Val(c.TextBox1.Text) > 0
+        c.Dispose()
+        If grabado Then
             Return True
         Else
             Return False
@@ -422,8 +429,8 @@ Partial Public Class Devolucion
 
 
         c.TextBox10.Tag = funcion.Validar_Tabla("CODCOBRADOR", "VENDEDOR", "NUMVENDEDOR", TextBox13.Text, EmpCodigo)
-        c.TextBox10.Text = funcion.Descripcion_Tabla("NUMCOBRADOR", "COBRADOR", "CODCOBRADOR", TextBox10.Tag, EmpCodigo)
-        c.Label16.Text = funcion.Descripcion_Tabla("RTRIM(DESCOBRADOR)", "COBRADOR", "CODCOBRADOR", TextBox10.Tag, EmpCodigo)
+        c.TextBox10.Text = funcion.Descripcion_Tabla("NUMCOBRADOR", "COBRADOR", "CODCOBRADOR", c.TextBox10.Tag, EmpCodigo)
+        c.Label16.Text = funcion.Descripcion_Tabla("RTRIM(DESCOBRADOR)", "COBRADOR", "CODCOBRADOR", c.TextBox10.Tag, EmpCodigo)
 
         c.TextBox26.Visible = True
         c.TextBox27.Visible = True
@@ -437,7 +444,9 @@ Partial Public Class Devolucion
 
         c.Grabar()
 
-        If Val(c.TextBox1.Text) > 0 Then
+        Dim grabado As Boolean = Val(c.TextBox1.Text) > 0
+        c.Dispose()
+        If grabado Then
             Return True
         Else
             Return False
@@ -506,8 +515,8 @@ Partial Public Class Devolucion
 
 
         c.TextBox10.Tag = funcion.Validar_Tabla("CODCOBRADOR", "VENDEDOR", "NUMVENDEDOR", TextBox13.Text, EmpCodigo)
-        c.TextBox10.Text = funcion.Descripcion_Tabla("NUMCOBRADOR", "COBRADOR", "CODCOBRADOR", TextBox10.Tag, EmpCodigo)
-        c.Label16.Text = funcion.Descripcion_Tabla("RTRIM(DESCOBRADOR)", "COBRADOR", "CODCOBRADOR", TextBox10.Tag, EmpCodigo)
+        c.TextBox10.Text = funcion.Descripcion_Tabla("NUMCOBRADOR", "COBRADOR", "CODCOBRADOR", c.TextBox10.Tag, EmpCodigo)
+        c.Label16.Text = funcion.Descripcion_Tabla("RTRIM(DESCOBRADOR)", "COBRADOR", "CODCOBRADOR", c.TextBox10.Tag, EmpCodigo)
 
         c.TextBox26.Visible = True
         c.TextBox27.Visible = True
@@ -527,7 +536,9 @@ Partial Public Class Devolucion
         c.cargaFormaPago()
         c.Grabar()
 
-        If Val(c.TextBox1.Text) > 0 Then
+        Dim grabado As Boolean = Val(c.TextBox1.Text) > 0
+        c.Dispose()
+        If grabado Then
             Return True
         Else
             Return False
