@@ -34,9 +34,12 @@ Partial Public Class Devolucion
                 Mensajes("Codigo no existe...Verifique!!!")
                 Label29.Text = ""
                 TextBox13.Focus()
+                Exit Sub
             Else
                 Label29.Text = funcion.Descripcion_Tabla("DESVENDEDOR", "VENDEDOR", "NUMVENDEDOR", TextBox13.Text, EmpCodigo)
             End If
+        Else
+            Exit Sub
         End If
         fechanull = funcion.Descripcion_Tabla("ISNULL(FECHAVALIDEZ,'')", "RANGOVENDEDOR", " CODCOMPROBANTE = " & TextBox3.Tag & " AND CODVENDEDOR", TextBox13.Tag, EmpCodigo)
         If fechanull <> "0" Then
@@ -345,7 +348,7 @@ Partial Public Class Devolucion
 
                     Dim IndiceFila As Integer
                     IndiceFila = Linea_6 - 1
-                    detDsn.Rows(IndiceFila).Delete()
+                    detDsn.Rows.RemoveAt(IndiceFila)
                     EstadoDetalle6 = 0
                     Linea_6 = 0
                     For IndiceFila = 0 To detDsn.Rows.Count - 1
