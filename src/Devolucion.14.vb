@@ -211,7 +211,7 @@ Partial Public Class Devolucion
                 TextBox5.Focus()
             End If
 
-            CargarSimCard()
+            If TextBox5.Tag <> 0 Then CargarSimCard()
         End If
     End Sub
     Private Sub pbAgregarSimcard_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbAgregarSimcard.Click
@@ -244,6 +244,7 @@ Partial Public Class Devolucion
                 If TextBox5.Text = detSimcard.Rows(I)("NUMSIMCARD") Then
                     Mensajes("SIMCARD ya fue cargado en el detalle...")
                     TextBox5.Focus()
+                    detSimcard.DefaultView.RowFilter = ""
                     Exit Sub
                 End If
             Next
@@ -390,9 +391,9 @@ Partial Public Class Devolucion
                 If x.DialogResult = Windows.Forms.DialogResult.Yes Then
                     Ds = New DataSet
                     I = Linea_7 - 1
-                    detSimcard.Rows(I).Delete()
+                    detSimcard.Rows.RemoveAt(I)
 
-                    EstadoDetalle7 = 1
+                    EstadoDetalle7 = 0
                     Linea_7 = 0
 
                     ' Renumbers "Lin" to follow row position, so a line number picked later in the
@@ -485,10 +486,9 @@ Partial Public Class Devolucion
                 If x.DialogResult = Windows.Forms.DialogResult.Yes Then
                     Ds = New DataSet
                     I = Linea_8 - 1
-                    detTarjetas.Rows(I).Delete()
+                    detTarjetas.Rows.RemoveAt(I)
 
-                    ' After a prepaid card delete the state returns to 0, while a SIM card delete
-                    ' leaves EstadoDetalle7 at 1.
+                    ' After a prepaid card delete the state returns to 0, as after a SIM card delete.
                     EstadoDetalle8 = 0
                     Linea_8 = 0
 
