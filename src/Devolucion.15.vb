@@ -78,7 +78,7 @@ Partial Public Class Devolucion
             Mensajes("Tpy Nº " & TextBox17.Text.Trim & " no existe o no se ha vendido aún ")
             TextBox17.Focus()
         End If
-        CargarTpy()
+        If TextBox17.Tag <> 0 Then CargarTpy()
     End Sub
     Private Sub CargarTpy()
         Dim i As Integer
@@ -200,6 +200,7 @@ Partial Public Class Devolucion
             Calculadora.StartInfo.FileName = "calc.exe"
             Calculadora.StartInfo.Arguments = "  "
             Calculadora.Start()
+            Calculadora.Dispose()
         End If
         If e.KeyCode = Keys.F2 Then
             DeshabilitarPaneles()
@@ -383,6 +384,8 @@ Partial Public Class Devolucion
                 Principal.Mensaje("Imprimiendo...", WinPopup1)
             Else
                 Principal.Mensaje("Impresión cancelada", WinPopup1)
+                Mensaje.Dispose()
+                Exit Sub
             End If
             contImpresion = 0
             If nomImpresora = "" Then
@@ -432,8 +435,9 @@ Partial Public Class Devolucion
             Else
                 Principal.Mensaje("Impresión cancelada", WinPopup1)
             End If
+            dlg.Dispose()
             contImpresion = 0
-            If nomImpresora = "" Then
+            If nomImpresora = "" Or resultDialog <> Windows.Forms.DialogResult.OK Then
                 Mensajes("Comprobante no impreso")
             Else
                 Mensajes("Imprimiendo Comprobante")
