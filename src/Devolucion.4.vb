@@ -356,10 +356,11 @@ Partial Public Class Devolucion
             TextBox14.DataBindings.Clear()
             dtPrioridad = sentVentas.OrdenPrioridad("CODPRIORIDAD", "NUMPRIORIDAD", "DESPRIORIDAD", "PRECIOPRIORIDAD", EmpCodigo)
             TextBox14.DataBindings.Add(New Binding("TAG", dtPrioridad, "CODPRIORIDAD"))
-        Catch
+        Catch ex As Exception
+            MsgBox(ex.ToString)
         Finally
-            ' Any exception in the Try is swallowed, so this check is the only sign that the
-            ' priority order is missing.
+            ' Any exception in the Try is shown above, and this check also flags a missing
+            ' priority order.
             If TextBox14.Tag = 0 Then
                 Mensajes("No existe orden en Precio Prioridad, por favor verifique")
             End If
