@@ -80,6 +80,8 @@ Partial Public Class Devolucion
     End Sub
 
     Public Sub agregarNuevoDetalle()
+        Linea = 0
+        EstadoDetalle = 0
         LimpiarDetalle()
         TextBox9.Focus()
     End Sub
@@ -288,7 +290,7 @@ Partial Public Class Devolucion
         FEC_TEM1 = Fecha1.Text
 
         If funcion.Maximo("CODCOBRANZA", "COBRANZAS WHERE CODCOMPROBANTE = " & TextBox3.Tag & " " & _
-                          "AND NUMCOMPROBANTE = " & TextBox4.Text & " ") > 0 Then
+                          "AND NUMCOMPROBANTE = " & CLng(Val(TextBox4.Text)) & " ") > 0 Then
             Mensajes("Esta Devolución no se puede modificar porque ya fue aplicada.")
         Else
 
