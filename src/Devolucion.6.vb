@@ -5,7 +5,7 @@ Partial Public Class Devolucion
         Dim i, K As Long
         ' An empty date mask or a partly typed date is rejected here, so every later CDate on
         ' Fecha1.Text gets a full DD/MM/AAAA value.
-        If Fecha1.Text = "  /  /    " Or Fecha1.Text.Length < 10 Then
+        If Fecha1.Text = "  /  /    " Or Fecha1.Text.Length < 10 Or Fecha1.Text.Contains(" ") Then
             Mensajes("Ingrese la fecha (DD/MM/AAAA)")
             Fecha1.Focus()
             Exit Sub
@@ -119,6 +119,7 @@ Partial Public Class Devolucion
                         Me.dgDetalle.Select(i)
                         Exit Sub
                     End If
+                    Me.detDsn.DefaultView.RowFilter = ""
                 End If
             Next
 
@@ -134,6 +135,7 @@ Partial Public Class Devolucion
                         Me.dgDetalle.Select(i)
                         Exit Sub
                     End If
+                    Me.detSimcard.DefaultView.RowFilter = ""
                 End If
             Next
             ' The duplicate-number check runs only for a new return. When modifying, the record
@@ -273,6 +275,7 @@ Partial Public Class Devolucion
                 HabilitarShow()
                 Me.cmdNuevo.Focus()
             End If
+            .Dispose()
         End With
 
     End Sub
