@@ -5,6 +5,8 @@ Partial Public Class Devolucion
         Try
             Dim ds As New DataSet
             DecimalMoneda()
+            TxtMoneda1.Text = ""
+            TxtMoneda2.Text = ""
             ds = funcion.Moneda_Cotizacion(EmpCodigo, TextBox6.Tag, Fecha1.FechaCadena)
             ' Clearing first lets this run again on every currency or date change. Adding a second
             ' binding to a property that is already bound throws.
@@ -33,8 +35,8 @@ Partial Public Class Devolucion
             TextBox16.DataBindings.Add(New Binding("Tag", ds, "Table.MONEDA2"))
         Catch
         Finally
-            ' Finally runs even after the empty Catch has swallowed an error. If either rate
-            ' failed to load, the user still gets this message.
+            ' Finally runs even after the empty Catch has swallowed an error. Both rates are cleared
+            ' before the query, so if either failed to load, the user still gets this message.
             If TxtMoneda1.Text.Length = 0 Or TxtMoneda2.Text.Length = 0 Then
                 Mensajes("No existe una cotización cargada para la fecha " + Fecha1.FechaCadena + " , por favor ingrese una")
             End If
