@@ -362,7 +362,7 @@ Partial Public Class DevolucionCompra
     Else
 
       ' Counts only the SIMs of the current product against CantidadAux. The limit is checked only
-      ' in state 0, so edits and the state after a delete skip it.
+      ' in state 0, so edits skip it.
       detSimcard.DefaultView.RowFilter = "CodProducto = " & Me.TextBox9.Tag & ""
       If (detSimcard.DefaultView.Count = CantidadAux) And EstadoDetalle7 = 0 Then
         Mensaje("La cantidad de SimCard cargada no puede superar a la Cantidad devuelta")
@@ -451,7 +451,6 @@ Partial Public Class DevolucionCompra
 
   Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
     Me.Panel9.Visible = False
-    Me.HabilitarPaneles()
     If Me.cmdGrabar.Enabled = True Then
       Me.HabilitarPaneles()
       Me.TextBox9.Focus()
@@ -497,7 +496,7 @@ Partial Public Class DevolucionCompra
           Dim i As Int32
           i = Linea_7 - 1
           detSimcard.Rows(i).Delete()
-          EstadoDetalle7 = 1
+          EstadoDetalle7 = 0
           Linea_7 = 0
 
           Dim p As Int32
