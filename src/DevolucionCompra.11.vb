@@ -179,7 +179,6 @@ Partial Public Class DevolucionCompra
                     dgtarjetas.DataSource = Nothing
                     detTarjeta.Rows.Clear()
                 Else
-                    detTarjeta.Rows.Clear()
                     For Index = 0 To detTarjeta.Rows.Count - 1
                         detTarjeta.Rows(Index).Item("Lin") = Index + 1
                         CargarTarjetas(detTarjeta.Rows(Index).Item("CodProducto"), detTarjeta.Rows(Index).Item("DesdeCodigo"), detTarjeta.Rows(Index).Item("HastaCodigo"), detTarjeta.Rows(Index).Item("Cantidad"), TextBox11.Tag)
