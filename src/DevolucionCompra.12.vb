@@ -24,7 +24,6 @@ Partial Public Class DevolucionCompra
             Else
                 detTarjeta.DefaultView.RowFilter = ""
             End If
-            Capturar = ""
         Next
         Return Capturar
     End Function
@@ -78,7 +77,7 @@ Partial Public Class DevolucionCompra
         Dim CantidadAuxTPY As Decimal = (Val(CuatroUltimo.Trim) - Val(CuatroPrimero.Trim)) + 1
         TPyFacturado = 0
         For i As Long = 0 To detTarjeta.Rows.Count - 1
-            If (((TextBox5.Text.Trim >= detTarjeta.Rows(i)("DesdeCodigo") And TextBox5.Text.Trim <= detTarjeta.Rows(i)("HastaCodigo")) Or (TextBox20.Text.Trim >= detTarjeta.Rows(i)("DesdeCodigo") And TextBox20.Text.Trim <= detTarjeta.Rows(i)("HastaCodigo"))) And EstadoDetalle3 = 0) And detTarjeta.Rows(i)("CodProducto") = TextBox9.Tag Then
+            If (((TextBox5.Text.Trim >= detTarjeta.Rows(i)("DesdeCodigo") And TextBox5.Text.Trim <= detTarjeta.Rows(i)("HastaCodigo")) Or (TextBox20.Text.Trim >= detTarjeta.Rows(i)("DesdeCodigo") And TextBox20.Text.Trim <= detTarjeta.Rows(i)("HastaCodigo")) Or (TextBox5.Text.Trim <= detTarjeta.Rows(i)("DesdeCodigo") And TextBox20.Text.Trim >= detTarjeta.Rows(i)("HastaCodigo"))) And EstadoDetalle3 = 0) And detTarjeta.Rows(i)("CodProducto") = TextBox9.Tag Then
                 Mensaje("El Rango ingresado no es válido...")
                 TextBox5.Focus()
                 Exit Sub
@@ -201,7 +200,7 @@ Partial Public Class DevolucionCompra
             Dim Fila As DataRow
 
             DesdeEntero1 = Val(TextBox5.Text.Trim)
-            TextBox20.Text = Val(TextBox5.Text) + contador - 1
+            TextBox20.Text = CStr(Val(TextBox5.Text) + contador - 1).PadLeft(TextBox5.Text.Trim.Length, "0"c)
             HastaEntero1 = Val(TextBox20.Text.Trim)
             If CargarTarjetasValidadas(TextBox9.Tag, TextBox5.Text.Trim, TextBox20.Text.Trim, (Val(TextBox20.Text.Trim) - Val(TextBox5.Text.Trim) + 1), TextBox11.Tag) <> "0" Then
                 MsgBox(CargarTarjetasValidadas(TextBox9.Tag, TextBox5.Text.Trim, TextBox20.Text.Trim, (Val(TextBox20.Text.Trim) - Val(TextBox5.Text.Trim) + 1), TextBox11.Tag), MsgBoxStyle.Critical, "Tarjetas")
@@ -220,7 +219,7 @@ Partial Public Class DevolucionCompra
                     Next
                 End If
                 campo3 = campo3.Trim & CStr(DesdeEntero1).Trim
-                detTarjeta.Rows(Linea_3 - 1)("CodProducto") = TextBox5.Tag
+                detTarjeta.Rows(Linea_3 - 1)("CodProducto") = TextBox9.Tag
                 detTarjeta.Rows(Linea_3 - 1)("CodSucursal") = TextBox11.Tag
                 detTarjeta.Rows(Linea_3 - 1)("NumTpy") = TextBox5.Text
                 detTarjeta.Rows(Linea_3 - 1)("Cantidad") = contador
