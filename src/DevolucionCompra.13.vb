@@ -341,7 +341,7 @@ Partial Public Class DevolucionCompra
 
                 res = EstadoDetalle3 = 0
                 If res = True Then
-                    TextBox20.Text = Val(TextBox5.Text) + (CantidadAux - 1 - cantReferencia)
+                    TextBox20.Text = (CDec(TextBox5.Text.Trim) + CDec(CantidadAux - 1 - cantReferencia)).ToString("0")
                     res = TextBox20.Text.Trim.Length <> TextBox5.Text.Trim.Length
                     If res = True Then
                         For ii = 1 To TextBox5.Text.Trim.Length - TextBox20.Text.Trim.Length
@@ -424,12 +424,14 @@ Partial Public Class DevolucionCompra
 
     Private Sub Fecha3_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Fecha3.Validated
         Dim resp As String
-        If (Not Fecha3.ReadOnly) And Fecha3.Text = "  /  /    " Or (Not Fecha3.ReadOnly) And Fecha3.TextLength <> 10 Then
+        If (Not Fecha3.ReadOnly) And Fecha3.Text = "  /  /    " Or (Not Fecha3.ReadOnly) And Fecha3.TextLength <> 10 Or (Not Fecha3.ReadOnly) And Not IsDate(Fecha3.Text) Then
             Call Mensaje("Debe cargar una Fecha de Vencimiento!!")
             TextBox9.Focus()
+            Exit Sub
         Else
             If Fecha3.ReadOnly Then
                 Fecha3.Text = ""
+                Exit Sub
             End If
         End If
 
