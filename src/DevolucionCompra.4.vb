@@ -5,7 +5,7 @@ Partial Public Class DevolucionCompra
 
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         ' _Closing writes these strings to the settings file. What is kept is Color.Name, which
-        ' Configuraciones reads back with Color.FromName.
+        ' Configuraciones reads back with ColorGuardado.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
         ' Refresh forces OnPaintBackground to redraw the gradient with the new colours.
@@ -23,6 +23,7 @@ Partial Public Class DevolucionCompra
         Catch
         Finally
             If Not (b Is Nothing) Then
+                b.Dispose()
             End If
         End Try
     End Sub
@@ -73,13 +74,13 @@ Partial Public Class DevolucionCompra
             If node.Name = "add" Then
                 ' //cuando encuentro el elemento reviso el atributo key, y si es la variable que busco cargo el color
                 If node.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    ' Color.FromName only recognises predefined colour names. Any other text gives
+                    ' ColorGuardado reads a predefined colour name or hex ARGB. Any other text gives
                     ' a colour whose ARGB value is 0.
-                    TopLeftColor.Color = Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString())
+                    TopLeftColor.Color = ColorGuardado(node.Attributes.GetNamedItem("value").Value.ToString())
                 End If
 
                 If node.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString())
+                    BottomRightColor.Color = ColorGuardado(node.Attributes.GetNamedItem("value").Value.ToString())
                 End If
 
             End If
@@ -481,6 +482,8 @@ Partial Public Class DevolucionCompra
     Private Sub MonedaCotizacion()
         Try
             Dim dts As New DataSet
+            TxtMoneda1.Text = ""
+            TxtMoneda2.Text = ""
             dts = funcion.Moneda_Cotizacion(EmpCodigo, TextBox6.Tag, Fecha1.FechaCadena)
             TxtMoneda1.DataBindings.Clear()
             TxtMoneda2.DataBindings.Clear()
@@ -684,6 +687,8 @@ Partial Public Class DevolucionCompra
     End Sub
 
     Public Sub agregarNuevoDetalle()
+        linea = 0
+        estadoDetalle = 0
         LimpiarDetalle()
         TextBox9.Focus()
     End Sub
