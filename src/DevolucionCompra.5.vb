@@ -52,6 +52,10 @@ Partial Public Class DevolucionCompra
                 Mensaje("Ingrese el Costo")
                 txtFocus.Text = "nolimpia"
                 TxtMoneda4.Focus()
+            ElseIf TextBox10.Tag <> TextBox6.Tag AndAlso Val(TxtMoneda1.Text) = 0 Then
+                Mensaje("Ingrese una Cotizacion")
+                txtFocus.Text = "nolimpia"
+                TxtMoneda1.Focus()
             Else
                 MakeDataSet()
                 MakeDataStyle()
@@ -195,8 +199,8 @@ Partial Public Class DevolucionCompra
         Dim promedio As Decimal = CDec(TxtMoneda14.Text)
         Dim cotizacion2, cotizacionNueva As Decimal
         ' Costs are rescaled only when the line currency differs from the document currency.
-        ' Example: ultimo 50, cotizacion2 4, cotizacionNueva 2 gives 100. A zero rate here
-        ' throws; Grabar only rejects zero later.
+        ' Example: ultimo 50, cotizacion2 4, cotizacionNueva 2 gives 100. AgregarDetalle
+        ' rejects a blank or zero document rate before calling this.
         If TextBox10.Tag <> TextBox6.Tag Then
             cotizacion2 = TxtMoneda15.Text
             cotizacionNueva = TxtMoneda1.Text
