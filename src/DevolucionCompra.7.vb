@@ -277,6 +277,11 @@ Partial Public Class DevolucionCompra
             If MsgBox("¿Desea eliminar todo el detalle?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Devolución") = MsgBoxResult.Yes Then
 
                 detDevolucion.Rows.Clear()
+                detSimcard.Rows.Clear()
+                detDsn.Rows.Clear()
+                detTarjeta.Rows.Clear()
+                MakeTotales()
+                TextBox6.Enabled = True
                 dgDetalle.TableStyles.Clear()
                 dgDetalle.DataSource = Nothing
                 TextBox2.Focus()
