@@ -49,11 +49,11 @@ Partial Public Class DevolucionCompra
                                 TxtMoneda3.TextoSQL(canCompra - cantidadDevuelta)
                                 TxtMoneda4.TextoSQL(prebruCompra)
                                 If ivaCompra = 0 Then
-                                    TxtMoneda5.TextoSQL(Math.Round(canCompra * prebruCompra, canDecimales))
+                                    TxtMoneda5.TextoSQL(Math.Round((canCompra - cantidadDevuelta) * prebruCompra, canDecimales))
                                     TxtMoneda6.Text = 0
                                 Else
                                     TxtMoneda5.Text = 0
-                                    TxtMoneda6.TextoSQL(Math.Round(canCompra * prebruCompra, canDecimales))
+                                    TxtMoneda6.TextoSQL(Math.Round((canCompra - cantidadDevuelta) * prebruCompra, canDecimales))
                                 End If
                                 TxtMoneda17.TextoSQL(descCompra)
                                 TxtMoneda18.TextoSQL(cosCompra)
