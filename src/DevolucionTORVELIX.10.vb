@@ -8,6 +8,8 @@ Partial Public Class DevolucionTORVELIX
             ' Decimal places are set first so that TextoSQL formats the loaded rates with the
             ' chosen currency's precision.
             DecimalMoneda()
+            TxtMoneda1.Text = ""
+            TxtMoneda2.Text = ""
             rsMoneda = funcion.Moneda_Cotizacion(EmpCodigo, CType(TextBox6.Tag, Long), Fecha1.FechaCadena)
             TxtMoneda1.DataBindings.Clear()
             TxtMoneda2.DataBindings.Clear()
