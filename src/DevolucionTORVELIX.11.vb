@@ -66,6 +66,7 @@ Partial Public Class DevolucionTORVELIX
                     Mensajes("Este producto ya está INACTIVO...")
                     TextBox9.Text = ""
                     TextBox9.Focus()
+                    Exit Sub
                 End If
                 TxtMoneda19.TextoSQL(TxtMoneda19.Text)
                 TxtMoneda20.TextoSQL(TxtMoneda20.Text)
