@@ -277,10 +277,10 @@ Partial Public Class DevolucionTORVELIX
                 End If
 
                 If child.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = Color.FromName(child.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(child.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If child.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = Color.FromName(child.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(child.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If
@@ -387,6 +387,7 @@ Partial Public Class DevolucionTORVELIX
         frm.MyCrystalReportViewer1.ReportSource = oReport
         frm.WindowState = FormWindowState.Maximized
         frm.ShowDialog()
+        frm.Dispose()
 
     End Sub
     Private Sub PrintReport(ByVal printerName As String)
@@ -394,6 +395,7 @@ Partial Public Class DevolucionTORVELIX
         Dim pageMargins As CrystalDecisions.Shared.PageMargins
 
         Dim doc As New Reportes.impDevolucion
+        Try
 
         pageMargins = doc.PrintOptions.PageMargins
 
@@ -412,6 +414,9 @@ Partial Public Class DevolucionTORVELIX
 
         ' Send report to printer.
         doc.PrintToPrinter(1, False, 0, 0)
+        Finally
+            doc.Dispose()
+        End Try
 
     End Sub
 
