@@ -24,8 +24,9 @@ Partial Public Class DevolucionTORVELIX
             If TipoFactura = 1 Then
                 Dim mensaje As New frmMensaje
                 mensaje.lblMensaje.Text = "Aplicará esta devolución en Cuenta Corriente"
-                mensaje.ShowDialog()
-                If mensaje.DialogResult = Windows.Forms.DialogResult.Yes Then
+                Dim resultadoFactura As Windows.Forms.DialogResult = mensaje.ShowDialog()
+                mensaje.Dispose()
+                If resultadoFactura = Windows.Forms.DialogResult.Yes Then
                     saldofactura()
                     If totalsaldofactura > 0 Then
                         ' Strict comparison: a return exactly equal to the balance takes the Else
@@ -90,8 +91,9 @@ Partial Public Class DevolucionTORVELIX
             Else
                 Dim mensajeContado As New frmMensaje
                 mensajeContado.lblMensaje.Text = "Se genera Recibo de Anticipo?"
-                mensajeContado.ShowDialog()
-                If mensajeContado.DialogResult = Windows.Forms.DialogResult.Yes Then
+                Dim resultadoContado As Windows.Forms.DialogResult = mensajeContado.ShowDialog()
+                mensajeContado.Dispose()
+                If resultadoContado = Windows.Forms.DialogResult.Yes Then
                     importe = TxtMoneda12.Text
                     If aplicaReciboaCuenta(importe) Then
                         Mensajes("La Devolución se ha aplicado correctamente!")
@@ -105,8 +107,9 @@ Partial Public Class DevolucionTORVELIX
         Else
             Dim mensaje As New frmMensaje
             mensaje.lblMensaje.Text = "Aplicará esta devolución en Cuenta Corriente"
-            mensaje.ShowDialog()
-            If mensaje.DialogResult = Windows.Forms.DialogResult.Yes Then
+            Dim resultadoCliente As Windows.Forms.DialogResult = mensaje.ShowDialog()
+            mensaje.Dispose()
+            If resultadoCliente = Windows.Forms.DialogResult.Yes Then
                 saldocliente()
                 If totalsaldo > 0 Then
                     ' Unlike the invoice branch, equality stays here and the full amount is
@@ -135,7 +138,8 @@ Partial Public Class DevolucionTORVELIX
                     Else
                         'la devolucion supera el saldo del cliente, entonces se hace cuenta corriente
                         'y luego un recibo a cuenta por el restante
-                        importe = totalsaldo
+                        porcentaje = TxtMoneda1.Text
+                        importe = totalsaldo / porcentaje
                         If Me.Tag = "AplicaciónFactura" Then
                             If aplicaCuentaCorriente(importe) Then
                                 'calculamos el importe a aplicar a cuenta
@@ -266,6 +270,7 @@ Partial Public Class DevolucionTORVELIX
         Else
             aplicaCuentaCorriente = False
         End If
+        objCobro.Dispose()
     End Function
 
     ''' <summary>
