@@ -56,9 +56,12 @@ Partial Public Class DevolucionTORVELIX : Inherits System.Windows.Forms.Form
                 Mensajes("Codigo no existe...Verifique!!!")
                 Label29.Text = ""
                 TextBox13.Focus()
+                Exit Sub
             Else
                 Label29.Text = funcion.Descripcion_Tabla("DESVENDEDOR", "VENDEDOR", "NUMVENDEDOR", TextBox13.Text, EmpCodigo)
             End If
+        Else
+            Exit Sub
         End If
 
 #Region "CargaResoluciona"
@@ -137,6 +140,8 @@ Partial Public Class DevolucionTORVELIX : Inherits System.Windows.Forms.Form
                                 End If
                                 If funcion.Validar_Tabla("CODVENTA", "VENTAS", "NUMVENTA", Label61.Text.Trim, EmpCodigo & " AND CODCOMPROBANTE = " & TextBox3.Tag & " ") > 0 Then
                                     Mensajes("Número de Comprobante ya Existe.!!!")
+                                    TextBox4.Text = ""
+                                    Label61.Text = ""
                                     TextBox13.Focus()
                                 End If
                                 If Val(TextBox4.Text) > funcion.Validar_Tabla("RANGO2", "RANGOVENDEDOR", "CODCOMPROBANTE = " & TextBox3.Tag & " AND CODVENDEDOR", TextBox13.Tag, EmpCodigo) Then
@@ -389,7 +394,7 @@ Partial Public Class DevolucionTORVELIX : Inherits System.Windows.Forms.Form
             If Ventana.DialogResult = Windows.Forms.DialogResult.Yes Then
                 dataset = New DataSet
                 linea = Linea_6 - 1
-                detDsn.Rows(linea).Delete()
+                detDsn.Rows.RemoveAt(linea)
 
                 EstadoDetalle6 = 0
                 Linea_6 = 0
