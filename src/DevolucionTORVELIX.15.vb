@@ -181,7 +181,9 @@ Partial Public Class DevolucionTORVELIX
                 Mensajes("Simcard " & TextBox5.Text.Trim & " no existe o no se ha vendido aún ")
                 TextBox5.Focus()
             End If
-            CargarSimCard()
+            If TextBox5.Tag > 0 Then
+                CargarSimCard()
+            End If
         End If
     End Sub
 
@@ -205,6 +207,7 @@ Partial Public Class DevolucionTORVELIX
         For n As Integer = 0 To detSimcard.Rows.Count - 1
             If TextBox5.Text = detSimcard.Rows(n).Item("NUMSIMCARD") Then
                 Mensajes("SIMCARD ya fue cargado en el detalle...")
+                detSimcard.DefaultView.RowFilter = ""
                 TextBox5.Focus()
                 Exit Sub
             End If
@@ -344,8 +347,8 @@ Partial Public Class DevolucionTORVELIX
             If oClien.DialogResult = Windows.Forms.DialogResult.Yes Then
                 Dim dtsProducto As New DataSet
                 Dim z As Integer = Linea_7 - 1
-                detSimcard.Rows(z).Delete()
-                EstadoDetalle7 = 1
+                detSimcard.Rows.RemoveAt(z)
+                EstadoDetalle7 = 0
                 Linea_7 = 0
 
                 For n = 0 To detSimcard.Rows.Count - 1
@@ -420,7 +423,7 @@ Partial Public Class DevolucionTORVELIX
             If oClien.DialogResult = Windows.Forms.DialogResult.Yes Then
                 Dim dtsProducto As New DataSet
                 Dim z As Integer = Linea_8 - 1
-                detTarjetas.Rows(z).Delete()
+                detTarjetas.Rows.RemoveAt(z)
                 EstadoDetalle8 = 0
                 Linea_8 = 0
 
