@@ -112,7 +112,7 @@ Partial Public Class DevolucionTORVELIX
                 Mensajes("Tpy Nº " & Me.TextBox17.Text.Trim & " no existe o no se ha vendido aún ")
                 TextBox17.Focus()
             End If
-            CargarTpy()
+            If TextBox17.Tag <> 0 Then CargarTpy()
         End If
     End Sub
     Private Sub CargarTpy()
@@ -252,6 +252,7 @@ Partial Public Class DevolucionTORVELIX
             Calcu.StartInfo.FileName = "calc.exe"
             Calcu.StartInfo.Arguments = "  "
             Calcu.Start()
+            Calcu.Dispose()
 
         End If
 
