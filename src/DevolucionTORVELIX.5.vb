@@ -352,10 +352,11 @@ Partial Public Class DevolucionTORVELIX
             "NUMPRIORIDAD", "DESPRIORIDAD", "PRECIOPRIORIDAD", EmpCodigo)
             ' Binds to Tag rather than Text, and this binding is kept.
             TextBox14.DataBindings.Add(New System.Windows.Forms.Binding("TAG", dt, "CODPRIORIDAD"))
-        Catch
+        Catch ex As Exception
+            MsgBox(ex.ToString)
         Finally
             ' With no binding, Tag is Nothing, which compares equal to 0, so the warning also
-            ' appears when loading failed. The empty Catch hides the error itself.
+            ' appears when loading failed. The Catch shows the error itself first.
             If TextBox14.Tag = 0 Then
                 Mensajes("No existe orden en Precio Prioridad, por favor verifique")
             End If
@@ -622,6 +623,8 @@ Partial Public Class DevolucionTORVELIX
     End Sub
 
     Public Sub agregarNuevoDetalle()
+        Linea = 0
+        EstadoDetalle = 0
         LimpiarDetalle()
         TextBox9.Focus()
     End Sub
