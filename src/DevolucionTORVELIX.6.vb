@@ -36,13 +36,13 @@ Partial Public Class DevolucionTORVELIX
         If TxtMoneda4.Text = "" Then TxtMoneda4.Text = 0
         If TxtMoneda3.Text = 0 Then
             Mensajes("Ingrese la cantidad")
-            txtFocus.Text = "nolimpia"
+            txtFocus.Text = "nolimpiar"
             TxtMoneda3.Focus()
             Exit Sub
         End If
         If TxtMoneda4.Text = 0 Then
             Mensajes("Ingrese el Precio de venta")
-            txtFocus.Text = "nolimpia"
+            txtFocus.Text = "nolimpiar"
             TxtMoneda4.Focus()
             Exit Sub
         End If
@@ -185,7 +185,7 @@ Partial Public Class DevolucionTORVELIX
         End If
         FEC_TEM1 = Fecha1.Text
         If Principal.funcion.Maximo("CODCOBRANZA", "COBRANZAS WHERE CODCOMPROBANTE = " & TextBox3.Tag & " " & _
-                                    "AND NUMCOMPROBANTE = " & TextBox4.Text & " ") > 0 Then
+                                    "AND NUMCOMPROBANTE = " & CLng(Val(TextBox4.Text)) & " ") > 0 Then
             Mensajes("Esta Devolución no se puede modificar porque ya fue aplicada.")
         Else
             Dim X As New frmMensaje
