@@ -147,6 +147,7 @@ Partial Public Class DevolucionTORVELIX
                     dgDetalle.Select(i)
                     Exit Sub
                 End If
+                detDsn.DefaultView.RowFilter = ""
             End If
         Next
         For i As Long = 0 To detDevolucion.Rows.Count - 1
@@ -159,6 +160,7 @@ Partial Public Class DevolucionTORVELIX
                     dgDetalle.Select(i)
                     Exit Sub
                 End If
+                detSimcard.DefaultView.RowFilter = ""
             End If
         Next
         If Not Aplicacion() Then Exit Sub
@@ -257,6 +259,7 @@ Partial Public Class DevolucionTORVELIX
             HabilitarShow()
             cmdNuevo.Focus()
         End If
+        Frm.Dispose()
     End Sub
 
     Private Sub Eliminar()
