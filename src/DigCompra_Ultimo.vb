@@ -10,6 +10,7 @@ Public Class DigCompra_Ultimo
         InitializeComponent()
         'Add any initialization after the InitializeComponent() call
         AddHandler PictureBox1.MouseDown, AddressOf PictureBox1_MouseDown
+        Configuraciones()
     End Sub
 
 #Region "Variables"
@@ -76,10 +77,10 @@ Public Class DigCompra_Ultimo
 
                 End If
                 If elem.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    TopLeftColor.Color = Color.FromName(elem.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(elem.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If elem.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    BottomRightColor.Color = Color.FromName(elem.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(elem.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If
@@ -151,6 +152,7 @@ Public Class DigCompra_Ultimo
         TextBox7.Text = ""
         TxtMoneda1.Text = ""
         Me.PictureBox1.Tag = ""
+        If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
         Me.PictureBox1.Image = Nothing
         CargarDatos = True
         TextBox9.Text = ""
@@ -197,6 +199,7 @@ Public Class DigCompra_Ultimo
         ToolTip1.SetToolTip(Button3, "Elimina la Digitalización")
         ToolTip1.SetToolTip(Button4, "Salir del Proceso de Digitalización")
 
+        RemoveHandler KeyPress, AddressOf Salir
         AddHandler KeyPress, AddressOf Salir
 
     End Sub
@@ -217,6 +220,7 @@ Public Class DigCompra_Ultimo
 
         PictureBox1.DataBindings.Clear()
         Me.PictureBox1.Tag = ""
+        If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
         Me.PictureBox1.Image = Nothing
         Try
             dtImagen = SentCompras.DsRecorrerImagen_Asignar_IMAGEN(TextBox9.Text)
@@ -333,7 +337,8 @@ Public Class DigCompra_Ultimo
         file.Filter = "Archivo JPG (*.jpg)|*.jpg|Archivo PNG (*.png)|*.png|Archivo BMP (*.bmp)|*.bmp"
         If file.ShowDialog() = DialogResult.OK Then
             imagen = file.FileName
-            Me.PictureBox1.Image = System.Drawing.Image.FromFile(file.FileName)
+            If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
+            Me.PictureBox1.Image = System.Drawing.Image.FromStream(New MemoryStream(System.IO.File.ReadAllBytes(file.FileName)))
         End If
     End Sub
 
@@ -431,7 +436,7 @@ Public Class DigCompra_Ultimo
     End Function
     Private Sub MakeDataStyle()
         Dim tb As New DataGridTableStyle
-        tb.MappingName = "detCompra"
+        tb.MappingName = "DETALLE"
         tb.AlternatingBackColor = Color.LightGray
         tb.AllowSorting = False
 
@@ -459,20 +464,20 @@ Public Class DigCompra_Ultimo
 
 
         c1 = New DataGridTextBoxColumn
-        c1.MappingName = "CostoBruto"
+        c1.MappingName = "Precio Unitario"
         c1.HeaderText = "Costo"
         c1.Width = 70
         tb.GridColumnStyles.Add(c1)
 
         c1 = New DataGridTextBoxColumn
-        c1.MappingName = "Exenta"
-        c1.HeaderText = "Exenta"
+        c1.MappingName = "IVA"
+        c1.HeaderText = "IVA"
         c1.Width = 75
         tb.GridColumnStyles.Add(c1)
 
         c1 = New DataGridTextBoxColumn
-        c1.MappingName = "Gravada"
-        c1.HeaderText = "Gravada"
+        c1.MappingName = "Total"
+        c1.HeaderText = "Total"
         c1.Width = 80
         tb.GridColumnStyles.Add(c1)
 
@@ -536,7 +541,7 @@ Public Class DigCompra_Ultimo
                 Me.TextBox5.Text = funcion.Descripcion_Tabla("NUMTIPOCOMPRO", "TIPOCOMPROBANTE", "CODCOMPROBANTE = (SELECT CODCOMPROBANTE FROM COMPRAS WHERE CODCOMPRA = " & TextBox5.Tag & ") AND CODEMPRESA", EmpCodigo, EmpCodigo)
                 TextBox8.Text = funcion.Descripcion_Tabla("DESCOMPROBANTE", "TIPOCOMPROBANTE", "NUMTIPOCOMPRO", TextBox5.Text, EmpCodigo)
                 Me.TextBox6.Text = funcion.Descripcion_Tabla("NUMCOMPRA", "COMPRAS", "CODCOMPRA", Me.TextBox5.Tag, EmpCodigo)
-                If MdBuscador.Campo3_clave <> "0" Then
+                If Val(Me.TextBox5.Tag) <> 0 Then
                     TextBox7.Text = funcion.Descripcion_Tabla("CONVERT(VARCHAR(10),FECHACOMPRA,103)", "COMPRAS", "CODCOMPRA", Me.TextBox5.Tag, EmpCodigo)
                 Else
                     Me.TextBox7.Text = "0"
@@ -547,8 +552,14 @@ Public Class DigCompra_Ultimo
 
                 Cargar_Grilla()
             Catch ex As Exception
-
+                Me.TextBox1.Tag = 0
+                Me.TextBox5.Tag = 0
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Digitalización")
             End Try
+        ElseIf TextBox10.Text.Trim = "" Then
+        ElseIf funcion.Validar_Tabla("NROORDEN", "ORDENPAGO", "NROORDEN", TextBox10.Text, EmpCodigo) = 0 And funcion.Validar_Tabla("NROORDEN", "COMPRAS", "NROORDEN", TextBox10.Text, EmpCodigo) = 0 Then
+            MsgBox("Orden de Pago no Existe!!", MsgBoxStyle.Exclamation, "Digitalización")
+            TextBox10.Focus()
         Else
             MsgBox("Comprobante DIGITALIZADO!!", MsgBoxStyle.Exclamation, "Digitalización")
             TextBox10.Focus()
@@ -582,7 +593,7 @@ Public Class DigCompra_Ultimo
             Me.TextBox5.Text = funcion.Descripcion_Tabla("NUMTIPOCOMPRO", "TIPOCOMPROBANTE", "CODCOMPROBANTE = (SELECT CODCOMPROBANTE FROM COMPRAS WHERE CODCOMPRA = " & TextBox5.Tag & ") AND CODEMPRESA", EmpCodigo, EmpCodigo)
             TextBox8.Text = funcion.Descripcion_Tabla("DESCOMPROBANTE", "TIPOCOMPROBANTE", "NUMTIPOCOMPRO", TextBox5.Text, EmpCodigo)
             Me.TextBox6.Text = funcion.Descripcion_Tabla("NUMCOMPRA", "COMPRAS", "CODCOMPRA", Me.TextBox5.Tag, EmpCodigo)
-            If MdBuscador.Campo3_clave <> "0" Then
+            If Val(Me.TextBox5.Tag) <> 0 Then
                 Me.TextBox7.Text = funcion.Descripcion_Tabla("CONVERT(VARCHAR(10),FECHACOMPRA,103)", "COMPRAS", "CODCOMPRA", Me.TextBox5.Tag, EmpCodigo)
             Else
                 Me.TextBox7.Text = "0"
@@ -594,7 +605,9 @@ Public Class DigCompra_Ultimo
             Cargar_Grilla()
             MakeDataStyle()
         Catch ex As Exception
-
+            Me.TextBox1.Tag = 0
+            Me.TextBox5.Tag = 0
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Digitalización")
         End Try
 
     End Sub
