@@ -32,7 +32,7 @@ Public Class EjecutivoCta
         Me.Refresh()
 
         ' The names are kept so _Closing can store them. Configuraciones turns them back into
-        ' colours with Color.FromName.
+        ' colours with ColorGuardado.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
 
@@ -99,10 +99,10 @@ Public Class EjecutivoCta
                     End If
                 End If
                 If Nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = Color.FromName(Nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(Nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If Nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = Color.FromName(Nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(Nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -377,6 +377,7 @@ Public Class EjecutivoCta
 
         If cmdGrabar.Text = "&Grabar Mod." Then
             cmdGrabar.Text = "&Grabar"
+            AsignarDataBindsBuscar(CLng(Val(TextBox1.Tag)))
         Else
             Limpiar()
             VerificarDatos()
@@ -400,6 +401,7 @@ Public Class EjecutivoCta
                     Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            frm.Dispose()
         End If
         cmdNuevo.Focus()
     End Sub
