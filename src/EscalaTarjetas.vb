@@ -92,10 +92,10 @@ Public Class EscalaTarjetas
                     End If
                 End If
                 If n.Attributes.GetNamedItem("key").Value = (Me.Name.ToString() & "Color1") Then
-                    TopLeftColor.Color = Drawing.Color.FromName(n.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(n.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If n.Attributes.GetNamedItem("key").Value = (Me.Name.ToString() & "Color2") Then
-                    BottomRightColor.Color = Drawing.Color.FromName(n.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(n.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -399,7 +399,7 @@ Public Class EscalaTarjetas
         'recargar los datos ...
         Dim I As Long
         For I = 1 To dtCodigo.Rows.Count
-            If dtCodigo.Rows(I - 1).Item("codEscala") = Campo_clave_tablas Then Exit For
+            If dtCodigo.Rows(I - 1).Item("codEscala") = Val(TextBox1.Tag) Then Exit For
         Next
         BindingContext(dtCodigo).Position = (I - 1)
     End Sub
@@ -412,6 +412,7 @@ Public Class EscalaTarjetas
         'para que no se deshaga el cambio realizado si esta modificando se define a todo con nulo
         If cmdGrabar.Text = "&Grabar Mod." Then
             cmdGrabar.Text = "&Grabar"
+            AsignarDataBindsBuscar(CLng(Val(TextBox1.Tag)))
         Else
             Limpiar()
             VerificarDatos()
@@ -436,6 +437,7 @@ Public Class EscalaTarjetas
                     Mensaje("Registro no fue Eliminado", Nothing)
                 End If
             End If
+            eleccion.Dispose()
         End If
         cmdNuevo.Focus()
     End Sub
@@ -876,7 +878,7 @@ Public Class EscalaTarjetas
     Private Sub TextBox1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox1.KeyDown
         Select Case e.KeyCode
             Case Keys.Up
-                TxtMoneda2.Focus()
+                TxtMoneda12.Focus()
                 e.Handled = True
             Case Keys.Down
                 TextBox2.Focus()
