@@ -34,7 +34,8 @@ Public Class EstadisticoComprasCantidad
         Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
         ' Color.Name gives a known colour name such as Moccasin for the designer defaults.
-        ' Configuraciones turns it back into a colour with Color.FromName.
+        ' Configuraciones turns it back into a colour with ColorGuardado, which reads a hex name
+        ' such as ff123456 as an ARGB value.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
     End Sub
@@ -103,10 +104,10 @@ Public Class EstadisticoComprasCantidad
                     End If
                 End If
                 If oNodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    Me.TopLeftColor.Color = Color.FromName(oNodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(oNodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If oNodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    Me.BottomRightColor.Color = Color.FromName(oNodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(oNodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -549,7 +550,7 @@ Public Class EstadisticoComprasCantidad
             KeyAscii = 0
         Else
             If KeyAscii = 13 Then
-                Me.Fecha1.Focus()
+                Me.TextBox3.Focus()
             End If
         End If
         If KeyAscii = 42 Then
