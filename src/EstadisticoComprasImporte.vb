@@ -77,12 +77,12 @@ Public Class EstadisticoComprasImporte
                     End If
                 End If
                 If objEle.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    ' Color.FromName does not fail on an unknown name. It returns a color with
-                    ' all-zero ARGB.
-                    TopLeftColor.Color = Drawing.Color.FromName(objEle.Attributes.GetNamedItem("value").Value.ToString)
+                    ' ColorGuardado does not fail on text that is neither a colour name nor hex. It
+                    ' returns a color with all-zero ARGB.
+                    TopLeftColor.Color = ColorGuardado(objEle.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If objEle.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    BottomRightColor.Color = Drawing.Color.FromName(objEle.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(objEle.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         End While
@@ -236,11 +236,12 @@ Public Class EstadisticoComprasImporte
             ' The rate is taken for Fecha2, the end of the range, not Fecha1. It is refreshed only
             ' here, when the currency is validated or reset. Editing Fecha2 alone leaves the old
             ' rate in TxtMoneda1.
+            Me.TxtMoneda1.Text = "0"
             Dts = funcion.Moneda_Cotizacion(EmpCodigo, TextBox19.Tag, Fecha2.FechaCadena).Tables("Table")
             Me.TxtMoneda1.TextoSQL(Dts.Rows(0).Item("COTIZACION1VENTA"))
         Catch ex As Exception
         Finally
-            If Me.TxtMoneda1.Text = 0 Or Me.TxtMoneda1.Text = "" Then
+            If Me.TxtMoneda1.Text = "" OrElse Me.TxtMoneda1.Text = 0 Then
                 Mensaje("No existe una cotización cargada para la fecha " + Fecha2.FechaCadena + " , por favor ingrese una")
             End If
         End Try
@@ -996,7 +997,7 @@ Public Class EstadisticoComprasImporte
         reporte = New Reportes.infEstadisticoComprasImporte
         ' The labels pass descriptions, not codes, for the report header. The filtering itself
         ' travels only in condicion.
-        reporte.SetDataSource(informe.infEstadisticoComprasImporte(Label18.Text, Label20.Text, Label24.Text, Label25.Text, PRODUCTO1, Label6.Text, Label8.Text, PRODUCTO2, Label10.Text, Label12.Text, PRODUCTO3, Label14.Text, Label16.Text, Label2.Text, Label4.Text, Fecha1.FechaCadena, Fecha2.FechaCadena, Label21.Text, TxtMoneda1.Text, CANDECIMALESCANTIDAD, condicion, ckBox, RdOrden, RdImporte))
+        reporte.SetDataSource(informe.infEstadisticoComprasImporte(Label18.Text, Label20.Text, Label24.Text, Label25.Text, PRODUCTO1, Label6.Text, Label8.Text, PRODUCTO2, Label10.Text, Label12.Text, PRODUCTO3, Label14.Text, Label16.Text, Label2.Text, Label4.Text, Fecha1.FechaCadena, Fecha2.FechaCadena, Label21.Text, TxtMoneda1.Text, canDecimales, condicion, ckBox, RdOrden, RdImporte))
         Ver.MyCrystalReportViewer1.DisplayGroupTree = False
         Ver.MyCrystalReportViewer1.ReportSource = reporte
         Ver.WindowState = FormWindowState.Maximized
