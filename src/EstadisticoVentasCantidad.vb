@@ -93,13 +93,13 @@ Public Class EstadisticoVentasCantidad
 
                 End If
 
-                ' The colour is stored by name and rebuilt with Color.FromName, so it survives
-                ' only as far as its name round-trips.
+                ' The colour is stored by name. A colour without a predefined name is stored as
+                ' its ARGB value in hex and rebuilt from that value.
                 If hijo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    Me.TopLeftColor.Color = Color.FromName(hijo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(hijo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If hijo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    Me.BottomRightColor.Color = Color.FromName(hijo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(hijo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If
