@@ -51,10 +51,10 @@ Public Class EstadisticoVentasImporte
                     End If
                 End If
                 If element.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    TopLeftColor.Color = Color.FromName(element.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(element.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If element.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    BottomRightColor.Color = Color.FromName(element.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(element.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -79,10 +79,10 @@ Public Class EstadisticoVentasImporte
                     End If
                 End If
                 If element.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    element.Attributes.GetNamedItem("value").Value = Color1
+                    element.Attributes.GetNamedItem("value").Value = TopLeftColor.Color.Name.ToString
                 End If
                 If element.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    element.Attributes.GetNamedItem("value").Value = Color2
+                    element.Attributes.GetNamedItem("value").Value = BottomRightColor.Color.Name.ToString
                 End If
             End If
         Next
@@ -186,11 +186,12 @@ Public Class EstadisticoVentasImporte
     Private Sub MonedaCotizacion()
         Try
             Dim DTCotizacion As New DataTable
+            TxtMoneda1.Text = ""
             DTCotizacion = funcion.Moneda_Cotizacion(EmpCodigo, TextBox19.Tag, Fecha2.FechaCadena).Tables("Table")
             TxtMoneda1.TextoSQL(DTCotizacion.Rows(0).Item("COTIZACION1VENTA"))
         Catch ex As Exception
         Finally
-            If TxtMoneda1.Text = 0 Or TxtMoneda1.Text = "" Then
+            If TxtMoneda1.Text = "" OrElse TxtMoneda1.Text = 0 Then
                 Mensaje("No existe una cotización cargada para la fecha " & Fecha2.FechaCadena & " , por favor ingrese una")
             End If
         End Try
@@ -907,7 +908,7 @@ Public Class EstadisticoVentasImporte
 
         reporte = New Reportes.infEstadisticoVentasImporte
 
-        reporte.SetDataSource(informe.infEstadisticoVentasImporte(Label18.Text, Label20.Text, PRODUCTO1, Label6.Text, Label8.Text, Label24.Text, Label25.Text, PRODUCTO2, Label10.Text, Label12.Text, PRODUCTO3, Label14.Text, Label16.Text, Label2.Text, Label4.Text, Fecha1.FechaCadena, Fecha2.FechaCadena, Label21.Text, TxtMoneda1.Text, CANDECIMALESCANTIDAD, condicion, todo, orden, decimales))
+        reporte.SetDataSource(informe.infEstadisticoVentasImporte(Label18.Text, Label20.Text, PRODUCTO1, Label6.Text, Label8.Text, Label24.Text, Label25.Text, PRODUCTO2, Label10.Text, Label12.Text, PRODUCTO3, Label14.Text, Label16.Text, Label2.Text, Label4.Text, Fecha1.FechaCadena, Fecha2.FechaCadena, Label21.Text, TxtMoneda1.Text, canDecimales, condicion, todo, orden, decimales))
 
         Ver.MyCrystalReportViewer1.DisplayGroupTree = False
 
