@@ -73,10 +73,10 @@ Partial Public Class EstadisticoVentasVendedor
                 If Nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
                     ' The stored value is a colour name, the same text ColorChanged takes from
                     ' Color.Name.
-                    TopLeftColor.Color = Color.FromName(Nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(Nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If Nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    BottomRightColor.Color = Color.FromName(Nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(Nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -277,7 +277,7 @@ Partial Public Class EstadisticoVentasVendedor
             TxtMoneda1.TextoSQL(dt.Rows(0).Item("COTIZACION1VENTA"))
         Catch ex As Exception
         Finally
-            If TxtMoneda1.Text = 0 Or TxtMoneda1.Text = "" Then
+            If TxtMoneda1.Text = "" OrElse TxtMoneda1.Text = 0 Then
                 Mensaje("No existe una cotización cargada para la fecha " + Fecha2.FechaCadena + " , por favor ingrese una", Nothing)
             End If
         End Try
