@@ -27,8 +27,8 @@ Public Class EstadoProducto
     Private Sub ColorChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         ' Repaints the background with the new colours.
         Me.Refresh()
-        ' Colour names are stored so Configuraciones can rebuild them with Color.FromName on the
-        ' next load.
+        ' Colour names are stored so Configuraciones can rebuild them on the next load, either
+        ' from the colour name or from its ARGB hex form.
         Me.Color1 = TopLeftColor.Color.Name.ToString
         Me.Color2 = BottomRightColor.Color.Name.ToString
     End Sub
@@ -82,10 +82,10 @@ Public Class EstadoProducto
                     End If
                 End If
                 If xmlAttribute.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    Me.TopLeftColor.Color = Color.FromName(xmlAttribute.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(xmlAttribute.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If xmlAttribute.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    Me.BottomRightColor.Color = Color.FromName(xmlAttribute.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(xmlAttribute.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -337,6 +337,7 @@ Public Class EstadoProducto
         Me.CargarDatos = True
         If Me.cmdGrabar.Text = "&Grabar Mod." Then
             Me.cmdGrabar.Text = "&Grabar"
+            AsignarDataBindsBuscar(CLng(Val(Me.TextBox1.Tag)))
         Else
             Me.Limpiar()
             Me.VerificarDatos()
@@ -360,6 +361,7 @@ Public Class EstadoProducto
                     Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            msg.Dispose()
         End If
         Me.cmdNuevo.Focus()
     End Sub
