@@ -84,11 +84,11 @@ Public Class Familia
                     End If
                 End If
                 If node.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    ' Color.FromName reads back the names stored from Color.Name in ColorChanged.
-                    Me.TopLeftColor.Color = System.Drawing.Color.FromName(CType(node.Attributes.GetNamedItem("value").Value.ToString, String))
+                    ' ColorGuardado reads back the names stored from Color.Name in ColorChanged.
+                    Me.TopLeftColor.Color = ColorGuardado(CType(node.Attributes.GetNamedItem("value").Value.ToString, String))
                 End If
                 If node.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    Me.BottomRightColor.Color = System.Drawing.Color.FromName(CType(node.Attributes.GetNamedItem("value").Value.ToString, String))
+                    Me.BottomRightColor.Color = ColorGuardado(CType(node.Attributes.GetNamedItem("value").Value.ToString, String))
                 End If
             End If
         Next
@@ -364,10 +364,11 @@ Public Class Familia
         HabilitarBotones()
         Me.cmdNuevo.Focus()
         CargarDatos = True
-        ' In modify mode nothing is reloaded here; the next navigation reloads because CargarDatos
+        ' In modify mode the saved record is shown again; the next navigation reloads because CargarDatos
         ' is set.
         If Me.cmdGrabar.Text = "&Grabar Mod." Then
             Me.cmdGrabar.Text = "&Grabar"
+            AsignarDataBindsBuscar(CLng(Val(TextBox1.Tag)))
         Else
             Limpiar()
             VerificarDatos()
@@ -389,6 +390,7 @@ Public Class Familia
                     Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            msg.Dispose()
         End If
         Me.cmdNuevo.Focus()
     End Sub
