@@ -36,7 +36,7 @@ Public Class FiltroGarteRo
     BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
 
         Me.Refresh()
-        ' Name is what Configuraciones later hands to Color.FromName.
+        ' Name is what Configuraciones later hands to ColorGuardado.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
     End Sub
@@ -87,8 +87,8 @@ Public Class FiltroGarteRo
                     If xNode.Attributes.GetNamedItem("value").Value = "1" Then opDescripcion.Checked = True
                     If xNode.Attributes.GetNamedItem("value").Value = "2" Then opCodigo.Checked = True
                 End If
-                If xNode.Attributes.GetNamedItem("key").Value = "BuscarCodigoColor1" Then Me.TopLeftColor.Color = Drawing.Color.FromName(xNode.Attributes.GetNamedItem("value").Value.ToString)
-                If xNode.Attributes.GetNamedItem("key").Value = "BuscarCodigoColor2" Then Me.BottomRightColor.Color = Drawing.Color.FromName(xNode.Attributes.GetNamedItem("value").Value.ToString)
+                If xNode.Attributes.GetNamedItem("key").Value = "BuscarCodigoColor1" Then Me.TopLeftColor.Color = ColorGuardado(xNode.Attributes.GetNamedItem("value").Value.ToString)
+                If xNode.Attributes.GetNamedItem("key").Value = "BuscarCodigoColor2" Then Me.BottomRightColor.Color = ColorGuardado(xNode.Attributes.GetNamedItem("value").Value.ToString)
             End If
         Next
     End Sub
