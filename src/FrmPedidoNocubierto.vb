@@ -52,10 +52,10 @@ Public Class frmPedidoNoCubierto
                     End If
                 End If
                 If (usr.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1") Then
-                    Me.TopLeftColor.Color = Color.FromName(usr.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(usr.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If (usr.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2") Then
-                    Me.BottomRightColor.Color = Color.FromName(usr.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(usr.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
