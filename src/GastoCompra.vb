@@ -26,7 +26,7 @@ Public Class GastoCompra
 
     Private Sub ColorChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Me.Refresh()
-        ' The colour names kept here are what _Closing saves and what Color.FromName reads back in
+        ' The colour names kept here are what _Closing saves and what ColorGuardado reads back in
         ' Configuraciones.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
@@ -77,10 +77,10 @@ Public Class GastoCompra
                     End If
                 End If
                 If xmlnode.Attributes.GetNamedItem("key").Value = Me.Name.ToString() & "Color1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(xmlnode.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(xmlnode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If xmlnode.Attributes.GetNamedItem("key").Value = Me.Name.ToString() & "Color2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(xmlnode.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(xmlnode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -298,6 +298,7 @@ Public Class GastoCompra
         CargarDatos = True
         If cmdGrabar.Text = "&Grabar Mod." Then
             cmdGrabar.Text = "&Grabar"
+            AsignarDataBindsBuscar(CLng(Val(TextBox1.Tag)))
         Else
             Limpiar()
             VerificarDatos()
@@ -309,8 +310,9 @@ Public Class GastoCompra
         If Val(TextBox1.Tag) Then
             Dim frmMsg As New frmMensaje
             frmMsg.lblMensaje.Text = "¿Está seguro de eliminar este registro?"
-            frmMsg.ShowDialog()
-            If frmMsg.DialogResult = DialogResult.Yes Then
+            Dim resultado As DialogResult = frmMsg.ShowDialog()
+            frmMsg.Dispose()
+            If resultado = DialogResult.Yes Then
                 If datosGastoCompra.Eliminar(Val(TextBox1.Tag), TextBox1.Text, TextBox2.Text, UsuCodigo, EmpCodigo) Then
                     Limpiar()
                     CargarDatos = True
