@@ -85,10 +85,10 @@ Partial Public Class GenerarAdelantoSubAgente
                     End If
                 End If
                 If n.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    Me.TopLeftColor.Color = System.Drawing.Color.FromName(n.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(n.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If n.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    Me.BottomRightColor.Color = System.Drawing.Color.FromName(n.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(n.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -135,9 +135,9 @@ Partial Public Class GenerarAdelantoSubAgente
     End Sub
 
     Private Sub Limpiar()
-        ' Str puts a leading space before positive numbers, so the month and year each arrive with
-        ' a space in front.
-        Me.Fecha1.Text = "01" + Str(Now.Month) + "" + Str(Now.Year)
+        ' The start date is the first day of the current month, in the same short format as the
+        ' end date.
+        Me.Fecha1.Text = New DateTime(Now.Year, Now.Month, 1).ToShortDateString
         Me.Fecha2.Text = Now.ToShortDateString
         TextBox11.Text = ""
         Campo_clave_tablas = 0
@@ -203,6 +203,7 @@ Partial Public Class GenerarAdelantoSubAgente
         Catch ex As Exception
             Throw New Exception(Err.Description)
         Finally
+            If dr IsNot Nothing Then dr.Close()
             ' Finally reports the count gathered so far even when reading failed and the exception
             ' is being rethrown.
             If cont = 0 Then
@@ -232,6 +233,7 @@ Partial Public Class GenerarAdelantoSubAgente
         Catch ex As Exception
             Throw New Exception(Err.Description)
         Finally
+            If dr IsNot Nothing Then dr.Close()
             If cont = 0 Then
                 Mensaje("Registros verificados... No existen duplicaciones... ")
             Else
