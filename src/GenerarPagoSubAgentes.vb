@@ -60,8 +60,8 @@ Handles TopLeftColor.ColorChanged, _
                         Me.WindowState = FormWindowState.Normal
                     End If
                 End If
-                If item.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then TopLeftColor.Color = Color.FromName(item.Attributes.GetNamedItem("value").Value.ToString)
-                If item.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then BottomRightColor.Color = Color.FromName(item.Attributes.GetNamedItem("value").Value.ToString)
+                If item.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then TopLeftColor.Color = ColorGuardado(item.Attributes.GetNamedItem("value").Value.ToString)
+                If item.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then BottomRightColor.Color = ColorGuardado(item.Attributes.GetNamedItem("value").Value.ToString)
             End If
         Next
     End Sub
@@ -99,7 +99,7 @@ Handles TopLeftColor.ColorChanged, _
 
     Private Sub Limpiar()
         'Desde Hoy
-        Fecha1.Text = "01" & Str(Now.Month) & "" & Str(Now.Year)
+        Fecha1.Text = New Date(Now.Year, Now.Month, 1).ToShortDateString
         'Hasta Hoy
         Fecha2.Text = Now.ToShortDateString
 
@@ -145,6 +145,7 @@ Handles TopLeftColor.ColorChanged, _
                 Dim duplicado As Decimal = cont / 2
                 Mensaje("Fueron encontradas " & duplicado & " duplicaciones de PDA")
             End If
+            If readerCheques IsNot Nothing Then readerCheques.Close()
         End Try
     End Sub
 
@@ -165,6 +166,7 @@ Handles TopLeftColor.ColorChanged, _
                 Dim duplicado As Decimal = cont / 2
                 Mensaje("Fueron encontradas " & duplicado & " duplicaciones de PDA o Clientes")
             End If
+            If readerCheques IsNot Nothing Then readerCheques.Close()
         End Try
     End Sub
 
@@ -410,7 +412,7 @@ Handles TopLeftColor.ColorChanged, _
             Dim FechaPago As String
             Dim Texto As String
             dtBanco = informe.infRangoComisionSubAgenteITAUdt(condicion, condicioncompra, condicioncobro)
-            FechaPago = Str(Now.Year).Trim + Str(Now.Month).Trim + Str(Now.Day).Trim
+            FechaPago = Now.ToString("yyyyMMdd")
             TotalImporte = 0
             For i = 0 To dtBanco.Rows.Count - 1
                 Cuenta = dtBanco.Rows(i).Item("NROCUENTA")
@@ -489,7 +491,8 @@ Handles TopLeftColor.ColorChanged, _
         Else
             ArmarCondicion()
 
-            Dim FechaHasta As Date = CDate(Fecha2.FechaCadena)
+            Dim FechaHasta As Date
+            If Fecha2.FechaCadena <> "" Then FechaHasta = CDate(Fecha2.FechaCadena)
 
 
             Dim fd As FolderBrowserDialog = New FolderBrowserDialog()
@@ -686,6 +689,8 @@ Handles TopLeftColor.ColorChanged, _
 
         hojaDeTrabajo.Application.Visible = False
         hojaDeTrabajo.SaveAs(fileName + "\Excel Sudameris " + Pago)
+        libroTrabajo.Close(False)
+        objetoExcel.Quit()
 
     End Sub
 
@@ -694,6 +699,7 @@ Handles TopLeftColor.ColorChanged, _
     End Sub
 
     Private Sub Button3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button3.Click
+        ArmarCondicion()
         Ver = New VerInformes
         reporte = New Reportes.infRangoComisionSubAgenteRecibo
         reporte.SetDataSource(informe.infRangoComisionSubAgenteContraRecibos(condicion, condicioncompra, condicioncobro))
