@@ -1,5 +1,7 @@
 Public Class Imagen
     Public direccionImagen As String
+    ' The picture MostrarImagen hands in stays the caller's: it is never disposed here.
+    Private recibida As Image
 
     Public Sub New()
         MyBase.New()
@@ -51,6 +53,7 @@ Public Class Imagen
     ''' </summary>
     Private Sub Imagen_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         AddHandler Me.KeyPress, AddressOf Salir
+        recibida = PictureBox1.Image
         PictureBox1.SizeMode = PictureBoxSizeMode.StretchImage
         TiposRotacion()
         AxProgressBar1.Visible = False
@@ -120,7 +123,11 @@ Public Class Imagen
             ' Guardar later writes to this exported path. A cancelled dialog clears it, so Guardar
             ' then does nothing.
             direccionImagen = SaveFileDialog1.FileName
-            Me.PictureBox1.Image.Save(direccionImagen)
+            If SaveFileDialog1.FilterIndex = 2 Then
+                Me.PictureBox1.Image.Save(direccionImagen, System.Drawing.Imaging.ImageFormat.Bmp)
+            Else
+                Me.PictureBox1.Image.Save(direccionImagen, System.Drawing.Imaging.ImageFormat.Jpeg)
+            End If
         Else
             direccionImagen = ""
         End If
@@ -147,9 +154,13 @@ Public Class Imagen
         If OpenFileDialog1.FileName <> "" Then
 
             direccionImagen = OpenFileDialog1.FileName
-            ' Image.FromFile keeps the file open for as long as the image lives.
-            Me.PictureBox1.Image = Image.FromFile(direccionImagen)
+            ' The file is read into memory, so it is not kept open while the image lives.
+            Dim anterior As Image = Me.PictureBox1.Image
+            Me.PictureBox1.Image = Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(direccionImagen)))
             iAnterior = Me.PictureBox1.Image
+            If Not anterior Is Nothing AndAlso Not anterior Is recibida Then
+                anterior.Dispose()
+            End If
         Else
             direccionImagen = ""
             Me.PictureBox1.Image = iAnterior
@@ -164,6 +175,7 @@ Public Class Imagen
                 Me.PictureBox1.Image.Save(direccionImagen)
             End If
         Catch ex As Exception
+            MessageBox.Show(ex.Message, "Guardar", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -185,7 +197,11 @@ Public Class Imagen
     End Sub
 
     Private Sub cmdLimpiar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdLimpiar.Click
+        Dim anterior As Image = Me.PictureBox1.Image
         Me.PictureBox1.Image = Nothing
+        If Not anterior Is Nothing AndAlso Not anterior Is recibida Then
+            anterior.Dispose()
+        End If
         direccionImagen = ""
         iAnterior = Nothing
     End Sub
@@ -208,7 +224,7 @@ Public Class Imagen
     Private Sub LinkLabel2_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
         Label7.Visible = True
         Label7.Refresh()
-        Contorno(Me.PictureBox1.Image, HSBrillo.Value, AxProgressBar1)
+        Contorno(Me.PictureBox1.Image, HScrollBar1.Value, AxProgressBar1)
         Label7.Visible = False
         Label7.Refresh()
         Me.Refresh()
