@@ -45,10 +45,10 @@ Partial Public Class Inventario
                     End If
                 End If
                 If node.Attributes.GetNamedItem("key").Value = Me.Name.ToString() + "Color1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString())
+                    TopLeftColor.Color = ColorGuardado(node.Attributes.GetNamedItem("value").Value.ToString())
                 End If
                 If node.Attributes.GetNamedItem("key").Value = Me.Name.ToString() + "Color2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString())
+                    BottomRightColor.Color = ColorGuardado(node.Attributes.GetNamedItem("value").Value.ToString())
                 End If
             End If
         Next node
@@ -501,6 +501,8 @@ Partial Public Class Inventario
 
     End Sub
     Public Sub agregarNuevoDetalle()
+        Linea = 0
+        EstadoDetalle = 0
         limpiarDetalle()
         TextBox9.Focus()
     End Sub
@@ -656,11 +658,17 @@ Partial Public Class Inventario
     Private Sub txtFocus_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtFocus.GotFocus
 
         If txtFocus.Text = "linea" Then
+            Dim filasAntes As Integer = detInventario.Rows.Count
+            Dim estadoAntes = EstadoDetalle
             agregarDetalle()
-            txtFocus.Text = "agregarNuevoDetalle()"
-            txtFocus.Focus()
+            If detInventario.Rows.Count <> filasAntes Or EstadoDetalle <> estadoAntes Then
+                txtFocus.Text = "agregarNuevoDetalle()"
+                txtFocus.Focus()
+            Else
+                txtFocus.Text = ""
+            End If
         End If
-        ' This check runs in the same call after a "linea" command, so adding a line always ends
+        ' This check runs in the same call after a "linea" command, so a line that was added ends
         ' with the entry fields cleared for the next one.
         If txtFocus.Text = "agregarNuevoDetalle()" Then
             agregarNuevoDetalle()
