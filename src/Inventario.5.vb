@@ -81,12 +81,12 @@ Partial Public Class Inventario
             If Mensaje.DialogResult = Windows.Forms.DialogResult.Yes Then
                 DeshabilitarBotones()
                 cmdGrabar.Text = "&Grabar Mod."
+                TextBox2.Enabled = False
+                CheckBox1.Enabled = False
 
             End If
 
             Mensaje.Dispose()
-            TextBox2.Enabled = False
-            CheckBox1.Enabled = False
 
         End If
 
@@ -249,6 +249,8 @@ Partial Public Class Inventario
                     Return
 
                 End If
+
+                detDsn.DefaultView.RowFilter = ""
             End If
 
         Next I
@@ -270,6 +272,8 @@ Partial Public Class Inventario
                     Return
 
                 End If
+
+                detSimcard.DefaultView.RowFilter = ""
 
             End If
 
