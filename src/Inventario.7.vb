@@ -123,7 +123,7 @@ Partial Public Class Inventario
                     TxtMoneda4.TextoSQL(TxtMoneda4.Text)
                     TxtMoneda18.TextoSQL(TxtMoneda18.Text)
                     CotizacionMonedaProducto()
-                    If TextBox10.Tag <> TextBox6.Tag Then
+                    If TextBox10.Tag <> TextBox6.Tag AndAlso TxtMoneda15.Text.Length > 0 AndAlso TxtMoneda1.Text.Length > 0 AndAlso CDec(TxtMoneda1.Text) <> 0 Then
                         TxtMoneda4.Text = CDec(TxtMoneda4.Text) * CDec(TxtMoneda15.Text) / CDec(TxtMoneda1.Text)
                         TxtMoneda18.Text = CDec(TxtMoneda18.Text) * CDec(TxtMoneda15.Text) / CDec(TxtMoneda1.Text)
                         TxtMoneda4.TextoSQL(TxtMoneda4.Text)
