@@ -81,8 +81,8 @@ Partial Public Class Inventario
                 Dim a As Integer
                 a = Linea_7
                 detSimcard.Rows(a - 1).Delete()
-                ' Deleting sets EstadoDetalle7 to 1, which is neither add (0) nor edit (2).
-                EstadoDetalle7 = 1
+                ' Deleting returns EstadoDetalle7 to add (0), so the quantity limit applies again.
+                EstadoDetalle7 = 0
                 Linea_7 = 0
                 'actualizo la Identidad del Detalle 1
                 For g = 0 To detSimcard.Rows.Count - 1
@@ -329,6 +329,7 @@ Partial Public Class Inventario
             If TextBox19.Text = detSimcard.Rows(i)("NUMSIMCARD") Then
                 Principal.Mensaje(("SIMCARD ya fue cargado en el detalle..."))
                 TextBox19.Focus()
+                detSimcard.DefaultView.RowFilter = ""
                 Exit Sub
             End If
         Next
