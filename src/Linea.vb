@@ -52,7 +52,7 @@ Partial Public Class Linea
     ''' <summary>
     ''' Reads ElriVo.xml beside the executing assembly. Under configuration/Usuario, the "add"
     ''' entry whose key is the form name holds "1" for maximized, and the keys with "Color1" and
-    ''' "Color2" appended hold colour names read with Color.FromName. A missing file makes Load
+    ''' "Color2" appended hold colour names read with ColorGuardado. A missing file makes Load
     ''' throw.
     ''' </summary>
     Private Sub Configuraciones()
@@ -76,11 +76,11 @@ Partial Public Class Linea
                 End If
 
                 If Config.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(Config.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(Config.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
                 If Config.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(Config.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(Config.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If
@@ -340,10 +340,11 @@ Partial Public Class Linea
         HabilitarBotones()
         cmdNuevo.Focus()
         CargarDatos = True
-        ' Cancelling an edit leaves the field values as they are. Cancelling a new entry clears
+        ' Cancelling an edit shows the saved record again. Cancelling a new entry clears
         ' the fields and reloads.
         If cmdGrabar.Text = "&Grabar Mod." Then
             cmdGrabar.Text = "&Grabar"
+            AsignarDataBindsBuscar(CLng(Val(TextBox1.Tag)))
         Else
             Limpiar()
             VerificarDatos()
@@ -353,7 +354,7 @@ Partial Public Class Linea
     Private Sub Eliminar()
         ' A Tag of 0 means no record is loaded, as set by Limpiar, so there is nothing to delete.
         If Val(TextBox1.Tag) <> 0 Then
-            Dim Msg As New frmMensaje
+            Using Msg As New frmMensaje
             Msg.lblMensaje.Text = "¿Está seguro de eliminar este registro?"
             Msg.ShowDialog()
             If Msg.DialogResult = Windows.Forms.DialogResult.Yes Then
@@ -366,6 +367,7 @@ Partial Public Class Linea
                     Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            End Using
         End If
         cmdNuevo.Focus()
     End Sub
