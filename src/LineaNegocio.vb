@@ -23,7 +23,7 @@ Public Class LineaNegocio
 
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
-        ' Colours are stored by name so Configuraciones can rebuild them with Color.FromName.
+        ' Colours are stored by name (a hex ARGB value for custom colours) so Configuraciones can rebuild them.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
     End Sub
@@ -85,10 +85,10 @@ Public Class LineaNegocio
                     End If
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    Me.TopLeftColor.Color = Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    Me.BottomRightColor.Color = Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -122,10 +122,10 @@ Public Class LineaNegocio
                     End If
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    nodo.Attributes.GetNamedItem("value").Value = Color1
+                    nodo.Attributes.GetNamedItem("value").Value = TopLeftColor.Color.Name.ToString
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    nodo.Attributes.GetNamedItem("value").Value = Color2
+                    nodo.Attributes.GetNamedItem("value").Value = BottomRightColor.Color.Name.ToString
                 End If
             End If
         Next
@@ -334,6 +334,7 @@ Public Class LineaNegocio
         CargarDatos = True
         If cmdGrabar.Text = "&Grabar Mod." Then
             cmdGrabar.Text = "&Grabar"
+            AsignarDataBindsBuscar(CLng(Val(TextBox1.Tag)))
         Else
             Limpiar()
             VerificarDatos()
@@ -355,6 +356,7 @@ Public Class LineaNegocio
                     Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            p.Dispose()
         End If
         cmdNuevo.Focus()
     End Sub
@@ -503,7 +505,7 @@ Public Class LineaNegocio
         If e.Button = Windows.Forms.MouseButtons.Right Then
             ' A right-click chooses the listing order. Input "2" gives tipo 1 (numeric) and
             ' anything else gives 0 (alphabetical); without a right-click tipo stays 0.
-            Select Case InputBox("Ingrese el orden del reporte" & vbCrLf & "1 Orden Alfabético" & vbCrLf & "2 Orden Numerico", "")
+            Select Case Val(InputBox("Ingrese el orden del reporte" & vbCrLf & "1 Orden Alfabético" & vbCrLf & "2 Orden Numerico", ""))
                 Case 2
                     tipo = 1
                 Case Else
