@@ -208,4 +208,21 @@ Public Class AjustesTests
         Assert.Equal(10D, Existencia(n + 1, n))
         f.Close()
     End Sub
+
+    ' Ajustes: a line taken up for editing and then left for a new line stays as it was; the new
+    ' line is added after the others.
+    <Fact>
+    Public Sub Ajustes_LineaEditadaYLuegoNuevaSeAgrega()
+        Sesion.Iniciar()
+        Dim n = Datos()
+        Dim f = Nuevo(Of Stock.Ajustes)(n, True, {n + 1, 3}, {n + 2, 2})
+        f.GetType().GetField("Linea", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(f, 1)
+        Llamar(f, "CargarLinea")
+        f.agregarNuevoDetalle()
+        Linea(f, n + 3, 1)
+        Dim det = CType(f.dgDetalle.DataSource, DataTable)
+        Assert.Equal(3, det.Rows.Count)
+        Assert.Equal("A" & n + 1, det.Rows(0)("Codigo"))
+        f.Close()
+    End Sub
 End Class
