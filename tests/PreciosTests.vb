@@ -389,6 +389,26 @@ Public Class PreciosTests
         End Try
     End Sub
 
+    ' Actualizar Costos y Stock in dollars: moving the date back to a day before any dollar rate
+    ' leaves the rate box empty, not holding the rate of the day first shown.
+    <Fact>
+    Public Sub ActualizarStockValorizado_OtraFechaRecargaLaCotizacion()
+        Sesion.Iniciar()
+        If CInt(Valor("SELECT COUNT(*) FROM COTIZACION WHERE CODMONEDA = 2 AND FECHAMOVIMIENTO <= GETDATE()")) = 0 Then
+            BD.ABD.Ejecutar("INSERT INTO COTIZACION (CODCOTIZACION, CODMONEDA, FECHAMOVIMIENTO, VENTA, COBRO, CODEMPRESA) SELECT ISNULL(MAX(CODCOTIZACION), 0) + 1, 2, CONVERT(DATETIME, '01/01/2020', 103), 7000, 7000, 1 FROM COTIZACION")
+        End If
+        Dim f = Sesion.Abrir(Of Stock.ActualizarStockValorizado)()
+        Try
+            Escribir(f, f.TextBox19, "2")
+            Assert.NotEqual("", f.TxtMoneda1.Text)
+            f.Fecha1.Text = "01/01/1990"
+            Evento(f, "Fecha1_Validated")
+            Assert.Equal("", f.TxtMoneda1.Text)
+        Finally
+            f.Close() : f.Dispose()
+        End Try
+    End Sub
+
     ' Actualizar Límite Crédito by 2,5 % typed and left, so the box shows "2,50": each limit grows
     ' by that fraction (2.000.000 becomes 2.050.000), neither a hundred nor ten times more.
     <Fact>
