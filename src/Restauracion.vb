@@ -78,9 +78,10 @@ Public Class Restauracion
     End Sub
 
     Private Sub _Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdRestaurar.Click
-        ' Only a path picked in the dialog reaches Direccion, so text typed into TextBox3 is never
-        ' checked or restored. Before any pick, Direccion is Nothing and this check fails. It also
-        ' catches a file removed after it was picked.
+        ' Direccion is taken from TextBox3, which holds either a typed path or the file picked in
+        ' the dialog. An empty path fails this check. It also catches a file removed after it was
+        ' picked.
+        Direccion = TextBox3.Text
         If Not File.Exists(Direccion) Then
             Call Principal.Mensaje("No existe el directorio del backup", Nothing)
             TextBox3.Focus()
@@ -99,6 +100,8 @@ Public Class Restauracion
             ' error message.
             If (B.Restaurar(Direccion)) Then
                 MsgBox("Restauración  realizada exitosamente....", MsgBoxStyle.Information, "Restaurar")
+            Else
+                MsgBox("No se ha podido realizar la Restauración de Copia de Seguridad...", MsgBoxStyle.Critical, "Restaurar")
             End If
 
         Catch ex As Exception
