@@ -145,6 +145,19 @@ Public Class AdministracionTests
         IO.Directory.Delete(carpeta, True)
     End Sub
 
+    ' A folder typed into the box, not picked in the dialog, takes the copy.
+    <Fact>
+    Public Sub Backup_CarpetaEscritaCopia()
+        Dim carpeta = IO.Path.Combine(IO.Path.GetTempPath(), Unico("copia"))
+        IO.Directory.CreateDirectory(carpeta)
+        Dim b = Sesion.Abrir(Of Stock.Backup)()
+        b.TextBox3.Text = carpeta
+        Llamar(b, "_Click")
+        Assert.Single(IO.Directory.GetFiles(carpeta))
+        b.Close()
+        IO.Directory.Delete(carpeta, True)
+    End Sub
+
     <Fact>
     Public Sub Backup_SinCarpetaNoCopia()
         Dim b = Sesion.Abrir(Of Stock.Backup)()

@@ -118,6 +118,19 @@ Public Class AjustesTests
                      End Sub)
     End Sub
 
+    ' AjustesNuevo: an adjustment stored with no expiry date is shown again by moving to the last one.
+    <Fact>
+    Public Sub AjustesNuevo_UltimoSinVencimientoSeMuestra()
+        Sesion.Iniciar()
+        Dim n = Datos()
+        Dim f = Nuevo(Of Stock.AjustesNuevo)(n, True, {n + 1, 2})
+        f.cmdGrabar.PerformClick()
+        Sql("UPDATE AJUSTE SET FECHAVENCIMIENTO = NULL WHERE CODAJUSTE = " & Ajuste(n))
+        Llamar(f, "cmdUltimo_Click")
+        Assert.Equal(CStr(Ajuste(n)), f.TextBox1.Text)
+        f.Close()
+    End Sub
+
     ' AjustesNuevo's Excel import: each row (barcode, ESN) of sheet "Hoja1" adds a unit of the
     ' product and its handset; saved en más, the handsets come into the branch. (Mono's DataGrid
     ' takes the focus when its list moves, validating the ESN box a second time: the grid is

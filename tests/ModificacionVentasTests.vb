@@ -27,6 +27,22 @@ Public Class ModificacionVentasTests
         f.Close()
     End Sub
 
+    ' A second number typed after a first invoice was shown is the one annulled.
+    <Fact>
+    Public Sub Anular_OtroNumeroEscritoAnulaEseComprobante()
+        Dim d As New Venta.Datos
+        Dim cod1 = Venta.Grabada(d), cod2 = Venta.Grabada(d)
+        Dim f = Sesion.Abrir(Of Stock.Anular)()
+        Venta.Escuchar(f)
+        f.TextBox3.Text = d.Comprobante : Venta.Validar(f, "TextBox3")
+        f.TextBox4.Text = Numero(cod1) : Venta.Validar(f, "TextBox4")
+        f.TextBox4.Text = Numero(cod2) : Venta.Validar(f, "TextBox4")
+        f.cmdAnular.PerformClick()
+        Assert.Equal(0L, CLng(Sesion.Consultar("SELECT ESTADO FROM VENTAS WHERE CODVENTA = " & cod1)))
+        Assert.Equal(1L, CLng(Sesion.Consultar("SELECT ESTADO FROM VENTAS WHERE CODVENTA = " & cod2)))
+        f.Close()
+    End Sub
+
     <Fact>
     Public Sub Anular_SinNumeroNoAnula()
         Dim f = Sesion.Abrir(Of Stock.Anular)()
