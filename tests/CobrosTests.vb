@@ -251,6 +251,21 @@ Public Class CobrosTests
         End Try
     End Sub
 
+    ' CobroAutomaticoCliente: leaving the amount box empty loads no debits.
+    <Fact>
+    Public Sub CobroAutomatico_ImporteVacioNoCargaDebitos()
+        Dim f = Sesion.Abrir(Of Stock.CobroAutomaticoCliente)()
+        Try
+            f.Nuevo()
+            f.TxtMoneda1.Text = ""
+            Llamar(f, "TxtMoneda1_Validated")
+            Assert.Equal(0, CType(f.GetType().GetField("detFactura", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), DataTable).Rows.Count)
+        Finally
+            f.Close()
+            f.Dispose()
+        End Try
+    End Sub
+
     ' A payment form that TIPOFORMACOBRO does not hold is refused by both collection screens: Aceptar adds no line.
     <Fact>
     Public Sub Cobros_FormaDeCobroInexistenteNoSeAgrega()

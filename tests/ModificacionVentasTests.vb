@@ -106,6 +106,24 @@ Public Class ModificacionVentasTests
         Assert.Equal(otro.CodVendedor, CLng(Sesion.Consultar("SELECT CODVENDEDOR FROM VENTAS WHERE CODVENTA = " & cod)))
         f.Close()
     End Sub
+    ' A sale picked with the lookup, then another number typed over it: the typed sale is changed.
+    <Fact>
+    Public Sub CambiarDatosFactura_CambiaLaVentaTecleadaTrasLaBuscada()
+        Dim d As New Venta.Datos
+        Dim buscada = Venta.Grabada(d)
+        Dim tecleada = Venta.Grabada(d)
+        Dim f = Sesion.Abrir(Of Stock.CambiarDatosFactura)()
+        Venta.Escuchar(f)
+        f.TextBox3.Text = d.Comprobante : Venta.Validar(f, "TextBox3")
+        f.TextBox4.Text = Numero(buscada) : f.TextBox4.Tag = buscada
+        f.TextBox4.Text = Numero(tecleada) : Venta.Validar(f, "TextBox4")
+        f.RadioButton1.Checked = True
+        f.Fecha2.Text = "03/01/2021"
+        f.cmdCambiar.PerformClick()
+        Assert.Equal("03/01/2021", CStr(Sesion.Consultar("SELECT CONVERT(VARCHAR(10), FECHAVENTA, 103) FROM VENTAS WHERE CODVENTA = " & tecleada)))
+        Assert.NotEqual("03/01/2021", CStr(Sesion.Consultar("SELECT CONVERT(VARCHAR(10), FECHAVENTA, 103) FROM VENTAS WHERE CODVENTA = " & buscada)))
+        f.Close()
+    End Sub
     <Fact>
     Public Sub VentasModifica_CambiaLaFormaDeCobroDeUnaVentaContado()
         Dim d As New Venta.Datos

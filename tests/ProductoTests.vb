@@ -239,6 +239,15 @@ Public Class ProductoTests
         f.Hide()
     End Sub
 
+    ' CargarImagen's load button before a folder is chosen.
+    <Fact>
+    Public Sub CargarImagen_SinCarpetaAvisa()
+        Dim f = Sesion.Abrir(Of Stock.CargarImagen)()
+        f.Button3.PerformClick()
+        Assert.Equal("No ha Seleccionado directorio Válido para la Carga de Imagenes", Aviso())
+        f.Hide()
+    End Sub
+
     ' BuscarCodigo (as Cotizacion opens it): typing part of a description picks the row.
     <Fact>
     Public Sub BuscarCodigo_DevuelveElCodigoDeLaFilaEscrita()
