@@ -166,6 +166,20 @@ Public Class ComprasTests
         g.Close()
     End Sub
 
+    ' A product already returned in part is offered with what is left, and its amount is that of what is left.
+    <Fact>
+    Public Sub DevolucionCompra_ProductoDevueltoEnParteTotalizaElSaldo()
+        Dim n = Proveedor(), p = Producto(1100, 10)
+        Dim c = Compra(n, "04/03/2024", New Object() {p, 3, 1100}), d = Cod("DEVOLUCIONCOMPRA", "CODDEVOLUCION")
+        Sql("INSERT INTO DEVOLUCIONCOMPRA (CODDEVOLUCION, NUMDEVOLUCION, CODCOMPROBANTE, CODSUCURSAL, CODPROVEEDOR, CODMONEDA, CODCOMPRA, FECHADEVOLUCION, TOTALDEVOLUCION, CODEMPRESA) SELECT " & d & ", '7" & n & "', CODCOMPROBANTE, 1, " & n & ", 1, " & c & ", GETDATE(), 1100, 1 FROM TIPOCOMPROBANTE WHERE NUMTIPOCOMPRO = 'C" & n & "'", _
+            "INSERT INTO DEVOLUCIONCOMPRADETALLE (CODDEVOLUCION, LINEA, CODPRODUCTO, CODSUCURSAL, CANTIDADDEVUELTA, CODEMPRESA) VALUES (" & d & ", 1, " & p & ", 1, 1, 1)")
+        Dim f = Devolver(n, "9" & n)
+        f.TextBox9.Text = "PRC" & p : Validar(f, "TextBox9")
+        Assert.Equal(2D, CDec(f.TxtMoneda3.Text))
+        Assert.Equal(2200D, CDec(f.TxtMoneda5.Text))
+        f.Close()
+    End Sub
+
     <Fact>
     Public Sub MovimientoDevolucionCompra_LineasDelProveedorEnElPeriodo()
         Dim n = Proveedor(), p = Producto(1000, 10), q = Producto(300, 10)
