@@ -130,7 +130,8 @@ Partial Public Class Ventas
                                             EmpCodigo)
 
             TextBox14.DataBindings.Add(New Binding("Tag", dat, "CODPRIORIDAD"))
-        Catch
+        Catch ex As Exception
+            MsgBox(ex.ToString)
 
         Finally
             If TextBox14.Tag = 0 Then
