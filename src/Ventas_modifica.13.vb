@@ -171,6 +171,8 @@ Partial Public Class Ventas_modifica
             DecimalMoneda()
             DecimalCotizacion()
             Dim dsCotizacion As New DataSet
+            TxtMoneda1.Text = ""
+            TxtMoneda2.Text = ""
             dsCotizacion = funcion.Moneda_Cotizacion(EmpCodigo, TextBox6.Tag, Fecha1.FechaCadena)
 
             'limpio las cotizaciones predeterminadaas
@@ -329,7 +331,8 @@ Partial Public Class Ventas_modifica
             TextBox14.DataBindings.Clear()
             ds_iva = sentVentas.OrdenPrioridad("CODPRIORIDAD", "NUMPRIORIDAD", "DESPRIORIDAD", "PRECIOPRIORIDAD", EmpCodigo)
             TextBox14.DataBindings.Add(New Binding("Tag", ds_iva, "CODPRIORIDAD"))
-        Catch
+        Catch ex As Exception
+            MsgBox(ex.ToString)
         Finally
             If TextBox14.Tag = 0 Then
                 Mensajes("No existe orden en Precio Prioridad, por favor verifique")
