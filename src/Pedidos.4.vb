@@ -290,6 +290,8 @@ Partial Public Class Pedidos
     Private Sub MonedaCotizacion()
         Try
             Dim ds As New DataSet
+            TxtMoneda1.Text = ""
+            TxtMoneda2.Text = ""
             ds = Principal.funcion.Moneda_Cotizacion(Principal.EmpCodigo, TextBox6.Tag, Me.Fecha1.FechaCadena)
             TxtMoneda1.DataBindings.Clear()
             TxtMoneda2.DataBindings.Clear()
@@ -409,7 +411,8 @@ Partial Public Class Pedidos
             ds = sentPedidos.OrdenPrioridad("CODPRIORIDAD", "NUMPRIORIDAD", "DESPRIORIDAD", "PRECIOPRIORIDAD", Principal.EmpCodigo)
             Me.TextBox14.DataBindings.Add(New System.Windows.Forms.Binding("tag", ds, "Table.CODPRIORIDAD"))
 
-        Catch
+        Catch ex As Exception
+            MsgBox(ex.ToString)
         Finally
             ' A Tag that was never bound is Nothing, which compares equal to 0. So a failed load
             ' also shows this message.
