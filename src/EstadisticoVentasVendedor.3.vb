@@ -326,7 +326,7 @@ Partial Public Class EstadisticoVentasVendedor
         ' left it, so that call must come first or the previous filter is reused.
         reporte.SetDataSource(informe.infEstadisticoVentasVendedor(Label18.Text, Label20.Text, Label26.Text, Label28.Text, Label30.Text, Label32.Text, Label44.Text, Label45.Text, _
        PRODUCTO1, Label6.Text, Label8.Text, PRODUCTO2, Label10.Text, Label12.Text, PRODUCTO3, Label14.Text, Label16.Text, Label2.Text, Label4.Text, Fecha1.FechaCadena, Fecha2.FechaCadena, Label21.Text, _
-       TxtMoneda1.Text, CANDECIMALESCANTIDAD, condicion, Orden1, Detallado, SinDetalle, Analitico, Graficos, UnaPagina))
+       TxtMoneda1.Text, canDecimales, condicion, Orden1, Detallado, SinDetalle, Analitico, Graficos, UnaPagina))
         ' Hides the viewer's group tree panel.
         Ver.MyCrystalReportViewer1.DisplayGroupTree = False
 
