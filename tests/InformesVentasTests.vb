@@ -361,6 +361,25 @@ Public Class InformesVentasTests
         Assert.Equal(11000D, CDec(Detalle().Rows(0)("Numero13")))
         Cerrar(f)
     End Sub
+    ' A currency with no rate for the end date does not keep the rate of the one chosen before; the warning shows.
+    <Fact>
+    Public Sub EstadisticosImporte_MonedaSinCotizacionAvisa()
+        Sesion.Iniciar()
+        Dim n As Integer = Unico()
+        Sql("INSERT INTO MONEDA (CODMONEDA, NUMMONEDA, DESMONEDA, PRIORIDAD, DECIMALES, CODEMPRESA) VALUES (" & n & ", 'M" & n & "', 'SIN COTIZACION', 0, 0, 1)")
+        Dim probar = Sub(f As Form, cotizacion As Control, moneda As Control)
+                         cotizacion.Text = "7000"
+                         moneda.Text = "M" & n
+                         Sesion.Llamar(f, "TextBox19_Validated")
+                         Assert.Equal(0.0, Val(cotizacion.Text))
+                         Assert.Contains("No existe una cotización", Stock.Principal.MDI.WinPopup1.WinPopupMensaje)
+                         Cerrar(f)
+                     End Sub
+        Dim c = Sesion.Abrir(Of Stock.EstadisticoComprasImporte)()
+        probar(c, c.TxtMoneda1, c.TextBox19)
+        Dim v = Sesion.Abrir(Of Stock.EstadisticoVentasImporte)()
+        probar(v, v.TxtMoneda1, v.TextBox19)
+    End Sub
 
     ' Sales, their cost and an expense (a product that keeps no stock) at a branch of its own:
     ' the profit by group, then saved with Guardar Datos.
