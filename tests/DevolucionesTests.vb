@@ -413,6 +413,32 @@ Public Class DevolucionesTests
         End Try
     End Sub
 
+    ' A SIM card line of a saved return, reloaded and deleted, goes and the other line is renumbered.
+    <Fact>
+    Public Sub DevolucionTorvelix_EliminaSimcardCargada()
+        Sesion.Iniciar()
+        Dim n As Integer = Venta()
+        Dim f As Stock.DevolucionTORVELIX = Cargar(Sesion.Abrir(Of Stock.DevolucionTORVELIX)(), n)
+        Try
+            Sesion.Responder(DialogResult.No)
+            Dim cod As Integer = GrabarYVolver(f, n)
+            For l As Integer = 1 To 2
+                Sql("INSERT INTO DEVOLUCIONSERIE (CODDEVOLUCION, TIPO, LINEA, CODIGO, CODPRODUCTO, NUMERO, CODEMPRESA) VALUES (" & cod & ", 'S', " & l & ", '" & l & "', " & n + 1 & ", 'SIM" & l & "', 1)")
+            Next
+            f.Ultimo()
+            f.GetType().GetField("Linea_7", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(f, 1)
+            Sesion.AlAbrir("frmMensaje", Sub(m) CType(m, Stock.frmMensaje).cmdSi.PerformClick())
+            Llamar(f, "EliminarSimCard")
+            Dim d As DataTable = CType(C(f, "detSimcard"), DataTable)
+            Assert.Equal(1, d.Rows.Count)
+            Assert.Equal("SIM2", CStr(d.Rows(0)("NUMSIMCARD")))
+            Assert.Equal(1, CInt(d.Rows(0)("Lin")))
+        Finally
+            f.Close()
+            f.Dispose()
+        End Try
+    End Sub
+
     ''' <summary>Whether a PDF the printer wrote after its first desde holds texto (waits up to 20 s; others print to the same queue).</summary>
     Private Shared Function Impresa(ByVal desde As Integer, ByVal texto As String) As Boolean
         For i As Integer = 1 To 40
