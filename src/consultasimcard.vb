@@ -25,7 +25,7 @@ Public Class ConsultaSimcard
         BottomRightColor.ColorChanged
         'refresh form
         Refresh()
-        ' Color.Name is stored so Color.FromName in Configuraciones can rebuild it, e.g. Moccasin
+        ' Color.Name is stored so ColorGuardado in Configuraciones can rebuild it, e.g. Moccasin
         ' is saved as "Moccasin".
         color1 = TopLeftColor.Color.Name.ToString
         color2 = BottomRightColor.Color.Name.ToString
@@ -92,10 +92,10 @@ Public Class ConsultaSimcard
                     End If
                 End If
                 If myXmlNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(myXmlNode.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(myXmlNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If myXmlNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(myXmlNode.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(myXmlNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -225,11 +225,13 @@ Public Class ConsultaSimcard
         ' it was.
         TextBox1.Tag = _
         funcion.Validar_Tabla("CODSIMCARD", "SIMCCARDSTOCK", "NUMSINCARD", _
-            TextBox1.Text.Replace("'", "''") + "'--", EmpCodigo)
+            TextBox1.Text.Replace("'", "''"), EmpCodigo)
         If TextBox1.Tag > 0 Then
             dr = Me.sentconsultar.drSimcard(TextBox1.Tag)
             If dr.HasRows Then
                 llenardatos()
+            Else
+                dr.Close()
             End If
         End If
     End Sub
@@ -545,7 +547,7 @@ Public Class ConsultaSimcard
     ''' </summary>
     Private Sub TextBox1_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.Validated
         If TextBox1.Text.Trim.Length > 0 Then
-            If funcion.Validar_Tabla("CODSIMCARD", "SIMCCARDSTOCK", "NUMSINCARD = '" + TextBox1.Text.Replace("'", "''") + "'----", "", EmpCodigo) = 0 Then
+            If funcion.Validar_Tabla("CODSIMCARD", "SIMCCARDSTOCK", "NUMSINCARD", TextBox1.Text.Replace("'", "''"), EmpCodigo) = 0 Then
                 Mensaje("Número de Simcard no existe...", Nothing)
                 TextBox1.Focus()
             Else
