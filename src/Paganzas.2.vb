@@ -78,10 +78,10 @@ Partial Public Class Paganzas
                 ' Keys are the form Name followed by Color1 or Color2, so another form can keep
                 ' its own entries in the same file.
                 If NodoLeido.Attributes.GetNamedItem("key").Value = (Me.Name.ToString + "Color1") Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(NodoLeido.Attributes.GetNamedItem("value").Value.ToString())
+                    TopLeftColor.Color = ColorGuardado(NodoLeido.Attributes.GetNamedItem("value").Value.ToString())
                 End If
                 If NodoLeido.Attributes.GetNamedItem("key").Value = (Me.Name.ToString + "Color2") Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(NodoLeido.Attributes.GetNamedItem("value").Value.ToString())
+                    BottomRightColor.Color = ColorGuardado(NodoLeido.Attributes.GetNamedItem("value").Value.ToString())
                 End If
 
 
@@ -484,7 +484,7 @@ Partial Public Class Paganzas
 
         Configuraciones()
         Call HabilitarBotones()
-        codMonedaPrincipal = Descripcion_Tabla("DECIMALES", "MONEDA", "NUMMONEDA", MONEDA1, EmpCodigo)
+        codMonedaPrincipal = Descripcion_Tabla("CODMONEDA", "MONEDA", "NUMMONEDA", MONEDA1, EmpCodigo)
         candecimalMonedaPrincipal = DecimalMoneda(codMonedaPrincipal)
 
         Me.cmdNuevo.Focus()
