@@ -8,7 +8,7 @@ Partial Public Class PagoAutomaticoProveedor
 #Region "Procedimientos para Dibujar el Formulario"
     ''' <summary>
     ''' The names are kept as strings because _Closing writes Color1 and Color2 back to the settings
-    ''' file and Configuraciones reads them with Color.FromName. Refresh repaints the whole
+    ''' file and Configuraciones reads them with ColorGuardado. Refresh repaints the whole
     ''' gradient.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
@@ -86,10 +86,10 @@ Partial Public Class PagoAutomaticoProveedor
                 ' element must carry a "key" attribute, because GetNamedItem returns Nothing
                 ' otherwise.
                 If pwd.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = Drawing.Color.FromName(pwd.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(pwd.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If pwd.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = Drawing.Color.FromName(pwd.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(pwd.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If
@@ -472,7 +472,7 @@ Partial Public Class PagoAutomaticoProveedor
         Configuraciones()
         HabilitarBotones()
 
-        codMonedaPrincipal = Descripcion_Tabla("DECIMALES", "MONEDA", "NUMMONEDA", MONEDA1, EmpCodigo)
+        codMonedaPrincipal = Descripcion_Tabla("CODMONEDA", "MONEDA", "NUMMONEDA", MONEDA1, EmpCodigo)
         candecimalMonedaPrincipal = DecimalMoneda(codMonedaPrincipal)
         Me.cmdNuevo.Focus()
     End Sub
