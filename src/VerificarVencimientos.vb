@@ -105,10 +105,10 @@ Public Class VerificarVencimientos
                 End If
                 If childnode.Attributes.GetNamedItem("key").Value = "ExistenciasColor1" Then
                     ' The value is the Color.Name written on close, so named colours round-trip.
-                    Me.TopLeftColor.Color = Color.FromName(childnode.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(childnode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If childnode.Attributes.GetNamedItem("key").Value = "ExistenciasColor2" Then
-                    Me.BottomRightColor.Color = Color.FromName(childnode.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(childnode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -179,7 +179,7 @@ Public Class VerificarVencimientos
                 c.ForeColor = Color.FromArgb(objFuncion.ColorRed(CONCOLOR2), objFuncion.ColorGreen(CONCOLOR2), objFuncion.ColorBlue(CONCOLOR2))
             End If
             If c.GetType().Name = "CheckBox" Or c.GetType().Name = "FlatCheckBox" Then
-                c.Font = New Font("Microsoft Sans Serif", tamanoFuente1, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
+                c.Font = New Font("Microsoft Sans Serif", tamanoFuente4, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
                 c.ForeColor = Color.FromArgb(objFuncion.ColorRed(CONCOLOR4), objFuncion.ColorGreen(CONCOLOR4), objFuncion.ColorBlue(CONCOLOR4))
             End If
             If c.GetType().Name = "Button" Then
