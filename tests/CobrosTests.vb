@@ -285,6 +285,22 @@ Public Class CobrosTests
         Next
     End Sub
 
+    ' CobroCliente: Aceptar on a payment line left without its amount asks for the amount.
+    <Fact>
+    Public Sub CobroCliente_FormaDeCobroSinImportePideImporte()
+        Dim f = Pantalla(0, 0, "100000")
+        Try
+            f.TextBox51.Text = "EFE" : f.TextBox51.Tag = 1
+            f.TextBox50.Text = "1" : f.TextBox50.Tag = 1
+            f.TxtMoneda5.Text = "1" : f.TxtMoneda4.Text = ""
+            f.cmdGrabar2.PerformClick()
+            Assert.Equal("Ingrese Importe de Forma de Cobro", f.WinPopup1.WinPopupMensaje)
+        Finally
+            f.Close()
+            f.Dispose()
+        End Try
+    End Sub
+
     ' A promissory note's instalment, typed by the note's number, is collected as an invoice's:
     ' its balance falls, and the receipt shown again lists it.
     <Fact>

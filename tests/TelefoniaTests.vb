@@ -409,6 +409,28 @@ Public Class TelefoniaTests
         Stock.Principal.Ver.Close()
     End Sub
 
+    ' ConsultaTPY: a typed number is looked up in the session's company only, so another
+    ' company's TPY does not exist here.
+    <Fact>
+    Public Sub ConsultaTPY_NumeroDeOtraEmpresaNoExiste()
+        Sesion.Iniciar()
+        Dim tpy = "TPY" & Marca & "E", prod = Producto("TE" & Marca)
+        For Each emp In New Integer() {1, 2}
+            Ejecutar("INSERT INTO TPYSTOCK (CODTPY, NUMPTY, CODPRODUCTO, CODSUCURSAL, CODEMPRESA) VALUES (" & Cod("TPYSTOCK", "CODTPY") & ", '" & tpy & emp & "', " & prod & ", 1, " & emp & ")")
+        Next
+        Dim f As New Stock.ConsultaTPY
+        f.Show()
+        Sesion.Esperar()
+        f.TextBox1.Text = tpy & "1"
+        CatalogoProductoTests.Evento(f, "TextBox1_Validated")
+        Assert.Equal("1", f.TextBox5.Text)
+        f.TextBox1.Text = tpy & "2"
+        CatalogoProductoTests.Evento(f, "TextBox1_Validated")
+        Assert.Equal("Número de Tpy no existe...", CatalogoProductoTests.Aviso())
+        f.Close()
+        f.Dispose()
+    End Sub
+
     ' productosprecio: the sheet's price includes the IVA; the price kept is without it, 110.000 at
     ' IVA 10 % (coefficient 1,1) is kept as 100.000.
     <Fact>
