@@ -25,7 +25,7 @@ Public Class TipoVendedor
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
 
         Me.Refresh()
-        ' Names are kept because Configuraciones restores them with Color.FromName, and _Closing
+        ' Names are kept because Configuraciones restores them with ColorGuardado, and _Closing
         ' writes them back on close.
         Color1 = TopLeftColor.Color.Name.tostring
         Color2 = BottomRightColor.Color.Name.tostring
@@ -78,10 +78,10 @@ Public Class TipoVendedor
                     End If
                 End If
                 If config.Attributes.GetNamedItem("key").Value = Me.name.tostring & "Color1" Then
-                    TopLeftColor.Color = Color.FromName(config.Attributes.GetNamedItem("value").Value.tostring)
+                    TopLeftColor.Color = ColorGuardado(config.Attributes.GetNamedItem("value").Value.tostring)
                 End If
                 If config.Attributes.GetNamedItem("key").Value = Me.name.tostring & "Color2" Then
-                    BottomRightColor.Color = Color.FromName(config.Attributes.GetNamedItem("value").Value.tostring)
+                    BottomRightColor.Color = ColorGuardado(config.Attributes.GetNamedItem("value").Value.tostring)
                 End If
             End If
 
@@ -335,6 +335,7 @@ Public Class TipoVendedor
         CargarDatos = True
         If cmdGrabar.Text = "&Grabar Mod." Then
             Me.cmdGrabar.Text = "&Grabar"
+            AsignarDataBindsBuscar(CLng(Val(TextBox1.Tag)))
         Else
             Limpiar()
             VerificarDatos()
@@ -359,6 +360,7 @@ Public Class TipoVendedor
                 End If
 
             End If
+            frmMensaje.Dispose()
         End If
         Me.cmdNuevo.Focus()
     End Sub
@@ -506,7 +508,7 @@ Public Class TipoVendedor
             "1 Orden Alfabético" & vbCrLf & "2 Orden Numerico")
             ' An answer of 2 selects numeric order and any other number selects alphabetical
             ' order.
-            If str = 2 Then
+            If Val(str) = 2 Then
                 tipo = 1
             Else
                 tipo = 0
