@@ -86,7 +86,7 @@ Partial Public Class Vendedor
             ' as the last choice, and it starts at 0.
             Dim respuesta = InputBox("Ingrese el orden del reporte" & vbCrLf & "1 Orden Alfabético" & vbCrLf & "2 Orden Numerico")
 
-            If respuesta = 2 Then
+            If Val(respuesta) = 2 Then
                 tipo = 1
             Else
                 tipo = 0
