@@ -99,7 +99,7 @@ Partial Public Class Pedidos
                 'ultimo costo
                 ultimocosto = TxtMoneda18.Text
 
-                If TextBox10.Tag <> TextBox6.Tag Then
+                If TextBox10.Tag <> TextBox6.Tag AndAlso TxtMoneda15.Text.Length > 0 AndAlso TxtMoneda1.Text.Length > 0 AndAlso CDec(TxtMoneda1.Text) <> 0 Then
                     'busca si la monerda del producto es distinta a la principal y multiplica
                     ultimocosto = (ultimocosto * CDec(TxtMoneda15.Text)) / CDec(TxtMoneda1.Text)
                     ' Converted costs are rounded to 2 decimals, not to canDecimales.
@@ -112,7 +112,7 @@ Partial Public Class Pedidos
                 ' the one that gets converted.
                 costoproorigen = TxtMoneda28.Text
 
-                If TextBox10.Tag <> TextBox6.Tag Then
+                If TextBox10.Tag <> TextBox6.Tag AndAlso TxtMoneda15.Text.Length > 0 AndAlso TxtMoneda1.Text.Length > 0 AndAlso CDec(TxtMoneda1.Text) <> 0 Then
                     'busca si la monerda del producto es distinta a la principal y multiplica
                     costopro = (costopro * CDec(TxtMoneda15.Text)) / CDec(TxtMoneda1.Text)
                     costopro = funcion.Ajuste(costopro, 2)
