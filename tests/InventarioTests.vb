@@ -142,6 +142,40 @@ Public Class InventarioTests
         f.Close()
     End Sub
 
+    ' A line loaded from the grid and then left with Nuevo: the next product is a new line, the loaded one stays.
+    <Fact>
+    Public Sub Inventario_NuevoTrasEditarAgregaLinea()
+        Sesion.Iniciar()
+        Dim n = Datos()
+        Dim f = Cargar(n, CStr(n), False, {n + 1, 4})
+        f.GetType().GetField("Linea", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(f, 1)
+        Llamar(f, "CargarLinea")
+        f.agregarNuevoDetalle()
+        f.TextBox9.Text = "I" & n + 2
+        Llamar(f, "TextBox9_Validated")
+        f.TxtMoneda3.Text = "3"
+        f.agregarDetalle()
+        Dim det = CType(f.dgDetalle.DataSource, DataTable)
+        Assert.Equal(2, det.Rows.Count)
+        Assert.Equal("I" & n + 1, det.Rows(0)("Codigo"))
+        f.Close()
+    End Sub
+
+    ' A line confirmed with no quantity is refused and what was typed stays, to be corrected.
+    <Fact>
+    Public Sub Inventario_LineaRechazadaConservaLoCargado()
+        Sesion.Iniciar()
+        Dim n = Datos()
+        Dim f = Cargar(n, CStr(n), False)
+        f.TextBox9.Text = "I" & n + 1
+        Llamar(f, "TextBox9_Validated")
+        f.txtFocus.Text = "linea"
+        Llamar(f, "txtFocus_GotFocus")
+        Assert.Equal("Ingrese la cantidad", Popup)
+        Assert.Equal("I" & n + 1, f.TextBox9.Text)
+        f.Close()
+    End Sub
+
     ' An open count is deleted with its lines; a closed one is kept.
     <Fact>
     Public Sub Inventario_Eliminar_SoloAbiertos()
