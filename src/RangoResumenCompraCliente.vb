@@ -103,11 +103,11 @@ Public Class RangoResumenCompraCliente
 
                 If AppNode.Attributes.GetNamedItem("key").Value = Name.ToString() & "Color1" Then
                     Propiedad = AppNode.Attributes.GetNamedItem("value").Value.ToString
-                    TopLeftColor.Color = System.Drawing.Color.FromName(Propiedad)
+                    TopLeftColor.Color = ColorGuardado(Propiedad)
                 End If
                 If AppNode.Attributes.GetNamedItem("key").Value = Name.ToString() & "Color2" Then
                     Propiedad1 = AppNode.Attributes.GetNamedItem("value").Value.ToString
-                    BottomRightColor.Color = System.Drawing.Color.FromName(Propiedad1)
+                    BottomRightColor.Color = ColorGuardado(Propiedad1)
                 End If
             End If
         Next AppNode
@@ -287,7 +287,7 @@ Public Class RangoResumenCompraCliente
             TxtMoneda1.TextoSQL(Dt.Rows(0)!COTIZACION1VENTA)
         Catch ex As Exception
         Finally
-            If TxtMoneda1.Text = 0 Or TxtMoneda1.Text = "" Then
+            If TxtMoneda1.Text = "" OrElse TxtMoneda1.Text = 0 Then
                 Mensaje("No existe una cotización cargada para la fecha " & Fecha2.FechaCadena & " , por favor ingrese una")
             End If
         End Try
