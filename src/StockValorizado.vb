@@ -10,7 +10,7 @@ Partial Public Class StockValorizado
         Refresh()
 
         ' The colour names are kept for _Closing, which writes them as the Color1 and Color2
-        ' values. Configuraciones reads them back with Color.FromName.
+        ' values. Configuraciones reads them back with ColorGuardado.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
 
@@ -97,13 +97,13 @@ Partial Public Class StockValorizado
 
                 If xmlnode.Attributes.GetNamedItem("key").Value = Name.ToString + "Color1" Then
 
-                    TopLeftColor.Color = System.Drawing.Color.FromName(xmlnode.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(xmlnode.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
 
                 If xmlnode.Attributes.GetNamedItem("key").Value = Name.ToString + "Color2" Then
 
-                    BottomRightColor.Color = System.Drawing.Color.FromName(xmlnode.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(xmlnode.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
 
@@ -335,7 +335,7 @@ Partial Public Class StockValorizado
 		Catch ex As Exception
 
 		Finally
-			If TxtMoneda1.Text = 0 Or TxtMoneda1.Text = "" Then Call Mensaje("No existe una cotización cargada para la fecha " & Fecha1.FechaCadena & " , por favor ingrese una", Nothing)
+			If TxtMoneda1.Text = "" OrElse TxtMoneda1.Text = 0 Then Call Mensaje("No existe una cotización cargada para la fecha " & Fecha1.FechaCadena & " , por favor ingrese una", Nothing)
 		End Try
 	End Sub
 
