@@ -174,6 +174,7 @@ Partial Public Class Ventas : Inherits System.Windows.Forms.Form
             Dim frm As New AccesoAdministrador
             frm.ShowDialog()
             ValorDevuelto = frm.NivelDevuelto
+            frm.Dispose()
 
             If ValorDevuelto = 1 Then
                 CondicionGrabar = True
@@ -418,7 +419,7 @@ Partial Public Class Ventas : Inherits System.Windows.Forms.Form
             Ds = New DataSet
             Linea = Linea_7 - 1
             detSimcard.Rows(Linea).Delete()
-            EstadoDetalle7 = 1
+            EstadoDetalle7 = 0
             Linea_7 = 0
 
             For j = 0 To detSimcard.Rows.Count - 1
