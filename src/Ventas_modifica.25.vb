@@ -117,7 +117,7 @@ Partial Public Class Ventas_modifica
 
                     res = Linea_7 - 1
                     detSimcard.Rows(res).Delete()
-                    EstadoDetalle7 = 1
+                    EstadoDetalle7 = 0
                     Linea_7 = 0
 
                     For r As Int32 = 0 To detSimcard.Rows.Count - 1
