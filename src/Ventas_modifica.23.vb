@@ -273,6 +273,7 @@ Partial Public Class Ventas_modifica
                     If TextBox19.Tag = detSimcard.Rows(i)("CodSimcard") Then
                         Mensajes("SIMCARD ya fue cargado en el detalle...")
                         TextBox19.Focus()
+                        detSimcard.DefaultView.RowFilter = ""
                         Exit Sub
                     End If
                 Next
