@@ -340,6 +340,7 @@ StartCheck2:
                         dgDetalle.Select(intFila)
                         Exit Sub
                     End If
+                    detDsn.DefaultView.RowFilter = ""
                 End If
             Next
 
@@ -353,6 +354,7 @@ StartCheck2:
                         dgDetalle.Select(intFila)
                         Exit Sub
                     End If
+                    detSimcard.DefaultView.RowFilter = ""
                 End If
             Next
 
