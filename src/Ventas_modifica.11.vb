@@ -223,6 +223,7 @@ Partial Public Class Ventas_modifica
                         dgDetalle.Select(fila)
                         Exit Sub
                     End If
+                    detDsn.DefaultView.RowFilter = ""
                 End If
             Next fila
             For fila = 0 To detVentas.Rows.Count - 1
@@ -235,6 +236,7 @@ Partial Public Class Ventas_modifica
                         dgDetalle.Select(fila)
                         Exit Sub
                     End If
+                    detSimcard.DefaultView.RowFilter = ""
                 End If
             Next
 
