@@ -194,6 +194,7 @@ Partial Public Class Transferencias
                     dgDetalle.Select(i)
                     Exit Sub
                 End If
+                detDsn.DefaultView.RowFilter = ""
             End If
         Next
 
@@ -208,6 +209,7 @@ Partial Public Class Transferencias
                     dgDetalle.Select(i)
                     Exit Sub
                 End If
+                detSimcard.DefaultView.RowFilter = ""
             End If
         Next
 
