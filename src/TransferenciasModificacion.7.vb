@@ -149,6 +149,7 @@ Partial Public Class TransferenciasModificacion
                     Me.dgDetalle.Select(a)
                     Exit Sub
                 End If
+                detSimcard.DefaultView.RowFilter = ""
             End If
         Next
 
