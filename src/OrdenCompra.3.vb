@@ -511,6 +511,8 @@ Partial Public Class OrdenCompra
     'FECHA: 13/02/2007
     '-----------------------------------------------
     Public Sub agregarNuevoDetalle()
+        Linea = 0
+        EstadoDetalle = 0
         limpiarDetalle()
         TextBox9.Focus()
     End Sub
