@@ -635,6 +635,8 @@ Partial Public Class Transferencias
     ''' line.
     ''' </summary>
     Public Sub agregarNuevoDetalle()
+        Linea = 0
+        EstadoDetalle = 0
         limpiarDetalle()
         TextBox6.Focus()
     End Sub
