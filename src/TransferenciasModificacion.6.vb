@@ -417,6 +417,8 @@ Partial Public Class TransferenciasModificacion
         dgDetalle.TableStyles.Add(tableStyle)
     End Sub
     Public Sub agregarNuevoDetalle()
+        Linea = 0
+        EstadoDetalle = 0
         limpiarDetalle()
         TextBox6.Focus()
     End Sub
