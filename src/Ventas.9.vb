@@ -114,6 +114,8 @@ Partial Public Class Ventas
 
 
     Public Sub agregarNuevoDetalle()
+        Linea = 0
+        EstadoDetalle = 0
         limpiarDetalle()
         TextBox9.Focus()
     End Sub
