@@ -304,6 +304,8 @@ Partial Public Class Ventas_modifica
 
     End Sub
     Public Sub agregarNuevoDetalle()
+        Linea = 0
+        EstadoDetalle = 0
         limpiarDetalle()
         TextBox9.Focus()
     End Sub
