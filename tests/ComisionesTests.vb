@@ -210,6 +210,21 @@ Public Class ComisionesTests
         End Try
     End Sub
 
+    ' The receipts report of a screen just opened takes the dates it shows.
+    <Fact>
+    Public Sub GenerarPagoSubAgentes_ContraRecibosTomaLasFechas()
+        Dim a = Agente("OMICRON"), b = Agente("PI")
+        Factura(a, "05/03/2024", 70000)
+        Factura(b, "25/03/2024", 60000)
+        Planilla(New Object() {a, True, 70000}, New Object() {b, True, 60000})
+        Dim f = Sesion.Abrir(Of Stock.GenerarPagoSubAgentes)()
+        f.Fecha1.Text = "01/03/2024" : f.Fecha2.Text = "15/03/2024"
+        f.Button3.PerformClick()
+        Assert.Equal(1, Detalle().Select("campo3 = 'AG" & a & "'").Length)
+        Assert.Equal(0, Detalle().Select("campo3 = 'AG" & b & "'").Length)
+        Cerrar(f)
+    End Sub
+
     ''' <summary>Seller 520's range for voucher ANCO, which numbers the advances' payments; its last number.</summary>
     Private Shared Function RangoAnco() As Decimal
         If CLng(Sesion.Consultar("SELECT COUNT(*) FROM VENDEDOR WHERE NUMVENDEDOR = '520' AND CODEMPRESA = 1")) = 0 Then
