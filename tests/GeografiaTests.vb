@@ -357,6 +357,30 @@ Public Class GeografiaTests
         f.Close()
     End Sub
 
+    ' A rate picked from the grid comes back in its own Compra and Venta boxes and is modified in place.
+    <Fact>
+    Public Sub Cotizacion_ModificaLaFilaElegida()
+        Dim a = MonedaConCotizaciones()
+        Dim cod = CLng(Sesion.Consultar("SELECT CODMONEDA FROM MONEDA WHERE NUMMONEDA = '" & a & "'"))
+        Dim f = Sesion.Abrir(Of Stock.Cotizacion)()
+        Try
+            f.TextBox1.Text = a
+            Llamar(f, "TextBox1_Validated", f.TextBox1, EventArgs.Empty)
+            Llamar(f, "CargarCotizacion")
+            ' The first row taken up for editing, as a click on it does (dgCotizacion_MouseUp).
+            Dim campo = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            f.GetType().GetField("linea", campo).SetValue(f, 0)
+            f.GetType().GetField("estadoDetalle", campo).SetValue(f, 2)
+            Llamar(f, "CargarLineaCotizacion")
+            f.TxtMoneda2.TextoSQL("7100")
+            Llamar(f, "Volcar2_Click", f.Volcar2, EventArgs.Empty)
+            Assert.Equal("Registro Modificado", Aviso())
+            Assert.Equal(1, Contar("COTIZACION WHERE CODMONEDA = " & cod & " AND FECHAMOVIMIENTO = CONVERT(DATETIME, '01/01/2020', 103) AND COBRO = 6900 AND VENTA = 7100"))
+        Finally
+            f.Close() : f.Dispose()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub RangoMonedaCotizacion_ReportaLasCotizacionesDelRango()
         Dim a = MonedaConCotizaciones()
