@@ -411,4 +411,28 @@ Public Class InformesVentasTests
         Assert.Equal(3, CInt(Consultar("SELECT COUNT(*) FROM DWRENTADETALLE WHERE CODUSUARIO = 1")))
         Cerrar(f)
     End Sub
+
+    ' Mostrar after Guardar Datos shows the summary again, not the detailed movements that were saved.
+    <Fact>
+    Public Sub ControlRentabilidad_TrasGuardarMuestraElResumen()
+        Sesion.Iniciar()
+        Dim n As Integer = Unico() * 10
+        Sql("INSERT INTO SUCURSAL (CODSUCURSAL, NUMSUCURSAL, DESSUCURSAL, CODEMPRESA) VALUES (" & n & ", '" & n & "', 'RENTA', 1)")
+        Producto(n + 1, "ALFA") : Cliente(n, "CLIENTE") : Vendedor(n, "VENDEDOR")
+        Venta(n, "10/05/2024", n, n, {n + 1, 2, 22000, 6000})
+        Sql("UPDATE VENTAS SET CODSUCURSAL = " & n & " WHERE CODVENTA = " & n)
+        Dim f = Sesion.Abrir(Of Stock.ControlRentabilidad)()
+        f.TextBox1.Text = CStr(n) : f.TextBox2.Text = CStr(n)
+        f.Fecha1.Text = "01/05/2024" : f.Fecha2.Text = "31/05/2024" : f.TxtMoneda1.Text = "1"
+        f.RadioButton9.Checked = True : f.RadioButton21.Checked = True : f.FlatCheckBox2.Checked = True
+        f.cmdMostrar.PerformClick()
+        Sesion.Responder(DialogResult.OK)
+        f.Button2.PerformClick()
+        Sesion.Esperar()
+        f.cmdMostrar.PerformClick()
+        Dim d = Visor().Tables("Detalle")
+        Assert.True(d.Columns.Contains("IMPORTE2"))
+        Assert.Equal(20000D, CDec(d.Rows(0)("IMPORTE")))
+        Cerrar(f)
+    End Sub
 End Class
