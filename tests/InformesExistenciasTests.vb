@@ -195,6 +195,19 @@ Public Class InformesExistenciasTests
         Cerrar(f)
     End Sub
 
+    ' A report currency with no rate up to today, while the rate box is empty, brings the warning.
+    <Fact>
+    Public Sub ControlCargaAjustes_MonedaSinCotizacionAvisa()
+        Sesion.Iniciar()
+        Dim n As Integer = Unico()
+        Sql("INSERT INTO MONEDA (CODMONEDA, NUMMONEDA, DESMONEDA, CODEMPRESA) VALUES (" & n & ", '" & n & "', 'SIN COTIZACION', 1)")
+        Dim f = Sesion.Abrir(Of Stock.ControlCargaAjustes)()
+        f.TextBox19.Text = CStr(n) : f.TxtMoneda1.Text = ""
+        Sesion.Llamar(f, "TextBox19_Validated", f.TextBox19, EventArgs.Empty)
+        Assert.StartsWith("No existe una cotización cargada", Stock.Principal.MDI.WinPopup1.WinPopupMensaje)
+        Cerrar(f)
+    End Sub
+
     <Fact>
     Public Sub ControlCargaInventario_SoloElTipoElegido()
         Sesion.Iniciar()
