@@ -82,10 +82,10 @@ Public Class MantenimientoPromocion
                 End If
 
                 If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If
@@ -292,6 +292,7 @@ Public Class MantenimientoPromocion
                     Principal.Mensaje("Registro no fue Eliminado", Nothing)
                 End If
             End If
+            dlg.Dispose()
         End If
     End Sub
 
@@ -673,7 +674,7 @@ Public Class MantenimientoPromocion
             GrabarPrecio()
         End If
         If KeyAscii = 42 Then
-            mensaje(Fecha1.Mensaje, Nothing)
+            mensaje(Fecha2.Mensaje, Nothing)
         End If
     End Sub
 
@@ -748,7 +749,7 @@ Public Class MantenimientoPromocion
             Fecha4.Focus()
         End If
         If KeyAscii = 42 Then
-            mensaje(Fecha1.Mensaje, Nothing)
+            mensaje(Fecha3.Mensaje, Nothing)
         End If
     End Sub
     Private Sub Fecha4_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Fecha4.KeyPress
@@ -757,7 +758,7 @@ Public Class MantenimientoPromocion
             Button1.Focus()
         End If
         If KeyAscii = 42 Then
-            mensaje(Fecha1.Mensaje, Nothing)
+            mensaje(Fecha4.Mensaje, Nothing)
         End If
     End Sub
 
