@@ -588,7 +588,7 @@ Partial Public Class PlanillaAdelantosExcel
             Fecha1.Focus()
         End If
         If key = 42 Then
-            Mensaje(Fecha1.Mensaje)
+            Mensaje(Fecha2.Mensaje)
 
         End If
     End Sub
