@@ -33,7 +33,7 @@ Public Class RangoDiferenciaInventario
 
     ''' <summary>
     ''' Repaints with the new colours and keeps their names. _Closing saves these names, and
-    ''' Configuraciones reads them back with Color.FromName.
+    ''' Configuraciones reads them back with ColorGuardado.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Me.Refresh()
@@ -91,10 +91,10 @@ Public Class RangoDiferenciaInventario
                     End If
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = "ControlCargaInventarioColor1" Then
-                    TopLeftColor.Color = Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = "ControlCargaInventarioColor2" Then
-                    BottomRightColor.Color = Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If
@@ -434,7 +434,7 @@ Public Class RangoDiferenciaInventario
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
         Dim W As WinPopup.WinPopup
         If KeyAscii = 13 Then cmdMostrar.Focus()
-        If KeyAscii = 42 Then Mensaje(Fecha1.Mensaje, W)
+        If KeyAscii = 42 Then Mensaje(Fecha2.Mensaje, W)
     End Sub
 
     Private Sub TextBox1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox1.KeyDown
