@@ -47,7 +47,7 @@ Partial Public Class RangoProveedor
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
         ' Names are stored so that _Closing can save them and Configuraciones can restore them
-        ' with Color.FromName.
+        ' with ColorGuardado.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
     End Sub
@@ -89,10 +89,10 @@ Partial Public Class RangoProveedor
                     End If
                 End If
                 If Nod.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    Me.TopLeftColor.Color = Drawing.Color.FromName(Nod.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(Nod.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If Nod.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    Me.BottomRightColor.Color = Drawing.Color.FromName(Nod.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(Nod.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -273,7 +273,7 @@ Partial Public Class RangoProveedor
             Me.FlatComboBox3.Focus()
         End If
         If KeyAscii = 42 Then
-            Mensaje(Fecha1.Mensaje)
+            Mensaje(Fecha2.Mensaje)
         End If
     End Sub
     Private Sub FlatComboBox3_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles FlatComboBox3.KeyPress
