@@ -75,7 +75,7 @@ Partial Public Class controlcomisiones
             Fecha1.Focus()
         End If
         If teclapress = 42 Then
-            Principal.Mensaje(Fecha1.Mensaje)
+            Principal.Mensaje(Fecha2.Mensaje)
         End If
     End Sub
 
