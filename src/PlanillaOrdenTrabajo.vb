@@ -113,11 +113,11 @@ Public Class PlanillaOrdenTrabajo : Inherits System.Windows.Forms.Form
                     End If
                 End If
                 If hijo.Attributes.GetNamedItem("key").Value = "TipoCreditoColor1" Then
-                    TopLeftColor.Color = Color.FromName(hijo.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(hijo.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
                 If hijo.Attributes.GetNamedItem("key").Value = "TipoCreditoColor2" Then
-                    BottomRightColor.Color = Color.FromName(hijo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(hijo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -142,11 +142,7 @@ Public Class PlanillaOrdenTrabajo : Inherits System.Windows.Forms.Form
 
         TextBox1.Text = directorio
         If directorio <> "" Then
-            Dim hilo As New Thread(AddressOf Me.LeerOtroT)
-            hilo.Start()
-            ' Join blocks the UI thread until the sheet list is filled, so the focus move below
-            ' finds the combo already loaded.
-            hilo.Join()
+            LeerOtroT()
             Me.Refresh()
         End If
 
@@ -178,6 +174,7 @@ Public Class PlanillaOrdenTrabajo : Inherits System.Windows.Forms.Form
         Dim oHoja As Object
         Dim i As Integer
         Me.Refresh()
+        On Error GoTo ErrLeer
         oExcel = CreateObject("Excel.Application")
 
         With oExcel
@@ -507,9 +504,8 @@ ErrLeer:
         ' Leaving the path box after typing reloads the sheet list from the typed path.
         directorio = TextBox1.Text
         If directorio <> "" Then
-            Dim hilo As New Thread(AddressOf Me.LeerOtroT)
-            hilo.Start()
-            hilo.Join()
+            FlatComboBox1.Items.Clear()
+            LeerOtroT()
             Me.Refresh()
         End If
 
