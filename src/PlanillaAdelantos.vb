@@ -88,12 +88,12 @@ Public Class PlanillaAdelantos
                     End If
                 End If
                 If xmlnode.Attributes.GetNamedItem("key").Value = "MadreColor1" Then
-                    Me.TopLeftColor.Color = System.Drawing.Color.FromName(xmlnode.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(xmlnode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
 
                 If xmlnode.Attributes.GetNamedItem("key").Value = "MadreColor2" Then
-                    Me.BottomRightColor.Color = System.Drawing.Color.FromName(xmlnode.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(xmlnode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If
@@ -113,11 +113,9 @@ Public Class PlanillaAdelantos
         FlatComboBox1.Items.Clear()
         Me.TextBox1.Text = directorio
         If directorio <> "" Then
-            ' Join blocks the UI thread until all sheet names are loaded, so the combo is filled
+            ' The sheet names are read on the UI thread, so the combo is filled
             ' before focus moves to it.
-            Dim procesaOtro As New System.Threading.Thread(AddressOf LeerOtroT)
-            procesaOtro.Start()
-            procesaOtro.Join()
+            LeerOtroT()
             Me.Refresh()
         End If
         Me.FlatComboBox1.Focus()
@@ -154,6 +152,7 @@ Public Class PlanillaAdelantos
         Me.Refresh()
         Dim objExcel, wSheet, wb As Object
         Dim hoja As Integer
+        On Error GoTo ErrHandler
         objExcel = CreateObject("Excel.Application")
 
         With objExcel
@@ -430,9 +429,8 @@ ErrHandler:
     Private Sub TextBox1_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.Validated
         Me.directorio = TextBox1.Text
         If directorio <> "" Then
-            Dim procesaOtro As New System.Threading.Thread(AddressOf LeerOtroT)
-            procesaOtro.Start()
-            procesaOtro.Join()
+            FlatComboBox1.Items.Clear()
+            LeerOtroT()
             Me.Refresh()
         End If
         Me.FlatComboBox1.Focus()
