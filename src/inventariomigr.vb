@@ -82,11 +82,11 @@ Public Class inventariomigr
                 End If
                 Existe = myNode.Attributes.GetNamedItem("key").Value = "PlanillaOrdenTrabajoColor1"
                 If Existe = True Then
-                    Me.TopLeftColor.Color = Color.FromName(myNode.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(myNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 Existe = myNode.Attributes.GetNamedItem("key").Value = "PlanillaOrdenTrabajoColor2"
                 If Existe = True Then
-                    Me.BottomRightColor.Color = Color.FromName(myNode.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(myNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -118,11 +118,9 @@ Public Class inventariomigr
         Me.TextBox1.Text = directorio
         If directorio = "" Then
         Else
-            ' Join blocks the UI thread until the sheet names are read, so the combo box is filled
+            ' The sheet names are read on the UI thread, so the combo box is filled
             ' before it receives focus.
-            Dim t As New Threading.Thread(AddressOf LeerOtroT)
-            t.Start()
-            t.Join()
+            LeerOtroT()
             Me.Refresh()
         End If
         FlatComboBox1.Focus()
@@ -147,6 +145,7 @@ Public Class inventariomigr
         Me.Refresh()
         Dim ObjetoApp As Object, Libro As Object, Hoja As Object
         Dim n As Integer
+        On Error GoTo ManErr
         ObjetoApp = CreateObject("Excel.Application")
         With ObjetoApp
             ' DisplayAlerts off keeps Excel from raising prompts, and Quit then closes it without
@@ -488,9 +487,8 @@ ManErr:
         directorio = Me.TextBox1.Text
         If directorio = "" Then
         Else
-            Dim t As New Threading.Thread(AddressOf LeerOtroT)
-            t.Start()
-            t.Join()
+            FlatComboBox1.Items.Clear()
+            LeerOtroT()
             Me.Refresh()
         End If
         FlatComboBox1.Focus()
