@@ -65,10 +65,10 @@ Public Class productosprecio
                     End If
                 End If
                 If oElement.Attributes.GetNamedItem("key").Value = "PlanillaOrdenTrabajoColor1" Then
-                    TopLeftColor.Color = Color.FromName(oElement.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(oElement.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If oElement.Attributes.GetNamedItem("key").Value = "PlanillaOrdenTrabajoColor2" Then
-                    BottomRightColor.Color = Color.FromName(oElement.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(oElement.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -136,6 +136,7 @@ Public Class productosprecio
         'Creo una instancia de la hoja de excel
         Me.Refresh()
 
+        On Error GoTo ErrLeer
         objEx = CreateObject("Excel.Application")
 
         'Elimino los mensajes de Alerta que aparecen en pantalla
@@ -161,6 +162,7 @@ Public Class productosprecio
         FlatComboBox1.SelectedIndex = 0
         Exit Sub
 
+ErrLeer:
         MsgBox(Err.Description)
         On Error Resume Next
 
@@ -523,9 +525,8 @@ Public Class productosprecio
         directorio = TextBox1.Text
         If Not directorio = "" Then
             'Cargando Proveedor.........
-            Dim Mythread As New Threading.Thread(AddressOf LeerOtroT)
-            Mythread.Start()
-            Mythread.Join()
+            FlatComboBox1.Items.Clear()
+            LeerOtroT()
             Refresh()
         End If
         FlatComboBox1.Focus()
