@@ -115,11 +115,11 @@ Public Class productosplanilla
                 End If
                 If node.Attributes.GetNamedItem("key").Value = "PlanillaOrdenTrabajoColor1" Then
                     ' The stored value is a color name, such as Moccasin, as read by
-                    ' Color.FromName.
-                    Me.TopLeftColor.Color = System.Drawing.Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    ' ColorGuardado.
+                    Me.TopLeftColor.Color = ColorGuardado(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If node.Attributes.GetNamedItem("key").Value = "PlanillaOrdenTrabajoColor2" Then
-                    Me.BottomRightColor.Color = System.Drawing.Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -203,6 +203,7 @@ Public Class productosplanilla
         Dim xlApp As Object
         Dim xlSheet As Object
 
+        On Error GoTo ErrLeer
         xlApp = CreateObject("Excel.Application")
 
         With xlApp
@@ -226,6 +227,7 @@ Public Class productosplanilla
         ' first. This needs at least one sheet.
         FlatComboBox1.SelectedIndex = 0
         Exit Sub
+ErrLeer:
         MsgBox(Err.Description)
         On Error Resume Next
         xlApp.Quit()
