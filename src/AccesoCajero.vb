@@ -255,10 +255,10 @@ Public Class AccesoCajero
                     End If
                 End If
                 If (node.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1") Then
-                    TopLeftColor.Color = Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If (node.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2") Then
-                    BottomRightColor.Color = Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

@@ -100,9 +100,9 @@ Public Class BuscadoresGrilla2
                     If myNode.Attributes.GetNamedItem("value").Value = "1" Then selectDescripcion = True
                 End If
                 If myNode.Attributes.GetNamedItem("key").Value = "BuscarCodigoColor1" Then _
-                TopLeftColor.Color = Color.FromName(myNode.Attributes.GetNamedItem("value").Value.ToString)
+                TopLeftColor.Color = ColorGuardado(myNode.Attributes.GetNamedItem("value").Value.ToString)
                 If myNode.Attributes.GetNamedItem("key").Value = "BuscarCodigoColor2" Then _
-                BottomRightColor.Color = Color.FromName(myNode.Attributes.GetNamedItem("value").Value.ToString)
+                BottomRightColor.Color = ColorGuardado(myNode.Attributes.GetNamedItem("value").Value.ToString)
             End If
         Next
 

@@ -69,8 +69,8 @@ Public Class CierreInventarioParcial
                 End If
                 ' The stored value is a colour name, so it must be one that Color.FromName
                 ' recognizes.
-                If aux.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then TopLeftColor.Color = Color.FromName(aux.Attributes.GetNamedItem("value").Value.ToString)
-                If aux.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then BottomRightColor.Color = Color.FromName(aux.Attributes.GetNamedItem("value").Value.ToString)
+                If aux.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then TopLeftColor.Color = ColorGuardado(aux.Attributes.GetNamedItem("value").Value.ToString)
+                If aux.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then BottomRightColor.Color = ColorGuardado(aux.Attributes.GetNamedItem("value").Value.ToString)
             End If
         Next
     End Sub

@@ -99,11 +99,11 @@ Partial Public Class CobroAutomaticoCliente
                 End If
 
                 If elemento.Attributes.GetNamedItem("key").Value = "CobranzasAutoColor1" Then
-                    Me.TopLeftColor.Color = Color.FromName(elemento.Attributes.GetNamedItem("value").Value.ToString())
+                    Me.TopLeftColor.Color = ColorGuardado(elemento.Attributes.GetNamedItem("value").Value.ToString())
                 End If
 
                 If elemento.Attributes.GetNamedItem("key").Value = "CobranzasAutoColor2" Then
-                    Me.BottomRightColor.Color = Color.FromName(elemento.Attributes.GetNamedItem("value").Value.ToString())
+                    Me.BottomRightColor.Color = ColorGuardado(elemento.Attributes.GetNamedItem("value").Value.ToString())
                 End If
             End If
         Next

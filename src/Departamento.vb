@@ -85,8 +85,8 @@ Public Class Departamento
                         Me.WindowState = FormWindowState.Normal
                     End If
                 End If
-                If ConfigNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then TopLeftColor.Color = Color.FromName(ConfigNode.Attributes.GetNamedItem("value").Value.ToString)
-                If ConfigNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then BottomRightColor.Color = Color.FromName(ConfigNode.Attributes.GetNamedItem("value").Value.ToString)
+                If ConfigNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then TopLeftColor.Color = ColorGuardado(ConfigNode.Attributes.GetNamedItem("value").Value.ToString)
+                If ConfigNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then BottomRightColor.Color = ColorGuardado(ConfigNode.Attributes.GetNamedItem("value").Value.ToString)
             End If
         Next
     End Sub

@@ -76,10 +76,10 @@ Partial Class HistoricoVendedor
         For Each configSection As Xml.XmlNode In XMLDoc.Item("configuration").Item("Usuario")
             If configSection.Name = "add" Then
                 If configSection.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = Color.FromName(configSection.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(configSection.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If configSection.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = Color.FromName(configSection.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(configSection.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

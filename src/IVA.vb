@@ -84,10 +84,10 @@ Public Class IVA
                         End If
                     End If
                     If node.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                        Me.TopLeftColor.Color = System.Drawing.Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                        Me.TopLeftColor.Color = ColorGuardado(node.Attributes.GetNamedItem("value").Value.ToString)
                     End If
                     If node.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                        Me.BottomRightColor.Color = System.Drawing.Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                        Me.BottomRightColor.Color = ColorGuardado(node.Attributes.GetNamedItem("value").Value.ToString)
                     End If
             End Select
         Next

@@ -65,10 +65,10 @@ Public Class LineaNegocioCliPro
                     End If
                 End If
                 If hijo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(hijo.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(hijo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If hijo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(hijo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(hijo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

@@ -91,10 +91,10 @@ Public Class ListaPreciosTelefonia : Inherits System.Windows.Forms.Form
                 ' Colour names are read back through Color.FromName, so they must be names that
                 ' Color.Name produced.
                 If Xn.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(Xn.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(Xn.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If Xn.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(Xn.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(Xn.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
 

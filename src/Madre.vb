@@ -320,10 +320,10 @@ Public Class Madre
                     End If
                 End If
                 If appnodo.Attributes.GetNamedItem("key").Value = "MadreColor1" Then
-                    TopLeftColor.Color = Color.FromName(appnodo.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(appnodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If appnodo.Attributes.GetNamedItem("key").Value = "MadreColor2" Then
-                    BottomRightColor.Color = Color.FromName(appnodo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(appnodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

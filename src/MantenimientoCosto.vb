@@ -100,11 +100,11 @@ Public Class MantenimientoCosto
             If xe.Name = "add" Then
 
                 If xe.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(xe.Attributes.GetNamedItem("value").Value.ToString())
+                    TopLeftColor.Color = ColorGuardado(xe.Attributes.GetNamedItem("value").Value.ToString())
                 End If
 
                 If xe.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(xe.Attributes.GetNamedItem("value").Value.ToString())
+                    BottomRightColor.Color = ColorGuardado(xe.Attributes.GetNamedItem("value").Value.ToString())
                 End If
 
             End If

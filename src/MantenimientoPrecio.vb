@@ -96,10 +96,10 @@ Public Class MantenimientoPrecio
         For Each mynodo In myXML("configuration")("Usuario")
             If mynodo.Name = "add" Then
                 If mynodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(mynodo.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(mynodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If mynodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(mynodo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(mynodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

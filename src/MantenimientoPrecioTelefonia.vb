@@ -92,11 +92,11 @@ Public Class MantenimientoPrecioTelefonia
                 End If
 
                 If xn.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    Me.TopLeftColor.Color = Drawing.Color.FromName(xn.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(xn.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
                 If xn.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    Me.BottomRightColor.Color = Drawing.Color.FromName(xn.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(xn.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

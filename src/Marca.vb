@@ -68,8 +68,8 @@ Public Class Marca
                     End If
                 End If
 
-                If aux.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then TopLeftColor.Color = Color.FromName(aux.Attributes.GetNamedItem("value").Value.ToString)
-                If aux.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then BottomRightColor.Color = Color.FromName(aux.Attributes.GetNamedItem("value").Value.ToString)
+                If aux.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then TopLeftColor.Color = ColorGuardado(aux.Attributes.GetNamedItem("value").Value.ToString)
+                If aux.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then BottomRightColor.Color = ColorGuardado(aux.Attributes.GetNamedItem("value").Value.ToString)
             End If
         Next
 

@@ -99,11 +99,11 @@ Public Class Monedas
                 End If
 
                 If _xmlNodes.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    Me.TopLeftColor.Color = System.Drawing.Color.FromName(_xmlNodes.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(_xmlNodes.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
                 If _xmlNodes.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    Me.BottomRightColor.Color = System.Drawing.Color.FromName(_xmlNodes.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(_xmlNodes.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
 

@@ -84,10 +84,10 @@ Public Class MovimientoDevolucionCompra
                 If nodElemento.Name = "add" Then
 
                     If nodElemento.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                        Me.TopLeftColor.Color = System.Drawing.Color.FromName(nodElemento.Attributes.GetNamedItem("value").Value.ToString)
+                        Me.TopLeftColor.Color = ColorGuardado(nodElemento.Attributes.GetNamedItem("value").Value.ToString)
                     End If
                     If nodElemento.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                        Me.BottomRightColor.Color = System.Drawing.Color.FromName(nodElemento.Attributes.GetNamedItem("value").Value.ToString)
+                        Me.BottomRightColor.Color = ColorGuardado(nodElemento.Attributes.GetNamedItem("value").Value.ToString)
                     End If
 
                 End If

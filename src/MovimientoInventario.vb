@@ -106,11 +106,11 @@ Public Class MovimientoInventario
                 End If
 
                 If lee.Attributes.GetNamedItem("key").Value = Name.ToString + "Color1" Then
-                    TopLeftColor.Color = Color.FromName(lee.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(lee.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
                 If lee.Attributes.GetNamedItem("key").Value = Name.ToString + "Color2" Then
-                    BottomRightColor.Color = Color.FromName(lee.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(lee.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If

@@ -90,10 +90,10 @@ Public Class MovimientoVenta
                 If Seccion.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
                     ' Runs after Limpiar and Texto in _Load, so saved colours replace the designer
                     ' defaults.
-                    Me.TopLeftColor.Color = System.Drawing.Color.FromName(Seccion.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(Seccion.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If Seccion.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    Me.BottomRightColor.Color = System.Drawing.Color.FromName(Seccion.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(Seccion.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

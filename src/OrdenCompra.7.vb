@@ -244,10 +244,10 @@ Partial Public Class OrdenCompra
 				End If
 				If xmlNodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
 					' A name that is not a known colour yields a colour whose ARGB value is 0.
-					Me.TopLeftColor.Color = Color.FromName(xmlNodo.Attributes.GetNamedItem("value").Value.ToString)
+					Me.TopLeftColor.Color = ColorGuardado(xmlNodo.Attributes.GetNamedItem("value").Value.ToString)
 				End If
 				If xmlNodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-					Me.BottomRightColor.Color = Color.FromName(xmlNodo.Attributes.GetNamedItem("value").Value.ToString)
+					Me.BottomRightColor.Color = ColorGuardado(xmlNodo.Attributes.GetNamedItem("value").Value.ToString)
 				End If
 			End If
 		Next

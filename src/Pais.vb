@@ -77,11 +77,11 @@ Public Class Pais
                 End If
                 Rta = (hijo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1")
                 If Rta = True Then
-                    TopLeftColor.Color = Color.FromName(hijo.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(hijo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 Rta = (hijo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2")
                 If Rta = True Then
-                    BottomRightColor.Color = Color.FromName(hijo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(hijo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

@@ -96,11 +96,11 @@ Partial Public Class Pedidos
 
                     ' Color.FromName does not throw on a name it does not recognise. It returns a
                     ' colour whose ARGB value is zero.
-                    Me.TopLeftColor.Color = System.Drawing.Color.FromName(nd.Attributes.GetNamedItem("value").Value.ToString())
+                    Me.TopLeftColor.Color = ColorGuardado(nd.Attributes.GetNamedItem("value").Value.ToString())
                 End If
                 If nd.Attributes.GetNamedItem("key").Value = "PedidosColor2" Then
 
-                    Me.BottomRightColor.Color = System.Drawing.Color.FromName(nd.Attributes.GetNamedItem("value").Value.ToString())
+                    Me.BottomRightColor.Color = ColorGuardado(nd.Attributes.GetNamedItem("value").Value.ToString())
                 End If
             End If
         Next

@@ -70,10 +70,10 @@ Public Class PlanillaAcopio
                     Me.WindowState = FormWindowState.Maximized
                 End If
                 If sentNode.Attributes.GetNamedItem("key").Value = "Control de ValesColor1" Then
-                    Me.TopLeftColor.Color = Color.FromName(sentNode.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(sentNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If sentNode.Attributes.GetNamedItem("key").Value = "Control de ValesColor2" Then
-                    Me.BottomRightColor.Color = Color.FromName(sentNode.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(sentNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

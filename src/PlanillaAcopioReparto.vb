@@ -83,10 +83,10 @@ Public Class PlanillaAcopioReparto
                     End If
                 End If
                 If xItem.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    Me.TopLeftColor.Color = Color.FromName(xItem.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(xItem.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If xItem.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    Me.BottomRightColor.Color = Color.FromName(xItem.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(xItem.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

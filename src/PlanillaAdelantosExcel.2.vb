@@ -60,10 +60,10 @@ Partial Public Class PlanillaAdelantosExcel
                     End If
                 End If
                 If add.Attributes.GetNamedItem("key").Value = "MadreColor1" Then
-                    TopLeftColor.Color = Color.FromName(add.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(add.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If add.Attributes.GetNamedItem("key").Value = "MadreColor2" Then
-                    BottomRightColor.Color = Color.FromName(add.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(add.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

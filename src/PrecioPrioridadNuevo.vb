@@ -90,10 +90,10 @@ Public Class PrecioPrioridadNuevo
                     End If
                 End If
                 If mNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString() + "Color1" Then
-                    Me.TopLeftColor.Color = System.Drawing.Color.FromName(mNode.Attributes.GetNamedItem("value").Value.ToString())
+                    Me.TopLeftColor.Color = ColorGuardado(mNode.Attributes.GetNamedItem("value").Value.ToString())
                 End If
                 If mNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString() + "Color2" Then
-                    Me.BottomRightColor.Color = System.Drawing.Color.FromName(mNode.Attributes.GetNamedItem("value").Value.ToString())
+                    Me.BottomRightColor.Color = ColorGuardado(mNode.Attributes.GetNamedItem("value").Value.ToString())
                 End If
             End If
         Next

@@ -89,10 +89,10 @@ Partial Public Class Producto
                     End If
                 End If
                 If xnode.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    Me.TopLeftColor.Color = Color.FromName(xnode.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(xnode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If xnode.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    Me.BottomRightColor.Color = Color.FromName(xnode.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(xnode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If xnode.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Ultimo" Then
                     ' Val reads the leading number and gives 0 for non-numeric text, so "abc"

@@ -67,10 +67,10 @@ Public Class ProductosVendidos
                     End If
                 End If
                 If myXmlNode.Attributes.GetNamedItem("key").Value = Name.ToString() + "Color1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(myXmlNode.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(myXmlNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If myXmlNode.Attributes.GetNamedItem("key").Value = Name.ToString() + "Color2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(myXmlNode.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(myXmlNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next myXmlNode

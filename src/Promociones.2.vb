@@ -38,11 +38,11 @@ Partial Public Class Promociones
                     End If
                 End If
                 If node.Attributes.GetNamedItem("key").Value = "PROMOCIONESsColor1" Then
-                    col = Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    col = ColorGuardado(node.Attributes.GetNamedItem("value").Value.ToString)
                     TopLeftColor.Color = col
                 End If
                 If node.Attributes.GetNamedItem("key").Value = "PROMOCIONESsColor2" Then
-                    col = Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    col = ColorGuardado(node.Attributes.GetNamedItem("value").Value.ToString)
                     BottomRightColor.Color = col
                 End If
             End If

@@ -88,10 +88,10 @@ Public Class ProveedorTimbrado
                     End If
                 End If
                 If xmlNod.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(xmlNod.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(xmlNod.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If xmlNod.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(xmlNod.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(xmlNod.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

@@ -120,11 +120,11 @@ Public Class RangoCliente
 
                 ' Setting the pickers raises ColorChanged, which also fills Color1 and Color2.
                 If Details.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = Color.FromName(Details.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(Details.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
                 If Details.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = Color.FromName(Details.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(Details.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

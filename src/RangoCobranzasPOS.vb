@@ -64,11 +64,11 @@ Partial Public Class RangoCobranzasPOS
                     End If
                 End If
                 If item.Attributes.GetNamedItem("key").Value = "RangoCobranzasPOSColor1" Then
-                    TopLeftColor.Color = Drawing.Color.FromName(item.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(item.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
                 If item.Attributes.GetNamedItem("key").Value = "RangoCobranzasPOSColor2" Then
-                    BottomRightColor.Color = Drawing.Color.FromName(item.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(item.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

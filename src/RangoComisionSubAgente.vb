@@ -102,10 +102,10 @@ Public Class RangoComisionSubAgente
 
                 End If
                 If xNodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = Color.FromName(xNodo.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(xNodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If xNodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = Color.FromName(xNodo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(xNodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If

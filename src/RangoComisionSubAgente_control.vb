@@ -106,10 +106,10 @@ Public Class RangoComisionSubAgente_control
                     End If
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    TopLeftColor.Color = Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    BottomRightColor.Color = Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
 

@@ -99,10 +99,10 @@ Public Class RangoComisionSupervisor
                     End If
                 End If
                 If curNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(curNode.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(curNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If curNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(curNode.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(curNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

@@ -85,10 +85,10 @@ Public Class RangoComisionVendedorTarjetas
                 If (Nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1") Then
                     ' Colours are stored by name. An unknown name gives Color.FromName's unknown
                     ' colour, whose ARGB value is zero.
-                    TopLeftColor.Color = System.Drawing.Color.FromName(Nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(Nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If (Nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2") Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(Nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(Nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

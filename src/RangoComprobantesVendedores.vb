@@ -100,13 +100,13 @@ Public Class RangoComprobantesVendedores
 
                 If elemento.Attributes.GetNamedItem("key").Value = Me.Name.ToString() + "Color1" Then
 
-                    Me.TopLeftColor.Color = Color.FromName(elemento.Attributes.GetNamedItem("value").Value.ToString())
+                    Me.TopLeftColor.Color = ColorGuardado(elemento.Attributes.GetNamedItem("value").Value.ToString())
 
                 End If
 
                 If elemento.Attributes.GetNamedItem("key").Value = Me.Name.ToString() + "Color2" Then
 
-                    Me.BottomRightColor.Color = Color.FromName(elemento.Attributes.GetNamedItem("value").Value.ToString())
+                    Me.BottomRightColor.Color = ColorGuardado(elemento.Attributes.GetNamedItem("value").Value.ToString())
 
                 End If
 

@@ -80,10 +80,10 @@ Public Class RangoExistenciaProductosDetallado2
                 If _node.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
                     ' Color1 and Color2, which _Closing saves, are filled only in ColorChanged,
                     ' not here.
-                    Me.TopLeftColor.Color = Color.FromName(_node.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(_node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If _node.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    Me.BottomRightColor.Color = Color.FromName(_node.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(_node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

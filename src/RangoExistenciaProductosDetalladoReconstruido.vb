@@ -92,10 +92,10 @@ Public Class RangoExistenciaProductosDetalladoReconstruido
                 If elemento.Attributes.GetNamedItem("key").Value = Me.Name.ToString() + "Color1" Then
                     ' Color.FromName returns a color with all channels zero for a name it does not
                     ' know.
-                    TopLeftColor.Color = System.Drawing.Color.FromName(elemento.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(elemento.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If elemento.Attributes.GetNamedItem("key").Value = Me.Name.ToString() + "Color2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(elemento.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(elemento.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

@@ -77,10 +77,10 @@ Public Class RangoExistenciaTotalVendedores
                 End If
                 If subNodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
                     ' Colours are stored by Color.Name and read back with Color.FromName.
-                    Me.TopLeftColor.Color = Drawing.Color.FromName(subNodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(subNodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If subNodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    Me.BottomRightColor.Color = Drawing.Color.FromName(subNodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(subNodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

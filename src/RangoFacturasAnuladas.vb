@@ -48,10 +48,10 @@ Public Class RangoFacturasAnuladas
                     End If
                 End If
                 If c.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(c.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(c.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If c.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(c.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(c.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

@@ -92,10 +92,10 @@ Public Class RangoImpresionFacturas
                 If x.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
                     ' Setting the color raises ColorChanged, which copies the name into Color1 or
                     ' Color2. _Closing later writes back those fields.
-                    TopLeftColor.Color = Color.FromName(x.Attributes.GetNamedItem("value").Value.ToString())
+                    TopLeftColor.Color = ColorGuardado(x.Attributes.GetNamedItem("value").Value.ToString())
                 End If
                 If x.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = Color.FromName(x.Attributes.GetNamedItem("value").Value.ToString())
+                    BottomRightColor.Color = ColorGuardado(x.Attributes.GetNamedItem("value").Value.ToString())
                 End If
             End If
         Next

@@ -84,11 +84,11 @@ Public Class RangoImpresionTicket
                 End If
                 '----------------------------------------toma el color maquina---------------------------------
                 If Nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    Me.TopLeftColor.Color = System.Drawing.Color.FromName(Nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(Nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
                 If Nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    Me.BottomRightColor.Color = System.Drawing.Color.FromName(Nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(Nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

@@ -71,10 +71,10 @@ Public Class RangoImpresionTransferencia
                     End If
                 End If
                 If xNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    TopLeftColor.Color = Color.FromName(xNode.Attributes.GetNamedItem("value").Value.ToString())
+                    TopLeftColor.Color = ColorGuardado(xNode.Attributes.GetNamedItem("value").Value.ToString())
                 End If
                 If xNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    BottomRightColor.Color = Color.FromName(xNode.Attributes.GetNamedItem("value").Value.ToString())
+                    BottomRightColor.Color = ColorGuardado(xNode.Attributes.GetNamedItem("value").Value.ToString())
                 End If
             End If
         Next

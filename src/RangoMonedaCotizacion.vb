@@ -71,11 +71,11 @@ Public Class RangoMonedaCotizacion
                 End If
 
                 If nodoHijo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    Me.TopLeftColor.Color = System.Drawing.Color.FromName(nodoHijo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(nodoHijo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
                 If nodoHijo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    Me.BottomRightColor.Color = System.Drawing.Color.FromName(nodoHijo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(nodoHijo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

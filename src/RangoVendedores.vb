@@ -117,11 +117,11 @@ Public Class RangoVendedores
                 End If
 
                 If currentXMLNode.Attributes.GetNamedItem("key").Value = "NumeroReciboColor1" Then
-                    Me.TopLeftColor.Color = Color.FromName(currentXMLNode.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(currentXMLNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
                 If currentXMLNode.Attributes.GetNamedItem("key").Value = "NumeroReciboColor2" Then
-                    Me.BottomRightColor.Color = Color.FromName(currentXMLNode.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(currentXMLNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If

@@ -112,10 +112,10 @@ Partial Public Class RangosActivos
                     End If
                 End If
                 If xNodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    Me.TopLeftColor.Color = Color.FromName(xNodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(xNodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If xNodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    Me.BottomRightColor.Color = Color.FromName(xNodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(xNodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

@@ -52,10 +52,10 @@ Public Class ReImpresiónTicket
                     End If
                 End If
                 If XNodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString() & "Color1" Then
-                    Me.TopLeftColor.Color = Color.FromName(XNodo.Attributes.GetNamedItem("value").Value.ToString())
+                    Me.TopLeftColor.Color = ColorGuardado(XNodo.Attributes.GetNamedItem("value").Value.ToString())
                 End If
                 If XNodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString() & "Color2" Then
-                    Me.BottomRightColor.Color = Color.FromName(XNodo.Attributes.GetNamedItem("value").Value.ToString())
+                    Me.BottomRightColor.Color = ColorGuardado(XNodo.Attributes.GetNamedItem("value").Value.ToString())
                 End If
             End If
         Next

@@ -98,11 +98,11 @@ Partial Public Class RendiciionDiariaIngresosEgresos
                 End If
 
                 If node.Attributes.GetNamedItem("key").Value = Name.ToString + "Color1" Then
-                    TopLeftColor.Color = Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
                 If node.Attributes.GetNamedItem("key").Value = Name.ToString + "Color2" Then
-                    BottomRightColor.Color = Color.FromName(node.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If

@@ -86,11 +86,11 @@ Public Class SubCategoria
                 End If
 
                 If ConfigNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    Me.TopLeftColor.Color = Color.FromName(ConfigNode.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(ConfigNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
                 If ConfigNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    Me.BottomRightColor.Color = Color.FromName(ConfigNode.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(ConfigNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

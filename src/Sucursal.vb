@@ -108,10 +108,10 @@ Public Class Sucursal
                     End If
                 End If
                 If miNodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    TopLeftColor.Color = Drawing.Color.FromName(miNodo.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(miNodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If miNodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    BottomRightColor.Color = Drawing.Color.FromName(miNodo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(miNodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

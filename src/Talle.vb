@@ -70,10 +70,10 @@ Partial Public Class Talle
                     End If
                 End If
                 If Node.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(Node.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(Node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If Node.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(Node.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(Node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

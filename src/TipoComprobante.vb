@@ -100,10 +100,10 @@ Public Class TipoComprobante
 
                 End If
                 If l_node.Attributes.GetNamedItem("key").Value = Name.ToString + "Color1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(l_node.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(l_node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If l_node.Attributes.GetNamedItem("key").Value = Name.ToString + "Color2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(l_node.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(l_node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

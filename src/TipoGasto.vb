@@ -90,10 +90,10 @@ Public Class TipoGasto
                     End If
                 End If
                 If xmlnodeobj.Attributes.GetNamedItem("key").Value = Name.ToString & "Color1" Then
-                    Me.TopLeftColor.Color = Color.FromName(xmlnodeobj.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(xmlnodeobj.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If xmlnodeobj.Attributes.GetNamedItem("key").Value = Name.ToString & "Color2" Then
-                    Me.BottomRightColor.Color = Color.FromName(xmlnodeobj.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(xmlnodeobj.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

@@ -82,10 +82,10 @@ Public Class TipoTransporte
                     End If
                 End If
                 If oNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = Color.FromName(oNode.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(oNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If oNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = Color.FromName(oNode.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(oNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If

@@ -422,10 +422,10 @@ Partial Public Class TransferenciasModificacion
                 If attribCollection.Attributes.GetNamedItem("key").Value = "TransferenciasColor1" Then
                     ' Color.FromName gives an unknown colour with all components zero rather than
                     ' raising an error.
-                    Me.TopLeftColor.Color = System.Drawing.Color.FromName(attribCollection.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(attribCollection.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If attribCollection.Attributes.GetNamedItem("key").Value = "TransferenciasColor2" Then
-                    Me.BottomRightColor.Color = System.Drawing.Color.FromName(attribCollection.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(attribCollection.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

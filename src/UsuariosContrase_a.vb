@@ -77,10 +77,10 @@ Public Class UsuariosContraseña
                     End If
                 End If
                 If Elem.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    Me.TopLeftColor.Color = System.Drawing.Color.FromName(Elem.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(Elem.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If Elem.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    Me.BottomRightColor.Color = System.Drawing.Color.FromName(Elem.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(Elem.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

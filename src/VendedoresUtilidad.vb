@@ -119,10 +119,10 @@ Public Class VendedoresUtilidad
                 ' Setting the picker colour raises ColorChanged, which also refreshes Color1 and
                 ' Color2 from the loaded value.
                 If addNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    Me.TopLeftColor.Color = Color.FromName(addNode.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(addNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If addNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    Me.BottomRightColor.Color = Color.FromName(addNode.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(addNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next addNode

@@ -236,10 +236,10 @@ Partial Public Class Ventas_modifica
                 End If
                 If elem.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
                     ' An unknown colour name gives a Color with ARGB value 0 rather than an error.
-                    Me.TopLeftColor.Color = Color.FromName(elem.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(elem.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If elem.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    Me.BottomRightColor.Color = Color.FromName(elem.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(elem.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

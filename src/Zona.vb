@@ -86,10 +86,10 @@ Public Class Zona
 
                 End If
                 If (xmlnod.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1") Then
-                    Me.TopLeftColor.Color = System.Drawing.Color.FromName(xmlnod.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(xmlnod.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If (xmlnod.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2") Then
-                    Me.BottomRightColor.Color = System.Drawing.Color.FromName(xmlnod.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(xmlnod.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
 

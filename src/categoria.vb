@@ -85,10 +85,10 @@ Public Class Categoria
                     End If
                 End If
                 If item.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    Me.TopLeftColor.Color = Drawing.Color.FromName(item.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(item.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If item.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    Me.BottomRightColor.Color = Drawing.Color.FromName(item.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(item.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

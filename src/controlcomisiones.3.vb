@@ -83,10 +83,10 @@ Partial Public Class controlcomisiones
                     End If
                 End If
                 If xd.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    Me.TopLeftColor.Color = Color.FromName(xd.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(xd.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If xd.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    Me.BottomRightColor.Color = Color.FromName(xd.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(xd.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If

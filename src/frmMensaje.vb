@@ -359,11 +359,11 @@ Public Class frmMensaje
                 End If
 
                 If elem.Attributes.GetNamedItem("key").Value = "frmMensajeColor1" Then
-                    Me.TopLeftColor.Color = System.Drawing.Color.FromName(elem.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorGuardado(elem.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
                 If elem.Attributes.GetNamedItem("key").Value = "frmMensajeColor2" Then
-                    Me.BottomRightColor.Color = System.Drawing.Color.FromName(elem.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorGuardado(elem.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If

@@ -47,10 +47,10 @@ Public Class frmVencimiento
                     End If
                 End If
                 If child.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = Drawing.Color.FromName(child.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorGuardado(child.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If child.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = Drawing.Color.FromName(child.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorGuardado(child.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If
