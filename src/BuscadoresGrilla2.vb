@@ -75,7 +75,7 @@ Public Class BuscadoresGrilla2
 
     ''' <summary>
     ''' Reads ElriVo.xml beside the executing assembly. BuscarCodigo 2 preselects code and 1
-    ''' preselects description. The colour keys are names passed to Color.FromName. Other keys are
+    ''' preselects description. The colour keys are names passed to ColorGuardado. Other keys are
     ''' ignored.
     ''' </summary>
     Public Sub Configuraciones()

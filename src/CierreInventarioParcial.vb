@@ -67,8 +67,7 @@ Public Class CierreInventarioParcial
                 If aux.Attributes.GetNamedItem("key").Value = Me.Name.ToString Then
                     If aux.Attributes.GetNamedItem("value").Value = "1" Then WindowState = FormWindowState.Maximized Else WindowState = FormWindowState.Normal
                 End If
-                ' The stored value is a colour name, so it must be one that Color.FromName
-                ' recognizes.
+                ' The stored value is a colour's Name, which ColorGuardado reads back.
                 If aux.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then TopLeftColor.Color = ColorGuardado(aux.Attributes.GetNamedItem("value").Value.ToString)
                 If aux.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then BottomRightColor.Color = ColorGuardado(aux.Attributes.GetNamedItem("value").Value.ToString)
             End If

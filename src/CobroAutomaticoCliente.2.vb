@@ -36,7 +36,7 @@ Partial Public Class CobroAutomaticoCliente
         ' propiedades Color1 y Color2
         Color1 = TopLeftColor.Color.Name.ToString()
         ' These names are what the Closing handler writes back to ElriVo.xml, and Configuraciones
-        ' reads them with Color.FromName.
+        ' reads them with ColorGuardado.
         Color2 = BottomRightColor.Color.Name.ToString()
     End Sub 'ColorChanged
     Protected Overrides Sub OnPaintBackground( _

@@ -25,7 +25,7 @@ Public Class Departamento
         ' Call refresh here to repaint our wonderful background
         Me.Refresh()
 
-        ' The colour name is kept so Configuraciones can restore it later through Color.FromName.
+        ' The colour name is kept so Configuraciones can restore it later through ColorGuardado.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
     End Sub

@@ -32,7 +32,7 @@ Partial Class HistoricoVendedor
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
         ' Colour names are kept rather than Color values because Configuraciones rebuilds them
-        ' with Color.FromName.
+        ' with ColorGuardado.
         Me.Color1 = Me.TopLeftColor.Color.Name.ToString
         Me.Color2 = Me.BottomRightColor.Color.Name.ToString
     End Sub

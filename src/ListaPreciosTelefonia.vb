@@ -88,7 +88,7 @@ Public Class ListaPreciosTelefonia : Inherits System.Windows.Forms.Form
                         Me.WindowState = FormWindowState.Normal
                     End If
                 End If
-                ' Colour names are read back through Color.FromName, so they must be names that
+                ' Colour names are read back through ColorGuardado, so they must be names that
                 ' Color.Name produced.
                 If Xn.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
                     TopLeftColor.Color = ColorGuardado(Xn.Attributes.GetNamedItem("value").Value.ToString)

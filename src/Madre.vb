@@ -176,7 +176,7 @@ Public Class Madre
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         ' Refresh repaints the gradient with the new colours. The colour names are kept for saving
-        ' and are read back later with Color.FromName.
+        ' and are read back later with ColorGuardado.
         Me.Refresh()
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString

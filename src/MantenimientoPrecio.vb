@@ -46,8 +46,7 @@ Public Class MantenimientoPrecio
     Private Sub ColorChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         ' Repaints at once so the new gradient colours show immediately.
         Me.Refresh()
-        ' Configuraciones turns this name back into a colour with Color.FromName. A colour
-        ' therefore survives a restart only when FromName recognises its name.
+        ' Configuraciones turns this name back into a colour with ColorGuardado.
         color1 = TopLeftColor.Color.Name.ToString
         color2 = BottomRightColor.Color.Name.ToString
     End Sub

@@ -22,7 +22,7 @@ Public Class Marca
      Handles TopLeftColor.ColorChanged, _
      BottomRightColor.ColorChanged
         ' Colours are kept by name so they can be written to the settings file and restored with
-        ' Color.FromName. Color1 and Color2 are set only here.
+        ' ColorGuardado. Color1 and Color2 are set only here.
         Me.Refresh()
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString

@@ -23,7 +23,7 @@ Public Class Monedas
 
     ''' <summary>
     ''' The colours are kept by name so they can be written to the settings file on close and
-    ''' rebuilt with Color.FromName on load.
+    ''' rebuilt with ColorGuardado on load.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()

@@ -21,7 +21,7 @@ Public Class MovimientoDevolucionCompra
     Private Color1, Color2 As String
 
     ''' <summary>
-    ''' The names are kept as text so they can be read back through Color.FromName in
+    ''' The names are kept as text so they can be read back through ColorGuardado in
     ''' Configuraciones. The repaint makes the gradient show the new colours at once.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged

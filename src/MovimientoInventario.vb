@@ -14,7 +14,7 @@ Public Class MovimientoInventario
     Dim canDecimales As Integer
     ''' <summary>
     ''' Colour names from Color.Name, written back to ElriVo.xml on close and read again with
-    ''' Color.FromName.
+    ''' ColorGuardado.
     ''' </summary>
     Dim Color1 As String
     Dim Color2 As String

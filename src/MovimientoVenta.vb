@@ -41,7 +41,7 @@ Public Class MovimientoVenta
         Me.Refresh()
 
         ' Color.Name gives a known colour's name, such as "Moccasin", or the ARGB value in hex for
-        ' any other colour. Color.FromName in Configuraciones maps back only known names.
+        ' any other colour. ColorGuardado in Configuraciones maps back both.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
 

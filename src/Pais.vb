@@ -17,7 +17,7 @@ Public Class Pais
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
         ' These colour names are written to the settings file on close and read back with
-        ' Color.FromName. Color1 and Color2 are set nowhere else.
+        ' ColorGuardado. Color1 and Color2 are set nowhere else.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
     End Sub

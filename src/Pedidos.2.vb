@@ -28,7 +28,7 @@ Partial Public Class Pedidos
         ' Refresh repaints the background with the new colours straight away.
         Me.Refresh()
         ' The colour names are stored because _Closing writes them to the settings file and
-        ' Configuraciones reads them back with Color.FromName.
+        ' Configuraciones reads them back with ColorGuardado.
         Me.Color1 = TopLeftColor.Color.Name.ToString()
         Me.Color2 = BottomRightColor.Color.Name.ToString()
     End Sub
@@ -94,8 +94,8 @@ Partial Public Class Pedidos
                 End If
                 If nd.Attributes.GetNamedItem("key").Value = "PedidosColor1" Then
 
-                    ' Color.FromName does not throw on a name it does not recognise. It returns a
-                    ' colour whose ARGB value is zero.
+                    ' ColorGuardado does not throw on text that is neither a colour name nor hex. It
+                    ' returns a colour whose ARGB value is zero.
                     Me.TopLeftColor.Color = ColorGuardado(nd.Attributes.GetNamedItem("value").Value.ToString())
                 End If
                 If nd.Attributes.GetNamedItem("key").Value = "PedidosColor2" Then

@@ -21,7 +21,7 @@ Public Class PlanillaAcopioReparto
 #Region "Funciones y Procedimientos Miembros"
     ''' <summary>
     ''' Repaints with the new colours and keeps their names. _Closing writes Color1 and Color2 back,
-    ''' and Configuraciones turns them into colours again with Color.FromName.
+    ''' and Configuraciones turns them into colours again with ColorGuardado.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()

@@ -12,7 +12,7 @@ Partial Public Class Producto
 
     ''' <summary>
     ''' The names stored in Color1/Color2 are written to ElriVo.xml on closing and read back with
-    ''' Color.FromName.
+    ''' ColorGuardado.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         ' cause form to be redrawn, thus redrawing background

@@ -325,7 +325,7 @@ Partial Public Class Promociones
                 If node.Attributes.GetNamedItem("key").Value = "PROMOCIONESsColor1" Then
                     ' color1 and color2 are assigned only in ColorChanged, so what gets saved is
                     ' whatever that handler last recorded from Color.Name. Configuraciones reads
-                    ' it back with Color.FromName.
+                    ' it back with ColorGuardado.
                     node.Attributes.GetNamedItem("value").Value = color1
                 End If
                 If node.Attributes.GetNamedItem("key").Value = "PROMOCIONESsColor2" Then

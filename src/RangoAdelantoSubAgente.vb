@@ -18,8 +18,7 @@ Public Class RangoAdelantoSubAgente
     Private ds As New DataSet
 
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
-        ' _Closing writes these names back, and Configuraciones reads them with Color.FromName,
-        ' which only recognises known colour names.
+        ' _Closing writes these names back, and Configuraciones reads them with ColorGuardado.
         Me.Refresh()
         Me.Color1 = TopLeftColor.Color.Name.ToString
         Me.Color2 = BottomRightColor.Color.Name.ToString

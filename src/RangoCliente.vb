@@ -57,7 +57,7 @@ Public Class RangoCliente
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
         ' Color.Name returns the name only for named colours. Other colours give hex ARGB text,
-        ' which Color.FromName in Configuraciones does not turn back into the same colour.
+        ' which ColorGuardado in Configuraciones turns back into the same colour.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
     End Sub

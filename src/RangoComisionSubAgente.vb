@@ -37,7 +37,7 @@ Public Class RangoComisionSubAgente
         Me.Refresh()
 
         ' Kept as names for _Closing to write to OndaNet.xml. Configuraciones reads them back with
-        ' Color.FromName, which round-trips only named colors.
+        ' ColorGuardado.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
     End Sub

@@ -40,7 +40,7 @@ Public Class RangoComisionSubAgente_control
 
     ''' <summary>
     ''' Repaint first so the gradient shows the new colour. The names kept are Color.Name values,
-    ''' which Configuraciones reads back with Color.FromName.
+    ''' which Configuraciones reads back with ColorGuardado.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Me.Refresh()

@@ -33,7 +33,7 @@ Public Class RangoComisionSupervisor
     End Sub
 
     ''' <summary>
-    ''' Colours are kept as names so Configuraciones can rebuild them with Color.FromName. Color1
+    ''' Colours are kept as names so Configuraciones can rebuild them with ColorGuardado. Color1
     ''' and Color2 are only set here, when a picker changes.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged

@@ -12,7 +12,7 @@ Public Class RangoComisionVendedor
 
     ''' <summary>
     ''' Color1 and Color2 keep the names that _Closing writes to ElriVo.xml; Color.Name is used so
-    ''' Configuraciones can rebuild the colour with Color.FromName. Refresh repaints the gradient
+    ''' Configuraciones can rebuild the colour with ColorGuardado. Refresh repaints the gradient
     ''' with the new colour.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged

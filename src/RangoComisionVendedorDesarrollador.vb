@@ -31,7 +31,7 @@ Public Class RangoComisionVendedorDesarrollador
 
     ''' <summary>
     ''' Repaints with the new gradient and keeps the colour names so _Closing can write them back.
-    ''' Color.FromName in Configuraciones reads them again.
+    ''' ColorGuardado in Configuraciones reads them again.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Me.Refresh()

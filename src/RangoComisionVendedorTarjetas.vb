@@ -83,8 +83,8 @@ Public Class RangoComisionVendedorTarjetas
                     End If
                 End If
                 If (Nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1") Then
-                    ' Colours are stored by name. An unknown name gives Color.FromName's unknown
-                    ' colour, whose ARGB value is zero.
+                    ' Colours are stored by name. Text that is neither a name nor hex gives
+                    ' ColorGuardado's unknown colour, whose ARGB value is zero.
                     TopLeftColor.Color = ColorGuardado(Nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If (Nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2") Then

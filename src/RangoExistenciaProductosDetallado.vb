@@ -21,7 +21,7 @@ Public Class RangoExistenciaProductosDetallado
         ' Refrescamos el Control para contener al último color seleccionado...
         Refresh()
 
-        ' The names are kept so _Closing can store them and Color.FromName can restore them in
+        ' The names are kept so _Closing can store them and ColorGuardado can restore them in
         ' Configuraciones.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
@@ -87,7 +87,7 @@ Public Class RangoExistenciaProductosDetallado
 
                 ' The entry keyed by the form's Name holds "1" for maximised and anything else for
                 ' normal. The keys Name & "Color1" and Name & "Color2" hold colour names for
-                ' Color.FromName.
+                ' ColorGuardado.
                 If myNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString Then
                     If myNode.Attributes.GetNamedItem("value").Value = "1" Then
                         Me.WindowState = FormWindowState.Maximized

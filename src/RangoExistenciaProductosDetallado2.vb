@@ -17,7 +17,7 @@ Public Class RangoExistenciaProductosDetallado2
         ' The gradient spans the whole client area, so a color change needs a full repaint.
         Me.Refresh()
         ' The names are kept as text so that _Closing can save them and Configuraciones can read
-        ' them back with Color.FromName.
+        ' them back with ColorGuardado.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
     End Sub

@@ -90,8 +90,8 @@ Public Class RangoExistenciaProductosDetalladoReconstruido
                     End If
                 End If
                 If elemento.Attributes.GetNamedItem("key").Value = Me.Name.ToString() + "Color1" Then
-                    ' Color.FromName returns a color with all channels zero for a name it does not
-                    ' know.
+                    ' ColorGuardado returns a color with all channels zero for text that is neither
+                    ' a known name nor hex.
                     TopLeftColor.Color = ColorGuardado(elemento.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If elemento.Attributes.GetNamedItem("key").Value = Me.Name.ToString() + "Color2" Then

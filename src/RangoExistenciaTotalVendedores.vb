@@ -76,7 +76,7 @@ Public Class RangoExistenciaTotalVendedores
                     End If
                 End If
                 If subNodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    ' Colours are stored by Color.Name and read back with Color.FromName.
+                    ' Colours are stored by Color.Name and read back with ColorGuardado.
                     Me.TopLeftColor.Color = ColorGuardado(subNodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If subNodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then

@@ -20,7 +20,7 @@ Public Class RangoMonedaCotizacion
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) _
         Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
-        ' Stored by name because Configuraciones restores it with Color.FromName, e.g. "Moccasin".
+        ' Stored by name because Configuraciones restores it with ColorGuardado, e.g. "Moccasin".
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
     End Sub

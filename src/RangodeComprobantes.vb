@@ -33,7 +33,7 @@ Public Class RangodeComprobantes
         Me.Refresh()
 
         ' For named colours Color.Name gives the colour name, which Configuraciones turns back
-        ' into a colour with Color.FromName.
+        ' into a colour with ColorGuardado.
         color1 = TopLeftColor.Color.Name.ToString
         color2 = BottomRightColor.Color.Name.ToString
     End Sub
@@ -83,7 +83,7 @@ Public Class RangodeComprobantes
         For Each node As System.Xml.XmlNode In doc("configuration")("Usuario")
             If node.Name = "add" Then
                 ' Entries are matched by form Name. Name holds "1" for maximised, and Name &
-                ' "Color1" / "Color2" hold colour names for Color.FromName. Every add element
+                ' "Color1" / "Color2" hold colour names for ColorGuardado. Every add element
                 ' needs both key and value attributes, since GetNamedItem returns Nothing
                 ' otherwise.
                 If node.Attributes.GetNamedItem("key").Value = Me.Name.ToString Then

@@ -34,7 +34,7 @@ Partial Public Class RendiciionDiariaIngresosEgresos
 
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()   ' So the gradient can be repainted using the new colors
-        ' Names are stored because Configuraciones rebuilds the colours with Color.FromName.
+        ' Names are stored because Configuraciones rebuilds the colours with ColorGuardado.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
     End Sub

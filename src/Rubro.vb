@@ -16,7 +16,7 @@ Public Class Rubro
     End Sub
 
     ''' <summary>
-    ''' Colours are stored by name so that Color.FromName can restore them on load.
+    ''' Colours are stored by name so that ColorGuardado can restore them on load.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()

@@ -44,7 +44,7 @@ Public Class SubzonaCliente
     ''' Reads ElriVo.xml from the assembly's folder. Every "add" node under configuration/Usuario
     ''' must carry both key and value attributes. Key = form name: "1" maximises the window, any
     ''' other value gives Normal. Keys name+"Color1" and name+"Color2" hold colour names for
-    ''' Color.FromName. A missing file or element throws.
+    ''' ColorGuardado. A missing file or element throws.
     ''' </summary>
     Private Sub Configuraciones()
         Dim Ensamblado As [Assembly] = [Assembly].GetExecutingAssembly()

@@ -38,7 +38,7 @@ Public Class Sucursal
 #Region "  diseño  "
     ''' <summary>
     ''' The names are kept so _Closing can write them back. Configuraciones reads them back with
-    ''' Color.FromName.
+    ''' ColorGuardado.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) _
   Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged

@@ -72,9 +72,8 @@ Public Class Supervisor
                     End If
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    ' Color.FromName reads back the saved Name. Named colours round-trip; a custom
-                    ' colour's Name is a hex ARGB string, which does not resolve back to that
-                    ' colour.
+                    ' ColorGuardado reads back the saved Name. Named colours round-trip; a custom
+                    ' colour's Name is a hex ARGB string, which resolves back to that colour.
                     Me.TopLeftColor.Color = ColorGuardado(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then

@@ -22,8 +22,7 @@ Partial Public Class Talle
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Call Refresh()
         ' Only these fields are written back on closing. Color.Name returns a hex ARGB string for
-        ' colours that are not named, and Color.FromName cannot read that back, so such a colour
-        ' does not survive a restart.
+        ' colours that are not named, and ColorGuardado reads that back.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString()
     End Sub

@@ -30,7 +30,7 @@ Public Class TipoAtributo1
         ' Repaints the form background with the new gradient colours.
         Refresh()
         ' These names are what _Closing saves, and Configuraciones reads them back with
-        ' Color.FromName.
+        ' ColorGuardado.
         Me.Color1 = Me.TopLeftColor.Color.Name.ToString
         Me.Color2 = Me.BottomRightColor.Color.Name.ToString
 

@@ -25,7 +25,7 @@ Public Class TipoCliente
     'Evento que se produce al cambiar los colores
     Private Sub ColorChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Refresh()
-        ' These names are written on close and read back with Color.FromName.
+        ' These names are written on close and read back with ColorGuardado.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
     End Sub

@@ -37,7 +37,7 @@ Public Class TipoComprobante
           BottomRightColor.ColorChanged
         '  When the color is changed force a repaint of the form background.
         Me.Refresh()
-        ' Color.Name is stored because Configuraciones rebuilds the colour with Color.FromName.
+        ' Color.Name is stored because Configuraciones rebuilds the colour with ColorGuardado.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
     End Sub
@@ -90,7 +90,7 @@ Public Class TipoComprobante
                 If l_node.Attributes.GetNamedItem("key").Value = Name.ToString Then
                     ' The key equal to the form name stores the window state, "1" for maximized
                     ' and anything else for normal. The keys with the suffixes Color1 and Color2
-                    ' store colour names for Color.FromName.
+                    ' store colour names for ColorGuardado.
                     If l_node.Attributes.GetNamedItem("value").Value = "1" Then
                         Me.WindowState = System.Windows.Forms.FormWindowState.Maximized
                     Else

@@ -23,7 +23,7 @@ Public Class TipoListaPrecio
 
     ''' <summary>
     ''' The names are stored in the settings file on close, and Configuraciones rebuilds them with
-    ''' Color.FromName, so they are saved as names.
+    ''' ColorGuardado, so they are saved as names.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Me.Refresh()

@@ -18,7 +18,7 @@ Public Class TipoTransporte
         Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
 
         Me.Refresh()
-        ' The colour's Name is stored because Configuraciones restores it with Color.FromName.
+        ' The colour's Name is stored because Configuraciones restores it with ColorGuardado.
         Me.Color1 = TopLeftColor.Color.Name.ToString
         Me.Color2 = BottomRightColor.Color.Name.ToString
     End Sub

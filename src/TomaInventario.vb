@@ -21,7 +21,7 @@ Partial Public Class TomaInventario
 
     ''' <summary>
     ''' _Closing saves these two fields, not the pickers, so they must be refreshed on every colour
-    ''' change. Color names are stored because Configuraciones reads them back with Color.FromName.
+    ''' change. Color names are stored because Configuraciones reads them back with ColorGuardado.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         ' Refresh's the form

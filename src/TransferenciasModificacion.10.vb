@@ -420,8 +420,8 @@ Partial Public Class TransferenciasModificacion
                     Me.WindowState = FormWindowState.Maximized
                 End If
                 If attribCollection.Attributes.GetNamedItem("key").Value = "TransferenciasColor1" Then
-                    ' Color.FromName gives an unknown colour with all components zero rather than
-                    ' raising an error.
+                    ' For text that is neither a colour name nor hex, ColorGuardado gives all
+                    ' components zero rather than raising an error.
                     Me.TopLeftColor.Color = ColorGuardado(attribCollection.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If attribCollection.Attributes.GetNamedItem("key").Value = "TransferenciasColor2" Then

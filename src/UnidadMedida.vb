@@ -14,9 +14,8 @@ Public Class UnidadMedida
 
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Me.Refresh()
-        ' Closing saves these names, not the pickers' current colours. Color.FromName gives the
-        ' same colour back only for known colour names; a custom colour's name is a hex string
-        ' that loads back with ARGB 0.
+        ' Closing saves these names, not the pickers' current colours. ColorGuardado reads
+        ' them back.
         Color1 = Me.TopLeftColor.Color.Name.ToString
         Color2 = Me.BottomRightColor.Color.Name.ToString
     End Sub

@@ -33,7 +33,7 @@ Public Class VendedoresUtilidad
 
     ''' <summary>
     ''' Repaints first because the background gradient is drawn from these two pickers. The names
-    ''' are kept so they can be saved on close and read back with Color.FromName.
+    ''' are kept so they can be saved on close and read back with ColorGuardado.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Me.Refresh()

@@ -61,7 +61,7 @@ Public Class Zona
     ''' Reads ElriVo.xml from the folder of the executable. Under configuration/Usuario, the "add"
     ''' entry whose key is the form name ("Zona") has the value "1" for maximized and anything else
     ''' for normal. The entries "ZonaColor1" and "ZonaColor2" hold colour names such as "Moccasin",
-    ''' which Color.FromName turns back into colours.
+    ''' which ColorGuardado turns back into colours.
     ''' </summary>
     Private Sub Configuraciones()
         Dim directory As String = System.Reflection.Assembly.GetExecutingAssembly.Location

@@ -40,7 +40,7 @@ Public Class existencias
 
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Me.Refresh()
-        ' Names are stored so Configuraciones can rebuild the colours with Color.FromName.
+        ' Names are stored so Configuraciones can rebuild the colours with ColorGuardado.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
     End Sub

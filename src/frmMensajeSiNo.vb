@@ -122,8 +122,8 @@ Public Class frmMensajeSiNo
     End Sub
 
     ''' <summary>
-    ''' Colours are kept by name. Color.FromName restores only known names, and an unknown name
-    ''' comes back with all ARGB components zero.
+    ''' Colours are kept by name. ColorGuardado restores them, and a name that is neither known
+    ''' nor hex comes back with all ARGB components zero.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()

@@ -19,7 +19,7 @@ Public Class frmVencimiento
     ''' Reads window state and gradient colours from ElriVo.xml next to the executing assembly.
     ''' Entries under configuration/Usuario are matched by key: the form name holds "1" for
     ''' maximized (anything else means normal), and the name plus "Color1"/"Color2" hold colour
-    ''' names for Color.FromName.
+    ''' names for ColorGuardado.
     ''' </summary>
     Private Sub Configuraciones()
 
