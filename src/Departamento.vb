@@ -334,6 +334,7 @@ Public Class Departamento
         CargarDatos = True
         If Me.cmdGrabar.Text = "&Grabar Mod." Then
             cmdGrabar.Text = "&Grabar"
+            AsignarDataBindsBuscar(CLng(Val(TextBox1.Tag)))
         Else
             Limpiar()
             VerificarDatos()

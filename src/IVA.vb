@@ -374,10 +374,11 @@ Public Class IVA
         HabilitarBotones()
         cmdNuevo.Focus()
         CargarDatos = True
-        ' When cancelling a modification only the caption is restored. The edited values stay on
-        ' screen until the next navigation, which reloads the list because CargarDatos is set.
+        ' When cancelling a modification the caption and the saved record are restored. The next
+        ' navigation reloads the list because CargarDatos is set.
         If cmdGrabar.Text = "&Grabar Mod." Then
             cmdGrabar.Text = "&Grabar"
+            AsignarDataBindsBuscar(CLng(Val(TextBox1.Tag)))
         Else
             Limpiar()
             VerificarDatos()

@@ -293,6 +293,7 @@ Public Class LineaNegocioCliPro
         CargarDatos = True
         If cmdGrabar.Text = "&Grabar Mod." Then
             cmdGrabar.Text = "&Grabar"
+            AsignarDataBindsBuscar(CLng(Val(TextBox1.Tag)))
         Else
             Limpiar()
             VerificarDatos()

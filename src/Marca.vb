@@ -323,6 +323,7 @@ Public Class Marca
         CargarDatos = True
         If cmdGrabar.Text = "&Grabar Mod." Then
             cmdGrabar.Text = "&Grabar"
+            AsignarDataBindsBuscar(CLng(Val(Me.TextBox1.Tag)))
         Else
             Limpiar()
             VerificarDatos()

@@ -443,10 +443,11 @@ Public Class Monedas
         cmdNuevo.Focus()
         CargarDatos = True
 
-        ' In modify mode the edited values remain on screen. The next navigation reloads from the
+        ' In modify mode the saved record is shown again. The next navigation reloads from the
         ' data source because CargarDatos is set.
         If cmdGrabar.Text = "&Grabar Mod." Then
             cmdGrabar.Text = "&Grabar"
+            AsignarDataBindsBuscar(CLng(Val(TextBox1.Tag)))
         Else
             Limpiar()
             VerificarDatos()

@@ -327,6 +327,7 @@ Public Class Pais
         Rta = (cmdGrabar.Text = "&Grabar Mod.")
         If Rta = True Then
             cmdGrabar.Text = "&Grabar"
+            AsignarDataBindsBuscar(CLng(Val(TextBox1.Tag)))
         Else
             Limpiar()
             VerificarDatos()

@@ -332,6 +332,7 @@ Public Class Rubro
       CargarDatos = True
       If cmdGrabar.Text = "&Grabar Mod." Then
          cmdGrabar.Text = "&Grabar"
+         AsignarDataBindsBuscar(CLng(Val(TextBox1.Tag)))
       Else
          Limpiar()
          VerificarDatos()

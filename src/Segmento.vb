@@ -321,7 +321,7 @@ Public Class Segmento
     End Sub
     Private Sub Cancelar()
 
-        ' Cancelling an edit only restores the caption. Cancelling a new record also clears the
+        ' Cancelling an edit restores the caption and the saved record. Cancelling a new record also clears the
         ' fields and reloads the list.
         TextBox1.ReadOnly = False
         HabilitarBotones()
@@ -329,6 +329,7 @@ Public Class Segmento
         CargarDatos = True
         If cmdGrabar.Text = "&" & "Grabar Mod." Then
             cmdGrabar.Text = "&" & "Grabar"
+            AsignarDataBindsBuscar(CLng(Val(TextBox1.Tag)))
         Else
             Limpiar()
             VerificarDatos()

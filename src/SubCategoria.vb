@@ -344,10 +344,11 @@ Public Class SubCategoria
         HabilitarBotones()
         Me.cmdNuevo.Focus()
         Me.CargarDatos = True
-        ' When cancelling an edit, the shown values stay as they are. When cancelling a new
+        ' When cancelling an edit, the saved record is shown again. When cancelling a new
         ' record, the form is cleared and the list is reloaded.
         If cmdGrabar.Text = "&Grabar Mod." Then
             cmdGrabar.Text = "&Grabar"
+            Call AsignarDataBindsBuscar(CLng(Val(TextBox1.Tag)))
         Else
             Call Limpiar()
             Call VerificarDatos()

@@ -316,10 +316,11 @@ Public Class SubzonaCliente
         HabilitarBotones()
         cmdNuevo.Focus()
         CargarDatos = True
-        ' In modify mode, leaves the current values on screen. Otherwise, clears the fields and
+        ' In modify mode, shows the saved record again. Otherwise, clears the fields and
         ' reloads.
         If cmdGrabar.Text = "&Grabar Mod." Then
             cmdGrabar.Text = "&Grabar"
+            AsignarDataBindsBuscar(CLng(Val(TextBox1.Tag)))
         Else
             Limpiar()
             VerificarDatos()

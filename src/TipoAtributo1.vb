@@ -363,6 +363,7 @@ Public Class TipoAtributo1
         CargarDatos = True
         If cmdGrabar.Text = "&Grabar Mod." Then
             cmdGrabar.Text = "&Grabar"
+            AsignarDataBindsBuscar(CLng(Val(TextBox1.Tag)))
             Exit Sub
         End If
         Limpiar()

@@ -391,10 +391,11 @@ Public Class TipoComprobante
         HabilitarBotones()
         cmdNuevo.Focus()
         CargarDatos = True
-        ' In update mode only the caption is restored. In insert mode the fields are cleared and
+        ' In update mode the caption and the saved record are restored. In insert mode the fields are cleared and
         ' the list is reloaded.
         If cmdGrabar.Text = "&Grabar Mod." Then
             cmdGrabar.Text = "&Grabar"
+            AsignarDataBindsBuscar(CLng(Val(TextBox1.Tag)))
         Else
             Limpiar()
             VerificarDatos()

@@ -352,6 +352,7 @@ Public Class TipoTransporte
         CargarDatos = True
         If cmdGrabar.Text = "&Grabar Mod." Then
             cmdGrabar.Text = "&Grabar"
+            Me.AsignarDataBindsBuscar(CLng(Val(TextBox1.Tag)))
         Else
             Me.Limpiar()
             Me.VerificarDatos()

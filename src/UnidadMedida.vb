@@ -332,9 +332,10 @@ Public Class UnidadMedida
         HabilitarBotones()
         cmdNuevo.Focus()
         CargarDatos = True
-        ' In modify mode the boxes keep what was typed until the next navigation reloads the row.
+        ' In modify mode the boxes show the saved row again.
         If Me.cmdGrabar.Text = "&Grabar Mod." Then
             Me.cmdGrabar.Text = "&Grabar"
+            AsignarDataBindsBuscar(CLng(Val(TextBox1.Tag)))
         Else
             Limpiar()
             VerificarDatos()

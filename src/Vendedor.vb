@@ -522,6 +522,7 @@ Partial Public Class Vendedor
         ' Same exit rule as Grabar, without saving anything.
         If Me.cmdGrabar.Text = "&Grabar Mod." Then
             Me.cmdGrabar.Text = "&Grabar"
+            Call AsignarDataBindsBuscar(CLng(Val(TextBox1.Tag)))
         Else
             Call Limpiar()
             Call VerificarDatos()
