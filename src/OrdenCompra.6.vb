@@ -143,6 +143,8 @@ Partial Public Class OrdenCompra
     Private Sub MonedaCotizacion()
         Try
             Dim dtF As New DataSet
+            TxtMoneda1.Text = ""
+            TxtMoneda2.Text = ""
             dtF = funcion.Moneda_Cotizacion(EmpCodigo, TextBox6.Tag, Fecha1.FechaCadena)
             TxtMoneda1.DataBindings.Clear()
             TxtMoneda2.DataBindings.Clear()

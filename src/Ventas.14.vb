@@ -443,6 +443,8 @@ Partial Public Class Ventas
             DecimalMoneda()
             DecimalCotizacion()
             Dim DS As New DataSet
+            TxtMoneda1.Text = ""
+            TxtMoneda2.Text = ""
             DS = funcion.Moneda_Cotizacion(EmpCodigo, TextBox6.Tag, Fecha1.FechaCadena)
             ' Every binding is cleared before rebinding, for the same duplicate-binding reason.
             TxtMoneda1.DataBindings.Clear()
