@@ -133,6 +133,21 @@ Public Class GeografiaTests
     End Sub
 
     <Fact>
+    Public Sub Pais_ColorPropioVuelveAlAbrir()
+        ' A colour without a name is saved as its ARGB hex digits and must come back as itself.
+        Dim propio = Drawing.Color.FromArgb(255, 18, 52, 86)
+        Dim f = Sesion.Abrir(Of Stock.Pais)()
+        Dim antes = f.TopLeftColor.Color
+        f.TopLeftColor.Color = propio
+        f.Close()
+        f = Sesion.Abrir(Of Stock.Pais)()
+        Dim leido = f.TopLeftColor.Color
+        f.TopLeftColor.Color = antes
+        f.Close()
+        Assert.Equal(propio.ToArgb, leido.ToArgb)
+    End Sub
+
+    <Fact>
     Public Sub Pais_ModificaNavegaBuscaYElimina()
         Dim f = Sesion.Abrir(Of Stock.Pais)()
         Dim a = Cod(), b = Cod()
