@@ -212,6 +212,7 @@ Partial Public Class CobroAutomaticoCliente
                 Mensaje("Registro No fue Eliminado")
             End If
         End If
+        frm.Dispose()
 
     End Sub
     Public Sub Primero()

@@ -356,6 +356,7 @@ Public Class Departamento
                     Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            dlg.Dispose()
         End If
         cmdNuevo.Focus()
     End Sub

@@ -245,6 +245,7 @@ Partial Class HistoricoVendedor
                 Else : Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            Formmensaje.Dispose()
         End If
         AgregarNuevosSalarios()
 included:

@@ -403,6 +403,7 @@ Public Class IVA
                     Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            msje.Dispose()
         End If
         cmdNuevo.Focus()
     End Sub

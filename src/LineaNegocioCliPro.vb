@@ -314,6 +314,7 @@ Public Class LineaNegocioCliPro
                     Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            dialogresult.Dispose()
         End If
         cmdNuevo.Focus()
     End Sub

@@ -332,6 +332,7 @@ Public Class MantenimientoPrecioTelefonia
 
                 End If
             End If
+            frmConfirma.Dispose()
         End If
     End Sub
 

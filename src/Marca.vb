@@ -349,6 +349,7 @@ Public Class Marca
                     Mensaje("Registro no fue Eliminado", Nothing)
                 End If
             End If
+            frm.Dispose()
         End If
         cmdNuevo.Focus()
 

@@ -474,6 +474,7 @@ End Sub
                     Me.Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            Mensaje.Dispose()
         End If
     End Sub
 #End Region

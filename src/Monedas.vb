@@ -482,6 +482,7 @@ Public Class Monedas
                 End If
 
             End If
+            x.Dispose()
         End If
         cmdNuevo.Focus()
     End Sub

@@ -260,6 +260,7 @@ Partial Public Class Paganzas
                     Mensaje("Registro No fue Eliminado")
                 End If
             End If
+            md.Dispose()
         End If
     End Sub
 

@@ -221,6 +221,7 @@ Partial Public Class PagoAutomaticoProveedor
                 Mensaje("Registro No fue Eliminado")
             End If
         End If
+        msg.Dispose()
     End Sub
     Public Sub Primero()
         VerificarDatos()

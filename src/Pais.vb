@@ -345,6 +345,7 @@ Public Class Pais
             msgEliminar.ShowDialog()
             ' Only an explicit Yes from the dialog goes on to delete.
             Rta = (msgEliminar.DialogResult = DialogResult.Yes)
+            msgEliminar.Dispose()
             If Rta = True Then
                 Rta = SentPais.Eliminar(Val(TextBox1.Tag), TextBox1.Text, TextBox2.Text, UsuCodigo, EmpCodigo)
                 If Rta = True Then

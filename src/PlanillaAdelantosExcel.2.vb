@@ -267,6 +267,7 @@ Partial Public Class PlanillaAdelantosExcel
         Dim frmImportarAdelantos As New PlanillaAdelantos
         frmImportarAdelantos.ShowDialog()
         dtImportarAdelantos = frmImportarAdelantos.dtExtractoCuenta
+        frmImportarAdelantos.Dispose()
         Dim j As Integer
         For i = 0 To dtImportarAdelantos.Rows.Count - 1
             ' This local hides the form's linea field inside the loop. Each row is added first and

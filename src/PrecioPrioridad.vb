@@ -408,6 +408,7 @@ Public Class PrecioPrioridad
                     Call Principal.Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            Mensaje.Dispose()
         End If
         Me.cmdNuevo.Focus()
     End Sub

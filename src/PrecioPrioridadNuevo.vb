@@ -391,6 +391,7 @@ Public Class PrecioPrioridadNuevo
                     Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            frmMsg.Dispose()
         End If
         cmdNuevo.Focus()
     End Sub

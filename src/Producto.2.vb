@@ -299,6 +299,7 @@ Partial Public Class Producto
                     Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            MiMensaje.Dispose()
         End If
         cmdNuevo.Focus()
     End Sub

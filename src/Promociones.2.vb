@@ -425,7 +425,8 @@ Partial Public Class Promociones
         msgs.ShowDialog()
         ' The record is deleted only when the dialog returns Yes; closing it or answering No
         ' cancels.
-        If msgs.DialogResult <> Windows.Forms.DialogResult.Yes Then Exit Sub
+        If msgs.DialogResult <> Windows.Forms.DialogResult.Yes Then msgs.Dispose() : Exit Sub
+        msgs.Dispose()
         'Borramos el registro
         If sentPromociones.EliminarTodo(TextBox1.Tag, EmpCodigo, UsuCodigo) Then
             'Limpiamos la pantalla

@@ -587,6 +587,7 @@ Public Class RangoImpresionFacturas
                 Cont = Cont + 1
             End If
         End If
+        msg.Dispose()
     End Sub
     Private Sub ImprimirAuto()
         Cont = 0

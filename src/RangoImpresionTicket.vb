@@ -791,6 +791,7 @@ Public Class RangoImpresionTicket
 
             End If
         End If
+        mens.Dispose()
     End Sub
 
     ''' <summary>

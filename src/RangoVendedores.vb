@@ -1181,6 +1181,7 @@ Public Class RangoVendedores
         ' Shown modally, so this handler returns only after the report form closes.
         Dim Form2 As New RangoComprobantesVendedores
         Form2.ShowDialog()
+        Form2.Dispose()
 
     End Sub
 

@@ -433,6 +433,7 @@ Public Class RangodeComprobantes
                         Principal.Mensaje("Registro no fue Eliminado", Nothing)
                     End If
                 End If
+                frm.Dispose()
             End If
             cmdNuevo.Focus()
         End If

@@ -370,6 +370,7 @@ Public Class ResponsableCompra
                     Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            preg.Dispose()
         End If
         cmdNuevo.Focus()
     End Sub

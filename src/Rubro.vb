@@ -355,6 +355,7 @@ Public Class Rubro
                     Mensaje("Registro no fue Eliminado", Nothing)
                 End If
             End If
+            msg.Dispose()
         End If
         cmdNuevo.Focus()
     End Sub

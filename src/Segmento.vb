@@ -356,6 +356,7 @@ Public Class Segmento
                     Call Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            frm.Dispose()
         End If
         cmdNuevo.Focus()
     End Sub

@@ -371,6 +371,7 @@ Public Class SubCategoria
                     Call Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            f.Dispose()
         End If
         Me.cmdNuevo.Focus()
     End Sub

@@ -347,6 +347,7 @@ Public Class SubzonaCliente
                     Principal.Mensaje("Registro no fue Eliminado", Mensaje)
                 End If
             End If
+            fms.Dispose()
         End If
         cmdNuevo.Focus()
     End Sub

@@ -416,6 +416,7 @@ Public Class Sucursal
                     Call Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            miMensaje.Dispose()
         End If
         cmdNuevo.Focus()
     End Sub

@@ -355,6 +355,7 @@ Public Class SucursalLimiteProd
                     Mensaje("Registro no fue Eliminado", Nothing)
                 End If
             End If
+            msg.Dispose()
         End If
         Me.cmdNuevo.Focus()
     End Sub

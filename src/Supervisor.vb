@@ -377,6 +377,7 @@ Public Class Supervisor
                     Mensaje("Registro no fue Eliminado", Nothing)
                 End If
             End If
+            FrmMsg.Dispose()
         End If
         cmdNuevo.Focus()
     End Sub

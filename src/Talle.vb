@@ -337,6 +337,7 @@ Partial Public Class Talle
                     Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            frmConsulta.Dispose()
         End If
         cmdNuevo.Focus()
 

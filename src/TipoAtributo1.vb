@@ -388,6 +388,7 @@ Public Class TipoAtributo1
                     Principal.Mensaje("Registro no fue Eliminado", Nothing)
                 End If
             End If
+            Mensaje.Dispose()
         End If
         cmdNuevo.Focus()
     End Sub

@@ -380,6 +380,7 @@ Partial Public Class TipoAtributo2
                     Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            MiMensaje.Dispose()
         End If
         cmdNuevo.Focus()
     End Sub

@@ -378,6 +378,7 @@ Public Class TipoCliente
                     Mensaje(msg)
                 End If
             End If
+            formMsg.Dispose()
         End If
         Me.cmdNuevo.Focus()
     End Sub

@@ -419,6 +419,7 @@ Public Class TipoComprobante
                     Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            Mens.Dispose()
         End If
         cmdNuevo.Focus()
     End Sub

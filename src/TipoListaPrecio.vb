@@ -420,6 +420,7 @@ Public Class TipoListaPrecio
                     Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            fr.Dispose()
 
         End If
         cmdNuevo.Focus()

@@ -376,6 +376,7 @@ Public Class TipoTransporte
                     Principal.Mensaje("Registro no fue Eliminado", Nothing)
                 End If
             End If
+            frmM.Dispose()
         End If
         cmdNuevo.Focus()
     End Sub

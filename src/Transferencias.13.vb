@@ -434,6 +434,7 @@ Partial Public Class Transferencias
                 If msj.DialogResult = DialogResult.Yes Then
                     Call IMPRIMIRCOMPROBANTEANKA()
                 End If
+                msj.Dispose()
             Else
                 Call IMPRIMIRCOMPROBANTEANKA()
             End If

@@ -455,6 +455,7 @@ Partial Public Class Transferencias
                 If (Mensaje.DialogResult = Windows.Forms.DialogResult.Yes) Then
                     ImprimirRemisionesAcopio()
                 End If
+                Mensaje.Dispose()
             Else
                 ImprimirRemisionesAcopio()
             End If

@@ -88,6 +88,7 @@ Public Class TraspasoDeClientes
                 Mensaje("Traspaso finalizado..")
                 Limpiar()
             End If
+            frm.Dispose()
         End If
     End Sub
 

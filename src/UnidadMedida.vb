@@ -365,6 +365,7 @@ Public Class UnidadMedida
                     Principal.Mensaje(Txt, Nothing)
                 End If
             End If
+            Mensaje.Dispose()
         End If
         cmdNuevo.Focus()
     End Sub

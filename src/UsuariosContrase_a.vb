@@ -314,6 +314,7 @@ Public Class UsuariosContraseña
                     Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            Resp.Dispose()
         End If
     End Sub
 

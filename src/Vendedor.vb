@@ -551,6 +551,7 @@ Partial Public Class Vendedor
                     Mensaje("Registro no fue Eliminado", Nothing)
                 End If
             End If
+            Resp.Dispose()
         End If
 
         cmdNuevo.Focus()

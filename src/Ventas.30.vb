@@ -189,6 +189,7 @@ Partial Public Class Ventas
                     msj.lblMensaje.Text = TextBox18.Text
                     msj.ShowDialog()
                     If msj.DialogResult = Windows.Forms.DialogResult.Yes Then ImprimirComprobantegiros()
+                    msj.Dispose()
                 ElseIf TextBox18.Text.Trim = "" Then
                     Dim numoperacion As String
                     numoperacion = ""
@@ -219,6 +220,7 @@ Partial Public Class Ventas
                 msj.lblMensaje.Text = TextBox18.Text
                 msj.ShowDialog()
                 If msj.DialogResult = Windows.Forms.DialogResult.Yes Then ImprimirComprobantegiros_recibo()
+                msj.Dispose()
             Else
                 Dim numoperacion As String
                 numoperacion = ""

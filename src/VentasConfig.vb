@@ -527,6 +527,7 @@ Public Class VentasConfig
                 End If
 
             End If
+            msg.Dispose()
 
         End If
 

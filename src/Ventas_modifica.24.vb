@@ -185,6 +185,7 @@ Partial Public Class Ventas_modifica
             Dim objeto As New AccesoAdministrador()
             objeto.ShowDialog()
             ValorDevuelto = objeto.NivelDevuelto
+            objeto.Dispose()
             If ValorDevuelto = 1 Then
                 ' Only level 1 unlocks saving. Any other result clears the flag, so a failed
                 ' attempt also revokes an earlier unlock.

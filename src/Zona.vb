@@ -394,6 +394,7 @@ Public Class Zona
                     Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            msg.Dispose()
         End If
         cmdNuevo.Focus()
     End Sub

@@ -365,6 +365,7 @@ Public Class Categoria
                     Mensaje("Registro no fue Eliminado")
                 End If
             End If
+            frmMensaje.Dispose()
         End If
         cmdNuevo.Focus()
     End Sub

@@ -305,6 +305,7 @@ Partial Public Class controlcomisiones
         Dim plortra As New PlanillaOrdenTrabajo
         plortra.ShowDialog()
         dtExtractoCuenta = plortra.dtExtractoCuenta
+        plortra.Dispose()
 
 
         For x As Integer = 0 To dtExtractoCuenta.Rows.Count - 1
