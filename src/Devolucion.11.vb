@@ -324,19 +324,16 @@ Partial Public Class Devolucion
     Private Sub PrintReport(ByVal printerName As String)
         Dim margins As PageMargins
         Dim rpt As New Reportes.impDevolucion
-        Try
-            margins = rpt.PrintOptions.PageMargins
-            margins.bottomMargin = 350
-            margins.leftMargin = 350
-            margins.rightMargin = 350
-            margins.topMargin = 350
-            rpt.PrintOptions.ApplyPageMargins(margins)
-            rpt.SetDataSource(ImpDevolucion())
-            rpt.PrintOptions.PrinterName = printerName
-            rpt.PrintToPrinter(1, False, 0, 0)
-        Finally
-            rpt.Dispose()
-        End Try
+        margins = rpt.PrintOptions.PageMargins
+        margins.bottomMargin = 350
+        margins.leftMargin = 350
+        margins.rightMargin = 350
+        margins.topMargin = 350
+        rpt.PrintOptions.ApplyPageMargins(margins)
+        rpt.SetDataSource(ImpDevolucion())
+        rpt.PrintOptions.PrinterName = printerName
+        rpt.PrintToPrinter(1, False, 0, 0)
+        rpt.Dispose()
     End Sub
 
     Public Function ImpDevolucion() As Data.DataSet

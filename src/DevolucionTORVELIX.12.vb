@@ -395,7 +395,6 @@ Partial Public Class DevolucionTORVELIX
         Dim pageMargins As CrystalDecisions.Shared.PageMargins
 
         Dim doc As New Reportes.impDevolucion
-        Try
 
         pageMargins = doc.PrintOptions.PageMargins
 
@@ -414,9 +413,7 @@ Partial Public Class DevolucionTORVELIX
 
         ' Send report to printer.
         doc.PrintToPrinter(1, False, 0, 0)
-        Finally
-            doc.Dispose()
-        End Try
+        doc.Dispose()
 
     End Sub
 

@@ -354,7 +354,7 @@ Partial Public Class Linea
     Private Sub Eliminar()
         ' A Tag of 0 means no record is loaded, as set by Limpiar, so there is nothing to delete.
         If Val(TextBox1.Tag) <> 0 Then
-            Using Msg As New frmMensaje
+            Dim Msg As New frmMensaje
             Msg.lblMensaje.Text = "¿Está seguro de eliminar este registro?"
             Msg.ShowDialog()
             If Msg.DialogResult = Windows.Forms.DialogResult.Yes Then
@@ -367,7 +367,7 @@ Partial Public Class Linea
                     Mensaje("Registro no fue Eliminado")
                 End If
             End If
-            End Using
+            Msg.Dispose()
         End If
         cmdNuevo.Focus()
     End Sub
