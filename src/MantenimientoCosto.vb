@@ -183,7 +183,7 @@ Public Class MantenimientoCosto
         TextBox3.Text = ""
         Label2.Text = ""
         Label13.Text = ""
-        Label3.Text = ""
+        Label3.Text = "Costo Promedio"
         modificar = 0
         dGPrecio.DataSource = Nothing
         dGPrecio.TableStyles.Clear()
@@ -562,8 +562,8 @@ Public Class MantenimientoCosto
                 TextBox5.Tag = funcion.Validar_Tabla("CODSUCURSAL", "SUCURSAL", "NUMSUCURSAL", TextBox5.Text, Principal.EmpCodigo)
                 Label13.Text = funcion.Descripcion_Tabla("DESSUCURSAL", "SUCURSAL", "CODSUCURSAL", TextBox5.Tag, Principal.EmpCodigo)
                 modificar = 1
-                TxtMoneda1.TextoSQL(CDec(dGPrecio.Item(hti.Row, 1)))
-                TxtMoneda4.TextoSQL(CDec(dGPrecio.Item(hti.Row, 2)))
+                TxtMoneda1.TextoSQL(CDec(dGPrecio.Item(hti.Row, 2)))
+                TxtMoneda4.TextoSQL(CDec(dGPrecio.Item(hti.Row, 4)))
                 dGPrecio.Select(hti.Row)
                 cmdSiguiente.Enabled = True
                 TextBox5.ReadOnly = True
@@ -587,6 +587,7 @@ Public Class MantenimientoCosto
             Exit Sub
         End If
         If TxtMoneda4.Text = "" Then TxtMoneda4.Text = "0"
+        If TxtMoneda1.Text = "" Then TxtMoneda1.Text = "0"
 
         Dim codiva As Long
         Dim cohe As Decimal
@@ -706,7 +707,7 @@ Public Class MantenimientoCosto
 
     Private Sub TextBox3_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox3.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
-        Dim cadena As Object = "/0123456789" & Chr(8) & Chr(13)
+        Dim cadena As Object = "/0123456789*" & Chr(8) & Chr(13)
         If InStr(cadena, Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
 
