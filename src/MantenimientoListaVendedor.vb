@@ -431,7 +431,7 @@ Public Class MantenimientoListaVendedor
             AsignarDataBindsBuscar([Val](TextBox1.Tag))
             TextBox5.Focus()
         Else
-            TextBox1.Text = funcion.Descripcion_Tabla("CodigoBarra", "Productos", "CodProducto", Val(TextBox1.Tag), EmpCodigo)
+            TextBox1.Text = funcion.Descripcion_Tabla("NumVendedor", "Vendedor", "CodVendedor", Val(TextBox1.Tag), EmpCodigo)
         End If
     End Sub
     Private Sub TextBox5_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox5.Validated
@@ -629,8 +629,8 @@ Public Class MantenimientoListaVendedor
     End Sub
     Private Sub TextBox3_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox3.KeyPress
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
-        ' Allows only digits, '/', Backspace and Enter for the date.
-        Dim Numeros As String = "/0123456789" & Chr(8) & Chr(13)
+        ' Allows only digits, '/', '*' (today's date), Backspace and Enter for the date.
+        Dim Numeros As String = "/0123456789*" & Chr(8) & Chr(13)
         If InStr(Numeros, Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         ElseIf KeyAscii = 13 Then
