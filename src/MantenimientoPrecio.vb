@@ -1082,7 +1082,7 @@ Public Class MantenimientoPrecio
 
     Private Sub TextBox3_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox3.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
-        Dim _Letras = "/0123456789" & Chr(8) & Chr(13)
+        Dim _Letras = "/0123456789*" & Chr(8) & Chr(13)
 
         If InStr(_Letras, Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
@@ -1122,7 +1122,7 @@ Public Class MantenimientoPrecio
 
     Private Sub TextBox4_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox4.KeyPress
         Dim KeyAscii As Short = Asc(e.KeyChar)
-        Dim _Letras = "/0123456789" & Chr(8) & Chr(13)
+        Dim _Letras = "/0123456789*" & Chr(8) & Chr(13)
 
         If InStr(_Letras, Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
