@@ -47,6 +47,7 @@ Public Class MovimientoDevolucionCompra
         Catch
         Finally
             If Not Pincel Is Nothing Then
+                Pincel.Dispose()
             End If
         End Try
     End Sub
@@ -840,6 +841,7 @@ Public Class MovimientoDevolucionCompra
             dt = funcion.Moneda_Cotizacion(EmpCodigo, CLng(TextBox19.Tag), Fecha2.FechaCadena).Tables("Table")
             Me.TxtMoneda1.TextoSQL(dt.Rows(0).Item("COTIZACION1VENTA"))
         Catch ex As Exception
+            Me.TxtMoneda1.Text = ""
         Finally
             If Me.TxtMoneda1.Text = "" OrElse Me.TxtMoneda1.Text = 0 Then
                 Mensaje("No existe una cotización cargada para la fecha " & Fecha2.FechaCadena & " , por favor ingrese una", Nothing)
