@@ -750,7 +750,7 @@ Public Class MovimientoVenta
         Select Case e.KeyCode
             
             Case Keys.Up
-                TextBox6.Focus()
+                TextBox12.Focus()
                 e.Handled = True
             Case Keys.Down
 
