@@ -106,6 +106,9 @@ Partial Public Class OrdenCompra
         TextBox17.ReadOnly = False
         TextBox2.ReadOnly = False
         TextBox3.ReadOnly = False
+        TextBox6.ReadOnly = False
+        TxtMoneda1.ReadOnly = False
+        TxtMoneda2.ReadOnly = False
         EstadoDetalle = 0
 
     End Sub
