@@ -262,6 +262,7 @@ Partial Public Class OrdenCompra
                 dgDetalle.UnSelect(dgDetalle.CurrentRowIndex)
             Catch ex As Exception
             End Try
+            AsignarDataBinds()
 
         Else
             limpiar()
