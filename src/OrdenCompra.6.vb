@@ -312,6 +312,13 @@ Partial Public Class OrdenCompra
                 ' Conversion happens only when the product's currency code differs from the
                 ' order's. When they are equal the last cost is used as is.
                 If TextBox10.Tag <> TextBox6.Tag Then
+                    ' Without both rates for the form's date the cost cannot be converted.
+                    If TxtMoneda15.Text.Length = 0 OrElse TxtMoneda1.Text.Length = 0 OrElse CDec(TxtMoneda1.Text) = 0 Then
+                        Mensajes("No existe una cotización cargada para la fecha " + Fecha1.FechaCadena + " , por favor ingrese una")
+                        limpiarDetalle()
+                        TextBox9.Focus()
+                        Exit Sub
+                    End If
                     tasaold = TxtMoneda15.Text
                     Dim xtasa As Decimal = TxtMoneda1.Text
                     ' The cost is converted through both rates into the order currency. For
