@@ -7,7 +7,7 @@ Partial Public Class OrdenCompra
 
 	Private Sub RadioButton4_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
 		If cmdGrabar.Enabled = True And detOrdenCompra.Rows.Count = 0 Then
-		ElseIf cmdGrabar.Text = "&Grabar" And cmdGrabar.Text = "&GrabarMod." Then
+		ElseIf cmdGrabar.Text = "&Grabar" Or cmdGrabar.Text = "&Grabar Mod." Then
 			If detOrdenCompra.Rows.Count > 0 Then
 				Mensajes("Solo puede definir antes de cargar el detalle...")
 				Exit Sub
