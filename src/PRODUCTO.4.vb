@@ -228,10 +228,14 @@ Partial Public Class Producto
                 Label85.Text = ""
             End If
 
-            ' New fonts are built on every load.
-            Label86.Font = New Font("Microsoft Sans Serif", 10!, FontStyle.Bold, GraphicsUnit.Point, CType(0, Byte))
+            ' New fonts are built only when the labels do not already carry this font.
+            If Not (Label86.Font.Bold AndAlso Label86.Font.Size = 10!) Then
+                Label86.Font = New Font("Microsoft Sans Serif", 10!, FontStyle.Bold, GraphicsUnit.Point, CType(0, Byte))
+            End If
             Label86.ForeColor = System.Drawing.Color.Blue
-            Label85.Font = New Font("Microsoft Sans Serif", 10!, FontStyle.Bold, GraphicsUnit.Point, CType(0, Byte))
+            If Not (Label85.Font.Bold AndAlso Label85.Font.Size = 10!) Then
+                Label85.Font = New Font("Microsoft Sans Serif", 10!, FontStyle.Bold, GraphicsUnit.Point, CType(0, Byte))
+            End If
             Label85.ForeColor = System.Drawing.Color.Blue
         End If
 
