@@ -349,7 +349,7 @@ Partial Public Class Paganzas
 
 
         Catch ex As Exception
-
+            Mensaje("Error al cargar las facturas del cheque: " & ex.Message)
         End Try
     End Sub
 
