@@ -137,7 +137,7 @@ Partial Public Class Paganzas
                     ' be set before this call.
                     MonedaCotizacion()
                     ' SaldoRecibo runs only when a positive first rate was loaded.
-                    If TxtMoneda5.Text > 0 Then
+                    If TxtMoneda5.Text.Length > 0 AndAlso TxtMoneda5.Text > 0 Then
                         SaldoRecibo()
                     End If
                 End If
@@ -166,6 +166,10 @@ Partial Public Class Paganzas
         Catch ex As Exception
             ' Exit Sub inside Catch still runs the Finally block, so a failed lookup that leaves
             ' either rate box empty also shows the missing-rate message.
+            TxtMoneda5.DataBindings.Clear()
+            TxtMoneda6.DataBindings.Clear()
+            TxtMoneda5.Text = ""
+            TxtMoneda6.Text = ""
             Exit Sub
         Finally
             If TxtMoneda5.Text.Length = 0 Or TxtMoneda6.Text.Length = 0 Then
@@ -212,9 +216,6 @@ Partial Public Class Paganzas
     Public Sub AgregarFP()
         Dim ImporteFP As Decimal, CotVenta As Decimal
 
-        ImporteFP = CDec(TxtMoneda4.Text)
-        CotVenta = CDec(TxtMoneda5.Text)
-
         If TextBox51.Text.Length = 0 Then
             Call Mensaje("Ingrese Forma de Pago")
             TextBox51.Focus()
@@ -233,6 +234,8 @@ Partial Public Class Paganzas
             Exit Sub
         End If
 
+        ImporteFP = CDec(TxtMoneda4.Text)
+
         If ImporteFP <= 0 Then
             Call Mensaje("Ingrese Importe de Forma de Pago")
             TxtMoneda4.Focus()
@@ -244,6 +247,8 @@ Partial Public Class Paganzas
             TxtMoneda5.Focus()
             Exit Sub
         End If
+
+        CotVenta = CDec(TxtMoneda5.Text)
 
         MakeDatasetFormaPago()
         MakeStyleFormaPago()
