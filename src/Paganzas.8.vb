@@ -212,6 +212,8 @@ Partial Public Class Paganzas
     End Sub
     Public Sub AgregarNuevaFactura()
         limpiarFactura()
+        LineaFactu = 0
+        EstadoFactura = 0
         TextBox17.Focus()
     End Sub
     Public Sub CargarLineaFactura()
@@ -224,6 +226,9 @@ Partial Public Class Paganzas
         TxtMoneda11.Text = detFactura.Rows(LineaFactu - 1)("CotizacionDebito")
         TxtMoneda14.Text = detFactura.Rows(LineaFactu - 1)("SaldoCuota")
         TextBox21.Text = detFactura.Rows(LineaFactu - 1)("FecVcto")
+        TextBox20.Tag = detFactura.Rows(LineaFactu - 1)("CodMoneda")
+        TextBox18.Tag = detFactura.Rows(LineaFactu - 1)("CodCompra")
+        TextBox19.Tag = detFactura.Rows(LineaFactu - 1)("CodPagare")
 
         TextBox17.Focus()
         TxtMoneda9.TextoSQL(TxtMoneda9.Text)
@@ -287,8 +292,9 @@ Partial Public Class Paganzas
 
         Dim frm As frmMensaje
         Dim linea As Integer
-        ' A non-zero LineaFactu means a line is selected. With 0 nothing happens.
-        If LineaFactu Then
+        ' A positive LineaFactu means a line is selected. With 0, or -1 after CmdNuevo1, nothing
+        ' happens.
+        If LineaFactu > 0 Then
             frm = New frmMensaje
             frm.lblMensaje.Text = "Desea eliminar el comprobante"
             frm.ShowDialog()
@@ -310,6 +316,7 @@ Partial Public Class Paganzas
 
                 limpiarFactura()
                 EstadoFactura = 0
+                LineaFactu = 0
 
                 ' TextBox3 is locked while any line exists, and the lookups filter on its Tag, so
                 ' it is freed only when the grid is empty.
