@@ -262,7 +262,7 @@ Partial Public Class Paganzas
         limpiarFactura()
     End Sub
     Private Sub cmdGrabar2_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdGrabar2.Click
-        Dim total As Decimal = TxtMoneda4.Text
+        Dim total As Decimal
         If TextBox51.Text.Length = 0 Then
             Mensaje("Ingrese Forma de Pago")
             TextBox51.Focus()
@@ -275,6 +275,7 @@ Partial Public Class Paganzas
                     Mensaje("Ingrese Importe de Forma de Pago")
                     TxtMoneda4.Focus()
                 Else
+                    total = TxtMoneda4.Text
                     If total = 0 Then
                         Mensaje("Ingrese Importe de Forma de Pago")
                         TxtMoneda4.Focus()
