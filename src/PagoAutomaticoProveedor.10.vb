@@ -104,7 +104,7 @@ Partial Public Class PagoAutomaticoProveedor
             End If
             If TextBox6.Text.Length = 0 Then
                 Mensaje("Ingrese Moneda del Comprobante de Pago")
-                TextBox3.Focus()
+                TextBox6.Focus()
                 Exit Sub
             End If
             ' A new dataset each time, so validating the amount again replaces the earlier split
