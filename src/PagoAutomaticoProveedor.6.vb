@@ -183,6 +183,8 @@ Partial Public Class PagoAutomaticoProveedor
             Me.TxtMoneda5.TextoSQL(CType(TxtMoneda5, System.Windows.Forms.TextBox).Text)
             Me.TxtMoneda6.TextoSQL(CType(TxtMoneda6, System.Windows.Forms.TextBox).Text)
         Catch
+            CType(TxtMoneda5, System.Windows.Forms.TextBox).Text = ""
+            CType(TxtMoneda6, System.Windows.Forms.TextBox).Text = ""
         Finally
             ' Only empty text counts as missing; a "0" left by limpiarFP passes as loaded.
             If CType(TxtMoneda5, System.Windows.Forms.TextBox).Text.Length = 0 Or CType(TxtMoneda6, System.Windows.Forms.TextBox).Text.Length = 0 Then
@@ -231,15 +233,18 @@ Partial Public Class PagoAutomaticoProveedor
 
     End Sub
 
+    Private mFPAgregada As Boolean
+
     Public Sub AceptaFP()
-        ' AgregarNuevaFP runs even when AgregarFP stops at a check. The entered fields are then
+        ' AgregarNuevaFP runs only when AgregarFP completes. The entered fields are then
         ' cleared and focus returns to TextBox51.
         AgregarFP()
-        AgregarNuevaFP()
+        If mFPAgregada Then AgregarNuevaFP()
     End Sub
 
     Public Sub AgregarFP()
 
+        mFPAgregada = False
         Dim sTotalFP As Decimal
         Dim sCotizacion1 As Decimal
         ' The amount and rate are parsed before the checks below. A non-empty but non-numeric
@@ -260,6 +265,7 @@ Partial Public Class PagoAutomaticoProveedor
 
         ' myDataSet is late-bound; the table "detFormaPago" must exist by this point.
         Me.dgformas.DataSource = Me.myDataSet.tables("detFormaPago")
+        mFPAgregada = True
 
     End Sub
 
