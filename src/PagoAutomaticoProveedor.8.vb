@@ -85,7 +85,7 @@ Partial Public Class PagoAutomaticoProveedor
 
     Private Sub TxtMoneda4_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtMoneda4.Validated
         ' Each check only shows a message and moves focus. The method still goes on to
-        ' verificaformapago in every case.
+        ' verificaformapago in every case except an empty amount.
         Dim Importe As Decimal
         If TxtMoneda5.Text.Length = 0 Then
             Mensaje("Cotizacion no puede quedar en blanco....")
@@ -97,6 +97,7 @@ Partial Public Class PagoAutomaticoProveedor
         End If
         If TxtMoneda4.Text.Length = 0 Then
             Mensaje("Ingrese Importe")
+            Exit Sub
         End If
         Importe = TxtMoneda4.Text
         If Importe <= 0 Then
@@ -326,9 +327,11 @@ Partial Public Class PagoAutomaticoProveedor
             TextBox7.DataBindings.Clear()
             dsDatos.Dispose()
             dsDatos.Clear()
-            dsDatos = sentFuncion.DsRecorrerTabla("NUMBANCO", "BANCO", "CODBANCO", Val(Campo_clave_tablas), EmpCodigo)
-            TextBox7.DataBindings.Add(New Binding("Text", dsDatos, "Table.NUMCODIGO"))
-            TextBox7.Text = TextBox7.Text.Trim
+            If Campo_clave_tablas <> 0 Then
+                dsDatos = sentFuncion.DsRecorrerTabla("NUMBANCO", "BANCO", "CODBANCO", Val(Campo_clave_tablas), EmpCodigo)
+                TextBox7.DataBindings.Add(New Binding("Text", dsDatos, "Table.NUMCODIGO"))
+                TextBox7.Text = TextBox7.Text.Trim
+            End If
             e.Handled = True
         End If
         If KeyAscii = 0 Then
