@@ -239,14 +239,18 @@ Partial Public Class PagoAutomaticoProveedor
 
     Public Sub AgregarNuevaFactura()
         limpiarFactura()
+        LineaFactu = 0
+        EstadoFactura = 0
         TextBox17.Focus()
     End Sub
 
     Public Sub CargarLineaFactura()
 
-        ' LineaFactu is 1-based. Only text fields are restored here; the Tags are not reloaded
-        ' from the row.
+        ' LineaFactu is 1-based. Text fields and the Tags are restored from the row.
         TextBox17.Text = detFactura.Rows(LineaFactu - 1)("TipoCompro")
+        TextBox20.Tag = detFactura.Rows(LineaFactu - 1)("CodMoneda")
+        TextBox18.Tag = detFactura.Rows(LineaFactu - 1)("Codcompra")
+        TextBox19.Tag = detFactura.Rows(LineaFactu - 1)("CodPagare")
         TextBox18.Text = detFactura.Rows(LineaFactu - 1)("NumCompra")
         TextBox19.Text = detFactura.Rows(LineaFactu - 1)("Cuota")
         TxtMoneda9.Text = detFactura.Rows(LineaFactu - 1)("ImpRecibo")
@@ -276,6 +280,9 @@ Partial Public Class PagoAutomaticoProveedor
         ElseIf TxtMoneda9.Text.Length = 0 Then
             Mensaje("Ingrese Monto a Cobrar")
             TxtMoneda9.Focus()
+        ElseIf TxtMoneda11.Text.Length = 0 AndAlso TextBox6.Tag <> TextBox20.Tag Then
+            Mensaje("Ingrese la Cotización")
+            TxtMoneda11.Focus()
         Else
             MakeDatasetFacturas()
             MakeStyleFacturas()
@@ -380,6 +387,7 @@ Partial Public Class PagoAutomaticoProveedor
 
         AceptaFP()
         TotalFP()
+        If Not mFPAgregada Then Exit Sub
         limpiarFP()
         TotalFP()
         TextBox51.Focus()
@@ -649,9 +657,9 @@ Partial Public Class PagoAutomaticoProveedor
     Private Sub CalcularImporteFactura()
         Dim cand As Integer
         cand = DecimalMoneda(CLng(TextBox20.Tag))
-        ' Double arithmetic means a zero TxtMoneda25 yields Infinity or NaN instead of an
-        ' exception. Example: 100 × 20 / 40 = 50, rounded to the invoice currency's decimals.
-        TxtMoneda13.Text = Math.Round(CDbl(TxtMoneda9.Text) * CDbl(TxtMoneda11.Text) / CDbl(TxtMoneda25.Text), cand)
+        ' Double arithmetic means a zero TxtMoneda11 yields Infinity or NaN instead of an
+        ' exception. Example: 100 × 40 / 20 = 200, rounded to the invoice currency's decimals.
+        TxtMoneda13.Text = Math.Round(CDbl(TxtMoneda9.Text) * CDbl(TxtMoneda25.Text) / CDbl(TxtMoneda11.Text), cand)
         TxtMoneda13.TextoSQL(TxtMoneda13.Text)
         TxtMoneda13.TextoText(TxtMoneda13.Text)
     End Sub
