@@ -20,8 +20,8 @@ Partial Public Class Pedidos
         Dim PrecioLista As Decimal
         Dim Cont As Integer = 1
         Dim i As Integer
-        ' Each value of Cont is one rule, tried against every price row. A match in passes 1 to 6
-        ' or 8 sets Cont to 9 before Exit For, so the increment at the end of the loop makes it 10
+        ' Each value of Cont is one rule, tried against every price row. A match in passes 1 to 8
+        ' sets Cont to 9 before Exit For, so the increment at the end of the loop makes it 10
         ' and the search stops.
         Do While Cont <= 9
 
@@ -159,7 +159,7 @@ Partial Public Class Pedidos
                             Dim CotizacionTemp As Decimal = TxtMoneda24.Text
                             txtPrecio.Text = Math.Round((CDec(txtPrecio.Text) * CotizacionTemp) / DecimalTemp, canDecimales)
                             PrecioFinal = txtPrecio.Text
-                            Cont = 8
+                            Cont = 9
                             Exit For
                         End If
                     Case 8
@@ -247,7 +247,7 @@ Partial Public Class Pedidos
                     ' VAT is taken out only on lines with iva above zero and only when TextBox11
                     ' holds 1. This is the same box that pass 8 of SugerirPrecio reads as a list
                     ' number. Example: 108.90 with poriva 21 gives 108.90 / 1.21 = 90.00.
-                    If TextBox11.Text = 1 Then
+                    If Val(TextBox11.Text) = 1 Then
                         precioNetoTemp = dtDetalle.Rows(i).Item("precioventaneto")
                         poriva = dtDetalle.Rows(i).Item("poriva")
                         precioNetoTemp = Math.Round((precioNetoTemp / ((100 + poriva) / 100)), canDecimales)
