@@ -7,6 +7,7 @@ Partial Public Class Pedidos
         ' and "*" (42) opens a lookup.
         If InStr(Principal.StringCadena, Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
+            e.Handled = True
         Else
             If KeyAscii = 13 Then
                 TextBox7.Focus()
@@ -37,6 +38,7 @@ Partial Public Class Pedidos
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
         If InStr(Principal.StringCadena, Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
+            e.Handled = True
         Else
             If KeyAscii = 13 Then
                 Fecha1.Focus()
@@ -50,6 +52,7 @@ Partial Public Class Pedidos
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
         If InStr(Principal.StringCadena, Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
+            e.Handled = True
         Else
             ' "*" in the date shows the date control's current message.
             If KeyAscii = 42 Then Mensaje(Fecha1.Mensaje)
@@ -65,6 +68,7 @@ Partial Public Class Pedidos
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
         If InStr(Principal.StringCadena, Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
+            e.Handled = True
         Else
             If KeyAscii = 13 Then
                 TextBox2.Focus()
@@ -121,6 +125,7 @@ Partial Public Class Pedidos
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
         If InStr(Principal.StringCadena, Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
+            e.Handled = True
         Else
             If KeyAscii = 13 Then
                 ' Enter in the payment condition moves on to the product field.
@@ -148,6 +153,7 @@ Partial Public Class Pedidos
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
         If InStr(Principal.StringCadena, Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
+            e.Handled = True
         Else
             If KeyAscii = 13 Then
                 TextBox6.Focus()
@@ -161,6 +167,7 @@ Partial Public Class Pedidos
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
         If InStr(Principal.StringCadena, Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
+            e.Handled = True
         Else
             If KeyAscii = 42 Then
                 Call Buscar_Tabla("MONEDA", "DESMONEDA", "CODMONEDA", "NUMMONEDA", "Buscar Moneda", "", "", "", "", "", "", "", "", "", "", "", "")
@@ -188,6 +195,7 @@ Partial Public Class Pedidos
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
         If InStr(Principal.StringCadena, Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
+            e.Handled = True
         Else
             If KeyAscii = 42 Then
                 ' Only active products are offered. The list also shows original code and entry
