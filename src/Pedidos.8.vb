@@ -118,6 +118,7 @@ Partial Public Class Pedidos
             dtDetalle.Rows(dgDetalle.CurrentRowIndex).Item("CodSubCat") = subcategoriaproducto
             dtDetalle.Rows(dgDetalle.CurrentRowIndex).Item("CantidadAux") = cantidadingresada
             dtDetalle.Rows(dgDetalle.CurrentRowIndex).Item("CodSubCatPromocion") = 0
+            filaparapromocion = dgDetalle.CurrentRowIndex
             modsubcat = EstadoDetalle
             EstadoDetalle = 0
         Else
@@ -232,18 +233,18 @@ Partial Public Class Pedidos
                                     secambiobonificada = 1
                                     Decuentobonificada = 1
                                     Do
-                                        PorcentajeDescuento = InputBox("Ingrese el porcentaje de descuento a aplicar", "Porcentaje", CDec(dr_main("PorcentajeDescuento")) / 2)
+                                        PorcentajeDescuento = LeerDecimal(InputBox("Ingrese el porcentaje de descuento a aplicar", "Porcentaje", CDec(dr_main("PorcentajeDescuento")) / 2))
                                     Loop While dr_main("PorcentajeDescuento") < PorcentajeDescuento
 
                                     Do
-                                        cantidadbonificada = InputBox("Ingrese la cantidad del producto a bonificar", "Bonificación", CDec(dr_main("CANTIDADBON")))
+                                        cantidadbonificada = LeerDecimal(InputBox("Ingrese la cantidad del producto a bonificar", "Bonificación", CDec(dr_main("CANTIDADBON"))))
                                     Loop While dr_main("CANTIDADBON") < cantidadbonificada
 
                                 Else
                                     Decuentobonificada = 1
                                     Do
-                                        PorcentajeDescuento = InputBox("Ingrese el porcentaje de descuento a aplicar", "Porcentaje", dr_main("PorcentajeDescuento"))
-                                    Loop While dr_main("PorcentajeDescuento") > PorcentajeDescuento
+                                        PorcentajeDescuento = LeerDecimal(InputBox("Ingrese el porcentaje de descuento a aplicar", "Porcentaje", dr_main("PorcentajeDescuento")))
+                                    Loop While dr_main("PorcentajeDescuento") < PorcentajeDescuento
 
                                 End If
 
@@ -273,13 +274,13 @@ Partial Public Class Pedidos
                                     TxtMoneda5.TextoSQL(Math.Round(Exentatotal, canDecimales))
                                     TxtMoneda6.TextoSQL(Math.Round(Gravadatotal, canDecimales))
                                     If EstadoDetalle = 2 Then
-                                        dtDetalle.Rows(dgDetalle.CurrentRowIndex).Item("PorDesc") = dr_main("PorcentajeDescuento")
+                                        dtDetalle.Rows(dgDetalle.CurrentRowIndex).Item("PorDesc") = Porcentajeabuscar
                                         dtDetalle.Rows(dgDetalle.CurrentRowIndex).Item("Descuento") = descuentoline
                                         dtDetalle.Rows(dgDetalle.CurrentRowIndex).Item("Exenta") = TxtMoneda5.Text
                                         dtDetalle.Rows(dgDetalle.CurrentRowIndex).Item("Gravada") = TxtMoneda6.Text
                                         dtDetalle.Rows(dgDetalle.CurrentRowIndex).Item("Iva") = Ivatotal
                                     Else
-                                        dtDetalle.Rows(filaparapromocion).Item("PorDesc") = dr_main("PorcentajeDescuento")
+                                        dtDetalle.Rows(filaparapromocion).Item("PorDesc") = Porcentajeabuscar
                                         dtDetalle.Rows(filaparapromocion).Item("Descuento") = descuentoline
                                         dtDetalle.Rows(filaparapromocion).Item("Exenta") = TxtMoneda5.Text
                                         dtDetalle.Rows(filaparapromocion).Item("Gravada") = TxtMoneda6.Text
@@ -327,7 +328,9 @@ Partial Public Class Pedidos
                                         PrecioBrutoingresado = TxtMoneda4.Text
                                         If Porcentaiva = 0 Then
                                             Exentatotal = cantidadingresada * PrecioBrutoingresado
+                                            Gravadatotal = 0
                                         Else
+                                            Exentatotal = 0
                                             Gravadatotal = cantidadingresada * PrecioBrutoingresado
                                         End If
                                         TxtMoneda5.TextoSQL(Math.Round(Exentatotal, canDecimales))
@@ -366,7 +369,9 @@ Partial Public Class Pedidos
                                     Dim GCantBon As Decimal
                                     GCantBon = dr_main("CANTIDADBON")
                                     Gdiv = dr_main("CANTIDADPRO")
-                                    NewCant = Int(Math.Round(cantidad / Gdiv))
+                                    NewCant = Int(cantidad / Gdiv)
+                                    ' The promotion was read only when its quantity was reached (for a subcategory,
+                                    ' by the subcategory's lines together), so at least one bonus is due.
                                     If NewCant = 0 Then
                                         NewCant = 1
                                     End If
@@ -400,7 +405,9 @@ Partial Public Class Pedidos
                                         PrecioBrutoingresado = TxtMoneda4.Text
                                         If Porcentaiva = 0 Then
                                             Exentatotal = cantidadingresada * PrecioBrutoingresado
+                                            Gravadatotal = 0
                                         Else
+                                            Exentatotal = 0
                                             Gravadatotal = cantidadingresada * PrecioBrutoingresado
                                         End If
                                         TxtMoneda5.TextoSQL(Math.Round(Exentatotal, canDecimales))
@@ -484,7 +491,7 @@ Partial Public Class Pedidos
                                                     descuentobruto = Math.Round(descuentobruto, canDecimales)
                                                     descuentoline = (cantidadingresada * PrecioBrutoingresado * Porcentajeabuscar) / 100
                                                     descuentoline = Math.Round(descuentoline, canDecimales)
-                                                    If TxtMoneda6.Text = 0 Then
+                                                    If dtDetalle.Rows(i).Item("Gravada") = 0 Then
                                                         'Descuento
                                                         Exentatotal = cantidadingresada * PrecioBrutoingresado
                                                         Gravadatotal = 0
@@ -496,14 +503,14 @@ Partial Public Class Pedidos
                                                         Gravadatotal = cantidadingresada * PrecioBrutoingresado
                                                         precionetobuscado = PrecioBrutoingresado - descuentobruto
                                                         If ClienteExento <> 1 Then
-                                                            precionetobuscado = precionetobuscado / tasaiva
+                                                            precionetobuscado = precionetobuscado / (1 + (CDec(dtDetalle.Rows(i).Item("PorIva")) / 100))
 
                                                         Else
 
                                                             precionetobuscado = precionetobuscado
 
                                                         End If
-                                                        Ivatotal = (cantidadingresada * precionetobuscado * Porcentaiva) / 100
+                                                        Ivatotal = (cantidadingresada * precionetobuscado * CDec(dtDetalle.Rows(i).Item("PorIva"))) / 100
                                                     End If
                                                     TxtMoneda5.Text = Exentatotal
                                                     TxtMoneda6.Text = Gravadatotal
@@ -564,11 +571,11 @@ Partial Public Class Pedidos
                                     If dtDetalle.Rows(i).Item("CodSubCat") = subcategoriaproducto Then
                                         PrecioBrutoingresado = dtDetalle.Rows(i).Item("precioventabruto")
                                         cantidadingresada = dtDetalle.Rows(i).Item("Cantidad")
-                                        descuentobruto = (PrecioBrutoingresado * Porcentajeabuscar) / 100
+                                        descuentobruto = (PrecioBrutoingresado * Exentaunit) / 100
                                         descuentobruto = Math.Round(descuentobruto, canDecimales)
-                                        descuentoline = (cantidadingresada * PrecioBrutoingresado * Porcentajeabuscar) / 100
+                                        descuentoline = (cantidadingresada * PrecioBrutoingresado * Exentaunit) / 100
                                         descuentoline = Math.Round(descuentoline, canDecimales)
-                                        If TxtMoneda6.Text = 0 Then
+                                        If dtDetalle.Rows(i).Item("Gravada") = 0 Then
                                             'Descuento
                                             Exentatotal = cantidadingresada * PrecioBrutoingresado
                                             Gravadatotal = 0
@@ -580,14 +587,14 @@ Partial Public Class Pedidos
                                             Gravadatotal = cantidadingresada * PrecioBrutoingresado
                                             precionetobuscado = PrecioBrutoingresado - descuentobruto
                                             If ClienteExento <> 1 Then
-                                                precionetobuscado = precionetobuscado / tasaiva
+                                                precionetobuscado = precionetobuscado / tasaivaproducto
 
                                             Else
 
                                                 precionetobuscado = precionetobuscado
 
                                             End If
-                                            Ivatotal = (cantidadingresada * precionetobuscado * Porcentaiva) / 100
+                                            Ivatotal = (cantidadingresada * precionetobuscado * Porcentaivamostrar) / 100
                                         End If
                                         TxtMoneda5.Text = Exentatotal
                                         TxtMoneda6.Text = Gravadatotal
@@ -626,6 +633,13 @@ Partial Public Class Pedidos
 
 
     End Sub
+
+    Private Function LeerDecimal(ByVal texto As String) As Decimal
+        If texto.Trim = "" Then
+            Return 0
+        End If
+        Return CDec(texto)
+    End Function
 
 
 End Class
