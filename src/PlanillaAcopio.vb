@@ -1330,7 +1330,7 @@ Public Class PlanillaAcopio
             CheckedListBox1.SetItemChecked(i, False)
         Next i
 
-        CheckedListBox1.SetItemChecked(index, True)
+        If index >= 0 Then CheckedListBox1.SetItemChecked(index, True)
 
     End Sub
 
@@ -1343,7 +1343,7 @@ Public Class PlanillaAcopio
 
     Private Sub FlatCheckBox1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FlatCheckBox1.Click
         If FlatCheckBox1.Checked = True Then
-            detConci.DefaultView.RowFilter = "ACOPIO = 1 "
+            detConci.DefaultView.RowFilter = "ACOPIO = True "
         Else
             detConci.DefaultView.RowFilter = ""
         End If
