@@ -303,7 +303,7 @@ Partial Public Class PlanillaAdelantosExcel
 
 
         ' The first detail row's date becomes the batch date that Grabar passes to Insertar.
-        Fecha4.Text = dtDetalle.Rows(0)("FechaAdelanto")
+        If dtDetalle.Rows.Count > 0 Then Fecha4.Text = dtDetalle.Rows(0)("FechaAdelanto")
         ' contador counts only the rows that were kept. When every imported row is already
         ' recorded, the grid is left as it was and only the message is shown.
         If contador > 0 Then
