@@ -29,7 +29,9 @@ Partial Public Class PlanillaAdelantosExcel
                 myDataGrid = CType(sender, DataGrid)
                 Dim myHitTest As DataGrid.HitTestInfo
                 myHitTest = myDataGrid.HitTest(e.X, e.Y)
+                If myHitTest.Row < 0 Then Exit Sub
                 dgdetalle.Select(myHitTest.Row)
+                Dim fila As DataRow = CType(CType(dgdetalle.BindingContext(dgdetalle.DataSource, dgdetalle.DataMember), CurrencyManager).List(myHitTest.Row), DataRowView).Row
                 Dim col As Integer = myHitTest.Column
                 ' Grid column 4 is "codsecuencia" (Sec.generada). Only rows still showing "0"
                 ' there can be changed. Any other value means the row already belongs to a
@@ -39,7 +41,7 @@ Partial Public Class PlanillaAdelantosExcel
                     Dim CodProveedorPDA As String
                     ' A result of "0" is treated as no supplier for this agent code, and the
                     ' checks below stop on it.
-                    CodProveedorPDA = funcion.Descripcion_Tabla("CODPROVEEDOR", "PROVEEDOR", "NUMEROTOL", dtDetalle.Rows(myHitTest.Row)("agecod"), EmpCodigo)
+                    CodProveedorPDA = funcion.Descripcion_Tabla("CODPROVEEDOR", "PROVEEDOR", "NUMEROTOL", fila("agecod"), EmpCodigo)
                     ' Columns 1, 2 and 3 are the bank debit, minicarga and giros checkboxes. The
                     ' supplier, customer and credit checks run for any click on them, even one
                     ' that would unmark a row, and a failed check exits before any flag changes.
@@ -50,7 +52,7 @@ Partial Public Class PlanillaAdelantosExcel
                             If CodCliente <> "0" Then
                                 ' The limit check receives the supplier code and the row's
                                 ' Adelanto text. A False result blocks the click.
-                                If Not ImportarExtractoCuenta.VerificarSaldoCliente(CodProveedorPDA, dtDetalle.Rows(myHitTest.Row)("Adelanto"), EmpCodigo) Then
+                                If Not ImportarExtractoCuenta.VerificarSaldoCliente(CodProveedorPDA, fila("Adelanto"), EmpCodigo) Then
                                     Mensajes("NO PUEDE AUTORIZAR... HA SUPERADO SU LIMITE DE CREDITO!!!")
                                     Exit Sub
                                 End If
@@ -66,14 +68,14 @@ Partial Public Class PlanillaAdelantosExcel
                     If col = 1 Then
                         ' Bank debit needs an account in interb. An empty value or "0" counts as
                         ' none.
-                        If dtDetalle.Rows(myHitTest.Row)("INTERB") <> "" And dtDetalle.Rows(myHitTest.Row)("INTERB") <> "0" Then
-                            If dtDetalle.Rows(myHitTest.Row)("CONCILIAR") = False And col = 1 And dtDetalle.Rows(myHitTest.Row)("GIROS") = False And dtDetalle.Rows(myHitTest.Row)("MINICARGA") = False Then
-                                dtDetalle.Rows(myHitTest.Row)("CONCILIAR") = True
-                                dtDetalle.Rows(myHitTest.Row)("ModificoUsuario") = "SI"
-                            ElseIf dtDetalle.Rows(myHitTest.Row)("CONCILIAR") = True And col = 1 And dtDetalle.Rows(myHitTest.Row)("GIROS") = False And dtDetalle.Rows(myHitTest.Row)("MINICARGA") = False Then
+                        If fila("INTERB") <> "" And fila("INTERB") <> "0" Then
+                            If fila("CONCILIAR") = False And col = 1 And fila("GIROS") = False And fila("MINICARGA") = False Then
+                                fila("CONCILIAR") = True
+                                fila("ModificoUsuario") = "SI"
+                            ElseIf fila("CONCILIAR") = True And col = 1 And fila("GIROS") = False And fila("MINICARGA") = False Then
                                 If MsgBox("Desea desmarcar esta fila del detalle?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Comisiones") = MsgBoxResult.Yes Then
-                                    dtDetalle.Rows(myHitTest.Row)("CONCILIAR") = False
-                                    dtDetalle.Rows(myHitTest.Row)("ModificoUsuario") = "SI"
+                                    fila("CONCILIAR") = False
+                                    fila("ModificoUsuario") = "SI"
                                 End If
                             End If
                         Else
@@ -85,41 +87,41 @@ Partial Public Class PlanillaAdelantosExcel
                     ' MINICARGA and GIROS true per row. A method can be set only while the other
                     ' two are false, and a set method is cleared only by clicking its own column.
                     Try
-                        If dtDetalle.Rows(myHitTest.Row)("CONCILIAR") = False And col = 1 And (dtDetalle.Rows(myHitTest.Row)("GIROS") = True Or dtDetalle.Rows(myHitTest.Row)("MINICARGA") = True) Then
+                        If fila("CONCILIAR") = False And col = 1 And (fila("GIROS") = True Or fila("MINICARGA") = True) Then
                             Mensajes("NO PUEDE AUTORIZAR....YA SE AUTORIZO POR OTRA FORMA DE PAGO!!!")
-                        ElseIf dtDetalle.Rows(myHitTest.Row)("CONCILIAR") = True And col = 2 Then
+                        ElseIf fila("CONCILIAR") = True And col = 2 Then
                             Mensajes("NO PUEDE AUTORIZAR PAGO POR MINICARGA....YA SE AUTORIZO PAGO POR DEBITO BANCARIO!!!")
-                        ElseIf dtDetalle.Rows(myHitTest.Row)("CONCILIAR") = True And col = 3 Then
+                        ElseIf fila("CONCILIAR") = True And col = 3 Then
                             Mensajes("NO PUEDE AUTORIZAR PAGO POR GIROS....YA SE AUTORIZO PAGO POR DEBITO BANCARIO!!!")
-                        ElseIf dtDetalle.Rows(myHitTest.Row)("CONCILIAR") = False And dtDetalle.Rows(myHitTest.Row)("GIROS") = True And col = 2 Then
+                        ElseIf fila("CONCILIAR") = False And fila("GIROS") = True And col = 2 Then
                             Mensajes("NO PUEDE AUTORIZAR PAGO POR MINICARGA....YA SE AUTORIZO PAGO POR GIROS!!!")
-                        ElseIf dtDetalle.Rows(myHitTest.Row)("MINICARGA") = True And dtDetalle.Rows(myHitTest.Row)("GIROS") = False And col = 3 Then
+                        ElseIf fila("MINICARGA") = True And fila("GIROS") = False And col = 3 Then
                             Mensajes("NO PUEDE AUTORIZAR PAGO POR GIROS....YA SE AUTORIZO PAGO POR MINICARGA!!!")
-                        ElseIf col = 2 And (dtDetalle.Rows(myHitTest.Row)("CELMINI") = "0" Or dtDetalle.Rows(myHitTest.Row)("CELMINI") = "") Then
+                        ElseIf col = 2 And (fila("CELMINI") = "0" Or fila("CELMINI") = "") Then
                             Mensajes("NO PUEDE AUTORIZAR PAGO....NO POSEE NUMERO PARA MINICARGA!!!")
-                        ElseIf col = 3 And (dtDetalle.Rows(myHitTest.Row)("CELGIRO") = "0" Or dtDetalle.Rows(myHitTest.Row)("CELGIRO") = "") Then
+                        ElseIf col = 3 And (fila("CELGIRO") = "0" Or fila("CELGIRO") = "") Then
                             Mensajes("NO PUEDE AUTORIZAR PAGO....NO POSEE NUMERO PARA GIROS!!!")
-                        ElseIf col = 2 And dtDetalle.Rows(myHitTest.Row)("CELMINI") <> "0" And dtDetalle.Rows(myHitTest.Row)("CELMINI") <> "" And dtDetalle.Rows(myHitTest.Row)("CONCILIAR") = False And dtDetalle.Rows(myHitTest.Row)("GIROS") = False And dtDetalle.Rows(myHitTest.Row)("MINICARGA") = False Then
-                            dtDetalle.Rows(myHitTest.Row)("MINICARGA") = True
-                            dtDetalle.Rows(myHitTest.Row)("ModificoUsuario") = "SI"
-                        ElseIf col = 2 And dtDetalle.Rows(myHitTest.Row)("CELMINI") <> "0" And dtDetalle.Rows(myHitTest.Row)("CELMINI") <> "" And dtDetalle.Rows(myHitTest.Row)("CONCILIAR") = False And dtDetalle.Rows(myHitTest.Row)("GIROS") = False And dtDetalle.Rows(myHitTest.Row)("MINICARGA") = True Then
-                            dtDetalle.Rows(myHitTest.Row)("MINICARGA") = False
-                            dtDetalle.Rows(myHitTest.Row)("ModificoUsuario") = "SI"
+                        ElseIf col = 2 And fila("CELMINI") <> "0" And fila("CELMINI") <> "" And fila("CONCILIAR") = False And fila("GIROS") = False And fila("MINICARGA") = False Then
+                            fila("MINICARGA") = True
+                            fila("ModificoUsuario") = "SI"
+                        ElseIf col = 2 And fila("CELMINI") <> "0" And fila("CELMINI") <> "" And fila("CONCILIAR") = False And fila("GIROS") = False And fila("MINICARGA") = True Then
+                            fila("MINICARGA") = False
+                            fila("ModificoUsuario") = "SI"
                         End If
 
-                        If col = 3 And dtDetalle.Rows(myHitTest.Row)("CELGIRO") <> "0" And dtDetalle.Rows(myHitTest.Row)("CELGIRO") <> "" And dtDetalle.Rows(myHitTest.Row)("CONCILIAR") = False And dtDetalle.Rows(myHitTest.Row)("MINICARGA") = False And dtDetalle.Rows(myHitTest.Row)("GIROS") = False Then
-                            dtDetalle.Rows(myHitTest.Row)("GIROS") = True
-                            dtDetalle.Rows(myHitTest.Row)("ModificoUsuario") = "SI"
-                        ElseIf col = 3 And dtDetalle.Rows(myHitTest.Row)("CELGIRO") <> "0" And dtDetalle.Rows(myHitTest.Row)("CELGIRO") <> "" And dtDetalle.Rows(myHitTest.Row)("CONCILIAR") = False And dtDetalle.Rows(myHitTest.Row)("MINICARGA") = False And dtDetalle.Rows(myHitTest.Row)("GIROS") = True Then
-                            dtDetalle.Rows(myHitTest.Row)("GIROS") = False
-                            dtDetalle.Rows(myHitTest.Row)("ModificoUsuario") = "SI"
+                        If col = 3 And fila("CELGIRO") <> "0" And fila("CELGIRO") <> "" And fila("CONCILIAR") = False And fila("MINICARGA") = False And fila("GIROS") = False Then
+                            fila("GIROS") = True
+                            fila("ModificoUsuario") = "SI"
+                        ElseIf col = 3 And fila("CELGIRO") <> "0" And fila("CELGIRO") <> "" And fila("CONCILIAR") = False And fila("MINICARGA") = False And fila("GIROS") = True Then
+                            fila("GIROS") = False
+                            fila("ModificoUsuario") = "SI"
                         End If
 
                     Catch ex As Exception
-
+                        Throw
                     End Try
 
-                    ' Exceptions in the block above are discarded, so this refresh still runs.
+                    ' Exceptions in the block above go to the outer handler, so this refresh runs only when it succeeds.
                     ' Grid selection is rebuilt from the flags: every row with any payment method
                     ' is highlighted and every other row is cleared.
                     For i = 0 To dtDetalle.Rows.Count - 1
@@ -129,9 +131,9 @@ Partial Public Class PlanillaAdelantosExcel
                             dgdetalle.UnSelect(i)
                         End If
                     Next
-                    ' linea is 1-based, so grid row 0 gives linea 1. This matches the value set in
-                    ' dgDetalle2_MouseUp.
-                    linea = myHitTest.Row + 1
+                    ' linea is the 1-based line of the clicked row in dtDetalle, as in dgDetalle2_MouseUp,
+                    ' so MakeDataSet writes the edit boxes back to that row even when the grid is sorted.
+                    linea = dtDetalle.Rows.IndexOf(fila) + 1
                     estadoDetalle = 2
                     ' These indexes follow the style order in MakeStyleDetalle: 13 is Adelanto, 6
                     ' is cedula and 7 is interb. Reordering or adding grid columns changes what
