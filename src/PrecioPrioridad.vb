@@ -114,10 +114,10 @@ Public Class PrecioPrioridad
                     End If
                 End If
                 If Nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    Nodo.Attributes.GetNamedItem("value").Value = Color1
+                    Nodo.Attributes.GetNamedItem("value").Value = Me.TopLeftColor.Color.Name.ToString
                 End If
                 If Nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    Nodo.Attributes.GetNamedItem("value").Value = Color2
+                    Nodo.Attributes.GetNamedItem("value").Value = Me.BottomRightColor.Color.Name.ToString
                 End If
             End If
         Next Nodo
@@ -329,7 +329,7 @@ Public Class PrecioPrioridad
         ElseIf Me.TextBox2.Text.Trim = "" Then
             Call Mensaje("Ingrese una descripción")
             Me.TextBox2.Focus()
-        ElseIf Me.TextBox3.Text = 0 Then
+        ElseIf Val(Me.TextBox3.Text) = 0 Then
             Call Mensaje("Ingrese un orden mayor a cero")
             Me.TextBox3.Focus()
         Else
@@ -485,6 +485,7 @@ Public Class PrecioPrioridad
         Me.TextBox1.DataBindings.Add(New System.Windows.Forms.Binding("Text", dtDescripcion, "NUMPRIORIDAD"))
         Me.TextBox2.DataBindings.Add(New System.Windows.Forms.Binding("Text", dtDescripcion, "DESPRIORIDAD"))
         Me.TextBox3.DataBindings.Add(New System.Windows.Forms.Binding("Text", dtDescripcion, "ORDEN"))
+        Me.TextBox3.DataBindings.Add(New System.Windows.Forms.Binding("Tag", dtDescripcion, "ORDEN"))
         Call LimpiarDatabinds()
     End Sub
 
