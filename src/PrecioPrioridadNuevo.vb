@@ -273,7 +273,9 @@ Public Class PrecioPrioridadNuevo
             TextBox3.Tag = TextBox3.Text
             prioridad = CInt(TextBox3.Tag)
             TextBox1.Focus()
-        Catch
+        Catch ex As Exception
+            Mensaje(ex.Message)
+            HabilitarBotones()
         Finally
         End Try
     End Sub
@@ -290,7 +292,11 @@ Public Class PrecioPrioridadNuevo
             ' CheckStateChanged does not fire when the bound value leaves the check state
             ' unchanged.
             CheckBox1_CheckStateChanged(Nothing, Nothing)
-        Catch
+        Catch ex As Exception
+            Mensaje(ex.Message)
+            TextBox1.ReadOnly = False
+            HabilitarBotones()
+            cmdGrabar.Text = "&Grabar"
         Finally
         End Try
     End Sub
@@ -301,7 +307,7 @@ Public Class PrecioPrioridadNuevo
         ElseIf TextBox2.Text.Trim = "" Then
             Mensaje("Ingrese una descripción")
             TextBox2.Focus()
-        ElseIf CDbl(TextBox3.Text) = 0 Then
+        ElseIf Val(TextBox3.Text) = 0 Then
             Mensaje("Ingrese un orden mayor a cero")
             TextBox3.Focus()
         Else
@@ -380,7 +386,9 @@ Public Class PrecioPrioridadNuevo
             Dim frmMsg As New frmMensaje
             frmMsg.lblMensaje.Text = "¿Está seguro de eliminar este registro?"
             frmMsg.ShowDialog()
-            If frmMsg.DialogResult = DialogResult.Yes Then
+            Dim respuesta As DialogResult = frmMsg.DialogResult
+            frmMsg.Dispose()
+            If respuesta = DialogResult.Yes Then
                 If sentPrecioPrioridad.EliminarNuevo(Val(TextBox1.Tag), TextBox1.Text, TextBox2.Text, TextBox3.Text, TextBox3.Tag, UsuCodigo, EmpCodigo) Then
 
                     Limpiar()
