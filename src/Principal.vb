@@ -237,8 +237,8 @@ Module Principal
             dr = sentConfiguracionDatos.BuscarConfiguracion(EmpCodigo)
             Try
                 ' If several rows come back, the last row's values win. A null in any plain column
-                ' above raises a cast error. The empty Catch swallows it, so that column and every
-                ' later one keep their earlier values.
+                ' above raises a cast error. The Catch shows it, and that column and every later
+                ' one keep their earlier values.
                 Do While dr.Read
                     MONEDA1 = dr("MONEDA1")
                     MONEDA2 = dr("MONEDA2")
@@ -307,11 +307,13 @@ Module Principal
                         End If
                     End If
                 Loop
-            Catch
+            Catch ex As Exception
+                MsgBox(ex.ToString)
             Finally
                 dr.Close()
             End Try
-        Catch
+        Catch ex As Exception
+            MsgBox(ex.ToString)
         End Try
     End Sub
     Public Sub AsignarEventos(ByVal elControl As Control)
@@ -578,6 +580,8 @@ Module Principal
                     MsgBox("FALTA FECHA DE ACTUALIZACION DE SISTEMA")
                     Verifica = True
                     Exit Sub
+                Finally
+                    dr.Close()
                 End Try
 
                 Dim asm As Assembly = System.Reflection.Assembly.GetExecutingAssembly
@@ -594,7 +598,7 @@ Module Principal
                         Verifica = False
                     End If
                 Else
-                    Verifica = True
+                    Verifica = False
                 End If
 
             Catch ex As SqlClient.SqlException
