@@ -90,10 +90,10 @@ Public Class ProcesoActualizacionPrecio
                         Me.WindowState = FormWindowState.Normal
                     End If
                 End If
-                If nodo.Attributes.GetNamedItem("key").Value = "OrdenCompraColor1" Then
+                If nodo.Attributes.GetNamedItem("key").Value = "ProcesoActualizacionPrecioColor1" Then
                     Me.TopLeftColor.Color = ColorGuardado(nodo.Attributes.GetNamedItem("value").Value.ToString())
                 End If
-                If nodo.Attributes.GetNamedItem("key").Value = "OrdenCompraColor2" Then
+                If nodo.Attributes.GetNamedItem("key").Value = "ProcesoActualizacionPrecioColor2" Then
                     Me.BottomRightColor.Color = ColorGuardado(nodo.Attributes.GetNamedItem("value").Value.ToString())
                 End If
             End If
