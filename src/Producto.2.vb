@@ -174,6 +174,7 @@ Partial Public Class Producto
         Try
             If Not (PictureBox1.Image Is Nothing) Then
                 PictureBox1.Image.Dispose()
+                PictureBox1.Image = Nothing
             End If
 
         Catch ex As Exception
@@ -224,7 +225,7 @@ Partial Public Class Producto
                 Exit Sub
             End If
         End If
-        TextBox1.ReadOnly = False
+        TextBox1.ReadOnly = True
         TxtMoneda6.ReadOnly = True
         HabilitarBotones()
         cmdNuevo.Focus()
