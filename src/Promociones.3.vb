@@ -237,7 +237,7 @@ Partial Public Class Promociones
         ' KeyPress runs before the typed character is inserted, so the slash is added when the
         ' text already has 2 or 5 characters. For example, typing 1,2,0,3,2,0,2,4 gives
         ' "12/03/2024".
-        If Not KeyAscii = 8 And Not e.KeyChar = "/" And (TextBox2.Text.Trim.Length = 2 Or TextBox2.Text.Trim.Length = 5) Then
+        If Not e.Handled And Not KeyAscii = 8 And Not KeyAscii = 13 And Not e.KeyChar = "/" And (TextBox2.Text.Trim.Length = 2 Or TextBox2.Text.Trim.Length = 5) Then
             TextBox2.AppendText("/")
         End If
     End Sub
@@ -324,8 +324,8 @@ Partial Public Class Promociones
 
 
     ''' <summary>
-    ''' Only the listed fields are cleared. TextBox1, TextBox5, TextBox7, TextBox11 and every Tag
-    ''' keep their values, and the next save still reads them.
+    ''' Only the listed fields are cleared. TextBox1, TextBox5, TextBox11 and the Tags of TextBox1,
+    ''' TextBox4 and TextBox5 keep their values, and the next save still reads them.
     ''' </summary>
     Public Sub NuevoPROMOCIONES()
         TextBox2.Text = ""
@@ -339,6 +339,10 @@ Partial Public Class Promociones
         TxtMoneda3.Text = ""
         TxtMoneda4.Text = ""
         TxtMoneda5.Text = ""
+        TextBox7.Text = ""
+        TextBox3.Tag = 0
+        TextBox8.Tag = 0
+        TextBox9.Tag = 0
         Label3.Visible = True
         Label5.Visible = True
         Label7.Visible = True
@@ -385,7 +389,7 @@ Partial Public Class Promociones
             Mensaje("No se ha cargado una fecha válida")
             TextBox6.Focus()
 
-        ElseIf TextBox4.Text.Trim = "" Then
+        ElseIf TextBox4.Text.Trim = "" OrElse TextBox4.Tag = 0 Then
             Mensaje("No se ha cargado una Moneda valida")
             TextBox4.Focus()
 
@@ -400,17 +404,17 @@ Partial Public Class Promociones
             ' rejected only when both TxtMoneda1 and TxtMoneda4 are zero.
             If TextBox3.Text.Trim.Length > 0 Or TextBox8.Text.Trim.Length > 0 Then
 
-                If TxtMoneda2.Text = 0 Or TxtMoneda2.Text = "" Then
+                If TxtMoneda2.Text = "" OrElse TxtMoneda2.Text = 0 Then
                     Mensaje("No se ha ingresado la cantidad en promoción del producto")
                     TxtMoneda2.Focus()
                     Exit Sub
                 End If
-                If TxtMoneda3.Text = 0 Or TxtMoneda3.Text = "" Then
+                If TxtMoneda3.Text = "" OrElse TxtMoneda3.Text = 0 Then
                     Mensaje("No se ha ingresado la cantidad a bonificar del producto de referencia")
                     TxtMoneda3.Focus()
                     Exit Sub
                 End If
-                If TxtMoneda5.Text = 0 Or TxtMoneda5.Text = "" Then
+                If TxtMoneda5.Text = "" OrElse TxtMoneda5.Text = 0 Then
                     Mensaje("No se ha ingresado la cantidad LIMITE a bonificar del producto de referencia")
                     TxtMoneda5.Focus()
                     Exit Sub
@@ -418,7 +422,7 @@ Partial Public Class Promociones
 
             Else
 
-                If TxtMoneda1.Text = 0 And Me.TxtMoneda4.Text = 0 Then
+                If Val(TxtMoneda1.TxtMonedaBase) = 0 And Val(Me.TxtMoneda4.TxtMonedaBase) = 0 Then
                     Mensaje("No se ha ingresado valores de descuentos")
                     TxtMoneda1.Focus()
                     Exit Sub
@@ -508,6 +512,7 @@ Partial Public Class Promociones
         If frm.DialogResult = DialogResult.Yes Then
             If TextBox1.Text = "" Then
                 Mensaje("No ha seleccionado una producto")
+                frm.Dispose()
                 Exit Sub
             End If
 
