@@ -54,10 +54,10 @@ Partial Public Class Promociones
 
         ' This runs after the key is accepted but before the character is inserted, so the slash
         ' goes in ahead of the typed digit. With "12" in the box, typing 3 gives "12/3". Lengths 2
-        ' and 5 mark the ends of the first two two-digit groups. Backspace is excluded so deleting
-        ' back over a slash does not add it again. A typed "/" is excluded so the slash is not
+        ' and 5 mark the ends of the first two two-digit groups. Only a typed digit adds it, so
+        ' backspace, Enter and rejected keys never do. A slash already at the end is not
         ' doubled.
-        If (KeyAscii <> 8) And (e.KeyChar <> "/") And ((TextBox6.Text.Trim.Length = 2) Or (TextBox6.Text.Trim.Length = 5)) Then
+        If (KeyAscii >= 48 And KeyAscii <= 57) And (Not TextBox6.Text.Trim.EndsWith("/")) And ((TextBox6.Text.Trim.Length = 2) Or (TextBox6.Text.Trim.Length = 5)) Then
             TextBox6.AppendText("/")
         End If
     End Sub
