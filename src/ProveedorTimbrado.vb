@@ -640,6 +640,15 @@ Public Class ProveedorTimbrado
             TextBox4.Tag = funcion.Validar_Tabla("CODPROVEEDOR ", "PROVEEDOR ", "NUMPROVEEDOR ", TextBox4.Text, EmpCodigo)
             dGCotizacion.Select(ht.Row)
 
+            estado = 2
+            DeshabilitarBotones()
+            ProveedorSeleccionado = TextBox4.Tag
+            TimbradoSeleccionado = TextBox12.Text
+
+
+            TextBox4.Enabled = False
+            TextBox12.Enabled = False
+
             CODRANGO = dGCotizacion(ht.Row, 12)
             DESDENUMERO_TEMP = TextBox6.Text
             HASTANUMERO_TEMP = TextBox7.Text
@@ -652,14 +661,6 @@ Public Class ProveedorTimbrado
         Finally
 
         End Try
-        estado = 2
-        DeshabilitarBotones()
-        ProveedorSeleccionado = TextBox4.Tag
-        TimbradoSeleccionado = TextBox12.Text
-
-
-        TextBox4.Enabled = False
-        TextBox12.Enabled = False
     End Sub
 
     Public Sub GrabarDetPc()
@@ -762,9 +763,11 @@ Public Class ProveedorTimbrado
             CODPROVEEDOR = funcion.Validar_Tabla("CODPROVEEDOR", "PROVEEDORTIMBRADO", "CODPROVEEDOR=" & ProveedorSeleccionado & " AND NUMTIMBRADO", TimbradoSeleccionado, EmpCodigo)
 
             ACTIVO_RANGO = funcion.Validar_Tabla("ESTADOTIMBRADO", "PROVEEDORTIMBRADO", "CODPROVEEDOR=" & ProveedorSeleccionado & " AND NUMTIMBRADO", TimbradoSeleccionado, EmpCodigo)
+            PUNTOEXPEDICION = funcion.Validar_Tabla("PUNTOEXPEDICION", "PROVEEDORTIMBRADO", "CODPROVEEDOR=" & ProveedorSeleccionado & " AND NUMTIMBRADO", TimbradoSeleccionado, EmpCodigo)
+            Dim FechaValidez As String = funcion.Validar_Tabla("FECHAVALIDEZ", "PROVEEDORTIMBRADO", "CODPROVEEDOR=" & ProveedorSeleccionado & " AND NUMTIMBRADO", TimbradoSeleccionado, EmpCodigo)
 
 
-            If (DESDENUMERO = TextBox6.Text.Trim And HASTANUMERO = TextBox7.Text.Trim And FechaValidez = Fecha1.Text.Trim And NUMTIMBRADO = TextBox12.Text.Trim And PUNTOEXPEDICION = TextBox11.Text.Trim And ACTIVO_RANGO = activo) Then
+            If (DESDENUMERO = TextBox6.Text.Trim And HASTANUMERO = TextBox7.Text.Trim And (IsDate(FechaValidez) AndAlso IsDate(Fecha1.Text.Trim) AndAlso CDate(FechaValidez) = CDate(Fecha1.Text.Trim)) And NUMTIMBRADO = TextBox12.Text.Trim And PUNTOEXPEDICION = TextBox11.Text.Trim And ACTIVO_RANGO = activo) Then
 
                 Mensaje("Ya existe un proveedor con esos datos. Favor verificar!!!")
                 TextBox4.Focus()
@@ -867,9 +870,12 @@ Public Class ProveedorTimbrado
 
     Private Sub cmdGrabarCoti_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdGrabarCoti.Click
 
-        GrabarDetPc()
-
-        Mensaje(validacion_numerorecibo(TextBox6, TextBox7))
+        Dim rr As String = validacion_numerorecibo(TextBox6, TextBox7)
+        If rr = "0" Then
+            GrabarDetPc()
+        Else
+            Mensaje(rr)
+        End If
 
     End Sub
     Private Sub cmdEliminarCoti_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdEliminarCoti.Click
