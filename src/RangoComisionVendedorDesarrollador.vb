@@ -655,7 +655,7 @@ Public Class RangoComisionVendedorDesarrollador
         End If
 
         'Se llena el data set
-        ds = informe.infComisionSupervisor(TextBox9.Text, _
+        ds = informe.infComisionVendedorDesarrollador(TextBox9.Text, _
                                             TextBox10.Text, _
                                             Label18.Text, _
                                             Label20.Text, _
@@ -667,7 +667,8 @@ Public Class RangoComisionVendedorDesarrollador
                                             Fecha2.FechaCadena, _
                                             TxtMoneda1.TxtMonedaBase, _
                                             condicion, _
-                                            condicionDevolucion)
+                                            condicionDevolucion, _
+                                            TxtMoneda2.TxtMonedaBase)
 
         Call CreaObjetoExcel(ds, fileName)
     End Sub
