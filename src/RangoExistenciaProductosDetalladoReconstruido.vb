@@ -99,6 +99,8 @@ Public Class RangoExistenciaProductosDetalladoReconstruido
                 End If
             End If
         Next
+        Color1 = TopLeftColor.Color.Name.ToString
+        Color2 = BottomRightColor.Color.Name.ToString
 
     End Sub
 
@@ -124,8 +126,8 @@ Public Class RangoExistenciaProductosDetalladoReconstruido
                     End If
                 End If
                 If elemento.Attributes.GetNamedItem("key").Value = Me.Name.ToString() + "Color1" Then
-                    ' Stores the names captured in ColorChanged, not names read from the pickers
-                    ' at close time. Color.Name is a known name such as Moccasin, or a hex ARGB
+                    ' Stores the names captured at load or in ColorChanged, not names read from the
+                    ' pickers at close time. Color.Name is a known name such as Moccasin, or a hex ARGB
                     ' string for a color with no name.
                     elemento.Attributes.GetNamedItem("value").Value = Color1
                 End If
@@ -323,7 +325,7 @@ Public Class RangoExistenciaProductosDetalladoReconstruido
             KeyAscii = 0
         Else
             If KeyAscii = 13 Then
-                TextBox3.Focus()
+                TextBox11.Focus()
             End If
         End If
 
@@ -840,7 +842,7 @@ Public Class RangoExistenciaProductosDetalladoReconstruido
                 Me.Fecha1.Focus()
                 e.Handled = True
             Case Keys.Down
-                Me.TextBox9.Focus()
+                Me.Fecha3.Focus()
                 e.Handled = True
         End Select
     End Sub
