@@ -529,7 +529,7 @@ Public Class RangoFacturasAnuladas
 
             TxtMoneda1.TextoSQL(TxtMoneda1.Text)
         Catch ex As Exception
-
+            TxtMoneda1.Text = ""
         Finally
             If TxtMoneda1.Text.Length() = 0 Then
 
@@ -671,6 +671,10 @@ Public Class RangoFacturasAnuladas
             Cadena = " Asc"
         End If
 
+        If Me.TxtMoneda1.Text.Trim() = "" Then
+            Mensaje("No existe una cotización cargada para la fecha " & Fecha2.FechaCadena & " , por favor ingrese una", Nothing)
+            Exit Sub
+        End If
         exporta_costo = Me.TxtMoneda1.Text
 
         reporte.SetDataSource(informe.InfFacturasAnuladas(Fecha1.FechaCadena, Fecha2.FechaCadena, TextBox1.Text, TextBox10.Text, TextBox9.Text, TextBox2.Text, Label15.Text, TextBox5.Text, TextBox6.Text, exporta_costo, TextBox7.Tag, Label18.Text, Label19.Text, Label13.Text, Label14.Text, canDecimales, Label11.Text, Label12.Text, condiciones))
