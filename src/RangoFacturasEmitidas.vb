@@ -645,6 +645,10 @@ Public Class RangoFacturasEmitidas
             razon = " Asc"
         End If
 
+        If Me.TxtMoneda1.Text.Trim.Length = 0 Then
+            Mensaje("No existe una cotización cargada para la fecha " & Me.Fecha2.FechaCadena & " , por favor ingrese una", Nothing)
+            Exit Sub
+        End If
         cotizacion = CDec(Me.TxtMoneda1.Text)
         reporte.SetDataSource(informe.InfFacturasEmitidas(Me.Fecha1.FechaCadena, Me.Fecha2.FechaCadena, Me.TextBox1.Text, Me.TextBox10.Text, Me.TextBox9.Text, Me.TextBox2.Text, Me.TextBox7.Tag, Me.Label15.Text, Me.TextBox5.Text, Me.TextBox6.Text, cotizacion, Me.Label18.Text, Me.Label19.Text, Me.Label13.Text, Me.Label14.Text, Me.canDecimales, Me.condiciones))
         Ver.MyCrystalReportViewer1.DisplayGroupTree = False
