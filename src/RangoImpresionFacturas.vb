@@ -31,6 +31,7 @@ Public Class RangoImpresionFacturas
     ''' </summary>
     Dim Cont As Long = 0
     Dim candecimales As Integer
+    Dim codVentaActual As Long = 0
 #Region " Aspecto "
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) _
    Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
@@ -550,8 +551,10 @@ Public Class RangoImpresionFacturas
         Dim PrintImpresora As Drawing.Printing.PrintDocument
         msg.lblMensaje.Text = "Esta seguro que desea imprimir el rango de Facturas"
         msg.ShowDialog()
+        Dim respuesta As DialogResult = msg.DialogResult
+        msg.Dispose()
 
-        If msg.DialogResult = DialogResult.Yes Then
+        If respuesta = DialogResult.Yes Then
             Mensaje("Seleccione una impresora")
             PrintImpresora = New Drawing.Printing.PrintDocument
             PrintDialog1.ShowDialog()
@@ -638,6 +641,7 @@ Public Class RangoImpresionFacturas
             Catch ex As Exception
                 Throw New Exception(Err.Description)
             Finally
+                reader.Close()
                 ' This runs even when the loop throws. The count and the list of skipped numbers
                 ' are therefore shown for the rows handled before the failure.
                 If Cont = 0 Then
@@ -706,6 +710,7 @@ Public Class RangoImpresionFacturas
                     Mensaje("No fueron impresas:  " & noImpreso & " Facturas porque no estan autorizadas o no poseen Nro. de Timbrado")
                 End If
                 Label14.Text = "No fueron impresas:  " & nom & " "
+                reader.Close()
             End Try
 
         End If
@@ -713,6 +718,7 @@ Public Class RangoImpresionFacturas
     End Sub
 
     Public Sub ImpfacturaTorvelixAuto(ByVal nomImpresora As String, ByVal codventa As Long, ByVal numventa As String)
+        codVentaActual = codventa
 
         Mensaje("Imprimiendo Factura...")
         Dim i As Integer
@@ -782,10 +788,10 @@ Public Class RangoImpresionFacturas
                 Impfactura(nomImpresora, reader("CODVENTA"), reader("NUMVENTA"))
                 Cont = Cont + 1
             End While
-            reader.Close()
         Catch ex As Exception
             Throw New Exception(Err.Description)
         Finally
+            reader.Close()
             If Cont = 0 Then
                 Mensaje("No existen rangos de facturas para la impresión")
                 Label7.Text = ""
@@ -821,12 +827,13 @@ Public Class RangoImpresionFacturas
 
         If msg.DialogResult = DialogResult.Yes Then
             BuscarDireccion()
-            If nomImpresora = "" Then
+            If TextBox5.Text = "" Then
                 Mensaje("Factura no impresa")
+                msg.Dispose()
+                Exit Sub
             Else
                 Mensaje("Imprimiendo Facturas")
             End If
-            Mensaje("Factura no impresa")
             msg.Dispose()
             PrintImpresora = New Drawing.Printing.PrintDocument
             PrintImpresora.Dispose()
@@ -851,6 +858,8 @@ Public Class RangoImpresionFacturas
                 ImprimirAutoEnvio()
                 Cont = Cont + 1
             End If
+        Else
+            msg.Dispose()
         End If
     End Sub
     Private Sub BuscarDireccion()
@@ -887,7 +896,7 @@ Public Class RangoImpresionFacturas
                         Else
                             candecimales = CANDECIMALESIMPORTE
                         End If
-                        ImpfacturaTorvelixAutoEnvio(nomImpresora, reader("CODVENTA"), reader("NUMVENTA"), reader("CLIENTE"))
+                        If Not ImpfacturaTorvelixAutoEnvio(nomImpresora, reader("CODVENTA"), reader("NUMVENTA"), reader("CLIENTE")) Then Continue While
                         Cont = Cont + 1
                         If funcion.Validar_Tabla("ESTADOIMPRESION", "VENTAS", "CODVENTA", reader("CODVENTA"), EmpCodigo) = 0 Then objVentas.Insertar_reimpresion_venta(reader("CODVENTA"), UsuCodigo, EmpCodigo, SucCodigo, TextBox4.Tag, reader("NUMVENTA"))
                         Deshabilitar_Reimpresion()
@@ -909,6 +918,7 @@ Public Class RangoImpresionFacturas
                     Mensaje("No fueron impresas " & noImpreso & " Facturas porque no poseen un Nº de Operación")
                 End If
                 Label14.Text = "No fueron impresas las facturas con número: " & nom & " "
+                reader.Close()
             End Try
 
         Else
@@ -930,7 +940,7 @@ Public Class RangoImpresionFacturas
                             Else
                                 candecimales = CANDECIMALESIMPORTE
                             End If
-                            ImpfacturaTorvelixAutoEnvio(nomImpresora, reader("CODVENTA"), reader("NUMVENTA"), reader("CLIENTE"))
+                            If Not ImpfacturaTorvelixAutoEnvio(nomImpresora, reader("CODVENTA"), reader("NUMVENTA"), reader("CLIENTE")) Then Continue While
 
                             Cont = Cont + 1
                             If funcion.Validar_Tabla("ESTADOIMPRESION", "VENTAS", "CODVENTA", reader("CODVENTA"), EmpCodigo) = 0 Then objVentas.Insertar_reimpresion_venta(reader("CODVENTA"), UsuCodigo, EmpCodigo, SucCodigo, TextBox4.Tag, reader("NUMVENTA"))
@@ -961,10 +971,12 @@ Public Class RangoImpresionFacturas
                     Mensaje("No fueron impresas:  " & noImpreso & " Facturas porque no estan autorizadas o no poseen Nro. de Timbrado")
                 End If
                 Label14.Text = "No fueron impresas:  " & nom & " "
+                reader.Close()
             End Try
         End If
     End Sub
-    Public Sub ImpfacturaTorvelixAutoEnvio(ByVal nomImpresora As String, ByVal codventa As Long, ByVal numventa As String, ByVal NOMBRECLIENTE As String)
+    Public Function ImpfacturaTorvelixAutoEnvio(ByVal nomImpresora As String, ByVal codventa As Long, ByVal numventa As String, ByVal NOMBRECLIENTE As String) As Boolean
+        codVentaActual = codventa
 
         Mensaje("Imprimiendo Factura...")
         Dim Titulo As String
@@ -982,15 +994,21 @@ Public Class RangoImpresionFacturas
 
             Dim NombreArchivo, GrabarEn As String
             ' Example file name: number 0001234 and client CLIENTE give "0001234 - CLIENTE.PDF".
-            ' The client name is used as is. Only the ORIGINAL copy is exported.
-            NombreArchivo = numventa & " - " & NOMBRECLIENTE & ".PDF"
+            ' Characters not allowed in file names are replaced in the client name. Only the
+            ' ORIGINAL copy is exported.
+            Dim nombreValido As String = NOMBRECLIENTE
+            For Each c As Char In IO.Path.GetInvalidFileNameChars()
+                nombreValido = nombreValido.Replace(c, "_"c)
+            Next
+            NombreArchivo = numventa & " - " & nombreValido & ".PDF"
             GrabarEn = funcion.ExportToPDF(reporte, NombreArchivo, TextBox5.Text)
         Catch ex As Exception
             MsgBox(ex.ToString)
+            Return False
         End Try
         Deshabilitar_Reimpresion()
-
-    End Sub
+        Return True
+    End Function
 
 #End Region
 
@@ -1000,7 +1018,7 @@ Public Class RangoImpresionFacturas
     ''' </summary>
     Private Sub Deshabilitar_Reimpresion()
 
-        objVentas.Deshabilitar_Reimpresion(Val(TextBox1.Text), SucCodigo, TextBox4.Tag, EmpCodigo, UsuCodigo)
+        objVentas.Deshabilitar_Reimpresion(codVentaActual, SucCodigo, TextBox4.Tag, EmpCodigo, UsuCodigo)
 
     End Sub
 
