@@ -108,7 +108,7 @@ Public Class RangoVendedores
         doc.Load(file.FullName)
         For Each currentXMLNode As Xml.XmlNode In doc("configuration")("Usuario")
             If currentXMLNode.Name = "add" Then
-                If currentXMLNode.Attributes.GetNamedItem("key").Value = "NumeroRecibo" Then
+                If currentXMLNode.Attributes.GetNamedItem("key").Value = "RangoVendedores" Then
                     If currentXMLNode.Attributes.GetNamedItem("value").Value = "1" Then
                         Me.WindowState = FormWindowState.Maximized
                     Else
@@ -1065,6 +1065,19 @@ Public Class RangoVendedores
 
 
     Private Sub cmdGrabarCoti_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdGrabar.Click
+        ' The last number is the last one used (sales go on from it plus one), so Desde - 1, none
+        ' used yet, up to Hasta is accepted.
+        If IsNumeric(TextBox5.Text) And IsNumeric(TextBox6.Text) And IsNumeric(TextBox7.Text) Then
+            If Val(TextBox7.Text.Trim) < Val(TextBox5.Text.Trim) - 1 Then
+                Mensaje("El ultimo número no puede ser menor que el [DESDE]. Favor Verifique....")
+                TextBox7.Focus()
+                Exit Sub
+            ElseIf Val(TextBox7.Text.Trim) > Val(TextBox6.Text.Trim) Then
+                Mensaje("El Último número no puede ser mayor que el [HASTA]")
+                TextBox7.Focus()
+                Exit Sub
+            End If
+        End If
         GrabarDetNumeroRecibo()
     End Sub
 
