@@ -15,7 +15,7 @@ Partial Public Class RendiciionDiariaIngresosEgresos
     'Para Colores del Form
     Dim Color1 As String
     ''' <summary>
-    ''' Colour names written back by _Closing. Only ColorChanged assigns them.
+    ''' Colour names written back by _Closing. ColorChanged and _Closing assign them.
     ''' </summary>
     Dim Color2 As String
 
@@ -126,6 +126,8 @@ Partial Public Class RendiciionDiariaIngresosEgresos
         Dim doc As New XmlDocument
         doc.Load(archivo.FullName)
         Dim node As XmlNode
+        Color1 = TopLeftColor.Color.Name.ToString
+        Color2 = BottomRightColor.Color.Name.ToString
 
         For Each node In doc("configuration")("Usuario")
             If node.Name = "add" Then
@@ -225,6 +227,7 @@ Partial Public Class RendiciionDiariaIngresosEgresos
     Private Sub MonedaCotizacion()
         Try
             Call DecimalMoneda()
+            TxtMoneda1.Text = ""
             Dim ds As New DataSet
             ds = funcion.Moneda_Cotizacion(EmpCodigo, TextBox1.Tag, Fecha2.FechaCadena)
             With TxtMoneda1
@@ -383,6 +386,7 @@ Partial Public Class RendiciionDiariaIngresosEgresos
                 If Label4.Text = "0" Then
                     Label4.Text = ""
                 End If
+                Call MonedaCotizacion()
             End If
         Else
             Call MonedaPredeterminada()
