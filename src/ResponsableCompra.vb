@@ -348,6 +348,7 @@ Public Class ResponsableCompra
         CargarDatos = True
         If cmdGrabar.Text = "&Grabar Mod." Then
             cmdGrabar.Text = "&Grabar"
+            AsignarDataBindsBuscar(TextBox1.Text)
         Else
             Call Limpiar()
             VerificarDatos()
