@@ -458,16 +458,16 @@ Partial Public Class StockValorizado
         End If
 
         ' Supplier and tax rate boxes are trimmed before testing and quoting, so whitespace-only
-        ' input counts as empty here, unlike the other ranges. TextBox12 is the lower supplier
-        ' bound and TextBox13 the upper.
+        ' input counts as empty here, unlike the other ranges. TextBox13 is the lower supplier
+        ' bound and TextBox12 the upper.
         If TextBox12.Text.Trim.Length <> 0 And TextBox13.Text.Trim.Length <> 0 Then
-            condicion = condicion & "AND PR.NUMPROVEEDOR >= '" & SinComillas(TextBox12.Text.Trim) & "' AND PR.NUMPROVEEDOR <= '" & SinComillas(TextBox13.Text.Trim) & "' "
+            condicion = condicion & "AND PR.NUMPROVEEDOR >= '" & SinComillas(TextBox13.Text.Trim) & "' AND PR.NUMPROVEEDOR <= '" & SinComillas(TextBox12.Text.Trim) & "' "
         End If
         If TextBox12.Text.Trim.Length <> 0 And TextBox13.Text.Trim.Length = 0 Then
-            condicion = condicion & "AND PR.NUMPROVEEDOR >= '" & SinComillas(TextBox12.Text.Trim) & "' "
+            condicion = condicion & "AND PR.NUMPROVEEDOR <= '" & SinComillas(TextBox12.Text.Trim) & "' "
         End If
         If TextBox12.Text.Trim.Length = 0 And TextBox13.Text.Trim.Length <> 0 Then
-            condicion = condicion & "AND PR.NUMPROVEEDOR <= '" & SinComillas(TextBox13.Text.Trim) & "' "
+            condicion = condicion & "AND PR.NUMPROVEEDOR >= '" & SinComillas(TextBox13.Text.Trim) & "' "
         End If
 
         ' TextBox11/TextBox14 bound the tax rate number (NUMIVA). This pair has no check in
