@@ -169,7 +169,7 @@ Public Class SucursalLimiteProd
         End If
     End Sub
     Private Sub Limpiar()
-        Me.TextBox1.Text = 0
+        Me.TextBox1.Tag = 0
         Me.TextBox1.Text = ""
         Me.TextBox2.Tag = 0
         Me.TextBox2.Text = ""
