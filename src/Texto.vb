@@ -26,7 +26,7 @@ Public Class Texto
         ' box.
         If direccion = "" Then
             RichTextBox1.Text = ""
-        ElseIf Path.GetExtension(direccion) = ".txt" Then
+        ElseIf String.Equals(Path.GetExtension(direccion), ".txt", StringComparison.OrdinalIgnoreCase) Then
             RichTextBox1.LoadFile(direccion, RichTextBoxStreamType.PlainText)
         Else
             RichTextBox1.LoadFile(direccion, RichTextBoxStreamType.RichText)
@@ -52,14 +52,18 @@ Public Class Texto
         OpenFileDialog1.FileName = ""
 
         If OpenFileDialog1.ShowDialog() = DialogResult.OK Then
-            Select Case OpenFileDialog1.FilterIndex
-                Case 1
-                    RichTextBox1.LoadFile(OpenFileDialog1.FileName, RichTextBoxStreamType.RichText)
-                Case 2
-                    RichTextBox1.LoadFile(OpenFileDialog1.FileName, RichTextBoxStreamType.PlainText)
-            End Select
-            ' The path is stored only after a load that did not throw.
-            direccion = OpenFileDialog1.FileName
+            Try
+                Select Case OpenFileDialog1.FilterIndex
+                    Case 1
+                        RichTextBox1.LoadFile(OpenFileDialog1.FileName, RichTextBoxStreamType.RichText)
+                    Case 2
+                        RichTextBox1.LoadFile(OpenFileDialog1.FileName, RichTextBoxStreamType.PlainText)
+                End Select
+                ' The path is stored only after a load that did not throw.
+                direccion = OpenFileDialog1.FileName
+            Catch ex As ArgumentException
+                MessageBox.Show(ex.Message)
+            End Try
         End If
     End Sub
     Private Sub Exportar()
