@@ -798,7 +798,10 @@ Public Class TipoGasto
             TxtConta1_Validated(TxtConta1, Nothing)
             DataGrid1.Select(htInfo.Row)
             TextBox6.Focus()
-        Catch
+        Catch ex As Exception
+            EstadoDetalle = 0
+            Linea = -1
+            Mensaje("No se pudo cargar el detalle seleccionado: " & ex.Message)
         Finally
 
         End Try
@@ -933,6 +936,7 @@ Public Class TipoGasto
                 Loop
                 rd.Close()
             Catch x As Exception
+                Mensaje("No se pudo cargar el detalle completo: " & x.Message)
             End Try
         Finally
 
@@ -945,7 +949,7 @@ Public Class TipoGasto
     End Sub
 
     Private Sub CmdCargar1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdCargar1.Click
-        CargarColumnas(TextBox1.Text)
+        CargarColumnas(Val(TextBox1.Text))
     End Sub
 
     Private Sub txtFocus_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtFocus.GotFocus
@@ -959,13 +963,14 @@ Public Class TipoGasto
             TextBox6.Focus()
             Exit Sub
         End If
-        If Not TextBox1.Text = 0 Then
+        If Not Val(TextBox1.Text) = 0 Then
             If EstadoDetalle = 0 Then
                 Dim Si_No As Boolean = Me.sentTipoGasto.InsertarDet(TextBox1.Text, TextBox5.Text, TextBox6.Text, usucodigo, EmpCodigo, TxtConta1.Tag, CheckBox2.Tag) > 0
                 If Si_No Then
                     Mensaje("Registro guardado correctamente")
                 Else
                     Mensaje("No se ha guardado el registro")
+                    Me.txtFocus.Text = ""
                 End If
             End If
             If EstadoDetalle = 2 Then
@@ -974,6 +979,7 @@ Public Class TipoGasto
                     Mensaje("Registro modificado correctamente")
                 Else
                     Mensaje("El registro no se ha modificado")
+                    Me.txtFocus.Text = ""
                 End If
             End If
             If txtFocus.Text = "linea" Then
