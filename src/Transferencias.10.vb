@@ -33,6 +33,7 @@ Partial Public Class Transferencias
             Else
                 Mensajes("El comprobante no tiene fecha de validez")
                 TextBox3.Focus()
+                Exit Sub
 
             End If
         End If
@@ -353,6 +354,11 @@ Partial Public Class Transferencias
 
                 TxtMoneda9.TextoSQL(TxtMoneda9.Text)
                 If TextBox7.Tag <> TextBox5.Tag Then
+                    If TxtMoneda15.Text.Length = 0 Or TxtMoneda1.Text.Length = 0 Then
+                        Mensajes("No existe una cotización cargada para la fecha " & Fecha1.FechaCadena & " , por favor ingrese una")
+                        TextBox6.Focus()
+                        Exit Sub
+                    End If
                     Dim CotizacionProd As Decimal = TxtMoneda15.Text 'cotizacion del producto respectode la moneda extranjera
                     Dim CotizacionPrincipal As Decimal = TxtMoneda1.Text
                     Precio = (Precio * CotizacionProd) / CotizacionPrincipal
