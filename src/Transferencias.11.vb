@@ -98,7 +98,7 @@ Partial Public Class Transferencias
             ' Codes are compared as text, which follows numeric order only when both sides have
             ' the same length. The check runs only when adding (EstadoDetalle2 = 0) and only
             ' against rows of the same product.
-            If (((TextBox9.Text.Trim >= detTarjeta.Rows(i).Item("DesdeCodigo")) And (TextBox9.Text.Trim <= detTarjeta.Rows(i).Item("HastaCodigo"))) Or ((TextBox20.Text.Trim >= detTarjeta.Rows(i).Item("DesdeCodigo")) And (TextBox20.Text.Trim <= detTarjeta.Rows(i).Item("HastaCodigo")))) And (EstadoDetalle2 = 0) And (detTarjeta.Rows(i).Item("CodProducto") = TextBox6.Tag) Then
+            If ((TextBox9.Text.Trim <= detTarjeta.Rows(i).Item("HastaCodigo")) And (TextBox20.Text.Trim >= detTarjeta.Rows(i).Item("DesdeCodigo"))) And (EstadoDetalle2 = 0) And (detTarjeta.Rows(i).Item("CodProducto") = TextBox6.Tag) Then
                 Call Mensajes("El Rango ingresado no es válido...")
                 TextBox9.Focus()
                 Exit Sub
@@ -171,7 +171,7 @@ Partial Public Class Transferencias
             ' The end number is rewritten from the database count, not the typed value. Example:
             ' start 12345670001 with contador 50 gives 12345670050. CargarTarjetasValidadas then
             ' checks this new end.
-            TextBox20.Text = Val(TextBox9.Text) + (contador - 1)
+            TextBox20.Text = CStr(Val(TextBox9.Text) + (contador - 1)).PadLeft(TextBox9.Text.Trim.Length, "0"c)
             Dim numeroHasta As Long = CLng(Val(TextBox20.Text.Trim))
 
             If CargarTarjetasValidadas(TextBox6.Tag, TextBox9.Text.Trim, TextBox20.Text.Trim, Convert.ToInt64(Val(TextBox20.Text.Trim) - Val(TextBox9.Text.Trim) + 1), TextBox1.Tag) <> "0" Then
