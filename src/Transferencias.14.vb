@@ -55,6 +55,9 @@ Partial Public Class Transferencias
             dtRemi.Rows.Clear()
 
             Dim dtToCargar As DataTable = SentTransferencias.GenerarRemisiones(CLng(MdBuscador.Campo_clave_tablas))
+            If dtToCargar.Rows.Count = 0 Then
+                Exit Sub
+            End If
 
             Dim ii As Integer = 0
             ContadorLinea = 0
@@ -69,7 +72,7 @@ Partial Public Class Transferencias
                 Dim CODSUCURSAL As Integer = dtToCargar.Rows(i)("CODSUCURSAL")
                 Dim cantidadNecesaria As Decimal = dtToCargar.Rows(i)("CANTIDAD")
                 Dim mensajeNoCubiertos As String
-                Dim cantidadEncontrada As Decimal
+                Dim cantidadEncontrada As Decimal = 0
 
                 dr = SentTransferencias.Producto_Sucursal(CODPRODUCTO, CODSUCURSAL)
                 mensajeNoCubiertos = ""
@@ -141,11 +144,11 @@ Partial Public Class Transferencias
                     ' The window counts source rows of dtToCargar, not printed lines. Slip a
                     ' covers rows ii to ii+29: the second slip reads rows 30 to 59. A lot-tracked
                     ' row can add several lines, so a slip can hold more than 30 lines.
-                    For y = 1 + ii To ii + 30
+                    For y = 1 + ii To Math.Min(ii + 30, dtToCargar.Rows.Count)
                         Dim Precio As Decimal
                         Dim Cantidad As Decimal
                         Dim total As Decimal
-                        Dim cantidadEncontrada As Decimal
+                        Dim cantidadEncontrada As Decimal = 0
                         Dim cantidadVencimiento As Decimal
                         Dim cantidadPaso As Decimal
                         Dim contadorPaso As Decimal = 0
@@ -238,16 +241,16 @@ Partial Public Class Transferencias
                                 cantidadVencimiento = dr_venc("CANTIDAD")
 
                                 ' A remainder equal to the lot goes through the Else branch. That
-                                ' lot is used up and the loop goes on to the next lot instead of
-                                ' stopping.
+                                ' lot is used up and the loop stops there.
                                 If Val(total) < Val(cantidadVencimiento) Then
-                                    TxtMoneda3.TextoSQL(dtToCargar.Rows(y - 1)("CANTIDAD"))
+                                    TxtMoneda3.TextoSQL(total)
                                     Cantidad = TxtMoneda3.Text
                                     cubreTotal = 1
                                 Else
                                     TxtMoneda3.TextoSQL(cantidadVencimiento)
                                     Cantidad = TxtMoneda3.Text
                                     total = total - cantidadVencimiento
+                                    If total = 0 Then cubreTotal = 1
                                     contadorPaso = contadorPaso + 1
 
                                     ' Each lot after the first that is used up adds one more line
@@ -322,8 +325,8 @@ Partial Public Class Transferencias
                             End While
                             dr_venc.Close()
 
-                            ' Same exit as 192. On the last slip this is the only thing that ends
-                            ' the loop before y passes the last row of dtToCargar.
+                            ' Same exit as 192. The loop bound keeps y from passing the last row
+                            ' of dtToCargar.
                             If ContadorTotal = contarDetalleAgrupado Then
                                 Exit For
                             End If
