@@ -13,7 +13,7 @@ Partial Public Class Transferencias
                 Fecha3.Focus()
                 Exit Sub
             End If
-            If Not IsDate(Fecha1.FechaCadena) Then
+            If Not IsDate(Fecha3.FechaCadena) Then
                 Fecha3.Focus()
                 Exit Sub
             Else
