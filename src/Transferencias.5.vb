@@ -631,8 +631,8 @@ Partial Public Class Transferencias
     End Sub
 
     ''' <summary>
-    ''' EstadoDetalle is left as it is. After CargarLinea, the next save still overwrites the loaded
-    ''' line.
+    ''' EstadoDetalle and Linea return to 0, so after CargarLinea the next save appends a new row
+    ''' instead of overwriting the loaded line.
     ''' </summary>
     Public Sub agregarNuevoDetalle()
         Linea = 0
