@@ -164,6 +164,9 @@ Public Class Madre
             Me.BringToFront()
         End If
     End Sub
+    Private Sub Linea2_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Linea2.MouseUp, Linea3.MouseUp, Label2.MouseUp
+        bandera = False
+    End Sub
     Private Sub Linea2_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Linea2.MouseLeave
         bandera = False
     End Sub
