@@ -861,11 +861,13 @@ Public Class MantenimientoPrecioTelefonia
             If Me.TextBox5.Text = "" Then
                 men = Nothing
                 Mensaje("No ha elegido un Precio a eliminar", men)
+                frmConfirma.Dispose()
                 Exit Sub
             End If
             If Me.TextBox1.Text = "" Then
                 men = Nothing
                 Mensaje("No ha seleccionado una producto", men)
+                frmConfirma.Dispose()
                 Exit Sub
             End If
 
