@@ -107,6 +107,9 @@ Public Class MantenimientoPromocion
 
         Dim nodo As System.Xml.XmlNode
 
+        color1 = TopLeftColor.Color.Name.ToString
+        color2 = BottomRightColor.Color.Name.ToString
+
         ' Only keys already present are updated. Nothing is added when an entry is missing, and
         ' the file is rewritten even when no key matched.
         For Each nodo In xml("configuration")("Usuario")
