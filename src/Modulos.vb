@@ -421,6 +421,7 @@ End Sub
         End If
         ' The form returns to browse mode whether or not the save succeeded.
         TextBox2.ReadOnly = False
+        TextBox3.ReadOnly = False
         HabilitarBotones()
         cmdNuevo.Focus()
         CargarDatos = True
@@ -441,11 +442,13 @@ End Sub
 #Region " Cancelar "
     Public Sub Cancelar()
         TextBox2.ReadOnly = False
+        TextBox3.ReadOnly = False
         HabilitarBotones()
         cmdNuevo.Focus()
         CargarDatos = True
         If cmdGrabar.Text = "&Grabar Mod." Then
             cmdGrabar.Text = "&Grabar"
+            AsignarDataBindsBuscarCodigo(CLng(Val(TextBox1.Text)))
         Else
             Limpiar()
             VerificarDatos()
