@@ -828,6 +828,7 @@ Public Class MovimientoInventario
     ''' in Finally covers it.
     ''' </summary>
     Private Sub MonedaCotizacion()
+        TxtMoneda1.Text = ""
         Try
             Dim Dato As New DataTable
             Dato = funcion.Moneda_Cotizacion(EmpCodigo, CLng(TextBox19.Tag), Fecha2.FechaCadena).Tables("Table")
