@@ -35,6 +35,7 @@ Partial Public Class Paganzas
 
         Finally
             If Not C2 Is Nothing Then
+                C2.Dispose()
             End If
         End Try
 
