@@ -545,6 +545,7 @@ Partial Public Class Paganzas
                 limpiarFP()
             End While
         Catch ex As Exception
+            Mensaje(ex.Message)
         Finally
             ' The reader is closed and the grid rebound even if reading fails partway, so the grid
             ' shows the rows read up to that point.
