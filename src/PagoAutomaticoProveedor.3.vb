@@ -42,6 +42,7 @@ Partial Public Class PagoAutomaticoProveedor
         Finally
 
             If Not brush Is Nothing Then
+                brush.Dispose()
             End If
         End Try
     End Sub
@@ -186,9 +187,9 @@ Partial Public Class PagoAutomaticoProveedor
                 Objeto.Font = New Font("Microsoft Sans Serif", TamanoFuente3, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
                 Objeto.ForeColor = System.Drawing.Color.FromArgb(objFuncion.ColorRed(CONCOLOR3), objFuncion.ColorGreen(CONCOLOR3), objFuncion.ColorBlue(CONCOLOR3))
             End If
+            AddHandler Objeto.KeyPress, AddressOf Salir
         Next
 
-        AddHandler Objeto.KeyPress, AddressOf Salir
 
     End Sub
 
@@ -558,6 +559,10 @@ Partial Public Class PagoAutomaticoProveedor
             TxtMoneda26.Text = cot2compra.Tag
             TxtMoneda26.TextoSQL(TxtMoneda26.Text)
         Catch
+            cot1compra.Tag = 0
+            cot1venta.Tag = 0
+            cot2compra.Tag = 0
+            cot2venta.Tag = 0
         Finally
             ' All four rates are checked, including the selling rates that are not copied here, so
             ' a missing selling rate also raises the warning.
