@@ -34,7 +34,8 @@ Partial Public Class PagoAutomaticoProveedor
                 MonedaPredeterminada()
             End If
             TextBox2.Focus()
-        Catch
+        Catch ex As Exception
+            Mensaje(ex.Message)
         Finally
         End Try
     End Sub
