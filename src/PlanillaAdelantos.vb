@@ -59,7 +59,7 @@ Public Class PlanillaAdelantos
         Catch
 
         Finally
-
+            If brush IsNot Nothing Then brush.Dispose()
         End Try
 
 
@@ -122,7 +122,7 @@ Public Class PlanillaAdelantos
     End Sub
 
     ''' <summary>
-    ''' ThreadStart takes no arguments, so the path is read from the field here.
+    ''' Takes no arguments, so the path is read from the field here.
     ''' </summary>
     Private Sub LeerOtroT()
         Leerotro(Me.directorio)
@@ -427,6 +427,11 @@ ErrHandler:
     End Sub
 
     Private Sub TextBox1_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.Validated
+        ' The same path with its sheets already listed is not read again.
+        If TextBox1.Text = Me.directorio AndAlso FlatComboBox1.Items.Count > 0 Then
+            Me.FlatComboBox1.Focus()
+            Exit Sub
+        End If
         Me.directorio = TextBox1.Text
         If directorio <> "" Then
             FlatComboBox1.Items.Clear()
