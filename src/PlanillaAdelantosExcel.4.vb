@@ -259,8 +259,8 @@ Partial Public Class PlanillaAdelantosExcel
         Dim PlanillaFleteros As New PlanillaServicioTelecel()
         PlanillaFleteros.MakeDataSetServicioTelecel()
         If dtDuplicado.Rows.Count <> 0 Then
-            DgDetalle2.DataSource = dtDetalle
-            Dim value As Integer = dtDetalle.Rows.Count - 1
+            DgDetalle2.DataSource = dtDuplicado
+            Dim value As Integer = dtDuplicado.Rows.Count - 1
             Dim col As New DataGridCell(value, 0)
             DgDetalle2.CurrentCell = col
         Else
