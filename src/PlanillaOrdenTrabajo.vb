@@ -13,6 +13,9 @@ Public Class PlanillaOrdenTrabajo : Inherits System.Windows.Forms.Form
     Private SentImportarExtracto As New SentOTTelecel.Orden
     Dim directorio As String = ""
     Private Archivos As OpenFileDialog
+    Private libroImportar As String = ""
+    Private hojaImportar As String = ""
+    Private importacionFallida As Boolean
     ''' <summary>
     ''' The table built here is replaced in New by MakeTableImportarExtracto, which is what gives it
     ''' its columns. It stays filled after the dialog closes, since only Limpiar clears it.
@@ -247,7 +250,7 @@ ErrLeer:
         oExcel = Nothing
     End Sub
     Private Sub LeerArchivoT()
-        LeerArchivo(TextBox1.Text, FlatComboBox1.Text, "")
+        LeerArchivo(libroImportar, hojaImportar, "")
     End Sub
     Private Sub LeerArchivo(ByVal libro As String, ByVal hoja As String, ByVal rango As String)
 
@@ -260,12 +263,14 @@ ErrLeer:
         ' For example, if Maximo returns 41, the first blank row gets 42 and the next gets 43.
         Dim cod As Long = funcion.Maximo("CODOPERACION", "IMPORTARDATOS") + 1
         Dim dr As DataRow
+        Dim filasPrevias As Integer = dtExtractoCuenta.Rows.Count
+        importacionFallida = False
         dt.Clear()
         dt = SentImportarExtracto.Importar(libro, hoja, rango)
         Try
             If dt.Rows.Count > 0 Then
                 ' Each source row must have at least 30 columns (items 0 to 29). Otherwise Item
-                ' throws, the Catch shows it, and rows already appended stay in dtExtractoCuenta.
+                ' throws, the Catch shows it and removes the rows this import appended.
                 For i = 0 To dt.Rows.Count - 1
                     If IsDBNull(dt.Rows(i).Item(0)) Then
                         ' Option Strict Off converts the Long to its string form, e.g. 42 becomes
@@ -324,6 +329,10 @@ ErrLeer:
             End If
 
         Catch ex As Exception
+            For fila As Integer = dtExtractoCuenta.Rows.Count - 1 To filasPrevias Step -1
+                dtExtractoCuenta.Rows.RemoveAt(fila)
+            Next
+            importacionFallida = True
             MsgBox(ex.ToString)
         End Try
     End Sub
@@ -501,7 +510,11 @@ ErrLeer:
 
     Private Sub TextBox1_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.Validated
 
-        ' Leaving the path box after typing reloads the sheet list from the typed path.
+        ' Leaving the path box after typing a different path reloads the sheet list from it.
+        If TextBox1.Text = directorio AndAlso FlatComboBox1.Items.Count > 0 Then
+            FlatComboBox1.Focus()
+            Exit Sub
+        End If
         directorio = TextBox1.Text
         If directorio <> "" Then
             FlatComboBox1.Items.Clear()
@@ -518,13 +531,15 @@ ErrLeer:
             If TextBox1.Text = "" Then Principal.Mensaje("Ingrese la Ubicación del Archivo", Nothing) : TextBox1.Focus() : Exit Sub
             If FlatComboBox1.Text = "" Then Principal.Mensaje("Ingrese el nombre de la Hoja de la Planilla", Nothing) : FlatComboBox1.Focus() : Exit Sub
             Me.Cursor = Cursors.WaitCursor
-            ' LeerArchivoT reads TextBox1 and FlatComboBox1 itself. Join keeps the UI thread
-            ' waiting, so those controls are cleared below only after the import has finished
-            ' reading them.
+            ' The path and sheet name are copied here on the UI thread for LeerArchivoT. Join keeps
+            ' the UI thread waiting until the import has finished.
+            libroImportar = TextBox1.Text
+            hojaImportar = FlatComboBox1.Text
             Dim hilo As New Thread(AddressOf LeerArchivoT)
             hilo.Start()
             hilo.Join()
             Me.Cursor = Cursors.Default
+            If importacionFallida Then Exit Sub
 
             TextBox1.Text = ""
             FlatComboBox1.Items.Clear()
