@@ -675,9 +675,9 @@ Partial Public Class Producto
         Try
             If PictureBox1.Image IsNot Nothing Then
                 ' The temp file is named after the product code, so code A100 gives
-                ' C:\WINDOWS\Temp\A100.jpg. Recording it in direccionTemporal lets _Closing,
+                ' A100.jpg in the user's temp folder. Recording it in direccionTemporal lets _Closing,
                 ' VerificarDatos and Limpiar delete it later.
-                direccionImagen = "C:\WINDOWS\Temp\" & TextBox1.Text & ".jpg"
+                direccionImagen = Path.Combine(Path.GetTempPath(), TextBox1.Text & ".jpg")
                 direccionTemporal = direccionImagen
                 ' Image.Save(String) keeps the image's own format where it can, so the .jpg
                 ' extension only names the file. Any failure here, such as a code with characters
