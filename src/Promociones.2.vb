@@ -653,7 +653,7 @@ Partial Public Class Promociones
                 Else
                     'asignamos la descripcion correspondiente al codigo            
                     Label2.Text = sentFuncion.Descripcion_Tabla("DESSUBCATEGORIA", "SUBCATEGORIAPRODUCTO", "NUMSUBCATEGORIA", TextBox1.Text, EmpCodigo)
-                    Label16.Text = ""
+                    Label6.Text = ""
                     CargarGrilla()
                 End If
             End If
