@@ -410,10 +410,10 @@ Public Class RangoAdelantoSubAgente
         Dim fec As String
         Dim her As String
         ' Each recording bound joins a date with the time text shown in its picker. For example,
-        ' Fecha4's date plus textbox21's time gives the upper bound. The pickers' check boxes are
-        ' not read here.
-        fec = Me.Fecha3.FechaCadena + " " + Me.textbox20.Text
-        her = Me.Fecha4.FechaCadena + " " + Me.textbox21.Text
+        ' Fecha4's date plus textbox21's time gives the upper bound. An unchecked picker's time
+        ' is left out, so that bound takes in the whole day.
+        fec = Me.Fecha3.FechaCadena + " " + If(Me.textbox20.Checked, Me.textbox20.Text, "00:00:00")
+        her = Me.Fecha4.FechaCadena + " " + If(Me.textbox21.Checked, Me.textbox21.Text, "23:59:59")
 
         If Me.Fecha3.FechaCadena <> "" And Me.Fecha4.FechaCadena <> "" Then
             ' BETWEEN includes both ends.
