@@ -817,10 +817,10 @@ Public Class RangoCliente
         If zona1 <> "" And zona2 <> "" Then
             condicion = condicion & "AND Z.NUMZONA >= '" & Comillas(zona1) & "' AND Z.NUMZONA <= '" & Comillas(zona2) & "' "
         End If
-        If FlatComboBox1.SelectedIndex <> -1 And FlatComboBox2.SelectedIndex = -1 Then
+        If zona1 <> "" And zona2 = "" Then
             condicion = condicion & "AND Z.NUMZONA >= '" & Comillas(zona1) & "' "
         End If
-        If FlatComboBox1.SelectedIndex = -1 And FlatComboBox2.SelectedIndex <> -1 Then
+        If zona1 = "" And zona2 <> "" Then
             condicion = condicion & "AND Z.NUMZONA <= '" & Comillas(zona2) & "' "
         End If
 
@@ -1028,7 +1028,6 @@ Public Class RangoCliente
         Catch ex As Exception
             zona1 = ""
             desZona1 = ""
-            desZona2 = ""
         End Try
     End Sub
 
