@@ -26,7 +26,7 @@ Public Class RangoComprobantesVendedores
     Private Sub ColorChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
 
         ' Refresh repaints the gradient with the new colour. The names kept here are what _Closing
-        ' writes to the settings file, and they are set only when a colour changes.
+        ' writes to the settings file; _Closing also sets them from the current colours.
         Me.Refresh()
         Color1 = TopLeftColor.Color.Name.ToString()
         Color2 = BottomRightColor.Color.Name.ToString()
@@ -125,6 +125,8 @@ Public Class RangoComprobantesVendedores
     ''' </summary>
     Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         'Bloque al cerrar.
+        Color1 = TopLeftColor.Color.Name.ToString()
+        Color2 = BottomRightColor.Color.Name.ToString()
         Dim MiEnsablado As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
         Dim MiArchivo As IO.FileInfo
         Dim str As String = MiEnsablado.Location
@@ -343,7 +345,7 @@ Public Class RangoComprobantesVendedores
     Private Sub TextBox1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox1.KeyDown
         Select Case e.KeyCode
             Case Keys.Up
-                TextBox4.Focus()
+                TextBox12.Focus()
             Case Keys.Down
                 TextBox10.Focus()
         End Select
@@ -473,8 +475,8 @@ Public Class RangoComprobantesVendedores
         Else
             ' A slash is appended before the third and sixth characters, so typing 12345678 gives
             ' "12/34/5678". Backspace is exempt so that deleting back past a slash does not add it
-            ' again.
-            If KeyAscii <> 8 And (TextBox3.Text.Length = 2 Or TextBox3.Text.Length = 5) Then
+            ' again, and Enter and a typed slash so that no stray or doubled slash is added.
+            If KeyAscii <> 8 And KeyAscii <> 47 And KeyAscii <> 13 And (TextBox3.Text.Length = 2 Or TextBox3.Text.Length = 5) Then
                 TextBox3.AppendText("/")
             End If
             If KeyAscii = 13 Then
@@ -503,7 +505,7 @@ Public Class RangoComprobantesVendedores
         If InStr(CADENA, Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         Else
-            If KeyAscii <> 8 And (TextBox4.Text.Length = 2 Or TextBox4.Text.Length = 5) Then
+            If KeyAscii <> 8 And KeyAscii <> 47 And KeyAscii <> 13 And (TextBox4.Text.Length = 2 Or TextBox4.Text.Length = 5) Then
                 TextBox4.AppendText("/")
             End If
             If KeyAscii = 13 Then
