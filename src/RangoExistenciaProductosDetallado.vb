@@ -973,14 +973,14 @@ Public Class RangoExistenciaProductosDetallado
         ' The provider codes are trimmed here but not in Validaciones, so surrounding spaces can
         ' make the two disagree.
         If TextBox12.Text.Trim.Length <> 0 And TextBox13.Text.Trim.Length <> 0 Then
-            Me.condicion = condicion & "AND PR.NUMPROVEEDOR >= '" & SinComillas(TextBox12.Text.Trim) & "' AND PR.NUMPROVEEDOR <= '" & SinComillas(TextBox13.Text.Trim) & "' "
+            Me.condicion = condicion & "AND PR.NUMPROVEEDOR >= '" & SinComillas(TextBox13.Text.Trim) & "' AND PR.NUMPROVEEDOR <= '" & SinComillas(TextBox12.Text.Trim) & "' "
         End If
         If TextBox12.Text.Trim.Length <> 0 And TextBox13.Text.Trim.Length = 0 Then
-            condicion = condicion & "AND PR.NUMPROVEEDOR >= '" & SinComillas(TextBox12.Text.Trim) & "' "
+            condicion = condicion & "AND PR.NUMPROVEEDOR <= '" & SinComillas(TextBox12.Text.Trim) & "' "
         End If
 
         If TextBox12.Text.Trim.Length = 0 And TextBox13.Text.Trim.Length <> 0 Then
-            condicion = condicion & "AND PR.NUMPROVEEDOR <= '" & SinComillas(TextBox13.Text.Trim) & "' "
+            condicion = condicion & "AND PR.NUMPROVEEDOR >= '" & SinComillas(TextBox13.Text.Trim) & "' "
         End If
 
     End Sub
