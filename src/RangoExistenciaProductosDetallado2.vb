@@ -1085,7 +1085,7 @@ Public Class RangoExistenciaProductosDetallado2
         Dim Codigo As Short = Asc(e.KeyChar)
         If InStr(Principal.StringCadena, Chr(Codigo)) = 0 Then Codigo = 0
         If Codigo = Keys.Enter Then
-            TextBox3.Focus()
+            TextBox11.Focus()
         End If
         If Codigo = 42 Then
             Buscar_Tabla("PROVEEDOR", "RTRIM(APELLIDO) + ' ' + RTRIM(NOMBRE)", "CODPROVEEDOR", "NUMPROVEEDOR", "Buscar Proveedor", "", "", "", "", "", "", "", "", "", "", "", "")
