@@ -388,12 +388,12 @@ Partial Public Class RangoProveedor
             ' are bound to.
             condicion += "AND Z.NUMZONA >= '" & zona1 & "' AND Z.NUMZONA <= '" & zona2 & "' "
         End If
-        ' These one-sided clauses apply only when a combo has no selection at all. The blank row
-        ' added by CargarZona1/2 counts as a selection.
-        If FlatComboBox1.SelectedIndex <> -1 And FlatComboBox2.SelectedIndex = -1 Then
+        ' These one-sided clauses apply when only one end has a zone. The blank row added by
+        ' CargarZona1/2 leaves that end empty.
+        If zona1 <> "" And zona2 = "" Then
             condicion += "AND Z.NUMZONA >= '" & zona1 & "' "
         End If
-        If FlatComboBox1.SelectedIndex = -1 And FlatComboBox2.SelectedIndex <> -1 Then
+        If zona1 = "" And zona2 <> "" Then
             condicion += "AND Z.NUMZONA <= '" & zona2 & "' "
         End If
         If Fecha1.FechaCadena <> "" And Fecha2.FechaCadena <> "" Then
@@ -512,7 +512,6 @@ Partial Public Class RangoProveedor
         Catch ex As Exception
             zona1 = ""
             desZona1 = ""
-            desZona2 = ""
         End Try
     End Sub
     Private Sub FlatComboBox2_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles FlatComboBox2.SelectedValueChanged
