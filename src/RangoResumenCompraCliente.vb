@@ -277,12 +277,13 @@ Public Class RangoResumenCompraCliente
 
     ''' <summary>
     ''' Uses the selling rate of the first row for the currency in TextBox11.Tag on Fecha2's date. A
-    ''' lookup failure leaves the field unchanged and is swallowed.
+    ''' lookup failure leaves the field empty and is swallowed.
     ''' </summary>
     Private Sub MonedaCotizacion()
 
         Dim Dt As New DataTable
         Try
+            TxtMoneda1.Text = ""
             Dt = funcion.Moneda_Cotizacion(EmpCodigo, TextBox11.Tag, Fecha2.FechaCadena).Tables("Table")
             TxtMoneda1.TextoSQL(Dt.Rows(0)!COTIZACION1VENTA)
         Catch ex As Exception
