@@ -213,6 +213,7 @@ Public Class Sucursal
         TextBox4.Text = ""
         TextBox5.Text = ""
         TextBox7.Text = ""
+        TextBox7.Tag = 0
         Label10.Text = ""
         cboDepositoCentral.Checked = False
         CheckBox1.Checked = False
