@@ -160,8 +160,10 @@ Public Class Supervisor
     ''' </summary>
     Private Sub VerificarDatos()
         If CargarDatos = True Then
+            Dim posicion As Integer = Me.BindingContext.Item(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = sentSupervisor.DsRecorrerCodigo(Principal.EmpCodigo)
+            Me.BindingContext.Item(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If
@@ -174,7 +176,7 @@ Public Class Supervisor
         TextBox2.Text = "" : TextBox4.Text = "" : TextBox5.Text = "" : TextBox7.Text = "" : TextBox7.Tag = 0 : Label10.Text = ""
         TxtMoneda1.Text = ""
         TxtMoneda2.Text = ""
-        FlatComboBox1.SelectedIndex = 0
+        If FlatComboBox1.Items.Count > 0 Then FlatComboBox1.SelectedIndex = 0
     End Sub
 
     Private Sub Texto()
@@ -182,11 +184,11 @@ Public Class Supervisor
         dtDescripcion = New DataTable("DESCRIPCION")
         dtZona = New DataTable("ZONA")
 
-        ' A zone load failure is ignored so the form still opens, but the combo is then empty.
+        ' A zone load failure is reported and the form still opens, but the combo is then empty.
         Try
             CargarZona()
         Catch ex As Exception
-
+            Mensaje(ex.Message, Nothing)
         End Try
 
         Label1.Text = "Código"
@@ -224,7 +226,7 @@ Public Class Supervisor
 
     ''' <summary>
     ''' Order matters. Texto creates the tables and the zone list before Limpiar selects zone index
-    ''' 0, and that selection throws if the zone list is empty. Configuraciones restores colours and
+    ''' 0, a selection it skips if the zone list is empty. Configuraciones restores colours and
     ''' window state before the first record is loaded.
     ''' </summary>
     Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
