@@ -20,7 +20,7 @@ Partial Public Class TipoAtributo2
     ''' </summary>
     Dim tipo As Integer
     ''' <summary>
-    ''' Filled only in ColorChanged and written to the settings file on closing.
+    ''' Filled in Configuraciones and ColorChanged and written to the settings file on closing.
     ''' </summary>
     Dim Color1 As String
     Dim Color2 As String
@@ -88,9 +88,11 @@ Partial Public Class TipoAtributo2
                 End If
                 If node.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
                     Me.TopLeftColor.Color = ColorGuardado(node.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.Color1 = Me.TopLeftColor.Color.Name.ToString
                 End If
                 If node.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
                     Me.BottomRightColor.Color = ColorGuardado(node.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.Color2 = Me.BottomRightColor.Color.Name.ToString
                 End If
             End If
         Next
