@@ -211,6 +211,10 @@ Partial Public Class Transferencias
         msj.Dispose()
     End Sub
     Private Sub pbAgregarSimcard_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pbAgregarSimcard.Click
+        If TextBox22.Text.Trim.Length > 0 AndAlso Val(TextBox22.Tag & "") = 0 Then
+            TextBox22.Focus()
+            Exit Sub
+        End If
         CargarSimCard()
     End Sub
     Private Sub dgSimcard_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgSimcard.MouseUp
@@ -360,7 +364,7 @@ Partial Public Class Transferencias
                     can = can + detTarjeta.DefaultView(i).Item("Cantidad")
                 Next
                 detTarjeta.DefaultView.RowFilter = ""
-                TextBox20.Text = Val(TextBox9.Text) + CDbl(CantidadAux - 1 - can)
+                TextBox20.Text = (CDec(TextBox9.Text.Trim) + CDec(CantidadAux - 1 - can)).ToString()
                 If TextBox20.Text.Trim.Length <> TextBox9.Text.Trim.Length Then
                     For p = 1 To TextBox9.Text.Trim.Length - TextBox20.Text.Trim.Length
                         TextBox20.Text = "0" & TextBox20.Text
