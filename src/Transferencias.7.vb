@@ -64,7 +64,7 @@ Partial Public Class Transferencias
 
         ' In this branch the pending-uncovered check runs in the database by conAcopio. Otherwise
         ' it uses the in-memory detNoCubierto table.
-        If cmdGrabar.Text = "&GrabarMod." Then
+        If cmdGrabar.Text = "&Grabar Mod." Then
             If funcion.Maximo("CODACOPIO", "PEDIDONOCUBIERTO WHERE CODACOPIO = " & conAcopio & " ") > 0 Then
                 MsgBox("Esta Remisión no se puede grabar porque existen productos no cubiertos con el stock")
                 Exit Sub
@@ -191,6 +191,7 @@ Partial Public Class Transferencias
 
                 If detDsn.DefaultView.Count <> detTransferencias.Rows(i).Item("Cantidad") Then
                     Mensajes("Cantidad de Códigos Generados no corresponde a la cantidad ingresada en el Detalle de la Transferencia...")
+                    detDsn.DefaultView.RowFilter = ""
                     dgDetalle.Select(i)
                     Exit Sub
                 End If
@@ -206,6 +207,7 @@ Partial Public Class Transferencias
 
                 If detSimcard.DefaultView.Count <> detTransferencias.Rows(i).Item("Cantidad") Then
                     Mensajes("Cantidad de Códigos Generados no corresponde a la cantidad ingresada en el Detalle de la Transferencia...")
+                    detSimcard.DefaultView.RowFilter = ""
                     dgDetalle.Select(i)
                     Exit Sub
                 End If
