@@ -357,4 +357,74 @@ Public Class TransferenciasTests
         Assert.Equal(5D, CDec(Sesion.Consultar("SELECT CANTIDADTRANFERENCIA FROM TRANSFERENCIASDETALLE WHERE CODTRANSFERENCIA = " & t & " AND CODPRODUCTO = " & n + 2)))
         Assert.Equal(5D, Existencia(n + 1, n)) : Assert.Equal(5D, Existencia(n + 2, n + 1))
     End Sub
+
+    ' A product kept in a currency with no rate for the transfer's date is answered with the
+    ' missing-rate message; the product box does not fail on the empty rate.
+    <Fact>
+    Public Sub Transferencia_ProductoEnMonedaSinCotizacion_Avisa()
+        Sesion.Iniciar()
+        Dim n = Datos()
+        Sql("INSERT INTO MONEDA (CODMONEDA, NUMMONEDA, DESMONEDA, CODEMPRESA) VALUES (" & n & ", 'M" & n & "', 'SIN COTIZACION', 1)", _
+            "UPDATE PRODUCTOS SET CODMONEDA = " & n & " WHERE CODPRODUCTO = " & n + 1)
+        Dim f = Cargar(n)
+        Try
+            f.TextBox6.Text = "T" & n + 1
+            Llamar(f, "TextBox6_Validated")
+            Assert.StartsWith("No existe una cotización cargada", f.WinPopup1.WinPopupMensaje)
+        Finally
+            f.Close() : f.Dispose()
+        End Try
+    End Sub
+
+    ' A batch order whose second product has no stock row at the delivery man's branch (the first
+    ' has stock) records that product as not covered and generates no transfer.
+    <Fact>
+    Public Sub Transferencia_AcopioConProductoSinFilaDeExistencia_RegistraNoCubierto()
+        Sesion.Iniciar()
+        Dim n = Datos()
+        Sql("DELETE FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = " & n + 2, _
+            "INSERT INTO VENDEDOR (CODVENDEDOR, NUMVENDEDOR, DESVENDEDOR, CODSUCURSALPERTENECE, CODSUCURSALPRODUCTO, CODEMPRESA) VALUES (" & n & ", '" & n & "', 'REPARTIDOR', " & n & ", " & n + 1 & ", 1)", _
+            "INSERT INTO ACOPIO (CODACOPIO, NUMACOPIO, CODCOMPROBANTE, CODSUCURSAL, CODVENDEDOR, FECHAACOPIO, ESTADO, CODEMPRESA) VALUES (" & n & ", 'A" & n & "', " & n & ", " & n & ", " & n & ", GETDATE(), 0, 1)", _
+            "INSERT INTO ACOPIODETALLE (CODACOPIO, CODPEDIDO, CODPRODUCTO, CANTIDAD) VALUES (" & n & ", " & -n & ", " & n + 1 & ", 5)", _
+            "INSERT INTO ACOPIODETALLE (CODACOPIO, CODPEDIDO, CODPRODUCTO, CANTIDAD) VALUES (" & n & ", " & -n - 1 & ", " & n + 2 & ", 5)")
+        Dim f = Sesion.Abrir(Of Stock.Transferencias)()
+        Try
+            CatalogoProductoTests.Buscar(f, "RM" & n & " - A" & n, "Button2")
+            Assert.Equal(1, CInt(Sesion.Consultar("SELECT COUNT(*) FROM PEDIDONOCUBIERTO WHERE CODACOPIO = " & n & " AND CODPRODUCTO = " & n + 2)))
+            Assert.Equal(0, CInt(Sesion.Consultar("SELECT COUNT(*) FROM TRANSFERENCIAS WHERE CODSUCURSAL = " & n)))
+        Finally
+            f.Close() : f.Dispose()
+        End Try
+    End Sub
+
+    ' A batch order of 5 units of a lot-tracked product, with lots of 4 and 6 at the branch, is
+    ' sent as 4 of the first lot and the remaining 1 of the second: 5 units in all.
+    <Fact>
+    Public Sub Transferencia_AcopioConLotes_TransfiereLoPedido()
+        Sesion.Iniciar()
+        Dim n = Datos()
+        If CInt(Sesion.Consultar("SELECT COUNT(*) FROM TIPOCOMPROBANTE WHERE NUMTIPOCOMPRO = 'TRA' AND CODEMPRESA = 1")) = 0 Then
+            Sql("INSERT INTO TIPOCOMPROBANTE (CODCOMPROBANTE, NUMTIPOCOMPRO, DESCOMPROBANTE, CODEMPRESA) VALUES (" & Sesion.Cod("TIPOCOMPROBANTE", "CODCOMPROBANTE") & ", 'TRA', 'REMISION', 1)")
+        End If
+        If CInt(Sesion.Consultar("SELECT COUNT(*) FROM COTIZACION WHERE CODMONEDA = 2")) = 0 Then
+            Sql("INSERT INTO COTIZACION (CODCOTIZACION, CODMONEDA, FECHAMOVIMIENTO, VENTA, COBRO, CODEMPRESA) VALUES (" & Sesion.Cod("COTIZACION", "CODCOTIZACION") & ", 2, CONVERT(DATETIME, '01/01/2020', 103), 7000, 7000, 1)")
+        End If
+        Sql("INSERT INTO DETPC (CODEMPRESA, CODSUCURSAL, IP, CODCOMPROBANTE, RANGO1, RANGO2, ULTIMO) SELECT 1, " & n & ", '" & Stock.Principal.IpMaquina & "', MIN(CODCOMPROBANTE), 1, 999, 0 FROM TIPOCOMPROBANTE WHERE NUMTIPOCOMPRO = 'TRA' AND CODEMPRESA = 1", _
+            "UPDATE PRODUCTOS SET MANEJAVENC = 1 WHERE CODPRODUCTO = " & n + 1, _
+            "INSERT INTO PRODUCTOSUCURSALVENCIMIENTO (CODPRODUCTO, CODSUCURSAL, FECHAVCTO, LOTE, CANTIDAD, CODEMPRESA) VALUES (" & n + 1 & ", " & n & ", CONVERT(DATETIME, '01/01/2030', 103), 'L1', 4, 1)", _
+            "INSERT INTO PRODUCTOSUCURSALVENCIMIENTO (CODPRODUCTO, CODSUCURSAL, FECHAVCTO, LOTE, CANTIDAD, CODEMPRESA) VALUES (" & n + 1 & ", " & n & ", CONVERT(DATETIME, '01/01/2031', 103), 'L2', 6, 1)", _
+            "INSERT INTO VENDEDOR (CODVENDEDOR, NUMVENDEDOR, DESVENDEDOR, CODSUCURSALPERTENECE, CODSUCURSALPRODUCTO, CODEMPRESA) VALUES (" & n & ", '" & n & "', 'REPARTIDOR', " & n & ", " & n + 1 & ", 1)", _
+            "INSERT INTO ACOPIO (CODACOPIO, NUMACOPIO, CODCOMPROBANTE, CODSUCURSAL, CODVENDEDOR, FECHAACOPIO, ESTADO, CODEMPRESA) VALUES (" & n & ", 'A" & n & "', " & n & ", " & n & ", " & n & ", GETDATE(), 0, 1)", _
+            "INSERT INTO ACOPIODETALLE (CODACOPIO, CODPEDIDO, CODPRODUCTO, CANTIDAD) VALUES (" & n & ", " & -n & ", " & n + 1 & ", 5)")
+        Stock.Principal.PERIODO1 = "01/01/2000" : Stock.Principal.PERIODO2 = "31/12/2099"
+        Dim f = Sesion.Abrir(Of Stock.Transferencias)()
+        Try
+            CatalogoProductoTests.Buscar(f, "RM" & n & " - A" & n, "Button2")
+        Finally
+            f.Close() : f.Dispose()
+        End Try
+        Dim t = CLng(Sesion.Consultar("SELECT ISNULL(MAX(CODTRANSFERENCIA), 0) FROM TRANSFERENCIAS WHERE CODACOPIO = " & n))
+        Assert.True(t > 0)
+        Assert.Equal(5D, CDec(Sesion.Consultar("SELECT SUM(CANTIDADTRANFERENCIA) FROM TRANSFERENCIASDETALLE WHERE CODTRANSFERENCIA = " & t & " AND CODPRODUCTO = " & n + 1)))
+    End Sub
 End Class
