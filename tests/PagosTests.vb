@@ -139,4 +139,57 @@ Public Class PagosTests
         Assert.Equal(1, CType(f.dgformas.DataSource, DataTable).Rows.Count)
         f.Dispose()
     End Sub
+
+    ' A line clicked and saved again keeps its own purchase: each instalment paid is the one entered.
+    <Fact>
+    Public Sub Paganzas_LineaEditadaConservaSuCompra()
+        Dim codProv, codCompro As Long, numCompra As String = ""
+        Dim cc = Compra(codProv, codCompro, numCompra)
+        Dim cc2 As Long = Cod("COMPRAS", "CODCOMPRA")
+        Sql("INSERT INTO COMPRAS (CODCOMPRA, NUMCOMPRA, CODCOMPROBANTE, CODSUCURSAL, CODPROVEEDOR, CODMONEDA, FECHACOMPRA, TOTALCOMPRA, MODALIDADPAGO, CODEMPRESA) VALUES (" & cc2 & ", 'C" & cc2 & "', " & codCompro & ", 1, " & codProv & ", 1, GETDATE(), 100000, 1, 1)",
+            "INSERT INTO FACTURAPAGAR (CODCOMPRA, NUMEROCUOTA, CODPROVEEDOR, CODMONEDA, IMPORTECUOTA, SALDOCUOTA, FECHAVENCIMIENTO, CODEMPRESA) VALUES (" & cc2 & ", 1, " & codProv & ", 1, 100000, 100000, DATEADD(DAY, 30, GETDATE()), 1)")
+        Dim f = Pantalla(codProv, codCompro, "150000")
+        Cuota(f, codCompro, numCompra, "1", "100000")
+        Cuota(f, codCompro, "C" & cc2, "1", "50000")
+        Dim celda = f.dgFacturas.GetCellBounds(0, 0)
+        Llamar(f, "dgFacturas_MouseUp", f.dgFacturas, New MouseEventArgs(MouseButtons.Left, 1, celda.X + 2, celda.Y + 2, 0))
+        Llamar(f, "CmdGrabar1_Click")
+        f.TextBox51.Text = "EFE" : f.TextBox51.Tag = 1
+        f.TextBox50.Text = "1" : f.TextBox50.Tag = 1
+        f.TxtMoneda5.Text = "1" : f.TxtMoneda6.Text = "1"
+        f.TxtMoneda4.Text = "150000"
+        f.AgregarFP()
+        f.Grabar()
+        Assert.Equal("Registro guardado correctamente", f.WinPopup1.WinPopupMensaje)
+        Assert.Equal(0D, Valor("SELECT SALDOCUOTA FROM FACTURAPAGAR WHERE CODCOMPRA = " & cc & " AND NUMEROCUOTA = 1"))
+        Assert.Equal(50000D, Valor("SELECT SALDOCUOTA FROM FACTURAPAGAR WHERE CODCOMPRA = " & cc2 & " AND NUMEROCUOTA = 1"))
+        f.Dispose()
+    End Sub
+
+    ' A payment form loaded with its amount left empty asks for the amount.
+    <Fact>
+    Public Sub Paganzas_FormaPagoSinImportePideImporte()
+        Dim f = Pantalla(1, 1, "100000")
+        f.TextBox51.Text = "EFE" : f.TextBox51.Tag = 1
+        f.TextBox50.Text = "1" : f.TextBox50.Tag = 1
+        f.TxtMoneda5.Text = "1" : f.TxtMoneda6.Text = "1"
+        f.TxtMoneda4.Text = ""
+        Llamar(f, "CmdCargar1_Click")
+        Assert.Equal("Ingrese Importe de Forma de Pago", f.WinPopup1.WinPopupMensaje)
+        f.Dispose()
+    End Sub
+
+    ' Leaving the automatic payment's amount box empty asks for the amount.
+    <Fact>
+    Public Sub PagoAutomatico_ImporteVacioPideImporte()
+        Dim f = Sesion.Abrir(Of Stock.PagoAutomaticoProveedor)()
+        f.Nuevo()
+        f.TextBox51.Text = "EFE" : f.TextBox51.Tag = 1
+        f.TextBox50.Text = "1" : f.TextBox50.Tag = 1
+        f.TxtMoneda5.Text = "1" : f.TxtMoneda6.Text = "1"
+        f.TxtMoneda4.Text = ""
+        Llamar(f, "TxtMoneda4_Validated")
+        Assert.Equal("Ingrese Importe", f.WinPopup1.WinPopupMensaje)
+        f.Dispose()
+    End Sub
 End Class
