@@ -407,6 +407,29 @@ Public Class ComisionesTests
             Stock.Principal.SIMCARD = antes(0) : Stock.Principal.ESN = antes(1)
         End Try
     End Sub
+
+    ' Its Excel export holds the same developer commissions as the report on screen.
+    <Fact>
+    Public Sub ComisionesDesarrollador_ExcelComoElInforme()
+        Dim v = Vendedor(), sim = Linea(), esn = Linea(), s = Producto(sim), e = Producto(esn), o = Producto(0)
+        Dim antes = New Long() {Stock.Principal.SIMCARD, Stock.Principal.ESN}
+        Stock.Principal.SIMCARD = sim : Stock.Principal.ESN = esn
+        Try
+            Venta(v, "13/05/2024", New Object() {s, 4, 40000}, New Object() {e, 2, 1000000}, New Object() {o, 9, 9000})
+            Dim f = Sesion.Abrir(Of Stock.RangoComisionVendedorDesarrollador)()
+            Vendedores(v, f.TextBox1, f.TextBox2, f.Fecha1, f.Fecha2)
+            f.TxtMoneda1.Text = "500" : f.TxtMoneda2.Text = "20000"
+            Dim archivo = GuardarEn(f.dlExportar)
+            f.cmdExcel.PerformClick()
+            Sesion.Esperar(300)
+            Dim hoja = New Microsoft.Office.Interop.Excel.Application().Workbooks.Open(archivo).Worksheets(1)
+            Assert.True(hoja.Cells(4, 5).Value Is Nothing)
+            Assert.Equal(42000D, CDec(hoja.Cells(2, 8).Value) + CDec(hoja.Cells(3, 8).Value))
+            Cerrar(f)
+        Finally
+            Stock.Principal.SIMCARD = antes(0) : Stock.Principal.ESN = antes(1)
+        End Try
+    End Sub
 #End Region
 
     ' Importar Planilla de Adelantos: the sheet imported and saved, Modificar, a click on the line's

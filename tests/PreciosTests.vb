@@ -210,6 +210,23 @@ Public Class PreciosTests
         f.Close()
     End Sub
 
+    ' After Nuevo the amount boxes are blank: a discount typed in one of them alone is saved.
+    <Fact>
+    Public Sub Promociones_TrasNuevoGrabaElDescuentoSolo()
+        Dim p = Producto()
+        Dim f = Sesion.Abrir(Of Stock.Promociones)()
+        Escribir(f, f.TextBox1, p(1))
+        f.TextBox5.Text = "1" : f.TextBox5.Tag = 1
+        f.NuevoPROMOCIONES()
+        f.TextBox2.Text = "01/06/2031" : f.TextBox6.Text = "30/06/2031"
+        Escribir(f, f.TextBox4, "1")
+        f.TxtMoneda1.Text = "10"
+        f.GrabarPROMOCIONES()
+        Assert.Equal("Se ha guardado correctamente ", f.WinPopup1.WinPopupMensaje)
+        Assert.Equal(10D, CDec(Valor("SELECT IMPORTE FROM PROMOCIONES WHERE CODPRODUCTO = " & p(0))))
+        f.Close()
+    End Sub
+
     ' Prioridad de Precio: a new priority put first moves the others one place down.
     <Fact>
     Public Sub PrecioPrioridad_NuevaPrimeraCorreLasDemas()

@@ -102,14 +102,14 @@ Public Class RangosTests
         Return num
     End Function
 
-    Private Shared Sub GrabarTimbrado(ByVal f As Stock.ProveedorTimbrado, ByVal proveedor As String, ByVal timbrado As String)
+    Private Shared Sub GrabarTimbrado(ByVal f As Stock.ProveedorTimbrado, ByVal proveedor As String, ByVal timbrado As String, Optional ByVal desde As String = "1", Optional ByVal hasta As String = "1000")
         f.cmdNuevoCoti.PerformClick()
         f.TextBox4.Text = proveedor
         Llamar(f, "TextBox4_Validated")
         f.TextBox12.Text = timbrado
         f.Fecha1.Text = "31/12/2030"
-        f.TextBox6.Text = "1"
-        f.TextBox7.Text = "1000"
+        f.TextBox6.Text = desde
+        f.TextBox7.Text = hasta
         f.TextBox11.Text = "001001"
         f.CheckBox1.Checked = True
         f.cmdGrabarCoti.PerformClick()
@@ -136,6 +136,17 @@ Public Class RangosTests
         Dim f = Sesion.Abrir(Of Stock.ProveedorTimbrado)()
         GrabarTimbrado(f, prov, "")
         Assert.Equal("No se ha cargado un Timbrado valido", Popup())
+        Assert.Equal(0, Contar("PROVEEDORTIMBRADO PT INNER JOIN PROVEEDOR P ON P.CODPROVEEDOR = PT.CODPROVEEDOR WHERE P.NUMPROVEEDOR = '" & prov & "'"))
+        f.Close()
+    End Sub
+
+    ' A range whose Hasta is below its Desde is refused before anything is saved.
+    <Fact>
+    Public Sub ProveedorTimbrado_HastaMenorQueDesdeNoGraba()
+        Dim prov = NuevoProveedor()
+        Dim f = Sesion.Abrir(Of Stock.ProveedorTimbrado)()
+        GrabarTimbrado(f, prov, "55557777", "1000", "1")
+        Assert.Equal("El hasta no puede ser menor que el [DESDE]. Favor Verifique....", Popup())
         Assert.Equal(0, Contar("PROVEEDORTIMBRADO PT INNER JOIN PROVEEDOR P ON P.CODPROVEEDOR = PT.CODPROVEEDOR WHERE P.NUMPROVEEDOR = '" & prov & "'"))
         f.Close()
     End Sub
