@@ -102,6 +102,7 @@ Public Class inventariomigr
         Catch
         Finally
             If b IsNot Nothing Then
+                b.Dispose()
             End If
         End Try
     End Sub

@@ -82,6 +82,7 @@ Public Class productosprecio
         Catch
         Finally
             If Not (brush Is Nothing) Then
+                brush.Dispose()
             End If
         End Try
     End Sub
