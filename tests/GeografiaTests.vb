@@ -291,6 +291,24 @@ Public Class GeografiaTests
         f.Close()
     End Sub
 
+    ' A new branch whose parent is left empty takes no parent from the branch shown before.
+    <Fact>
+    Public Sub Sucursal_NuevaSinPadreNoTomaElDelRegistroMostrado()
+        Dim f = Sesion.Abrir(Of Stock.Sucursal)()
+        Dim a = Cod(), b = Cod()
+        f.cmdNuevo.PerformClick()
+        f.TextBox1.Text = a : f.TextBox2.Text = "ZZ SUCURSAL " & a
+        f.TextBox7.Text = "1"
+        Llamar(f, "TextBox7_Validated", f.TextBox7, EventArgs.Empty)
+        f.cmdGrabar.PerformClick()
+        Assert.Equal("CASA CENTRAL", f.Label10.Text)
+        f.cmdNuevo.PerformClick()
+        f.TextBox1.Text = b : f.TextBox2.Text = "ZZ SUCURSAL " & b
+        f.cmdGrabar.PerformClick()
+        Assert.Equal(1, Contar("SUCURSAL WHERE NUMSUCURSAL = '" & b & "' AND ISNULL(CODSUCURSALPERTENECE, 0) = 0"))
+        f.Close()
+    End Sub
+
     <Fact>
     Public Sub SucursalLimiteProd_GrabaElLimiteYLoReportaPorSucursal()
         Dim barra = "ZZ" & Cod()

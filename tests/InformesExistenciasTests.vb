@@ -38,6 +38,27 @@ Public Class InformesExistenciasTests
         Assert.Equal(7000D, CDec(r.Rows(0)("Numero2")))
         Cerrar(f)
     End Sub
+    ' Desde Proveedor (TextBox13) is the lower bound of the supplier range, Hasta (TextBox12) the upper.
+    <Fact>
+    Public Sub StockValorizado_RangoDeProveedor()
+        Sesion.Iniciar()
+        Dim n As Integer = Unico() * 10
+        Sucursal(n, "CENTRAL") : Producto(n + 1, "ALFA") : Producto(n + 2, "BETA")
+        Existencia(n + 1, n, 1, 100) : Existencia(n + 2, n, 1, 100)
+        For Each p In New Integer() {n + 1, n + 5}
+            Sql("INSERT INTO PROVEEDOR (CODPROVEEDOR, NUMPROVEEDOR, APELLIDO, CODEMPRESA) VALUES (" & p & ", '" & p & "', 'PROVEEDOR', 1)")
+        Next
+        Sql("UPDATE PRODUCTOS SET CODPROVEEDOR = " & n + 1 & " WHERE CODPRODUCTO = " & n + 1, "UPDATE PRODUCTOS SET CODPROVEEDOR = " & n + 5 & " WHERE CODPRODUCTO = " & n + 2)
+        Dim f = Sesion.Abrir(Of Stock.StockValorizado)()
+        f.TextBox1.Text = CStr(n + 1) : f.TextBox2.Text = CStr(n + 2) : f.TxtMoneda1.Text = "1"
+        f.TextBox13.Text = CStr(n) : f.TextBox12.Text = CStr(n + 2)
+        f.RadioButton3.Checked = True : f.FlatRadioButton2.Checked = True
+        f.cmdMostrar.PerformClick()
+        Dim d = Detalle()
+        Assert.Equal(1, d.Rows.Count)
+        Assert.Equal("ALFA", d.Rows(0)("Campo2"))
+        Cerrar(f)
+    End Sub
 
     <Fact>
     Public Sub ExistenciaDetallado_StockPorDeposito()
