@@ -80,6 +80,30 @@ Public Class InformesExistenciasTests
         Cerrar(f)
     End Sub
 
+    ' A supplier range, Desde in the first supplier box and Hasta in the second: the products of those suppliers.
+    <Fact>
+    Public Sub ExistenciaDetallado_RangoDeProveedores()
+        Sesion.Iniciar()
+        Dim n As Integer = Unico() * 10
+        Sucursal(n, "CENTRAL")
+        For i As Integer = 1 To 3
+            Sql("INSERT INTO PROVEEDOR (CODPROVEEDOR, NUMPROVEEDOR, APELLIDO, CODEMPRESA) VALUES (" & n + i & ", '" & n + i & "', 'PROVEEDOR " & i & "', 1)")
+            Producto(n + i, "PRODUCTO " & i)
+            Sql("UPDATE PRODUCTOS SET CODPROVEEDOR = " & n + i & " WHERE CODPRODUCTO = " & n + i)
+            Existencia(n + i, n, i)
+        Next
+        Dim f = Sesion.Abrir(Of Stock.RangoExistenciaProductosDetallado)()
+        f.TextBox1.Text = CStr(n + 1) : f.TextBox2.Text = CStr(n + 3)
+        f.TextBox13.Text = CStr(n + 1) : f.TextBox12.Text = CStr(n + 2)
+        f.Fecha1.Text = "" : f.Fecha2.Text = ""
+        f.FlatComboBox1.SelectedItem = "TODOS"
+        f.cmdMostrar.PerformClick()
+        Dim d = Detalle()
+        Assert.Equal(2, d.Rows.Count)
+        Assert.Equal(0, d.Select("Campo2 = 'PRODUCTO 3'").Length)
+        Cerrar(f)
+    End Sub
+
     ' Per branch: the stock of its central depots added up; a product without stock shows 0.
     <Fact>
     Public Sub ExistenciaDetallado2_SumaLosDepositosDeLaSucursal()

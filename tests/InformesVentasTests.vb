@@ -263,6 +263,18 @@ Public Class InformesVentasTests
         Cerrar(a)
     End Sub
 
+    ' With no rate for the end date the rate box stays empty: Mostrar warns instead of failing.
+    <Fact>
+    Public Sub FacturasEmitidas_SinCotizacionAvisa()
+        Sesion.Iniciar()
+        Dim f = Sesion.Abrir(Of Stock.RangoFacturasEmitidas)()
+        f.Fecha1.Text = "01/08/2024" : f.Fecha2.Text = "31/08/2024" : f.TxtMoneda1.Text = ""
+        Stock.Principal.MDI.WinPopup1.WinPopupMensaje = ""
+        f.cmdMostrar.PerformClick()
+        Assert.StartsWith("No existe una cotización cargada", Stock.Principal.MDI.WinPopup1.WinPopupMensaje)
+        Cerrar(f)
+    End Sub
+
     <Fact>
     Public Sub ResumenComprasCliente_FacturasYUnidadesPorCliente()
         Sesion.Iniciar()

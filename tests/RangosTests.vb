@@ -253,6 +253,28 @@ Public Class RangosTests
         f.Close()
     End Sub
 
+    ' The save button refuses a last number above Hasta, as Enter in the last date field does.
+    <Fact>
+    Public Sub RangoVendedores_UltimoMayorQueHastaNoGraba()
+        Dim num = Unico("V")
+        Dim cod = NuevoVendedor(num)
+        Dim fac = NuevoComprobante()
+        Dim f = Sesion.Abrir(Of Stock.RangoVendedores)()
+        f.TextBox1.Text = num
+        f.TextBox1.Tag = cod
+        Llamar(f, "cmdNuevoCoti_Click")
+        f.TextBox4.Text = fac
+        Llamar(f, "TextBox4_Validated")
+        f.TextBox5.Text = "1" : f.TextBox6.Text = "100" : f.TextBox7.Text = "150"
+        f.TextBox13.Text = "001003" : f.TextBox8.Text = "77778888"
+        f.Fecha2.Text = "01/01/2024" : f.Fecha1.Text = "31/12/2030"
+        Llamar(f, "cmdGrabarCoti_Click")
+        Sesion.Esperar()
+        Assert.Equal("El Último número no puede ser mayor que el [HASTA]", f.WinPopup1.WinPopupMensaje)
+        Assert.Equal(0, Contar("RANGOVENDEDOR WHERE CODVENDEDOR = " & cod))
+        f.Close()
+    End Sub
+
     <Fact>
     Public Sub RangoComprobantesVendedores_InformaLosRangosDeLosVendedores()
         Dim prefijo = Unico("W")
