@@ -110,6 +110,29 @@ Public Class ComprasTests
         Assert.Equal(1D, Valor("SELECT COUNT(*) FROM ORDENCOMPRA WHERE CODORDENCOMPRA = " & o))
         f.Close()
     End Sub
+
+    ' A product priced in a currency that has no rate: its code is refused with a message, the line stays empty.
+    <Fact>
+    Public Sub OrdenCompra_ProductoEnMonedaSinCotizacionNoCargaLaLinea()
+        Dim n = Proveedor(), p = Producto(100, 0)
+        Dim m = Cod("MONEDA", "CODMONEDA")
+        Sql("INSERT INTO MONEDA (CODMONEDA, NUMMONEDA, DESMONEDA, CODEMPRESA) VALUES (" & m & ", 'M" & m & "', 'MONEDA SIN COTIZACION', 1)", _
+            "UPDATE PRODUCTOS SET CODMONEDA = " & m & " WHERE CODPRODUCTO = " & p)
+        Dim f = Sesion.Abrir(Of Stock.OrdenCompra)()
+        Try
+            f.cmdNuevo.PerformClick()
+            f.TextBox2.Text = "PC" & n : f.TextBox3.Text = "C" & n
+            Validar(f, "TextBox2", "TextBox3")
+            f.TextBox9.Text = "PRC" & p
+            Validar(f, "TextBox9")
+            Assert.Equal("", f.TextBox9.Text)
+            Assert.Equal("", f.TxtMoneda4.Text)
+            Assert.Contains("cotización", f.WinPopup1.WinPopupMensaje)
+        Finally
+            f.Close()
+            f.Dispose()
+        End Try
+    End Sub
 #End Region
 
 #Region "Devoluciones"

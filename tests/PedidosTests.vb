@@ -445,4 +445,29 @@ Public Class PedidosTests
             f.Dispose()
         End Try
     End Sub
+
+    ' The second product has a 10% discount promotion: its line clicked, quantity 3, Enter gives that
+    ' line 3 × 1.000 with 300 off, and the first line keeps 1.000 with no discount.
+    <Fact>
+    Public Sub CargarPedido_CambiarUnaLineaEnPromocionDescuentaEsaLinea()
+        Sesion.Iniciar()
+        Dim d = Datos()
+        Dim pr = Sesion.Cod("PROMOCIONES", "CODPROMOCION")
+        BD.ABD.Ejecutar("UPDATE PRODUCTOS SET CODSUBCATEGORIA = " & 900000 + d(3) & " WHERE CODPRODUCTO IN (" & d(3) & ", " & d(4) & ")")
+        BD.ABD.Ejecutar("INSERT INTO PROMOCIONES (CODPROMOCION, CODPRODUCTO, CODSUCURSAL, FECHADESDE, FECHAHASTA, CANTIDADPRO, PORCENTAJEDESCUENTO, CODEMPRESA) VALUES (" & pr & ", " & d(4) & ", 1, CONVERT(DATETIME, '01/01/2000', 103), CONVERT(DATETIME, '31/12/2099', 103), 1, 10, 1)")
+        Dim f = Sesion.Abrir(Of Stock.Pedidos)()
+        Try
+            f.cmdNuevo.PerformClick()
+            Cabecera(f, d)
+            Agregar(f, d(2), d(3), d(4))
+            Clic(f, 1)
+            f.TxtMoneda3.Text = "3"
+            f.agregarDetalle()
+            Dim dt = CType(f.GetType().GetField("dtDetalle", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), DataTable)
+            Assert.Equal(New String() {"PB" & d(3) & " 1000 0 0", "PB" & d(4) & " 3000 10 300"}, dt.Rows.Cast(Of DataRow).Select(Function(r) r("Codigo") & " " & CDbl(r("Exenta")) & " " & CDbl(r("PorDesc")) & " " & CDbl(r("Descuento"))))
+        Finally
+            f.Close()
+            f.Dispose()
+        End Try
+    End Sub
 End Class
