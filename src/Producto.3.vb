@@ -348,11 +348,11 @@ Partial Public Class Producto
             Else
                 Me.Label85.Text = ""
             End If
-            ' A new Font is built on every load, using the same style for both the caption and the
-            ' supplier.
-            Me.Label86.Font = New Font("Microsoft Sans Serif", 10, FontStyle.Bold, GraphicsUnit.Point, CType(0, Byte))
+            ' A new Font is built only when the labels do not already carry it, using the same style
+            ' for both the caption and the supplier.
+            If Not (Me.Label86.Font.Bold AndAlso Me.Label86.Font.Size = 10) Then Me.Label86.Font = New Font("Microsoft Sans Serif", 10, FontStyle.Bold, GraphicsUnit.Point, CType(0, Byte))
             Me.Label86.ForeColor = Color.Blue
-            Me.Label85.Font = New Font("Microsoft Sans Serif", 10, FontStyle.Bold, GraphicsUnit.Point, CType(0, Byte))
+            If Not (Me.Label85.Font.Bold AndAlso Me.Label85.Font.Size = 10) Then Me.Label85.Font = New Font("Microsoft Sans Serif", 10, FontStyle.Bold, GraphicsUnit.Point, CType(0, Byte))
             Me.Label85.ForeColor = Color.Blue
         End If
         ' Runs with the bindings still attached, including when no product is selected.
