@@ -364,7 +364,7 @@ Partial Public Class Pedidos
         ' When TextBox11 is 0 the tax is added on top of the taxed amount. Otherwise the tax is
         ' shown as 0 and treated as already included in Gravada. In both cases Iva is rounded
         ' first, because the Tag values below use it.
-        If TextBox11.Text = 0 Then
+        If Val(TextBox11.Text) = 0 Then
             Iva = funcion.Ajuste(Iva, canDecimales)
             IvaSuma = Iva
         Else
