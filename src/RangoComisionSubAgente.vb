@@ -664,13 +664,12 @@ Public Class RangoComisionSubAgente
             condicioncobro = condicioncobro & "AND CO.FECHACOBRO <= CAST('" & Fecha2.FechaCadena & " 23:59:59 ' AS DATETIME) "
         End If
 
-        ' The recording range joins each date with its time picker's text. Text is read whether or
-        ' not the picker is checked, so its time always applies. The designer times are 00:00:00
-        ' and 23:59:59, giving whole days by default. BETWEEN includes both ends.
+        ' The recording range joins each date with its time picker's text. An unchecked picker's
+        ' time is left out, so that bound takes in the whole day. BETWEEN includes both ends.
         Dim fecha_desde, fecha_hasta As String
 
-        fecha_desde = Fecha3.FechaCadena & " " & textbox20.Text
-        fecha_hasta = Fecha4.FechaCadena & " " & textbox21.Text
+        fecha_desde = Fecha3.FechaCadena & " " & If(textbox20.Checked, textbox20.Text, "00:00:00")
+        fecha_hasta = Fecha4.FechaCadena & " " & If(textbox21.Checked, textbox21.Text, "23:59:59")
 
         If Fecha3.FechaCadena <> "" And Fecha4.FechaCadena <> "" Then
             condicioncompra = condicioncompra & " AND CO.FECGRA BETWEEN CAST('" & fecha_desde & "' AS DATETIME ) AND CAST('" & fecha_hasta & "' AS DATETIME ) "
@@ -1045,8 +1044,8 @@ Public Class RangoComisionSubAgente
 
 	End Sub
 	''' <summary>
-	''' Strike-through marks an unchecked time picker. Only the look changes; ArmarCondicion uses
-	''' the time either way. It runs on Validated, so the font changes when focus leaves the picker.
+	''' Strike-through marks an unchecked time picker, whose time ArmarCondicion leaves out.
+	''' It runs on Validated, so the font changes when focus leaves the picker.
 	''' </summary>
 	Private Sub Fuente()
 		If textbox20.Checked = False Then

@@ -532,11 +532,11 @@ Public Class RangoComisionSubAgente_control
         End If
 
         Dim Fecha_desde, Fecha_hasta As String
-        ' The time text is appended whether or not the picker's checkbox is ticked; the tick only
-        ' changes the font in Fuente. With Format = Time, Text is the time in the culture's long
-        ' time format.
-        Fecha_desde = Fecha3.FechaCadena & " " & textbox20.Text
-        Fecha_hasta = Fecha4.FechaCadena & " " & textbox21.Text
+        ' The time text is appended only when the picker's checkbox is ticked; an unticked picker
+        ' gives the whole day. With Format = Time, Text is the time in the culture's long time
+        ' format.
+        Fecha_desde = Fecha3.FechaCadena & " " & If(textbox20.Checked, textbox20.Text, "00:00:00")
+        Fecha_hasta = Fecha4.FechaCadena & " " & If(textbox21.Checked, textbox21.Text, "23:59:59")
         If Fecha3.FechaCadena <> "" And Fecha4.FechaCadena <> "" Then
             ' BETWEEN includes both ends.
             condicioncompra = condicioncompra & " AND CO.FECGRA BETWEEN CAST('" & Fecha_desde & "' AS DATETIME ) AND CAST('" & Fecha_hasta & "' AS DATETIME ) "
@@ -830,8 +830,7 @@ Public Class RangoComisionSubAgente_control
         Call Fuente()
     End Sub
     ''' <summary>
-    ''' Purely visual: an unticked time is struck out. The query still uses the time text either
-    ''' way.
+    ''' An unticked time is struck out; the query leaves it out.
     ''' </summary>
     Private Sub Fuente()
 
