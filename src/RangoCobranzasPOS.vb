@@ -206,7 +206,7 @@ Partial Public Class RangoCobranzasPOS
             KeyAscii = 0
         Else
 
-            If KeyAscii <> 8 And (TextBox1.Text.Length = 2 Or TextBox1.Text.Length = 5) _
+            If KeyAscii <> 8 And KeyAscii <> 13 And (TextBox1.Text.Length = 2 Or TextBox1.Text.Length = 5) _
                 And e.KeyChar <> "/" Then
                 TextBox1.AppendText("/")
             End If
@@ -238,7 +238,7 @@ Partial Public Class RangoCobranzasPOS
             KeyAscii = 0
         Else
 
-            If KeyAscii <> 8 And (TextBox2.Text.Length = 2 Or TextBox2.Text.Length = 5) _
+            If KeyAscii <> 8 And KeyAscii <> 13 And (TextBox2.Text.Length = 2 Or TextBox2.Text.Length = 5) _
                 And e.KeyChar <> "/" Then
                 TextBox2.AppendText("/")
             End If

@@ -490,7 +490,7 @@ Partial Public Class Ventas
         If InStr(s1, Chr(ch)) = 0 Then
             ch = 0
         Else
-            If ch <> 8 And ((TextBox28.Text.Length = 2) Or (TextBox28.Text.Length = 5)) Then
+            If ch <> 8 And ch <> 47 And ch <> 13 And ((TextBox28.Text.Length = 2) Or (TextBox28.Text.Length = 5)) Then
                 TextBox28.AppendText("/")
             End If
             If (ch = 13) Then
