@@ -253,6 +253,22 @@ Public Class InformesExistenciasTests
         Cerrar(f)
     End Sub
 
+    ' Movimiento de Inventario: after another currency's rate, a currency with no rate empties the box and warns.
+    <Fact>
+    Public Sub MovimientoInventario_MonedaSinCotizacionNoDejaLaAnterior()
+        Sesion.Iniciar()
+        Dim n As Integer = Unico()
+        Sql("INSERT INTO MONEDA (CODMONEDA, NUMMONEDA, DESMONEDA, CODEMPRESA) VALUES (" & n & ", '" & n & "', 'SIN COTIZACION', 1)")
+        Dim f = Sesion.Abrir(Of Stock.MovimientoInventario)()
+        f.TxtMoneda1.Text = "7000"
+        Stock.Principal.MDI.WinPopup1.WinPopupMensaje = ""
+        f.TextBox19.Text = CStr(n)
+        Sesion.Llamar(f, "TextBox19_Validated", f.TextBox19, EventArgs.Empty)
+        Assert.Equal("", f.TxtMoneda1.Text)
+        Assert.StartsWith("No existe una cotización cargada", Stock.Principal.MDI.WinPopup1.WinPopupMensaje)
+        Cerrar(f)
+    End Sub
+
     <Fact>
     Public Sub ControlCargaInventario_SoloElTipoElegido()
         Sesion.Iniciar()

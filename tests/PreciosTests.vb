@@ -144,6 +144,35 @@ Public Class PreciosTests
         f.Close()
     End Sub
 
+    ' Costos por Sucursal: a branch row picked in the grid and saved again keeps its costs.
+    <Fact>
+    Public Sub MantenimientoCosto_FilaElegidaGrabaLosMismosCostos()
+        Dim p = Producto()
+        BD.ABD.Ejecutar("UPDATE PRODUCTOSUCURSAL SET ULTIMOCOSTO = 1500 WHERE CODSUCURSAL = 1 AND CODPRODUCTO = " & p(0))
+        Dim f = Sesion.Abrir(Of Stock.MantenimientoCosto)()
+        Escribir(f, f.TextBox1, p(1))
+        Dim celda = f.dGPrecio.GetCellBounds(0, 1)
+        Sesion.Llamar(f, "dGPrecio_MouseUp", f.dGPrecio, New MouseEventArgs(MouseButtons.Left, 1, celda.X + 2, celda.Y + 2, 0))
+        f.GrabarPrecio()
+        Assert.Equal("Se ha modificado correctamente el Costo", Aviso())
+        Assert.Equal(1500D, CDec(Valor("SELECT ULTIMOCOSTO FROM PRODUCTOSUCURSAL WHERE CODSUCURSAL = 1 AND CODPRODUCTO = " & p(0))))
+        Assert.Equal(1000D, CDec(Valor("SELECT COSTOPROMEDIO FROM PRODUCTOSUCURSAL WHERE CODSUCURSAL = 1 AND CODPRODUCTO = " & p(0))))
+        f.Close()
+    End Sub
+
+    ' Costos por Sucursal: only the average cost typed, the last-cost box left empty.
+    <Fact>
+    Public Sub MantenimientoCosto_SinUltimoCostoGrabaElPromedio()
+        Dim p = Producto()
+        Dim f = Sesion.Abrir(Of Stock.MantenimientoCosto)()
+        Escribir(f, f.TextBox1, p(1))
+        f.TxtMoneda1.Text = "" : f.TxtMoneda4.Text = "2200"
+        f.GrabarPrecio()
+        Assert.Equal("Se ha modificado correctamente el Costo", Aviso())
+        Assert.Equal(2000D, CDec(Valor("SELECT COSTOPROMEDIO FROM PRODUCTOSUCURSAL WHERE CODSUCURSAL = 1 AND CODPRODUCTO = " & p(0))))
+        f.Close()
+    End Sub
+
     ' Costos por Sucursal (vendedores): the price lists of a seller, each once.
     <Fact>
     Public Sub MantenimientoListaVendedor_AsignaLaListaUnaVez()
