@@ -20,6 +20,7 @@ Public Class RangoImpresionTicket
     ''' </summary>
     Dim candecimales As Integer
     Dim sentVentas As New SentVentas.Ventas
+    Dim codVentaActual As Long = 0
 
     'metodo para definir los colores del formulario
     Private Sub ColorChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
@@ -644,6 +645,7 @@ Public Class RangoImpresionTicket
                 ' The Finally block still reports the totals reached so far.
                 Throw New Exception(Err.Description)
             Finally
+                dr.Close()
                 If Cont = 0 Then
                     Mensaje("No existen rangos de Facturas para la impresión")
                     Label7.Text = ""
@@ -702,6 +704,7 @@ Public Class RangoImpresionTicket
             Catch ex As Exception
                 Throw New Exception(Err.Description)
             Finally
+                dr.Close()
                 If Cont = 0 Then
                     Mensaje("No existen rangos de Facturas para la impresión")
                     Label7.Text = ""
@@ -722,6 +725,7 @@ Public Class RangoImpresionTicket
     ''' Other types use candecimales, which the caller sets per invoice.
     ''' </summary>
     Sub Impfactura(ByVal nomImpresora As String, ByVal codventa As Long, ByVal numventa As String)
+        codVentaActual = codventa
         Dim co As String = ""
         co = funcion.Descripcion_Tabla("CO.DESCOBRADOR", "COBRADOR CO, CAJA CA, CAJAINGRESOS CI, CAJAFACTURASCOBRADAS CB, VENTAS V", "V.CODVENTA = " & codventa & " AND CA.CODCOBRADOR = CO.CODCOBRADOR AND CI.NUMCAJA = CA.NUMCAJA AND CI.CODINGRESO = CB.CODINGRESO AND CB.CODVENTA = V.CODVENTA AND V.CODEMPRESA = " & EmpCodigo & " -----", "PEDRO GARCIA RUIZ", EmpCodigo)
         Dim impo As Decimal = 0
@@ -835,6 +839,7 @@ Public Class RangoImpresionTicket
             Catch ex As Exception
                 Throw New Exception(Err.Description)
             Finally
+                dr.Close()
                 If Cont = 0 Then
                     Mensaje("No existen rangos de Facturas para la impresión")
                     Label7.Text = ""
@@ -889,6 +894,7 @@ Public Class RangoImpresionTicket
             Catch ex As Exception
                 Throw New Exception(Err.Description)
             Finally
+                dr.Close()
                 If Cont = 0 Then
                     Mensaje("No existen rangos de Facturas para la impresión")
                     Label7.Text = ""
@@ -908,6 +914,7 @@ Public Class RangoImpresionTicket
     ''' Prints three copies of the invoice through Crystal Reports on the named printer.
     ''' </summary>
     Public Sub ImpfacturaTorvelixAuto(ByVal nomImpresora As String, ByVal codventa As Long, ByVal numventa As String)
+        codVentaActual = codventa
         Mensaje("Imprimiendo Factura...")
         Dim Dato As String
         ' The loop variable Cont is local to this For and hides the form's Cont field, so printing
@@ -947,16 +954,17 @@ Public Class RangoImpresionTicket
         Dim mens As New frmMensaje
         mens.lblMensaje.Text = "Esta seguro que desea imprimir el rango de Facturas"
         mens.ShowDialog()
-        ' Export goes ahead only once nomImpresora holds a valid printer name, even though the
-        ' output is a file.
+        ' Export goes ahead only once a folder is chosen and nomImpresora holds a valid printer
+        ' name, even though the output is a file.
         If mens.DialogResult = Windows.Forms.DialogResult.Yes Then
             BuscarDireccion()
-            If nomImpresora = "" Then
+            If TextBox5.Text = "" Then
                 Mensaje("Factura no impresa")
+                mens.Dispose()
+                Exit Sub
             Else
                 Mensaje("Imprimiendo Facturas")
             End If
-            Mensaje("Factura no impresa")
             mens.Dispose()
             Dim impre As New System.Drawing.Printing.PrintDocument()
             impre.Dispose()
@@ -981,6 +989,8 @@ Public Class RangoImpresionTicket
                 Cont += 1
 
             End If
+        Else
+            mens.Dispose()
         End If
     End Sub
 
@@ -1030,7 +1040,7 @@ Public Class RangoImpresionTicket
                         Else
                             candecimales = CANDECIMALESIMPORTE
                         End If
-                        ImpfacturaTorvelixAutoEnvio(nomImpresora, dr.Item("CODVENTA"), dr.Item("NUMVENTA"), dr.Item("CLIENTE"))
+                        If Not ImpfacturaTorvelixAutoEnvio(nomImpresora, dr.Item("CODVENTA"), dr.Item("NUMVENTA"), dr.Item("CLIENTE")) Then Continue Do
                         Cont += 1
                         If funcion.Validar_Tabla("ESTADOIMPRESION", "VENTAS", "CODVENTA", dr.Item("CODVENTA"), EmpCodigo) = 0 Then
                             sentVentas.Insertar_reimpresion_venta(dr.Item("CODVENTA"), UsuCodigo, EmpCodigo, CInt(SucCodigo), CInt(TextBox4.Tag), dr.Item("NUMVENTA"))
@@ -1044,6 +1054,7 @@ Public Class RangoImpresionTicket
             Catch ex As Exception
                 Throw New Exception(Err.Description)
             Finally
+                dr.Close()
                 If Cont = 0 Then
                     Mensaje("No existen rangos de Facturas para la impresión")
                     Label7.Text = ""
@@ -1076,7 +1087,7 @@ Public Class RangoImpresionTicket
                             Else
                                 candecimales = CANDECIMALESIMPORTE
                             End If
-                            ImpfacturaTorvelixAutoEnvio(nomImpresora, dr.Item("CODVENTA"), dr.Item("NUMVENTA"), dr.Item("CLIENTE"))
+                            If Not ImpfacturaTorvelixAutoEnvio(nomImpresora, dr.Item("CODVENTA"), dr.Item("NUMVENTA"), dr.Item("CLIENTE")) Then Continue Do
                             Cont = Cont + 1
                             If funcion.Validar_Tabla("ESTADOIMPRESION", "VENTAS", "CODVENTA", dr.Item("CODVENTA"), EmpCodigo) = 0 Then
                                 sentVentas.Insertar_reimpresion_venta(dr.Item("CODVENTA"), UsuCodigo, EmpCodigo, CInt(SucCodigo), CInt(TextBox4.Tag), dr.Item("NUMVENTA"))
@@ -1098,6 +1109,7 @@ Public Class RangoImpresionTicket
             Catch ex As Exception
                 Throw New Exception(Err.Description)
             Finally
+                dr.Close()
                 If Cont = 0 Then
                     Mensaje("No existen rangos de Facturas para la impresión")
                     Label7.Text = ""
@@ -1115,9 +1127,11 @@ Public Class RangoImpresionTicket
 
     ''' <summary>
     ''' Exports only the ORIGINAL copy to a PDF in the folder held in TextBox5. The file name is
-    ''' number, " - " and client, e.g. "0012 - CLIENTE X.PDF".
+    ''' number, " - " and client, e.g. "0012 - CLIENTE X.PDF"; characters not allowed in file names
+    ''' are replaced in the client name. Returns False when the export fails.
     ''' </summary>
-    Public Sub ImpfacturaTorvelixAutoEnvio(ByVal nomImpresora As String, ByVal codventa As Long, ByVal numventa As String, ByVal NOMBRECLIENTE As String)
+    Public Function ImpfacturaTorvelixAutoEnvio(ByVal nomImpresora As String, ByVal codventa As Long, ByVal numventa As String, ByVal NOMBRECLIENTE As String) As Boolean
+        codVentaActual = codventa
         Mensaje("Imprimiendo Factura...")
         Dim Dato As String
         Dim NOMARCHIVO As String
@@ -1130,13 +1144,18 @@ Public Class RangoImpresionTicket
             Ver.MyCrystalReportViewer1.DisplayGroupTree = False
             Ver.MyCrystalReportViewer1.ReportSource = reporte
             Ver.WindowState = FormWindowState.Maximized
+            For Each c As Char In IO.Path.GetInvalidFileNameChars()
+                NOMBRECLIENTE = NOMBRECLIENTE.Replace(c, "_"c)
+            Next
             NOMARCHIVO1 = numventa & " - " & NOMBRECLIENTE & ".PDF"
             NOMARCHIVO = funcion.ExportToPDF(reporte, NOMARCHIVO1, TextBox5.Text)
         Catch ex As Exception
             MsgBox(ex.ToString)
+            Return False
         End Try
         Deshabilitar_Reimpresion()
-    End Sub
+        Return True
+    End Function
     ''' <summary>
     ''' descripcion_rango fills the label beside the box and returns the message to show.
     ''' </summary>
@@ -1220,10 +1239,10 @@ Public Class RangoImpresionTicket
     End Sub
 
     ''' <summary>
-    ''' Val reads the leading digits of the branch text, e.g. Val("12") = 12 and Val("A1") = 0.
+    ''' Blocks the reprint of the sale printed or exported last (codVentaActual).
     ''' </summary>
     Private Sub Deshabilitar_Reimpresion()
-        sentVentas.Deshabilitar_Reimpresion(Val(TextBox1.Text), SucCodigo, TextBox4.Tag, EmpCodigo, UsuCodigo)
+        sentVentas.Deshabilitar_Reimpresion(codVentaActual, SucCodigo, TextBox4.Tag, EmpCodigo, UsuCodigo)
     End Sub
 
     Private Sub cmdimpgiros_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdimpgiros.Click
