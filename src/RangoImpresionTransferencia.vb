@@ -864,6 +864,7 @@ Public Class RangoImpresionTransferencia
         Catch ex As Exception
             Throw New Exception(Err.Description)
         Finally
+            drPedidos.Close()
             If Cont = 0 Then
                 Mensaje("No existen rangos de Transferencias para la impresión", Nothing)
                 Label7.Text = ""
