@@ -140,6 +140,8 @@ Partial Public Class Ajustes
 
     Private Sub MonedaCotizacion()
         Try
+            TxtMoneda1.Text = ""
+            TxtMoneda2.Text = ""
             Dim ds As New DataSet
             '------------------DECIMALES DE MONEDA-------------
             Call DecimalMoneda()

@@ -169,6 +169,8 @@ Partial Public Class AjustesNuevo
     End Sub
     Private Sub MonedaCotizacion()
         Try
+            TxtMoneda1.Text = ""
+            TxtMoneda2.Text = ""
             Dim ds1 As New DataSet
             ' Decimals are set before the rates are bound, so the rates are shown with the
             ' currency's precision.

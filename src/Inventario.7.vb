@@ -46,6 +46,8 @@ Partial Public Class Inventario
 
     Private Sub MonedaCotizacion()
         Try
+            TxtMoneda1.Text = ""
+            TxtMoneda2.Text = ""
             Dim dSmc As New DataSet
             dSmc = funcion.Moneda_Cotizacion(EmpCodigo, TextBox6.Tag, Fecha1.FechaCadena)
             TxtMoneda1.DataBindings.Clear()

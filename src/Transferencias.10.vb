@@ -118,6 +118,8 @@ Partial Public Class Transferencias
 
     Private Sub MonedaCotizacion()
         Try
+            TxtMoneda1.Text = ""
+            TxtMoneda2.Text = ""
             DecimalMonedas()
             Dim dtCotizacion As New DataSet
             dtCotizacion = funcion.Moneda_Cotizacion(EmpCodigo, TextBox5.Tag, Fecha1.FechaCadena)

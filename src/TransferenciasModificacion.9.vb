@@ -228,6 +228,8 @@ Partial Public Class TransferenciasModificacion
 
     Private Sub MonedaCotizacion()
         Try
+            TxtMoneda1.Text = ""
+            TxtMoneda2.Text = ""
             DecimalMonedas()
 
             Dim dtCotizacion As New DataSet
