@@ -96,12 +96,10 @@ Partial Public Class AjustesNuevo
             total = 0
 
             For j = 0 To Me.detTarjetas.Rows.Count - 1
-                ' Rejects the range if either endpoint falls inside an existing row for the same
+                ' Rejects the range if it overlaps an existing row for the same
                 ' product. The check is skipped while a row is being edited (EstadoDetalle8 <> 0).
-                If (TextBox5.Text.Trim >= Me.detTarjetas.Rows(j).Item("DesdeCodigo") And _
-                TextBox5.Text.Trim <= Me.detTarjetas.Rows(j).Item("HastaCodigo") Or _
-                TextBox20.Text.Trim >= Me.detTarjetas.Rows(j).Item("DesdeCodigo") And _
-                TextBox20.Text.Trim <= Me.detTarjetas.Rows(j).Item("HastaCodigo")) And _
+                If (TextBox5.Text.Trim <= Me.detTarjetas.Rows(j).Item("HastaCodigo") And _
+                TextBox20.Text.Trim >= Me.detTarjetas.Rows(j).Item("DesdeCodigo")) And _
                 EstadoDetalle8 = 0 And Me.detTarjetas.Rows(j).Item("CodProducto") = TextBox9.Tag Then
                     Mensaje("El Rango ingresado no es válido...", WinPopup1)
                     TextBox5.Focus()
@@ -215,10 +213,8 @@ Partial Public Class AjustesNuevo
             total = 0
 
             For j = 0 To Me.detTarjetas.Rows.Count - 1
-                If (TextBox5.Text.Trim >= Me.detTarjetas.Rows(j).Item("DesdeCodigo") And _
-                TextBox5.Text.Trim <= Me.detTarjetas.Rows(j).Item("HastaCodigo") Or _
-                TextBox20.Text.Trim >= Me.detTarjetas.Rows(j).Item("DesdeCodigo") And _
-                TextBox20.Text.Trim <= Me.detTarjetas.Rows(j).Item("HastaCodigo")) And _
+                If (TextBox5.Text.Trim <= Me.detTarjetas.Rows(j).Item("HastaCodigo") And _
+                TextBox20.Text.Trim >= Me.detTarjetas.Rows(j).Item("DesdeCodigo")) And _
                 EstadoDetalle8 = 0 And Me.detTarjetas.Rows(j).Item("CodProducto") = TextBox9.Tag Then
                     Mensaje("El Rango ingresado no es válido...", WinPopup1)
                     TextBox5.Focus()

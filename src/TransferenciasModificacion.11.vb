@@ -137,10 +137,10 @@ Partial Public Class TransferenciasModificacion
 
             Dim suma As Decimal = 0
             For A As Long = 0 To detTarjeta.Rows.Count - 1
-                ' A range is rejected if either endpoint falls inside an existing range for the
+                ' A range is rejected if it overlaps an existing range for the
                 ' same product. The check only runs when EstadoDetalle2 = 0, so editing a row
                 ' skips it.
-                If (((((CDbl(TextBox9.Text.Trim) >= CDbl(detTarjeta.Rows(A).Item("DesdeCodigo"))) And (CDbl(TextBox9.Text.Trim) <= CDbl(detTarjeta.Rows(A).Item("HastaCodigo")))) Or ((CDbl(TextBox20.Text.Trim) >= CDbl(detTarjeta.Rows(A).Item("DesdeCodigo"))) And (CDbl(TextBox20.Text.Trim) <= CDbl(detTarjeta.Rows(A).Item("HastaCodigo"))))) And EstadoDetalle2 = 0) And detTarjeta.Rows(A).Item("CodProducto") = TextBox6.Tag) Then
+                If ((((CDbl(TextBox9.Text.Trim) <= CDbl(detTarjeta.Rows(A).Item("HastaCodigo"))) And (CDbl(TextBox20.Text.Trim) >= CDbl(detTarjeta.Rows(A).Item("DesdeCodigo")))) And EstadoDetalle2 = 0) And detTarjeta.Rows(A).Item("CodProducto") = TextBox6.Tag) Then
                     Mensajes("El Rango ingresado no es válido...")
                     TextBox9.Focus()
                     Exit Sub

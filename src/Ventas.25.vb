@@ -423,10 +423,10 @@ Partial Public Class Ventas
             Dim i As Long
             For i = 0 To detTarjeta.Rows.Count - 1
                 ' The overlap test runs only while adding a new line (EstadoDetalle3 = 0), and
-                ' only against lines of the same product. It rejects the new range when either
-                ' endpoint falls inside an existing line. The comparison is textual, which follows
+                ' only against lines of the same product. It rejects the new range when it
+                ' overlaps an existing line. The comparison is textual, which follows
                 ' numeric order only for digit strings of equal length.
-                If (TextBox5.Text.Trim >= detTarjeta.Rows(i)("DesdeCodigo") And TextBox5.Text.Trim <= detTarjeta.Rows(i)("HastaCodigo") Or TextBox20.Text.Trim >= detTarjeta.Rows(i)("DesdeCodigo") And TextBox20.Text.Trim <= detTarjeta.Rows(i)("HastaCodigo")) And EstadoDetalle3 = 0 And detTarjeta.Rows(i)("CodProducto") = TextBox9.Tag Then
+                If (TextBox5.Text.Trim <= detTarjeta.Rows(i)("HastaCodigo") And TextBox20.Text.Trim >= detTarjeta.Rows(i)("DesdeCodigo")) And EstadoDetalle3 = 0 And detTarjeta.Rows(i)("CodProducto") = TextBox9.Tag Then
                     Mensajes("El Rango ingresado no es válido...")
                     TextBox5.Focus()
                     Exit Sub

@@ -278,10 +278,10 @@ Partial Public Class Ventas_modifica
 
 
             For x As Long = 0 To Me.detTarjeta.Rows.Count - 1
-                ' A new range is rejected when its first or last number falls inside an existing
+                ' A new range is rejected when it overlaps an existing
                 ' range of the same product. The check runs only for a new line (EstadoDetalle3 =
                 ' 0), not while a loaded line is being edited (2).
-                If ((Me.TextBox5.Text.Trim >= Me.detTarjeta.Rows(x)("DesdeCodigo") And Me.TextBox5.Text.Trim <= Me.detTarjeta.Rows(x)("HastaCodigo")) Or (Me.TextBox20.Text.Trim >= Me.detTarjeta.Rows(x)("DesdeCodigo") And Me.TextBox20.Text.Trim <= Me.detTarjeta.Rows(x)("HastaCodigo"))) And EstadoDetalle3 = 0 And Me.detTarjeta.Rows(x)("CodProducto") = Me.TextBox9.Tag Then
+                If (Me.TextBox5.Text.Trim <= Me.detTarjeta.Rows(x)("HastaCodigo") And Me.TextBox20.Text.Trim >= Me.detTarjeta.Rows(x)("DesdeCodigo")) And EstadoDetalle3 = 0 And Me.detTarjeta.Rows(x)("CodProducto") = Me.TextBox9.Tag Then
                     Mensaje("El Rango ingresado no es válido...", WinPopup1)
                     Me.TextBox5.Focus()
                     Exit Sub
