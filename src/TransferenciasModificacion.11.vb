@@ -229,7 +229,7 @@ Partial Public Class TransferenciasModificacion
             ' The last number is rewritten to cover exactly the cards found. Example: first
             ' 10000000100 with contador 25 gives 10000000124. This must happen before Hasta is
             ' read and before CargarTarjetasValidadas runs on that range.
-            TextBox20.Text = Val(TextBox9.Text) + (contador - 1)
+            TextBox20.Text = CStr(Val(TextBox9.Text) + (contador - 1)).PadLeft(TextBox9.Text.Trim.Length, "0"c)
             Dim Hasta As Long = Val(TextBox20.Text.Trim)
             Dim YaTieneCantidad As Decimal = 0
             Dim CodigoSucursal As Long = 0
