@@ -111,6 +111,10 @@ Partial Public Class Ajustes
     End Sub
 
     Private Sub pbAgregarSimcard_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbAgregarSimcard.Click
+        If RadioButton2.Checked AndAlso TextBox19.Text.Trim.Length > 0 AndAlso Val(TextBox19.Tag & "") = 0 Then
+            TextBox19.Focus()
+            Exit Sub
+        End If
         CargarSimCard()
 
     End Sub

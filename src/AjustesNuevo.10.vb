@@ -220,6 +220,7 @@ Partial Public Class AjustesNuevo
 
 #Region " AGREGAR SIMCARD "
     Private Sub pbAgregarSimcard_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pbAgregarSimcard.Click
+        If RadioButton2.Checked AndAlso TextBox19.Text.Trim.Length > 0 AndAlso Val(TextBox19.Tag & "") = 0 Then TextBox19.Focus() : Exit Sub
         CargarSimCard()
     End Sub
 #End Region

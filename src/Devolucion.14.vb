@@ -215,6 +215,10 @@ Partial Public Class Devolucion
         End If
     End Sub
     Private Sub pbAgregarSimcard_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbAgregarSimcard.Click
+        If TextBox5.Text.Trim.Length > 0 AndAlso Val(TextBox5.Tag & "") = 0 Then
+            TextBox5.Focus()
+            Exit Sub
+        End If
         CargarSimCard()
     End Sub
 

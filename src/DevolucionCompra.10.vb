@@ -530,6 +530,10 @@ Partial Public Class DevolucionCompra
   End Sub
 
   Private Sub pbAgregarSimcard_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbAgregarSimcard.Click
+    If Me.TextBox19.Text.Trim.Length > 0 AndAlso Val(Me.TextBox19.Tag & "") = 0 Then
+      Me.TextBox19.Focus()
+      Exit Sub
+    End If
     Call CargarSimCard()
   End Sub
 

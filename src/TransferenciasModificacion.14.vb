@@ -523,6 +523,10 @@ Partial Public Class TransferenciasModificacion
     End Sub
 
     Private Sub pbAgregarSimcard_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbAgregarSimcard.Click
+        If TextBox22.Text.Trim.Length > 0 AndAlso Val(TextBox22.Tag & "") = 0 Then
+            TextBox22.Focus()
+            Exit Sub
+        End If
         CargarSimCard()
     End Sub
 

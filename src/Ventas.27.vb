@@ -189,7 +189,7 @@ Partial Public Class Ventas
         End Select
     End Sub
     Private Sub CargarSimCard()
-        If TextBox19.Text.Trim.Length = 0 Then
+        If TextBox19.Text.Trim.Length = 0 OrElse Val(TextBox19.Tag & "") = 0 Then
             TextBox19.Focus()
             Exit Sub
         End If

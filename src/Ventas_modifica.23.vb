@@ -254,7 +254,7 @@ Partial Public Class Ventas_modifica
     End Sub
 
     Private Sub CargarSimCard()
-        If TextBox19.Text.Trim.Length = 0 Then
+        If TextBox19.Text.Trim.Length = 0 OrElse Val(TextBox19.Tag & "") = 0 Then
             TextBox19.Focus()
         Else
             detSimcard.DefaultView.RowFilter = "CodProducto = " & TextBox9.Tag & ""
