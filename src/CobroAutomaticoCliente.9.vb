@@ -36,6 +36,9 @@ Partial Public Class CobroAutomaticoCliente
         TxtMoneda11.Text = CotizacionDebito
         TxtMoneda14.Text = SaldoCuota
         TextBox21.Text = FecVcto
+        TextBox20.Tag = Fila("CodMoneda")
+        TextBox18.Tag = Fila("Codventa")
+        TextBox19.Tag = Fila("CodPagare")
         TextBox17.Focus()
         ' TxtMoneda9 is filled before this flag and before TotalFacturas, because TotalFacturas
         ' subtracts its value while the flag is 2.

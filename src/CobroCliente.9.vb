@@ -29,6 +29,9 @@ Partial Public Class CobroCliente
         TxtMoneda11.Text = detFactura.Rows(LineaFactu - 1).Item("CotizacionDebito")
         TxtMoneda14.Text = detFactura.Rows(LineaFactu - 1).Item("SaldoCuota")
         TextBox21.Text = detFactura.Rows(LineaFactu - 1).Item("FecVcto")
+        TextBox20.Tag = detFactura.Rows(LineaFactu - 1).Item("CodMoneda")
+        TextBox18.Tag = detFactura.Rows(LineaFactu - 1).Item("Codventa")
+        TextBox19.Tag = detFactura.Rows(LineaFactu - 1).Item("CodPagare")
 
         TextBox17.Focus()
         EstadoFactura = 2
