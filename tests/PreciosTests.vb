@@ -275,6 +275,23 @@ Public Class PreciosTests
         f.Close()
     End Sub
 
+    ' Prioridad de Precio: an order left empty is asked for, and nothing is saved.
+    <Fact>
+    Public Sub PrecioPrioridad_SinOrdenPideElOrden()
+        Sesion.Iniciar()
+        Dim f = Sesion.Abrir(Of Stock.PrecioPrioridad)()
+        Try
+            f.cmdNuevo.PerformClick()
+            Dim num = Unico("").Substring(4)
+            f.TextBox1.Text = num : f.TextBox2.Text = "MAYORISTA" : f.TextBox3.Text = ""
+            f.cmdGrabar.PerformClick()
+            Assert.Equal("Ingrese un orden mayor a cero", Aviso())
+            Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM PRECIOPRIORIDAD WHERE NUMPRIORIDAD = '" & num & "'")))
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
     ' Prioridad de Precio (nueva): an enabled priority keeps its dates.
     <Fact>
     Public Sub PrecioPrioridadNuevo_GrabaLaVigencia()

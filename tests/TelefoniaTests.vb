@@ -266,6 +266,54 @@ Public Class TelefoniaTests
         Assert.Equal(1, CInt(Sesion.Consultar("SELECT COUNT(*) FROM ADELANTOSDETALLE WHERE AGECOD = '" & agente & "2' AND CODOPERACION = " & cod)))
     End Sub
 
+    ' A sheet whose lines are all recorded for the month: nothing is imported and the user is told so.
+    <Fact>
+    Public Sub PlanillaAdelantos_TodoYaRegistradoLoAvisa()
+        Dim ruta = Adelantos("T" & Marca)
+        Dim f = NuevaPlanilla(ruta)
+        Ctl(f, "cmdGrabar").PerformClick()
+        Sesion.Esperar()
+        f.Close()
+        f.Dispose()
+        Dim g = NuevaPlanilla(ruta)
+        Try
+            Assert.Equal("Los datos que desea importar ya han sido registrados !!!", g.WinPopup1.WinPopupMensaje)
+        Finally
+            g.Close()
+            g.Dispose()
+        End Try
+    End Sub
+
+    ' Modificar with the detail grid sorted by the user (last line first): the amount typed for the
+    ' clicked row is saved on that row's agent, not on the table's first line.
+    <Fact>
+    Public Sub PlanillaAdelantos_GrillaOrdenadaModificaLaFilaVista()
+        Dim agente = "S" & Marca
+        Dim f = NuevaPlanilla(Adelantos(agente))
+        Try
+            Dim cod = CLng(f.TextBox3.Text)
+            Ctl(f, "cmdGrabar").PerformClick()
+            Sesion.Esperar()
+            Ctl(f, "cmdUltimo").PerformClick()
+            Ctl(f, "cmdModificar").PerformClick()
+            Dim vista = CType(CType(f.dgdetalle.BindingContext(f.dgdetalle.DataSource, f.dgdetalle.DataMember), CurrencyManager).List, DataView)
+            vista.Sort = "Lin DESC"
+            Assert.Equal(agente & "2", CStr(vista(0)("agecod")))
+            Dim celda = f.dgdetalle.GetCellBounds(0, 6)
+            Dim privado = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            f.GetType().GetMethod("dgDetalle_MouseUp", privado).Invoke(f, New Object() {f.dgdetalle, New MouseEventArgs(MouseButtons.Left, 1, celda.X + 2, celda.Y + 2, 0)})
+            f.TxtMoneda1.Text = "70000"
+            f.GetType().GetMethod("TextBox5_KeyPress", privado).Invoke(f, New Object() {Ctl(f, "TextBox5"), New KeyPressEventArgs(ChrW(13))})
+            f.GetType().GetMethod("TxtFocus_GotFocus", privado).Invoke(f, New Object() {f.TxtFocus, EventArgs.Empty})
+            Ctl(f, "cmdGrabar").PerformClick()
+            Assert.Equal(70000D, CDec(Sesion.Consultar("SELECT ADELANTO FROM ADELANTOSDETALLE WHERE CODOPERACION = " & cod & " AND AGECOD = '" & agente & "2'")))
+            Assert.Equal(150000D, CDec(Sesion.Consultar("SELECT ADELANTO FROM ADELANTOSDETALLE WHERE CODOPERACION = " & cod & " AND AGECOD = '" & agente & "1'")))
+        Finally
+            f.Close()
+            f.Dispose()
+        End Try
+    End Sub
+
     ' An operation with a payment already authorized can't be deleted; one without can.
     <Fact>
     Public Sub PlanillaAdelantos_EliminarSoloSinPagosAutorizados()
