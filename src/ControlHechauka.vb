@@ -15,6 +15,8 @@ Public Class ControlHechauka
 
     Dim directorio As String = ""
     Dim Archivos As OpenFileDialog
+    Private libroImportar As String = ""
+    Private hojaImportar As String = ""
     Public dtTelecel As New DataTable
     Public Orden As String
     Public CONT As Integer
@@ -780,6 +782,8 @@ ErrLeer:
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Me.Cursor = Cursors.WaitCursor
+        libroImportar = TextBox1.Text
+        hojaImportar = FlatComboBox1.Text
         Dim hiloOtroT As New System.Threading.Thread(AddressOf LeerArchivoTEMPORAL_LLAMAR)
         hiloOtroT.Start()
         hiloOtroT.Join()
@@ -787,7 +791,7 @@ ErrLeer:
     End Sub
 
     Private Sub LeerArchivoTEMPORAL_LLAMAR()
-        Call LeerArchivoTEMPORAL(TextBox1.Text, FlatComboBox1.Text, "")
+        Call LeerArchivoTEMPORAL(libroImportar, hojaImportar, "")
     End Sub
 
     Private Sub LeerArchivoTEMPORAL(ByVal libro As String, ByVal hoja As String, ByVal rango As String)

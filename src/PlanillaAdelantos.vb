@@ -9,6 +9,8 @@ Public Class PlanillaAdelantos
     Dim SentImportarExtracto As New SentOTTelecel.Orden
     Dim directorio As String = ""
     Dim Archivos As OpenFileDialog
+    Private libroImportar As String = ""
+    Private hojaImportar As String = ""
     Public dtExtractoCuenta As New DataTable
     Public Orden As String
     Public CONT As Integer
@@ -226,10 +228,10 @@ ErrHandler:
     End Sub
 
     ''' <summary>
-    ''' Reads the path and sheet from the controls on the worker thread.
+    ''' Uses the path and sheet copied from the controls on the UI thread before it started.
     ''' </summary>
     Private Sub LeerArchivoT()
-        LeerArchivo(TextBox1.Text, FlatComboBox1.Text, "")
+        LeerArchivo(libroImportar, hojaImportar, "")
     End Sub
 
     Private Sub LeerArchivo(ByVal libro As String, ByVal hoja As String, ByVal rango As String)
@@ -457,6 +459,8 @@ ErrHandler:
                 Exit Sub
             End If
             Me.Cursor = Cursors.WaitCursor
+            libroImportar = TextBox1.Text
+            hojaImportar = FlatComboBox1.Text
             Dim procesaArchivo As New System.Threading.Thread(AddressOf LeerArchivoT)
             procesaArchivo.Start()
             ' The table is complete once Join returns, so the caller can read dtExtractoCuenta

@@ -21,6 +21,8 @@ Public Class inventariomigr
     Dim SentRubro As New sentRubro.Rubro
     Dim directorio As String = ""
     Dim Archivos As System.Windows.Forms.OpenFileDialog
+    Private libroImportar As String = ""
+    Private hojaImportar As String = ""
     Public dtTelecel As New DataTable()
     Public Orden As String
     Public CONT As Integer
@@ -504,6 +506,8 @@ ManErr:
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Cursor = Cursors.WaitCursor
+        libroImportar = Me.TextBox1.Text
+        hojaImportar = Me.FlatComboBox1.Text
         Dim t As New Threading.Thread(AddressOf LeerArchivoTEMPORAL_LLAMAR)
         t.Start()
         t.Join()
@@ -511,7 +515,7 @@ ManErr:
     End Sub
 
     Private Sub LeerArchivoTEMPORAL_LLAMAR()
-        LeerArchivoTEMPORAL(Me.TextBox1.Text, Me.FlatComboBox1.Text, "")
+        LeerArchivoTEMPORAL(libroImportar, hojaImportar, "")
     End Sub
     ''' <summary>
     ''' This only writes INSERT statements for RUBRO, built from the first two columns, to the debug

@@ -23,6 +23,8 @@ Public Class productosplanilla
     Private SentRubro As New sentRubro.Rubro
     Dim directorio As String = ""
     Dim Archivos As System.Windows.Forms.OpenFileDialog
+    Private libroImportar As String = ""
+    Private hojaImportar As String = ""
     Public dtFennobex As New DataTable
     Public Orden As String
     Public CONT As Integer
@@ -780,17 +782,11 @@ ErrLeer:
 
     End Sub
 
-    ''' <summary>
-    ''' Join makes the UI thread wait until the sheet names are listed before focus moves on.
-    ''' </summary>
     Private Sub TextBox1_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.Validated
         directorio = TextBox1.Text
         If directorio <> "" Then
             FlatComboBox1.Items.Clear()
-            ' The worker reads directorio, which is set just above from the typed path.
-            Dim thdelemento As New Threading.Thread(AddressOf Me.LeerOtroT)
-            thdelemento.Start()
-            thdelemento.Join()
+            LeerOtroT()
             Me.Refresh()
         End If
         FlatComboBox1.Focus()
@@ -810,13 +806,15 @@ ErrLeer:
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Me.Cursor = Cursors.WaitCursor
+        libroImportar = TextBox1.Text
+        hojaImportar = FlatComboBox1.Text
         Dim thdelemento As New Threading.Thread(AddressOf Me.LeerArchivoTEMPORAL_LLAMAR)
         thdelemento.Start()
         thdelemento.Join()
         Me.Cursor = Cursors.Default
     End Sub
     Private Sub LeerArchivoTEMPORAL_LLAMAR()
-        Call LeerArchivoTEMPORAL(TextBox1.Text, FlatComboBox1.Text, "")
+        Call LeerArchivoTEMPORAL(libroImportar, hojaImportar, "")
     End Sub
     ''' <summary>
     ''' Only prints one INSERT statement per row to debug output, with column 0 as NUMRUBRO and
