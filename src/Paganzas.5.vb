@@ -208,12 +208,15 @@ Partial Public Class Paganzas
         If KeyAscii = 0 Then e.Handled = True
     End Sub
 
+    Private mFPAgregada As Boolean
+
     Public Sub AceptaFP()
         AgregarFP()
-        AgregarNuevaFP()
+        If mFPAgregada Then AgregarNuevaFP()
     End Sub
 
     Public Sub AgregarFP()
+        mFPAgregada = False
         Dim ImporteFP As Decimal, CotVenta As Decimal
 
         If TextBox51.Text.Length = 0 Then
@@ -254,6 +257,7 @@ Partial Public Class Paganzas
         MakeStyleFormaPago()
         ' The grid shows the "detFormaPago" table of myDataSet.
         dgformas.DataSource = myDataSet.tables("detFormaPago")
+        mFPAgregada = True
 
     End Sub
 

@@ -300,6 +300,7 @@ Partial Public Class Paganzas
                             End Select
                             AceptaFP()
                             TotalFP()
+                            If Not mFPAgregada Then Exit Sub
                             limpiarFP()
                             TextBox51.Focus()
                         End If
