@@ -15,8 +15,6 @@ Public Class ControlHechauka
 
     Dim directorio As String = ""
     Dim Archivos As OpenFileDialog
-    Private libroImportar As String = ""
-    Private hojaImportar As String = ""
     Public dtTelecel As New DataTable
     Public Orden As String
     Public CONT As Integer
@@ -782,8 +780,6 @@ ErrLeer:
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Me.Cursor = Cursors.WaitCursor
-        libroImportar = TextBox1.Text
-        hojaImportar = FlatComboBox1.Text
         Dim hiloOtroT As New System.Threading.Thread(AddressOf LeerArchivoTEMPORAL_LLAMAR)
         hiloOtroT.Start()
         hiloOtroT.Join()
@@ -791,7 +787,7 @@ ErrLeer:
     End Sub
 
     Private Sub LeerArchivoTEMPORAL_LLAMAR()
-        Call LeerArchivoTEMPORAL(libroImportar, hojaImportar, "")
+        Call LeerArchivoTEMPORAL(TextBox1.Text, FlatComboBox1.Text, "")
     End Sub
 
     Private Sub LeerArchivoTEMPORAL(ByVal libro As String, ByVal hoja As String, ByVal rango As String)

@@ -21,8 +21,6 @@ Public Class inventariomigr
     Dim SentRubro As New sentRubro.Rubro
     Dim directorio As String = ""
     Dim Archivos As System.Windows.Forms.OpenFileDialog
-    Private libroImportar As String = ""
-    Private hojaImportar As String = ""
     Public dtTelecel As New DataTable()
     Public Orden As String
     Public CONT As Integer
@@ -506,8 +504,6 @@ ManErr:
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Cursor = Cursors.WaitCursor
-        libroImportar = Me.TextBox1.Text
-        hojaImportar = Me.FlatComboBox1.Text
         Dim t As New Threading.Thread(AddressOf LeerArchivoTEMPORAL_LLAMAR)
         t.Start()
         t.Join()
@@ -515,7 +511,7 @@ ManErr:
     End Sub
 
     Private Sub LeerArchivoTEMPORAL_LLAMAR()
-        LeerArchivoTEMPORAL(libroImportar, hojaImportar, "")
+        LeerArchivoTEMPORAL(Me.TextBox1.Text, Me.FlatComboBox1.Text, "")
     End Sub
     ''' <summary>
     ''' This only writes INSERT statements for RUBRO, built from the first two columns, to the debug

@@ -23,8 +23,6 @@ Public Class productosplanilla
     Private SentRubro As New sentRubro.Rubro
     Dim directorio As String = ""
     Dim Archivos As System.Windows.Forms.OpenFileDialog
-    Private libroImportar As String = ""
-    Private hojaImportar As String = ""
     Public dtFennobex As New DataTable
     Public Orden As String
     Public CONT As Integer
@@ -806,15 +804,13 @@ ErrLeer:
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Me.Cursor = Cursors.WaitCursor
-        libroImportar = TextBox1.Text
-        hojaImportar = FlatComboBox1.Text
         Dim thdelemento As New Threading.Thread(AddressOf Me.LeerArchivoTEMPORAL_LLAMAR)
         thdelemento.Start()
         thdelemento.Join()
         Me.Cursor = Cursors.Default
     End Sub
     Private Sub LeerArchivoTEMPORAL_LLAMAR()
-        Call LeerArchivoTEMPORAL(libroImportar, hojaImportar, "")
+        Call LeerArchivoTEMPORAL(TextBox1.Text, FlatComboBox1.Text, "")
     End Sub
     ''' <summary>
     ''' Only prints one INSERT statement per row to debug output, with column 0 as NUMRUBRO and
