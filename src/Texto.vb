@@ -62,7 +62,7 @@ Public Class Texto
                 ' The path is stored only after a load that did not throw.
                 direccion = OpenFileDialog1.FileName
             Catch ex As ArgumentException
-                MessageBox.Show(ex.Message)
+                Mensaje(ex.Message)
             End Try
         End If
     End Sub
