@@ -58,6 +58,11 @@ Public Class CatalogoProductoTests
                 buscador.opDescripcion.Checked = True
                 buscador.TxtBuscar.Text = descripcion
                 Sesion.Esperar(1200)
+                ' Under load the search's timer and query can take longer: wait until the chosen row shows it.
+                Dim hasta As Date = Now.AddSeconds(10)
+                Do While Now < hasta AndAlso Not Muestra(buscador, descripcion)
+                    Sesion.Esperar()
+                Loop
                 Dim fila As Integer = buscador.dgResultado.CurrentRowIndex
                 Dim campos() As String = {"Codigo", "NumCodigo", "Descripcion"}
                 For i As Integer = 0 To 2
@@ -68,6 +73,14 @@ Public Class CatalogoProductoTests
             End Sub)
         Pulsar(f, boton)
     End Sub
+
+    Private Shared Function Muestra(ByVal buscador As Stock.BuscadoresGrilla, ByVal descripcion As String) As Boolean
+        Try
+            Return buscador.dgResultado.Item(buscador.dgResultado.CurrentRowIndex, 2).ToString.IndexOf(descripcion, StringComparison.OrdinalIgnoreCase) >= 0
+        Catch
+            Return False
+        End Try
+    End Function
 
     Private Shared Sub Campo(ByVal o As Object, ByVal nombre As String, ByVal valor As Object)
         o.GetType().GetField(nombre, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(o, valor)
