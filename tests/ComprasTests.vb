@@ -258,6 +258,11 @@ Public Class ComprasTests
                                                  g.optCampo4.Checked = True
                                                  g.TxtBuscar.Text = "F" & n
                                                  Sesion.Esperar(1500)
+                                                 ' Under load the search's timer and query can take longer: wait until the first row is the purchase.
+                                                 Dim limite As Date = Now.AddSeconds(10)
+                                                 Do While Now < limite AndAlso Celda(g, 6) <> "F" & n
+                                                     Sesion.Esperar()
+                                                 Loop
                                                  Dim campos() As String = {"Codigo", "NumCodigo", "Descripcion", "Campo1_clave", "Campo2_clave", "Campo3_clave", "Campo4_clave", "Campo5_clave"}
                                                  For k As Integer = 0 To 7
                                                      ComisionesTests.Campo(g, campos(k)).SetValue(g, g.dgResultado.Item(0, k).ToString.Trim)
@@ -272,6 +277,14 @@ Public Class ComprasTests
         Assert.Equal(CDec(c), Valor("SELECT CODCOMPRA FROM MOVIIMAGENMOVI WHERE CODIMAGEN = " & i))
         f.Close()
     End Sub
+
+    Private Shared Function Celda(ByVal g As Stock.BuscadoresGrilla2, ByVal columna As Integer) As String
+        Try
+            Return g.dgResultado.Item(0, columna).ToString.Trim
+        Catch
+            Return ""
+        End Try
+    End Function
 
     ' An order number typed in Digitalizar Compra finds its purchase and the supplier its payment
     ' order was made to.
