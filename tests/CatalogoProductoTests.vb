@@ -60,7 +60,7 @@ Public Class CatalogoProductoTests
                 Sesion.Esperar(1200)
                 ' Under load the search's timer and query can take longer: wait until the chosen row shows it.
                 Dim hasta As Date = Now.AddSeconds(10)
-                Do While Now < hasta AndAlso Not Muestra(buscador, descripcion)
+                Do While Now < hasta AndAlso Celda(buscador.dgResultado, buscador.dgResultado.CurrentRowIndex, 2).IndexOf(descripcion, StringComparison.OrdinalIgnoreCase) < 0
                     Sesion.Esperar()
                 Loop
                 Dim fila As Integer = buscador.dgResultado.CurrentRowIndex
@@ -74,11 +74,12 @@ Public Class CatalogoProductoTests
         Pulsar(f, boton)
     End Sub
 
-    Private Shared Function Muestra(ByVal buscador As Stock.BuscadoresGrilla, ByVal descripcion As String) As Boolean
+    ''' <summary>The text of a search grid's cell, or "" while the search has not loaded that row.</summary>
+    Friend Shared Function Celda(ByVal grilla As DataGrid, ByVal fila As Integer, ByVal columna As Integer) As String
         Try
-            Return buscador.dgResultado.Item(buscador.dgResultado.CurrentRowIndex, 2).ToString.IndexOf(descripcion, StringComparison.OrdinalIgnoreCase) >= 0
+            Return grilla.Item(fila, columna).ToString.Trim
         Catch
-            Return False
+            Return ""
         End Try
     End Function
 

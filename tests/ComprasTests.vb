@@ -260,7 +260,7 @@ Public Class ComprasTests
                                                  Sesion.Esperar(1500)
                                                  ' Under load the search's timer and query can take longer: wait until the first row is the purchase.
                                                  Dim limite As Date = Now.AddSeconds(10)
-                                                 Do While Now < limite AndAlso Celda(g, 6) <> "F" & n
+                                                 Do While Now < limite AndAlso CatalogoProductoTests.Celda(g.dgResultado, 0, 6) <> "F" & n
                                                      Sesion.Esperar()
                                                  Loop
                                                  Dim campos() As String = {"Codigo", "NumCodigo", "Descripcion", "Campo1_clave", "Campo2_clave", "Campo3_clave", "Campo4_clave", "Campo5_clave"}
@@ -277,14 +277,6 @@ Public Class ComprasTests
         Assert.Equal(CDec(c), Valor("SELECT CODCOMPRA FROM MOVIIMAGENMOVI WHERE CODIMAGEN = " & i))
         f.Close()
     End Sub
-
-    Private Shared Function Celda(ByVal g As Stock.BuscadoresGrilla2, ByVal columna As Integer) As String
-        Try
-            Return g.dgResultado.Item(0, columna).ToString.Trim
-        Catch
-            Return ""
-        End Try
-    End Function
 
     ' An order number typed in Digitalizar Compra finds its purchase and the supplier its payment
     ' order was made to.
