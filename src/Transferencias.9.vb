@@ -209,6 +209,7 @@ Partial Public Class Transferencias
                 'un try por las dudas q no haya rango o impresora definidos
                 Dim rangox As Object
                 rangox = funcion.Descripcion_Tabla("RANGOPORSUCURSAL", "TIPOCOMPROBANTE", "CODCOMPROBANTE", TextBox3.Tag, "" & CStr(EmpCodigo) & "")
+                Dim huboError As Boolean = False
                 Try
                     If UsuNivel = 2 Then
                         'no hace nada
@@ -250,6 +251,7 @@ Partial Public Class Transferencias
                         End If
                     End If
                 Catch
+                    huboError = True
                     Mensajes("Ha ocurrido un error con el nombre de impresora y el último número de comprobante")
                     nomImpresora = ""
                     TextBox3.Tag = 0
@@ -259,7 +261,9 @@ Partial Public Class Transferencias
                     NumeroSugerido = ""
                 Finally
                     If TextBox4.Text = "" Then
-                        Mensajes("Este comprobante no tiene un rango de número asignado")
+                        If Not huboError Then
+                            Mensajes("Este comprobante no tiene un rango de número asignado")
+                        End If
                         nomImpresora = ""
                         TextBox3.Tag = 0
                         TextBox3.Text = ""
