@@ -309,7 +309,7 @@ Partial Public Class TransferenciasModificacion
                 ds = New DataSet
                 row = Linea_6 - 1
                 detTemp = New DataTable
-                detTemp = detEquipoModificacion.Copy
+                detTemp = detEquipoModificacion
                 detTemp.DefaultView.RowFilter = "CODDSN = " & detDsn.Rows(row).Item("CODDSN") & " "
 
                 regexist = detTemp.DefaultView.Count > 0
@@ -321,7 +321,7 @@ Partial Public Class TransferenciasModificacion
                 detTemp.DefaultView.RowFilter = ""
 
                 For x = 0 To detEquipoModificacion.Rows.Count - 1
-                    detEquipoModificacion.Rows(row).Item("Lin") = x + 1
+                    detEquipoModificacion.Rows(x).Item("Lin") = x + 1
                 Next
                 detDsn.Rows(row).Delete()
                 EstadoDetalle6 = 0
