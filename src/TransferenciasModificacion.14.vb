@@ -373,6 +373,7 @@ Partial Public Class TransferenciasModificacion
         For I = 0 To detSimcard.Rows.Count - 1
             If TextBox22.Tag = detSimcard.Rows(I).Item("CodSimcard") Then
                 Mensajes("SIMCARD ya fue cargado en el detalle...")
+                detSimcard.DefaultView.RowFilter = ""
                 TextBox22.Focus()
                 Exit Sub
             End If
