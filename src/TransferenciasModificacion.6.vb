@@ -122,8 +122,13 @@ Partial Public Class TransferenciasModificacion
         EstadoDetalle7 = 0
         EstadoDetalle9 = 0
         EstadoDetalle10 = 0
-        ' Re-enables the header fields that DeshabilitarPaneles turns off.
+        ' Re-enables the fields that DeshabilitarPaneles turns off.
         ObjetosEstado(True)
+        HabilitarPaneles()
+        ' Header fields locked once the detail had lines become editable again.
+        TextBox5.ReadOnly = False
+        TxtMoneda1.ReadOnly = False
+        TxtMoneda2.ReadOnly = False
     End Sub
 
     Private Sub Texto()
@@ -603,7 +608,9 @@ Partial Public Class TransferenciasModificacion
             ' them for a new line.
             txtFocus.Text = "agregarNuevoDetalle()"
             agregarDetalle()
-            TextBox6.Focus()
+            If txtFocus.Text <> "nolimpia" Then
+                TextBox6.Focus()
+            End If
         End If
         If txtFocus.Text = "agregarNuevoDetalle()" Then
             agregarNuevoDetalle()
