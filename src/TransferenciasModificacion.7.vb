@@ -34,7 +34,7 @@ Partial Public Class TransferenciasModificacion
 
         If Me.TextBox4.Text = "" Then
             Mensajes("Ingrese un Número")
-            Me.TextBox3.Focus()
+            Me.TextBox4.Focus()
             Exit Sub
         End If
 
@@ -147,6 +147,7 @@ Partial Public Class TransferenciasModificacion
                 If detSimcard.DefaultView.Count <> detTransferencias.Rows(a)("Cantidad") Then
                     Mensajes("Cantidad de Códigos Generados no corresponde a la cantidad ingresada en el Detalle de la Transferencia...")
                     Me.dgDetalle.Select(a)
+                    detSimcard.DefaultView.RowFilter = ""
                     Exit Sub
                 End If
                 detSimcard.DefaultView.RowFilter = ""
