@@ -258,6 +258,7 @@ Partial Public Class TransferenciasModificacion
 
     Public Sub CotizacionMonedaProducto()
 
+        TxtMoneda15.Text = ""
         Dim dtCotizacion As New DataSet
         dtCotizacion = funcion.Moneda_Cotizacion(EmpCodigo, TextBox7.Tag, Fecha1.FechaCadena)
 
@@ -429,8 +430,14 @@ Partial Public Class TransferenciasModificacion
 
                 If TextBox7.Tag <> TextBox5.Tag Then
 
-                    Dim conversion As Decimal = Me.TxtMoneda15.Text
-                    Dim conversionSucursal As Decimal = Me.TxtMoneda1.Text
+                    Dim conversion As Decimal
+                    Dim conversionSucursal As Decimal
+                    If Not Decimal.TryParse(Me.TxtMoneda15.Text, conversion) OrElse Not Decimal.TryParse(Me.TxtMoneda1.Text, conversionSucursal) OrElse conversionSucursal = 0 Then
+                        limpiarDetalle()
+                        Mensajes("No existe una cotización cargada para la fecha " & Fecha1.FechaCadena & " , por favor ingrese una")
+                        TextBox6.Focus()
+                        Exit Sub
+                    End If
 
                     celcosto = (celcosto * conversion) / conversionSucursal
 
