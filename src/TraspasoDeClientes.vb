@@ -106,6 +106,6 @@ Public Class TraspasoDeClientes
     End Sub
 
     Private Sub TraspasoDeClientes_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
-        If sender.KeyChar = Keys.Escape Then Me.Close()
+        If AscW(e.KeyChar) = Keys.Escape Then Me.Close()
     End Sub
 End Class
