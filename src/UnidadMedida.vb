@@ -152,10 +152,12 @@ Public Class UnidadMedida
     Private Sub VerificarDatos()
         If CargarDatos = True Then
             ' dtCodigo must already exist, so Texto has to run before the first call. Each reload
-            ' replaces the table object, and BindingContext then starts the new table at its first
-            ' row.
+            ' replaces the table object, and BindingContext starts the new table at its first row,
+            ' so the earlier position is carried over to it.
+            Dim posicion As Integer = BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = sentenciaUnidadMedida.DsRecorrerCodigo(EmpCodigo)
+            BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If
