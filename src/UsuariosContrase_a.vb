@@ -548,7 +548,9 @@ Public Class UsuariosContraseña
     End Sub
 
     Private Sub TextBox4_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox4.Validated
-        Dim intIntento As Integer = 1
+        Static intIntento As Integer = 1
+        ' Closing validates this box again; the count is then already past the limit.
+        If intIntento > 3 Then Exit Sub
 
         Dim sentFuncion As New Funcion.Funcion
         Dim datRecUsuario As SqlClient.SqlDataReader
@@ -565,11 +567,11 @@ Public Class UsuariosContraseña
                 ContraseñaVerificada = (UsuCodigo <> 0)
 
             Catch
-                MsgBox("Verifique su clave, vuelva a intentarlo", MsgBoxStyle.Information, "Error")
                 UsuCodigo = 0
                 ContraseñaVerificada = False
             Finally
                 If UsuCodigo = 0 Then intIntento += 1 : datRecUsuario.Close() : sentFuncion.usuarioEncry(TextBox1.Text, TextBox4.Text, EmpCodigo).Close() : TextBox4.Focus()
+                If UsuCodigo <> 0 Then datRecUsuario.Close()
             End Try
         Else
             intIntento += 1
