@@ -81,7 +81,7 @@ Partial Public Class Ventas
                                         Mensajes("El registro no se ha eliminado")
                                     End If
                                 End If
-                                res = funcion.Validar_Tabla("ESTADO", "VENTAS", "CODVENTA", Val(TextBox1.Text), EmpCodigo) = 1
+                                res = Not res AndAlso funcion.Validar_Tabla("ESTADO", "VENTAS", "CODVENTA", Val(TextBox1.Text), EmpCodigo) = 1
 
                                 If res = True Then
                                     res1 = sentVentas.eliminarAnulado(Val(TextBox1.Text), TextBox17.Tag, Me.detVentas, Me.detCobranza, EmpCodigo, TextBox6.Tag, Me.TxtMoneda1.TxtMonedaBase, Me.TxtMoneda2.TxtMonedaBase, TextBox4.Text, TextBox3.Tag, UsuCodigo, Fecha1.FechaCadena, DateTimePicker1.Text, TxtMoneda12.TxtMonedaBase, TextBox2.Tag)
