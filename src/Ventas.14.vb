@@ -181,10 +181,13 @@ Partial Public Class Ventas
             If Not TextBox2.Text = "" Then
                 Dim cliente As String = funcion.ExecuteScalar("select RTRIM(ta1.DESTIPOATRIBUTO1) from clientes c join TIPOATRIBUTO1 ta1 on ta1.CODTIPOATRIBUTO1 = c.CODTIPOATRIBUTO1 where c.NUMCLIENTE = '" & TextBox2.Text.Replace("'", "''") & "' ")
 
-                ' Leaving here keeps the price list, credit and due days from the previously
-                ' loaded client.
+                ' The client is cleared before leaving, so no sale goes on under it with the price
+                ' list, credit and due days of the previously loaded client.
                 If cliente = "INACTIVO" Then
                     Call Principal.Mensaje("Cliente inactivo, no puede realizar ventas ni pedidos..")
+                    TextBox2.Tag = 0
+                    TextBox2.Text = ""
+                    Label19.Text = ""
                     TextBox2.Focus()
                     Exit Sub
                 End If
@@ -240,6 +243,7 @@ Partial Public Class Ventas
                 If Tag = 3 Then
                     If Not TextBox3.Text = "GIRC" And Not TextBox3.Text = "RC" Then
                         MsgBox("El tipo de comprobante debe ser GIRC o RC !!! " + vbCrLf + "  ", MsgBoxStyle.Critical, "Advertencia")
+                        TextBox3.Tag = 0
                         TextBox3.Text = ""
                         Label20.Text = ""
                         TextBox3.Focus()
