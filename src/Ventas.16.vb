@@ -100,7 +100,7 @@ Partial Public Class Ventas
 
 
                 ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-                Dim LINEADENEGOS As String = Nothing
+                Dim LINEADENEGOS As String = Funcion.Validar_Tabla("CODLINEANEGOCIO", "PRODUCTOS", "CODPRODUCTO", TextBox9.Tag, EmpCodigo)
                 If Not kit Then
                     LINEADENEGOS = Funcion.Validar_Tabla("CODLINEANEGOCIO", "PRODUCTOS", "CODPRODUCTO", TextBox9.Tag, EmpCodigo)
                     If LINEADENEGOS = 1 Then
