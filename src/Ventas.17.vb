@@ -16,7 +16,7 @@ Partial Public Class Ventas
     Private Function agregarNuevaCuota()
         If TxtMoneda13.Text.Length = 0 Then
             Mensajes("Debe cargar importe de Cuota")
-            TxtMoneda16.Focus()
+            TxtMoneda13.Focus()
             Exit Function
         ElseIf TextBox25.Text.Length = 0 Then
             Mensajes("Ingrese Fecha de Vencimiento")
@@ -193,7 +193,7 @@ Partial Public Class Ventas
             ' Column 0 holds the instalment number, which CargarLinea2 uses as a 1-based row
             ' index. A click outside any row makes this lookup fail; the empty Catch ignores it
             ' and leaves Linea_2 as it was.
-            Linea_2 = CInt(Me.DgCuotas.Item(HTI.Row, 0))
+            Linea_2 = Max(1, CInt(Me.DgCuotas.Item(HTI.Row, 0)))
             Me.DgCuotas.Select(HTI.Row)
             Me.CargarLinea2()
         Catch
@@ -612,7 +612,7 @@ Partial Public Class Ventas
 
             ' Runs even when the search was cancelled, so it reloads the number for whichever
             ' salesperson is already in Tag.
-            NROCEL = funcion.Descripcion_Tabla("CODVENDEDOR", "VENDEDOR", "NROCELULAR", TextBox7.Tag, EmpCodigo)
+            NROCEL = funcion.Descripcion_Tabla("NROCELULAR", "VENDEDOR", "CODVENDEDOR", TextBox7.Tag, EmpCodigo)
             e.Handled = True
         End If
 
