@@ -380,9 +380,9 @@ Partial Public Class Ventas
                     End If
                 End If
             Catch ex As Exception
-
+                Mensajes(ex.Message)
             Finally
-
+                If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
             End Try
         End If
     End Sub
