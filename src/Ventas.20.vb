@@ -140,10 +140,9 @@ Partial Public Class Ventas
                             txtPrecio.Text = Math.Round(u * e / b, canDecimales)
                             o = txtPrecio.Text
                             RetornarPrioridad = detPrecio.Rows(g)("CODPRIORIDAD")
-                            ' Setting a to 8 makes Next step a to 9, so the final rule still runs
-                            ' after this match. That rule replaces o and RetornarPrioridad with
-                            ' the last row's values.
-                            a = 8
+                            ' Setting a to 9 makes Next step a to 10, so the final rule does not
+                            ' run after this match.
+                            a = 9
                             Exit For
                         End If
                     Case 8
