@@ -60,7 +60,7 @@ Partial Public Class Ventas
                 ' 1 = 4000, rounded to canDecimalesRedondeo.
                 importeIngresado -= Math.Round(importeFormaCobro.Text * cotizacion1.Text / TxtMoneda1.Text, canDecimalesRedondeo)
                 CalcularVuelto()
-                TxtMoneda27.Text = importeIngresado
+                TxtMoneda27.Text = vuelto
                 TxtMoneda27.TextoSQL(TxtMoneda27.Text)
                 Label37.Text = TxtMoneda27.Text
 
@@ -394,7 +394,7 @@ Partial Public Class Ventas
             Dim intLinea As Integer = dtFormaCobro.Rows.Count + 1
             Dim dtrFilaFormaCobro As DataRow
             dtrFilaFormaCobro = dtFormaCobro.NewRow
-            ' When adding from the screen this is Count + 1. When loading it is the saved code.
+            ' When adding from the screen this is the highest Linea + 1. When loading it is the saved code.
             dtrFilaFormaCobro("Linea") = lineaCobro
             dtFormaCobro.Rows.Add(dtrFilaFormaCobro)
             dtFormaCobro.Rows(intLinea - 1)("CodForCobro") = codForCobro
@@ -466,9 +466,9 @@ Partial Public Class Ventas
             Mensajes("Ingrese un Importe")
             TxtMoneda28.Focus()
         Else
-            ' New lines are numbered Count + 1. While editing, the line picked in the grid is
-            ' kept.
-            If Not modificarFormaCobro Then lineaCobro = dtFormaCobro.Rows.Count + 1
+            ' New lines are numbered one above the highest Linea. While editing, the line picked
+            ' in the grid is kept.
+            If Not modificarFormaCobro Then lineaCobro = CInt(IIf(IsDBNull(dtFormaCobro.Compute("Max(Linea)", "")), 0, dtFormaCobro.Compute("Max(Linea)", ""))) + 1
             cotizacion1.Text = TxtMoneda30.Text
             cotizacion2.Text = TxtMoneda29.Text
             importeFormaCobro.Text = TxtMoneda28.Text
