@@ -25,7 +25,7 @@ Partial Public Class Ventas
     ''' </summary>
     Private Sub EliminarFormaCobroParaModificar()
         Dim i As Integer
-        For i = 0 To Me.dtFormaCobro.Rows.Count - 1
+        For i = Me.dtFormaCobro.Rows.Count - 1 To 0 Step -1
             Select Case Mid(Me.dtFormaCobro.Rows.Item(i).Item("FormaCobro"), 1, 3)
                 Case "CHE"
                     Me.EliminaChequeParaModificar(i)
@@ -42,6 +42,7 @@ Partial Public Class Ventas
         ' rounded to canDecimalesRedondeo places. For example, 50 at a Cotizacion1 of 20 with
         ' TxtMoneda1 at 4 gives 250.
         For i = 0 To Me.dtFormaCobro.Rows.Count - 1
+            If Me.dtFormaCobro.Rows.Item(i).RowState <> DataRowState.Deleted Then
             Me.cotizacion1.Text = Me.dtFormaCobro.Rows.Item(i).Item("Cotizacion1")
             Me.importeFormaCobro.Text = Me.dtFormaCobro.Rows.Item(i).Item("ImporteFormaCobro")
             ' The Text values multiply as Double, so Math.Round rounds half to even: 0.125 at two
@@ -49,6 +50,7 @@ Partial Public Class Ventas
             ' Math.Round accepts for Double. A TxtMoneda1 of zero makes the quotient infinite, and
             ' the conversion back to Decimal then throws OverflowException.
             Me.importeIngresado += Math.Round(Me.importeFormaCobro.Text * Me.cotizacion1.Text / Me.TxtMoneda1.Text, Me.canDecimalesRedondeo)
+            End If
         Next
         Me.TxtMoneda25.Text = Me.importeIngresado
         Me.TxtMoneda25.TextoSQL(Me.TxtMoneda25.Text)
@@ -153,7 +155,7 @@ Partial Public Class Ventas
         If Me.modificarCheque Then
             For i = 0 To Me.dtCheque.Rows.Count - 1
                 If Me.dtFormaCobro.Rows.Item(lineaCobro).Item("Linea") = Me.dtCheque.Rows.Item(i).Item("Linea") Then
-                    Me.dtCheque.Rows.Item(i).Item("Linea") = lineaCobro
+                    Me.dtCheque.Rows.Item(i).Item("Linea") = Me.dtFormaCobro.Rows.Item(lineaCobro).Item("Linea")
                     Me.dtCheque.Rows.Item(i).Item("CodBanco") = Me.codBanco
                     Me.dtCheque.Rows.Item(i).Item("Banco") = Me.Banco
                     Me.dtCheque.Rows.Item(i).Item("Numero") = Me.Cheque
@@ -526,10 +528,11 @@ Partial Public Class Ventas
 
         ' Bloque de codigo para detectar si la variable de tarjeta se ha ingresado antes
         For i = 0 To Me.dtTarjeta.Rows.Count - 1
-            If Me.codTarjeta = Me.dtTarjeta.Rows.Item(i).Item("CodTarjeta") Then
+            If (Not Me.modificarTarjeta OrElse Me.dtFormaCobro.Rows.Item(lineaCobro).Item("Linea") <> Me.dtTarjeta.Rows.Item(i).Item("Linea")) AndAlso Me.codTarjeta = Me.dtTarjeta.Rows.Item(i).Item("CodTarjeta") Then
                 If Me.Tarjeta = Me.dtTarjeta.Rows.Item(i).Item("Numero") Then
                     Me.TabControl1.SelectedTab = Me.TabPage4
                     Me.Mensajes("Ya ha ingresado esta Tarjeta")
+                    Me.aceptar = False
                     Me.TextBox31.Focus()
                     Exit Sub
                 End If
