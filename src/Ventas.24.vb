@@ -194,8 +194,10 @@ Partial Public Class Ventas
 
                 aux = TxtMoneda1.Text
                 importeAuxiliar = diferencia * aux
-                aux = TxtMoneda30.Text 'Cotizacion de la Forma de Cobro 
-                TxtMoneda28.Text = Math.Round(importeAuxiliar / aux, canDecimalesFormaCobro)
+                If IsNumeric(TxtMoneda30.Text) AndAlso CDbl(TxtMoneda30.Text) <> 0 Then
+                    aux = TxtMoneda30.Text 'Cotizacion de la Forma de Cobro 
+                    TxtMoneda28.Text = Math.Round(importeAuxiliar / aux, canDecimalesFormaCobro)
+                End If
 
             End If
 
