@@ -204,6 +204,7 @@ Partial Public Class Ventas
             dgSimcard.DataSource = detSimcard
             Exit Sub
         Else
+            detSimcard.DefaultView.RowFilter = ""
             Dim i As Integer
             For i = 0 To detSimcard.Rows.Count - 1 Step 1
                 If TextBox19.Tag = detSimcard.Rows(i)("CodSimcard") Then
@@ -380,6 +381,7 @@ Partial Public Class Ventas
             pross.StartInfo.FileName = "calc.exe"
             pross.StartInfo.Arguments = "  "
             pross.Start()
+            pross.Dispose()
         End If
 
         If e.KeyCode = 113 Then
@@ -468,7 +470,7 @@ Partial Public Class Ventas
                     End If
 
                     Panel1.Visible = True
-                    btAceptar.Focus()
+                    If cuentacuota > 0 Then btAceptar.Focus() Else NumericUpDown1.Focus()
                 End If
             End If
             If e.KeyCode = 27 Then
