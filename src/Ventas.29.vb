@@ -464,9 +464,12 @@ Partial Public Class Ventas
             TextBox9.Text = funcion.Descripcion_Tabla("CODIGOBARRA", "PRODUCTOS", "CODPRODUCTO", MANOOBRA, EmpCodigo)
             CantidadAux1 = 1
             RetornarPrioridad = TextBox14.Tag
-            Rdr.Read()
-            ImporteManoOBra = Rdr("IMPORTE")
-            Rdr.Close()
+            Try
+                Rdr.Read()
+                ImporteManoOBra = Rdr("IMPORTE")
+            Finally
+                Rdr.Close()
+            End Try
 
             If ImporteManoOBra = 0 Then
                 Mensajes("La O.T. nro " & TextBox39.Text & " no  tiene Importe Cargado...")
@@ -493,6 +496,8 @@ Partial Public Class Ventas
             txtFocus_GotFocus(Nothing, Nothing)
 
             If RadioButton1.Checked Then cmdCobro.Focus() Else Panel1.Visible = True
+        Else
+            Rdr.Close()
         End If
 
     End Sub
@@ -507,7 +512,7 @@ Partial Public Class Ventas
 
         Dim Rdr As SqlDataReader = sentVentas.ObtenerPedidosMateriales(TextBox39.Tag)
 
-        If Not Rdr.HasRows Then Exit Sub
+        If Not Rdr.HasRows Then Rdr.Close() : Exit Sub
 
         Try
             While (Rdr.Read())
@@ -543,6 +548,7 @@ Partial Public Class Ventas
 
             End While
         Catch ex As Exception
+            Mensajes(ex.Message)
         Finally
             Rdr.Close()
         End Try
@@ -592,7 +598,7 @@ Partial Public Class Ventas
             Next
 
         Catch ex As Exception
-
+            Mensajes(ex.Message)
         Finally
             MostrarPaneles = True
             ASR = 0
