@@ -27,6 +27,7 @@ Partial Public Class Ventas
             'si el producto es tarjeta
             If detVentas.Rows(i)("CodLinea") = TARJETAS Then
                 dr = sentVentas.ObtenerSubDetalles(TextBox40.Tag, 0, detVentas.Rows(i)("CodProducto"))
+                CantidadAux = 0
 
                 If dr.HasRows Then
                     While dr.Read
@@ -49,11 +50,11 @@ Partial Public Class Ventas
                         TextBox35.Tag = 0
                         TextBox35.Text = ""
                     End While
-                    dr.Close()
                     ' CantidadAux is reset after the card product, so the next card product sums
                     ' from zero.
                     CantidadAux = 0
                 End If
+                dr.Close()
 
                 'si el producto es simcard
             ElseIf detVentas.Rows(i)("CodLinea") = SIMCARD Then
@@ -206,6 +207,7 @@ Partial Public Class Ventas
                             ImprimirComprobantegiros()
                         Else
                             Mensaje(" Referencia de Transaccion No guardado Consulte con Administrador!! ", Nothing)
+                            TextBox18.Text = ""
                             Exit Sub
                         End If
                     End If
