@@ -39,9 +39,9 @@ Partial Public Class Ventas
                 stockDisponible = ValidarCantidad(detallePedido.Rows(k).Item("CODPRODUCTO"), Val(TextBox35.Tag), _
                            detallePedido.Rows(k).Item("CANTIDADPEDIDO"))
 
-                ' With no stock and stock control on, the product adds no line but the loop goes
-                ' on with the next product.
-                If stockDisponible = 0 And controlStock = 1 Then
+                ' With no stock (zero or below) and stock control on, the product adds no line but
+                ' the loop goes on with the next product.
+                If stockDisponible <= 0 And controlStock = 1 Then
                     MsgBox("El Producto " & detallePedido.Rows(k).Item("CODIGOBARRA") & " " & _
                             detallePedido.Rows(k).Item("DESPRODUCTO") & vbCrLf & "no tiene stock para cubrir este pedido." & _
                             vbCrLf & "El Producto no se incluirá en la factura.",
@@ -130,8 +130,8 @@ Partial Public Class Ventas
                             cmdAceptaFormaCobro.Enabled = True
 
                             MakeDataSet(detallePedido.Rows(k).Item("LINEANUMERO"))
-                            ' Stops taking lots once the remaining quantity is exactly zero.
-                            If cant = 0 Then Exit For
+                            ' Stops taking lots once the remaining quantity is zero or below.
+                            If cant <= 0 Then Exit For
                         Next
                     Else
                         TxtMoneda3.TextoSQL(cant)
@@ -220,14 +220,17 @@ Partial Public Class Ventas
     Private Sub CargarPedidosNOcubiertos()
 
         Dim f As New frmPedidoNoCubierto
-        ' The dialog gets the order code through TextBox2.Tag.
-        f.TextBox2.Tag = TextBox2.Tag
-        f.ShowDialog()
-        ' The dialog's table is read and loaded before the dialog is disposed, whatever way the
-        ' dialog was closed.
-        detPedidoNo = f.detPedidoNo
-        CargarDetalleVentaPedidoNoCubierto()
-        f.Dispose()
+        Try
+            ' The dialog gets the order code through TextBox2.Tag.
+            f.TextBox2.Tag = TextBox2.Tag
+            f.ShowDialog()
+            ' The dialog's table is read and loaded before the dialog is disposed, whatever way the
+            ' dialog was closed.
+            detPedidoNo = f.detPedidoNo
+            CargarDetalleVentaPedidoNoCubierto()
+        Finally
+            f.Dispose()
+        End Try
     End Sub
 
     ''' <summary>
