@@ -41,7 +41,7 @@ Partial Public Class Ventas
         End If
 
         If TxtMoneda8.Text <> "" Then
-            frm.TotalGravadaDebe = CDec(TxtMoneda8.Tag) + CDec(TxtMoneda11.Text)
+            frm.TotalGravadaDebe = CDec(TxtMoneda8.Tag) + If(TxtMoneda11.Text <> "", CDec(TxtMoneda11.Text), 0D)
         Else
             frm.TotalGravadaDebe = 0
         End If
@@ -75,17 +75,18 @@ Partial Public Class Ventas
         For i = 0 To detVentas.Rows.Count - 1 Step 1
             TotalExentaHaberAux = 0
             TotalGravadaHaberAux = 0
+            AuxInt = 0
 
             AuxCod = detVentas.Rows(i)("CodProducto")
-            NroCentroCeldaAux = Funcion.Descripcion_Tabla("CODCENTRO", "PRODUCTOS", "CODPRODUCTO", CodProducto, EmpCodigo)
-            CuentaVentaCelda = Funcion.Descripcion_Tabla("CUENTAVENTAPUBLICO", "PRODUCTOS", "CODPRODUCTO", CodProducto, EmpCodigo)
-            NumTipoGastoCelda = Funcion.Descripcion_Tabla("NUMTIPOGASTODET", "TIPOGASTODET", "CODPLANCUENTA", CodCentroCelda & "' --", EmpCodigo)
-            CodTipoGastoCelda = Funcion.Descripcion_Tabla("CODTIPOGASTODET", "TIPOGASTODET", "CODPLANCUENTA", CodCentroCelda & "' --", EmpCodigo)
+            NroCentroCeldaAux = Funcion.Descripcion_Tabla("CODCENTRO", "PRODUCTOS", "CODPRODUCTO", AuxCod, EmpCodigo)
+            CuentaVentaCelda = Funcion.Descripcion_Tabla("CUENTAVENTAPUBLICO", "PRODUCTOS", "CODPRODUCTO", AuxCod, EmpCodigo)
+            NumTipoGastoCelda = Funcion.Descripcion_Tabla("NUMTIPOGASTODET", "TIPOGASTODET", "CODPLANCUENTA", CuentaVentaCelda & "' --", EmpCodigo)
+            CodTipoGastoCelda = Funcion.Descripcion_Tabla("CODTIPOGASTODET", "TIPOGASTODET", "CODPLANCUENTA", CuentaVentaCelda & "' --", EmpCodigo)
             NroCentroCelda = Funcion.Descripcion_Tabla("NUMCENTRO", "CENTROCOSTO", "CODCENTRO", NroCentroCeldaAux & "' --", EmpCodigo)
 
             precioventaNeto = CDec(detVentas.Rows(i)("Precioventaneto"))
 
-            If Funcion.Validar_Tabla("CODIVA", "PRODUCTOS", "CODPRODUCTO", CodProducto, EmpCodigo) = 1 Then
+            If Funcion.Validar_Tabla("CODIVA", "PRODUCTOS", "CODPRODUCTO", AuxCod, EmpCodigo) = 1 Then
                 TotalExentaHaberAux = precioventaNeto
             Else
                 TotalGravadaHaberAux = precioventaNeto
@@ -93,7 +94,7 @@ Partial Public Class Ventas
 
 
             For j = 0 To dtTipoIngreso_Aux.Rows.Count - 1 Step 1
-                If dtTipoIngreso_Aux.Rows(j)("CODPLANCUENTA") = CodCentroCelda And _
+                If dtTipoIngreso_Aux.Rows(j)("CODPLANCUENTA") = CuentaVentaCelda And _
                 dtTipoIngreso_Aux.Rows(j)("CODTIPOGASTO") = CodTipoGastoCelda And _
                 dtTipoIngreso_Aux.Rows(j)("CODSUCURSAL") = Val(TextBox17.Tag) And _
                 dtTipoIngreso_Aux.Rows(j)("CODCENTRO") = NroCentroCeldaAux Then
@@ -109,14 +110,14 @@ Partial Public Class Ventas
                 newRow1 = dtTipoIngreso_Aux.NewRow()
                 newRow1("LIN") = i
                 dtTipoIngreso_Aux.Rows.Add(newRow1)
-                dtTipoIngreso_Aux.Rows(i)("CODPLANCUENTA") = CuentaVentaCelda
-                dtTipoIngreso_Aux.Rows(i)("IMPORTEEXENTA") = TotalExentaHaberAux
-                dtTipoIngreso_Aux.Rows(i)("IMPORTEGRAVADA") = TotalGravadaHaberAux
-                dtTipoIngreso_Aux.Rows(i)("CODTIPOGASTO") = CodTipoGastoCelda
-                dtTipoIngreso_Aux.Rows(i)("NUMTIPOGASTO") = NumTipoGastoCelda
-                dtTipoIngreso_Aux.Rows(i)("CODSUCURSAL") = TextBox17.Tag
-                dtTipoIngreso_Aux.Rows(i)("CODCENTRO") = NroCentroCeldaAux
-                dtTipoIngreso_Aux.Rows(i)("NUMCENTRO") = NroCentroCelda
+                newRow1("CODPLANCUENTA") = CuentaVentaCelda
+                newRow1("IMPORTEEXENTA") = TotalExentaHaberAux
+                newRow1("IMPORTEGRAVADA") = TotalGravadaHaberAux
+                newRow1("CODTIPOGASTO") = CodTipoGastoCelda
+                newRow1("NUMTIPOGASTO") = NumTipoGastoCelda
+                newRow1("CODSUCURSAL") = TextBox17.Tag
+                newRow1("CODCENTRO") = NroCentroCeldaAux
+                newRow1("NUMCENTRO") = NroCentroCelda
             End If
         Next i
 
@@ -265,9 +266,11 @@ Partial Public Class Ventas
         If Fecha3.ReadOnly = False And Fecha3.Text = "  /  /    " Or Fecha3.ReadOnly = False And Fecha3.TextLength <> 10 Then
             Mensaje("Debe cargar una Fecha de Vencimiento!!", WinPopup1)
             TextBox9.Focus()
+            Exit Sub
         Else
             If Fecha3.ReadOnly = True Then
                 Fecha3.Text = ""
+                Exit Sub
             End If
         End If
 
@@ -385,7 +388,7 @@ Partial Public Class Ventas
 
             TextBox46.Text = FolderBrowserDialog1.SelectedPath
         End If
-        If TextBox46.Text Is Nothing Then
+        If TextBox46.Text = "" Then
             Mensaje("No ha Seleccionado directorio para exportar")
         Else
         End If
@@ -421,7 +424,7 @@ Partial Public Class Ventas
                 Label93.Text = Campo_descripcion_tablas
             End If
 
-            NROCEL = Funcion.Descripcion_Tabla("CODVENDEDOR", "VENDEDOR", "NROCELULAR", TextBox47.Tag, EmpCodigo)
+            NROCEL = Funcion.Descripcion_Tabla("NROCELULAR", "VENDEDOR", "CODVENDEDOR", TextBox47.Tag, EmpCodigo)
 
             e.Handled = True
         End If
