@@ -40,7 +40,7 @@ Partial Public Class Ventas
         'Exentas
         Dim Exentas As Decimal = TxtMoneda6.Text
         Dim UltimoCosto As Decimal = TxtMoneda18.Text
-        Dim CostoPromedio As Decimal = TxtMoneda31.Text
+        Dim CostoPromedio As Decimal = If(TxtMoneda31.Text = "", 0D, CDec(TxtMoneda31.Text))
 
         'Iva al producto
         Dim PorIva As Decimal = TxtMoneda19.Text
@@ -178,6 +178,7 @@ Partial Public Class Ventas
             detVentas.Rows(Me.Linea - 1).Item("CantidadAux") = Cantidad
             detVentas.Rows(Me.Linea - 1).Item("FechaVcto") = Fecha3.Text
             detVentas.Rows(Me.Linea - 1).Item("Lote") = TextBox45.Text
+            principal_ = Me.Linea - 1
             Linea = 0
             LineaMaximo = EstadoDetalle
             EstadoDetalle = 0
@@ -276,6 +277,7 @@ Partial Public Class Ventas
                 detVentas.DefaultView.RowFilter = ""
 
 
+                dr_main = Nothing
                 If dr.HasRows And Not dr2.HasRows Then
 
                     If funcion.ExecuteScalar("SELECT MAX(CODPROMOCION) FROM PROMOCIONES  WHERE CODSUBCATEGORIA = " & (principal) & " " & _
@@ -319,7 +321,7 @@ Partial Public Class Ventas
                                         bandera4 = 1
                                         Do
                                             porcentajeDes4 = InputBox("Ingrese el porcentaje de descuento a aplicar", "Porcentaje", dr_main("PorcentajeDescuento"))
-                                        Loop While dr_main("PorcentajeDescuento") > porcentajeDes4
+                                        Loop While dr_main("PorcentajeDescuento") < porcentajeDes4
                                     End If
 
                                     If bandera4 > 0 Then
@@ -366,7 +368,7 @@ Partial Public Class Ventas
                                             detVentas.Rows(Me.Linea - 1).Item("Gravada") = TxtMoneda6.Text
                                             detVentas.Rows(Me.Linea - 1).Item("Iva") = Iva
                                         Else
-                                            detVentas.Rows(principal_).Item("PorDesc") = dr_main("PorcentajeDescuento")
+                                            detVentas.Rows(principal_).Item("PorDesc") = PorcentajeDes
                                             detVentas.Rows(principal_).Item("Descuento") = Descuentos2
                                             detVentas.Rows(principal_).Item("Exenta") = TxtMoneda5.Text
                                             detVentas.Rows(principal_).Item("Gravada") = TxtMoneda6.Text
@@ -425,10 +427,12 @@ Partial Public Class Ventas
                                             If PorIva_ = 0 Then
 
                                                 Exenta = Cantidad * Precio
+                                                Gravada = 0
 
                                             Else
 
                                                 Gravada = Cantidad * Precio
+                                                Exenta = 0
 
                                             End If
 
@@ -521,10 +525,12 @@ Partial Public Class Ventas
                                         If PorIva_ = 0 Then
 
                                             Exenta = Cantidad * Precio
+                                            Gravada = 0
 
                                         Else
 
                                             Gravada = Cantidad * Precio
+                                            Exenta = 0
 
                                         End If
 
@@ -629,7 +635,7 @@ Partial Public Class Ventas
                                                     Descuentos2 = Math.Round(Descuentos2, canDecimales)
 
                                                     'Importes.
-                                                    If TxtMoneda6.Text = 0 Then
+                                                    If detVentas.Rows(i2).Item("Gravada") = 0 Then
 
                                                         Exenta = Cantidad * Precio
                                                         Gravada = 0
@@ -643,12 +649,12 @@ Partial Public Class Ventas
                                                         precioAux = Precio - Descuentos
 
                                                         If ClienteExento <> 1 Then
-                                                            precioAux = precioAux / IvaSinDecuento
+                                                            precioAux = precioAux / (1 + CDec(detVentas.Rows(i2).Item("PorIva")) / 100)
                                                         Else
                                                             precioAux = precioAux
                                                         End If
 
-                                                        Iva = (Cantidad * precioAux * PorIva_) / 100
+                                                        Iva = (Cantidad * precioAux * CDec(detVentas.Rows(i2).Item("PorIva"))) / 100
 
                                                     End If
 
@@ -724,12 +730,12 @@ Partial Public Class Ventas
                                                 precioAux = Precio - Descuentos
 
                                                 If ClienteExento <> 1 Then
-                                                    precioAux = precioAux / IvaSinDecuento
+                                                    precioAux = precioAux / (1 + CDec(detVentas.Rows(i4).Item("PorIva")) / 100)
                                                 Else
                                                     precioAux = precioAux
                                                 End If
 
-                                                Iva = (Cantidad * precioAux * PorIva_) / 100
+                                                Iva = (Cantidad * precioAux * CDec(detVentas.Rows(i4).Item("PorIva"))) / 100
 
                                             End If
                                             detVentas.Rows(i4).Item("PorDesc") = 0
