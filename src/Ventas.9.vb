@@ -195,7 +195,7 @@ Partial Public Class Ventas
         ' A zero quantity stops the add. A zero price only warns and the line is still added.
         If TxtMoneda3.Text = 0 Then
             Mensajes("Ingrese la cantidad")
-            txtFocus.Text = "nolimpia"
+            txtFocus.Text = "nolimpiar"
             TxtMoneda3.Focus()
             Exit Sub
         End If
