@@ -364,7 +364,7 @@ Public Class VentasConfig
             Me.FlatComboBox1.Focus()
             Exit Sub
         End If
-        stocknegativo = 0
+        stocknegativo = IIf(Me.CheckBox2.Checked, 1, 0)
         If Me.TextBox1.Text.Trim() = "" Then
             Mensaje("Ingrese SIMCARD")
             Me.TextBox1.Focus()
@@ -606,7 +606,7 @@ Public Class VentasConfig
             Me.CheckBox1.Checked = False
 
         End If
-        Me.CheckBox2.Checked = False
+        Me.CheckBox2.Checked = (Val(TextBox8.Text.Trim) = 1)
 
         ' The bindings only copy the current row into the controls once. Clearing them leaves the
         ' values in place but unbound, so edits never write back into dtDescripcion, and Grabar
@@ -1035,7 +1035,7 @@ Public Class VentasConfig
     Private Sub TextBox4_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox4.KeyDown
         Select Case e.KeyCode
             Case System.Windows.Forms.Keys.Up
-                Me.Fecha1.Focus()
+                Me.Fecha3.Focus()
                 e.Handled = True
             Case System.Windows.Forms.Keys.Down
                 Me.TxtMoneda1.Focus()
@@ -1196,7 +1196,7 @@ Public Class VentasConfig
 
     Private Sub TextBox7_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox7.TextChanged
         If Val(Me.TextBox7.Text) = 0 Then
-
+            Me.RadioButton2.Checked = True
         End If
         If Val(Me.TextBox7.Text) = 1 Then
             Me.RadioButton1.Checked = True
