@@ -281,6 +281,7 @@ Public Class VentasTipoIngreso
 
             'se crea un detalle por cada detalle que tenga el cliente en su configuracion
             count = 0
+            Dim i As Integer
             For i = 0 To dtDetalleAux.Rows.Count - 1
 
                 NUMTIPOGASTODET = dtDetalleAux.Rows(i)("NUMTIPOGASTO")
@@ -482,7 +483,7 @@ Public Class VentasTipoIngreso
                 Me.TxtMoneda2.Focus()
                 e.Handled = True
             Case Keys.Down
-                Me.TextBox1.Focus()
+                Me.TextBox17.Focus()
                 e.Handled = True
         End Select
     End Sub
@@ -872,7 +873,7 @@ Public Class VentasTipoIngreso
         ElseIf TextBox1.Text = "" And ComboBox1.Tag = 1 Then
             Principal.Mensaje("Ingrese un Tipo de Gasto", WinPopup1)
             TextBox1.Focus()
-        ElseIf Val(TxtConta1.Tag) = 1 Then
+        ElseIf Val(TxtConta1.Tag) = 0 Then
             Principal.Mensaje("Ingrese una Cuenta", WinPopup1)
             TxtConta1.Focus()
         Else
