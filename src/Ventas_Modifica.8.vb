@@ -19,7 +19,7 @@ Partial Public Class Ventas_modifica
         CostoPromedio = CDec(TxtMoneda4.Text)
         IvaImpresiones = CDec(TxtMoneda6.Text)
         FactorDescuento = CDec(TxtMoneda18.Text)
-        PrecioVenta = CDec(TxtMoneda31.Text)
+        If TxtMoneda31.Text <> "" Then PrecioVenta = CDec(TxtMoneda31.Text)
         TasaIva = CDec(TxtMoneda19.Text)
         FactorIva = CDec(TxtMoneda22.Text)
         Exenta = CDec(TxtMoneda20.Text)
