@@ -49,7 +49,7 @@ Partial Public Class Ventas_modifica
             descuento = Math.Round(descuento, canDecimales)
             If cmdGrabar.Enabled = True Then
                 For k = 0 To detVentas.Rows.Count - 1
-                    detVentas.Rows(k).Item("Descuento") = descuento
+                    detVentas.Rows(k).Item("Descuento") = Math.Round(((CDec(detVentas.Rows(k).Item("Exenta")) + CDec(detVentas.Rows(k).Item("Gravada"))) * CDec(TxtMoneda17.Text)) / 100, canDecimales)
                     Dim vbruto As Decimal = 0
                     If detVentas.Rows(k).Item("PorIva") = "0" Then
                         vbruto = CDec(detVentas.Rows(k).Item("PrecioVentaBruto")) - CDec(Math.Round((CDec(detVentas.Rows(k).Item("PrecioVentaBruto")) * CDec(TxtMoneda17.Text)) / 100, canDecimales))
@@ -295,6 +295,7 @@ Partial Public Class Ventas_modifica
                     If precio < precioventalista Then
                         Mensajes("No puede ingresar precio menor al precio de lista sugerido")
                         TxtMoneda4.TextoSQL(precioventalista)
+                        precio = precioventalista
                         TxtMoneda4.Focus()
                     End If
                 End If
