@@ -383,6 +383,7 @@ Partial Public Class Ventas_modifica
                 Fecha1.Text = ""
                 Fecha1.Refresh()
                 Mensajes("La fecha introducida no es válida")
+                Exit Sub
             End If
             ' The stamp is found by document type in TextBox3.Tag and number in TextBox4. The
             ' number must fall between RANGO1 and RANGO2 of an active row, and "0" means no row
