@@ -347,8 +347,12 @@ Partial Public Class Ventas_modifica
                 End If
 
             Catch ex As Exception
-
+                Mensajes("A ocurrido un error al verificar la existencia del producto: " & ex.Message)
+                TextBox9.Focus()
             Finally
+                If dr IsNot Nothing AndAlso Not dr.IsClosed Then
+                    dr.Close()
+                End If
             End Try
         End If
 
