@@ -118,7 +118,7 @@ Partial Public Class Ventas_modifica
                             txtPrecio.Text = Math.Round(Precio * CotMoneda / precioGS, canDecimales)
                             SugerirPrecio = CDec(txtPrecio.Text)
                             RetornarPrioridad = detPrecio.Rows(fila)("CODPRIORIDAD")
-                            FilaPrecio = 8
+                            FilaPrecio = 9
                             'sugerir precio datos indicados
                             Exit For
                         End If
