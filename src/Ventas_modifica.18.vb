@@ -51,15 +51,19 @@ Partial Public Class Ventas_modifica
 
             DecimalMonedaCobro()
             importeFormaCobro.Text = TxtMoneda28.Text
-            ' Takes this line's converted amount back out of the running total while it is being
+            ' Takes this line's amount, converted as AgregarFormaCobro does, back out of the running total while it is being
             ' edited; AgregarFormaCobro adds it back, so skipping this would count the line twice.
             ' Example: 100 at Cotizacion1 40 with TxtMoneda1 1 removes 4000.
-            importeIngresado = importeIngresado - System.Math.Round(importeFormaCobro.Text * cotizacion1.Text / TxtMoneda1.Text, canDecimalesRedondeo)
+            If Moneda = TextBox6.Text Then
+                importeIngresado = importeIngresado - System.Math.Round(CDec(importeFormaCobro.Text), canDecimalesRedondeo)
+            Else
+                importeIngresado = importeIngresado - System.Math.Round(importeFormaCobro.Text * cotizacion1.Text / TxtMoneda1.Text, canDecimalesRedondeo)
+            End If
 
-            CalcularVuelto()
             TxtMoneda27.Text = importeIngresado
             TxtMoneda27.TextoSQL(TxtMoneda27.Text)
             Label37.Text = TxtMoneda27.Text
+            CalcularVuelto()
 
             Dim forma As String = Mid(TextBox23.Text.Trim, 1, 3)
 
@@ -520,8 +524,13 @@ Partial Public Class Ventas_modifica
         End If
 
         If modificarFormaCobro = False Then
-            ' A new line gets Count + 1; when editing, the number of the line under edit is kept.
-            lineaCobro = dtFormaCobro.Rows.Count + 1
+            ' A new line gets one more than the highest Linea in use; when editing, the number of the line under edit is kept.
+            Dim maxLinea As Object = dtFormaCobro.Compute("MAX(Linea)", "")
+            If IsDBNull(maxLinea) Then
+                lineaCobro = 1
+            Else
+                lineaCobro = CInt(maxLinea) + 1
+            End If
         End If
 
         ' The entered values go into the cotizacion and importe boxes because LimpiarFormaCobro
@@ -587,10 +596,10 @@ Partial Public Class Ventas_modifica
             If MsgBox("¿Esta seguro de eliminar esta Forma de Cobro?", _
                             MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Eliminar Factura ingresada") = MsgBoxResult.Yes Then
                 'Eliminación
-                parcial = dtFormaCobro.Rows(lineaCobro).Item("FormaCobro")
+                parcial = Mid(dtFormaCobro.Rows(lineaCobro).Item("FormaCobro").ToString.Trim, 1, 3)
 
-                ' Matched against the whole stored FormaCobro text, so these branches run only
-                ' when it is exactly "CHE", "TAR" or "NC".
+                ' Matched against the first three letters of the stored FormaCobro text, as when
+                ' the line is added.
                 Select Case parcial
 
                     Case "CHE"
