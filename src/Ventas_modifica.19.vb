@@ -7,7 +7,7 @@ Partial Public Class Ventas_modifica
         ' The detail row (cheque, card or credit note) is removed before its payment row is
         ' deleted. Each Elimina*ParaModificar call reads dtFormaCobro.Rows(i).Item("Linea") to
         ' find that detail row.
-        For i As Integer = 0 To dtFormaCobro.Rows.Count - 1
+        For i As Integer = dtFormaCobro.Rows.Count - 1 To 0 Step -1
             Select Case dtFormaCobro.Rows(i).Item("FormaCobro")
                 Case "CHE"
                     EliminaChequeParaModificar(i)
@@ -151,7 +151,7 @@ Partial Public Class Ventas_modifica
             'obtiene el valor de la formaCobro
             For i As Integer = 0 To dtCheque.Rows.Count - 1
                 If dtFormaCobro.Rows(lineaCobro).Item("Linea") = dtCheque.Rows(i).Item("Linea") Then
-                    dtCheque.Rows(i).Item("Linea") = lineaCobro
+                    dtCheque.Rows(i).Item("Linea") = dtFormaCobro.Rows(lineaCobro).Item("Linea")
                     dtCheque.Rows(i).Item("CodBanco") = codBanco
                     dtCheque.Rows(i).Item("Banco") = Banco
                     dtCheque.Rows(i).Item("Numero") = Cheque
@@ -531,13 +531,14 @@ Partial Public Class Ventas_modifica
         TipoTarjeta = Label56.Text.Trim
         Tarjeta = TextBox31.Text.Trim
 
-        ' A duplicate is the same card type code and trimmed number. Every row is compared, the
-        ' one being edited included, and aceptar is left as it was.
+        ' A duplicate is the same card type code and trimmed number. When editing, the row being
+        ' edited is skipped, and a duplicate sets aceptar to False.
         For i As Integer = 0 To dtTarjeta.Rows.Count - 1
-            If codTarjeta = dtTarjeta.Rows(i).Item("CodTarjeta") Then
+            If (modificarTarjeta = False OrElse dtFormaCobro.Rows(lineaCobro).Item("Linea") <> dtTarjeta.Rows(i).Item("Linea")) AndAlso codTarjeta = dtTarjeta.Rows(i).Item("CodTarjeta") Then
                 If Tarjeta = dtTarjeta.Rows(i).Item("Numero") Then
                     TabControl1.SelectedTab = TabPage4
                     Mensajes("Ya ha ingresado esta Tarjeta")
+                    aceptar = False
                     TextBox31.Focus()
                     Exit Sub
                 End If
