@@ -136,7 +136,8 @@ Partial Public Class Ventas_modifica
             TxtMoneda30.TextoSQL(TxtMoneda30.Text)
             TxtMoneda29.TextoSQL(TxtMoneda29.Text)
         Catch
-
+            TxtMoneda30.Text = ""
+            TxtMoneda29.Text = ""
         Finally
             ' An empty rate box gets the same treatment, whether the query failed or returned no
             ' row for the date.
@@ -184,10 +185,12 @@ Partial Public Class Ventas_modifica
                 ' In another currency, the remaining difference is multiplied by TxtMoneda1 and
                 ' divided by the buy rate in TxtMoneda30. For example, 100 × 40 / 20 = 200, then
                 ' rounded to canDecimalesFormaCobro places.
-                aux = TxtMoneda1.Text
-                importeAuxiliar = diferencia * aux
-                aux = TxtMoneda30.Text
-                TxtMoneda28.Text = Math.Round((importeAuxiliar / aux), canDecimalesFormaCobro)
+                If IsNumeric(TxtMoneda30.Text) AndAlso CDec(TxtMoneda30.Text) <> 0 Then
+                    aux = TxtMoneda1.Text
+                    importeAuxiliar = diferencia * aux
+                    aux = TxtMoneda30.Text
+                    TxtMoneda28.Text = Math.Round((importeAuxiliar / aux), canDecimalesFormaCobro)
+                End If
             End If
             TxtMoneda28.TextoSQL(TxtMoneda28.Text)
         End If
@@ -523,7 +526,7 @@ Partial Public Class Ventas_modifica
     End Sub
     Private Sub TextBox23_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox23.KeyDown
         If e.KeyCode = Keys.Up Then
-            TextBox28.Focus()
+            TxtMoneda28.Focus()
         ElseIf e.KeyCode = Keys.Down Then
             TextBox24.Focus()
         End If
