@@ -513,7 +513,6 @@ Partial Public Class Ventas_modifica
             Else
                 Me.pbAgregarDsn.Focus()
             End If
-            pbAgregarDsn.Focus()
         End If
         If KeyAscii = 42 Then
             MdBuscador.Buscar_Tabla("EQUIPOSSTOCK E INNER JOIN PRODUCTOS P ON E.CODPRODUCTO = P.CODPRODUCTO  LEFT OUTER JOIN COMPRAS C ON E.CODCOMPRA = C.CODCOMPRA ", "P.DESPRODUCTO", "E.CODEQUIPO", "ESN", "Buscar ESN", "E.CODSUCURSAL = " & Me.TextBox35.Tag & " AND E.ESTADO = 0 AND E.CODPRODUCTO  = " & Me.TextBox9.Tag & " ---- ", "", "", "", "", "", "", "", "", "", "", "")
