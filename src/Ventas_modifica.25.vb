@@ -231,7 +231,7 @@ Partial Public Class Ventas_modifica
     End Sub
 
     Private Sub cmdAceptarNumero_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAceptarNumero.Click
-        If TextBox38.Text.Trim.Length > 4 And TextBox38.Text.Trim.Length < 10 Then
+        If (TextBox38.Text.Trim.Length > 0 And TextBox38.Text.Trim.Length < 3) Or (TextBox38.Text.Trim.Length > 4 And TextBox38.Text.Trim.Length <> 10) Then
             Mensajes("El número debe tener 10 digitos...")
             TextBox38.Focus()
         Else
@@ -380,9 +380,10 @@ Partial Public Class Ventas_modifica
 
 
     Private Sub TextBox40_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox40.Validated
-        If detVentas.Rows.Count > 0 Then
+        If detVentas.Rows.Count > 0 And TextBox40.Text.Trim.Length > 0 Then
             Mensaje("El detalle de Ventas ya contiene Lineas...Verifique!!!")
             TextBox40.Text = ""
+            TextBox40.Tag = 0
             TextBox9.Focus()
             Exit Sub
         End If
