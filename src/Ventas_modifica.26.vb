@@ -43,6 +43,8 @@ Partial Public Class Ventas_modifica
                 Panel1.Visible = True
             End If
 
+        Else
+            dr.Close()
         End If
     End Sub
 
@@ -51,7 +53,10 @@ Partial Public Class Ventas_modifica
         TextBox2_Validated(Nothing, Nothing)
         Dim dr As SqlDataReader
         dr = sentVentas.ObtenerPedidosMateriales(TextBox39.Tag)
-        If Not dr.HasRows Then Exit Sub
+        If Not dr.HasRows Then
+            dr.Close()
+            Exit Sub
+        End If
         Try
 
             Do While dr.Read
@@ -88,7 +93,7 @@ Partial Public Class Ventas_modifica
 
             Loop
         Catch ex As Exception
-
+            Mensajes(ex.Message)
         Finally
             dr.Close()
         End Try
@@ -137,7 +142,8 @@ Partial Public Class Ventas_modifica
             Next
 
         Catch ex As Exception
-
+            Mensajes(ex.Message)
+            Exit Sub
         Finally
             MostrarPaneles = True
 
@@ -177,9 +183,9 @@ Partial Public Class Ventas_modifica
 
 
                     Loop
-                    dr.Close()
                     CantidadAux = 0
                 End If
+                dr.Close()
             ElseIf detVentas.Rows(i)("CodLinea") = SIMCARD Then
                 Dim dr As SqlDataReader
                 dr = sentVentas.ObtenerSubDetalles(TextBox40.Tag, 1, detVentas.Rows(i)("CodProducto"))
@@ -200,8 +206,8 @@ Partial Public Class Ventas_modifica
                         TextBox19.Text = ""
                         TextBox19.Tag = 0
                     Loop
-                    dr.Close()
                 End If
+                dr.Close()
 
             ElseIf detVentas.Rows(i)("CodLinea") = ESN Then
                 Dim dr As SqlDataReader
@@ -222,8 +228,8 @@ Partial Public Class Ventas_modifica
                         TextBox21.Tag = 0
 
                     Loop
-                    dr.Close()
                 End If
+                dr.Close()
             End If
         Next
         CapturarRangos()
