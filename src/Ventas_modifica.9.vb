@@ -264,6 +264,7 @@ Partial Public Class Ventas_modifica
             ' mode.
             If sentVentas.MODIFICAR_CABECERA(TextBox1.Text, UsuCodigo, EmpCodigo, TextBox17.Tag, detCobranza, dtFormaCobro, dtCheque, dtTarjeta, dtNotaCredito, TextBox13.Text, TextBox3.Tag, Label61.Text, CDate(Fecha1.FechaCadena), DateTimePicker1.Text, TxtMoneda1.TxtMonedaBase, TxtMoneda2.TxtMonedaBase, TextBox6.Tag, vuelto, NumCaja, TextBox2.Tag) = -1 Then
                 TextBox4.Visible = True
+                TextBox42.Visible = False
                 Mensaje("Registro Modificado", WinPopup1)
             Else
                 Mensaje("Registro No se Modifico", WinPopup1)
