@@ -29,12 +29,12 @@ Public Class Tcp
                 messagedata = New System.Text.ASCIIEncoding().GetBytes(Envio)
                 ns.Write(messagedata, 0, messagedata.Length)
                 ReDim returndata(client.ReceiveBufferSize)
-                ' One read only, so a longer or split reply is cut. Unread bytes stay zero and
-                ' remain in the string.
-                ns.Read(returndata, 0, client.ReceiveBufferSize)
-                mm = System.Text.ASCIIEncoding.ASCII.GetString(returndata)
+                ' One read only, so a longer or split reply is cut. Only the bytes
+                ' actually read are decoded.
+                Dim leidos As Integer = ns.Read(returndata, 0, client.ReceiveBufferSize)
+                mm = System.Text.ASCIIEncoding.ASCII.GetString(returndata, 0, leidos)
                 ' An acknowledgement leaves the result Nothing.
-                If mm <> """Aknowloedge" Then result = mm
+                If mm <> "Aknowloedge" Then result = mm
             Else
                 If Not ns.CanRead Then
                     result = "Error:You can not write data to this stream" & vbCrLf
@@ -48,6 +48,8 @@ Public Class Tcp
             End If
         Catch ef As Exception
             result = "Error:" & ef.ToString & vbCrLf
+        Finally
+            client.Close()
         End Try
         Return result
     End Function
