@@ -533,7 +533,7 @@ Partial Public Class controlcomisiones
         CargarDatos = True
 
         ' After a modification the record stays on screen and only the mode resets. After an
-        ' insert the form is cleared and the list moves to its last position.
+        ' insert the list is reloaded and its last row, the new import, is shown.
         If cmdGrabar.Text = "&Grabar Mod." Then
             cmdGrabar.Text = "&Grabar"
         Else
@@ -543,7 +543,9 @@ Partial Public Class controlcomisiones
             actualizaDetalle = False
             actualizaDetalle = True
 
+            VerificarDatos()
             Me.BindingContext(dtCodigo).Position() = Me.BindingContext(dtCodigo).Count - 1
+            AsignarDataBinds()
 
         End If
 
