@@ -183,7 +183,7 @@ Partial Public Class controlcomisiones
                     ' The net is facsistema - descuento - retención, and it must be above zero and
                     ' no more than apagar. Example: 1000 - 100 - 50 = 850, so the row toggles only
                     ' if apagar is at least 850. These columns hold strings, so a non-numeric
-                    ' value fails on conversion and the empty Catch below swallows it.
+                    ' value fails on conversion and the Catch below reports it.
                     If ((fac - des) - ret) <= apa Then
                         If (((fac - des) - ret) > 0) Then
                             If dtDetalle.Rows(myHitInfo.Row)("CONCILIAR") = False Then
@@ -231,6 +231,7 @@ Partial Public Class controlcomisiones
 
 
             Catch ex As Exception
+                MsgBox(ex.ToString)
             End Try
         End If
     End Sub
@@ -253,7 +254,7 @@ Partial Public Class controlcomisiones
                 ' expects. The search stops at the first matching Comprobante.
                 For i = 1 To dtDetalle.Rows.Count
                     If LTrim((numero.Trim)) = LTrim(dtDetalle.Rows(i - 1)("Comprobante")).Trim Then
-                        dgdetalle.Select(i)
+                        dgdetalle.Select(i - 1)
                         linea = i
                         Exit Sub
 
@@ -261,7 +262,7 @@ Partial Public Class controlcomisiones
                 Next
 
             Catch ex As Exception
-                ' Unlike the detail grid handler, failures here are shown to the user.
+                ' As in the detail grid handler, failures here are shown to the user.
                 MsgBox(ex.ToString)
             End Try
         End If
