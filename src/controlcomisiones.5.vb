@@ -165,8 +165,8 @@ Partial Public Class controlcomisiones
         Dim lin As DataGridCell
         Dim j As Integer
         If dtDuplicado.Rows.Count <> 0 Then
-            DgDetalle2.DataSource = dtDetalle
-            j = dtDetalle.Rows.Count - 1
+            DgDetalle2.DataSource = dtDuplicado
+            j = dtDuplicado.Rows.Count - 1
             lin = New DataGridCell(j, 0)
             DgDetalle2.CurrentCell = lin
         Else
@@ -361,10 +361,10 @@ Partial Public Class controlcomisiones
         With dtDetalle
             If .Rows.Count > 0 Then
                 For contador = 1 To .Rows.Count
-                    ' Only the stored code is trimmed. The typed text is compared exactly as
-                    ' entered, including case and spaces, so padded input finds nothing.
+                    ' Both the stored code and the typed text are trimmed. The comparison is
+                    ' otherwise exact, including case.
                     CodigoEnContador = AllTrim(dtDetalle.Rows(contador - 1).Item("agecod"))
-                    If CodigoEnContador = TextBox16.Text Then
+                    If CodigoEnContador = TextBox16.Text.Trim Then
                         encontrado = 1
                         ' Exit For leaves contador on the matching 1-based position, which is used
                         ' below as a row index.
