@@ -18,19 +18,21 @@ Partial Public Class Devolucion
             If msj.DialogResult = Windows.Forms.DialogResult.Yes Then ' Es bonificado
                 Dim dsProds As New DataSet
                 Dim i As Integer = Linea - 1
+                Dim estadoPrevio As Integer = EstadoDetalle
                 Try
                     ' EstadoDetalle is set to 9 before the handlers below are replayed, so keep
                     ' this order.
                     EstadoDetalle = 9
                     ' The Validated handlers are called directly with Nothing arguments. An
-                    ' exception from any of them is reported as no line being selected.
+                    ' exception from any of them is reported, and a state still at 9 is set back.
                     TextBox9_Validated(Nothing, Nothing)
                     TxtMoneda3_Validated(Nothing, Nothing)
                     txtmoneda4_Validated(Nothing, Nothing)
                     txtFocus.Text = "linea"
                     txtFocus_GotFocus(Nothing, Nothing)
                 Catch ex As Exception
-                    Mensajes("Seleccione una linea!")
+                    If EstadoDetalle = 9 Then EstadoDetalle = estadoPrevio
+                    Mensajes(ex.Message)
                 End Try
 
             Else
@@ -88,6 +90,7 @@ Partial Public Class Devolucion
             Catch ex As Exception
                 MsgBox(ex.ToString)
             End Try
+            reporte.Dispose()
             a += 1
         End While
     End Sub
