@@ -297,7 +297,7 @@ Public Class frmMensaje
             End If
 
             If ctl.GetType.Name = "CheckBox" Then
-                ctl.Font = New System.Drawing.Font("Microsoft Sans Serif", Fuente1, Drawing.FontStyle.Regular, Drawing.GraphicsUnit.Point, CType(0, Byte))
+                ctl.Font = New System.Drawing.Font("Microsoft Sans Serif", Fuente4, Drawing.FontStyle.Regular, Drawing.GraphicsUnit.Point, CType(0, Byte))
                 ctl.ForeColor = System.Drawing.Color.FromArgb(ElFunciones.ColorRed(CONCOLOR4), ElFunciones.ColorGreen(CONCOLOR4), ElFunciones.ColorBlue(CONCOLOR4))
             End If
 
@@ -350,7 +350,7 @@ Public Class frmMensaje
             ' Only "add" elements are read. Each must carry key and value attributes, or the
             ' .Value access throws. If a key repeats, the last entry wins.
             If elem.Name = "add" Then
-                If elem.Attributes.GetNamedItem("key").Value = "frmMensaje" Then
+                If elem.Attributes.GetNamedItem("key").Value = "frmMensajeEstado" Then
                     If elem.Attributes.GetNamedItem("value").Value = "1" Then
                         Me.WindowState = FormWindowState.Maximized
                     Else
