@@ -181,7 +181,7 @@ Public Class frmMensajeSiNo
         mydoc.Load(Fi.FullName)
         For Each nodo As Xml.XmlNode In mydoc("configuration")("Usuario")
             If nodo.Name = "add" Then
-                If nodo.Attributes.GetNamedItem("key").Value = "frmMensajeSiNoEstado" Then
+                If nodo.Attributes.GetNamedItem("key").Value = "frmMensajeSiNo" Then
                     If Me.WindowState = FormWindowState.Maximized Then
                         nodo.Attributes.GetNamedItem("value").Value = "1"
                     Else
@@ -189,10 +189,10 @@ Public Class frmMensajeSiNo
                     End If
                 End If
 
-                If nodo.Attributes.GetNamedItem("key").Value = "VentasColor1" Then
+                If nodo.Attributes.GetNamedItem("key").Value = "frmMensajeSiNoColor1" Then
                     nodo.Attributes.GetNamedItem("value").Value = Me.color1
                 End If
-                If nodo.Attributes.GetNamedItem("key").Value = "VentasColor2" Then
+                If nodo.Attributes.GetNamedItem("key").Value = "frmMensajeSiNoColor2" Then
                     nodo.Attributes.GetNamedItem("value").Value = Me.color2
                 End If
 
