@@ -79,12 +79,9 @@ Partial Public Class myCrystalReportViewer
     End Sub
 
     Private Sub CrystalReportViewer1_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles CrystalReportViewer1.MouseMove
-        MsgBox("hola")
     End Sub
 
     Private Sub myCrystalReportViewer_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
-        MsgBox("hola")
-
     End Sub
 
 
