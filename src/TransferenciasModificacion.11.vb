@@ -140,7 +140,7 @@ Partial Public Class TransferenciasModificacion
                 ' A range is rejected if it overlaps an existing range for the
                 ' same product. The check only runs when EstadoDetalle2 = 0, so editing a row
                 ' skips it.
-                If ((((CDbl(TextBox9.Text.Trim) <= CDbl(detTarjeta.Rows(A).Item("HastaCodigo"))) And (CDbl(TextBox20.Text.Trim) >= CDbl(detTarjeta.Rows(A).Item("DesdeCodigo")))) And EstadoDetalle2 = 0) And detTarjeta.Rows(A).Item("CodProducto") = TextBox6.Tag) Then
+                If ((((Val(TextBox9.Text.Trim) <= CDbl(detTarjeta.Rows(A).Item("HastaCodigo"))) And (Val(TextBox20.Text.Trim) >= CDbl(detTarjeta.Rows(A).Item("DesdeCodigo")))) And EstadoDetalle2 = 0) And detTarjeta.Rows(A).Item("CodProducto") = TextBox6.Tag) Then
                     Mensajes("El Rango ingresado no es válido...")
                     TextBox9.Focus()
                     Exit Sub
