@@ -225,11 +225,11 @@ Public Class VendedoresUtilidad
         Fecha1.ResetText()
         Fecha2.ResetText()
 
-        ' These literals are day/month/year. "31/12/" & year parses only when the current culture
-        ' reads the day first. The default range is the whole current calendar year, which
+        ' These values are day/month/year. The end date is built from its parts, so it does not
+        ' depend on the current culture. The default range is the whole current calendar year, which
         ' Validaciones accepts.
         Fecha1.Text = CDate("01/01/" & Now.Year).ToShortDateString
-        Fecha2.Text = CDate("31/12/" & Now.Year).ToShortDateString
+        Fecha2.Text = New Date(Now.Year, 12, 31).ToShortDateString
 
 
 
