@@ -197,10 +197,9 @@ Public Class EstadisticoComprasCantidad
         Me.Fecha2.ResetText()
 
         ' The default range is the current calendar year, which passes the same-year rule in
-        ' Validaciones. The literal is read day first, so under a month-first culture CDate cannot
-        ' parse "31/12/".
+        ' Validaciones.
         Me.Fecha1.Text = CDate("01/01/" & CStr(Now.Year)).ToShortDateString
-        Me.Fecha2.Text = CDate("31/12/" & CStr(Now.Year)).ToShortDateString
+        Me.Fecha2.Text = New Date(Now.Year, 12, 31).ToShortDateString
         ' The defaults are a title on every page and alphabetical order.
         Me.FlatCheckBox1.Checked = True
         Me.RadioButton1.Checked = True

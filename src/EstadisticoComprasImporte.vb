@@ -164,9 +164,8 @@ Public Class EstadisticoComprasImporte
         Fecha2.ResetText()
         Fecha1.Text = CDate("01/01/" & Now.Year).ToShortDateString
         ' Fecha2 must be filled before MonedaPredeterminada runs below, because the exchange rate
-        ' is looked up for Fecha2's date. Both strings are parsed with the current culture, so
-        ' they assume day-first date order.
-        Fecha2.Text = CDate("31/12/" & Now.Year).ToShortDateString
+        ' is looked up for Fecha2's date.
+        Fecha2.Text = New Date(Now.Year, 12, 31).ToShortDateString
         FlatCheckBox1.Checked = True
         RadioButton1.Checked = True
         RadioButton3.Checked = True

@@ -179,11 +179,10 @@ Public Class EstadisticoVentasCantidad
         Label24.Text = ""
         Fecha1.ResetText()
         Fecha2.ResetText()
-        ' Both literals are read day-first. They parse only under a culture that orders dates
-        ' day/month/year. The defaults, 1 January to 31 December of the current year, pass the
-        ' same-year check in Validaciones.
+        ' The defaults, 1 January to 31 December of the current year, pass the same-year check in
+        ' Validaciones.
         Fecha1.Text = CDate("01/01/" & Now.Year).ToShortDateString
-        Fecha2.Text = CDate("31/12/" & Now.Year).ToShortDateString
+        Fecha2.Text = New Date(Now.Year, 12, 31).ToShortDateString
         FlatCheckBox1.Checked = True
         RadioButton1.Checked = True
         TextBox9.Focus()

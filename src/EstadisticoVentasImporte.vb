@@ -124,7 +124,7 @@ Public Class EstadisticoVentasImporte
         Fecha1.ResetText()
         Fecha2.ResetText()
         Fecha1.Text = CDate("01/01/" & Now.Year).ToShortDateString
-        Fecha2.Text = CDate("31/12/" & Now.Year).ToShortDateString
+        Fecha2.Text = New Date(Now.Year, 12, 31).ToShortDateString
         FlatCheckBox1.Checked = True
         RadioButton1.Checked = True
         RadioButton3.Checked = True

@@ -188,11 +188,10 @@ Public Class RangoResumenCompraCliente
 
         Fecha1.ResetText()
         Fecha2.ResetText()
-        ' The literals are day/month/year and are converted with the current culture, so this
-        ' expects a day-first date format. Together they default the range to the whole current
-        ' year, which satisfies the one-year check in Validaciones.
+        ' Together they default the range to the whole current year, which satisfies the one-year
+        ' check in Validaciones.
         Fecha1.Text = CDate("01/01/" & Now.Year).ToShortDateString
-        Fecha2.Text = CDate("31/12/" & Now.Year).ToShortDateString
+        Fecha2.Text = New Date(Now.Year, 12, 31).ToShortDateString
 
         FlatCheckBox1.Checked = True
         RadioButton1.Checked = True
