@@ -58,6 +58,7 @@ Partial Public Class Transferencias
         For r = 0 To detSimcard.Rows.Count - 1
             If TextBox22.Tag = detSimcard.Rows(r).Item("CodSimcard") Then
                 Mensajes("SIMCARD ya fue cargado en el detalle...")
+                detSimcard.DefaultView.RowFilter = ""
                 TextBox22.Focus()
                 Exit Sub
             End If
