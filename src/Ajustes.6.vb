@@ -19,6 +19,7 @@ Partial Public Class Ajustes
             If TextBox3.Tag <> 0 Then
 
                 Principal.nomImpresora = ""
+                Dim huboError As Boolean = False
                 Try
                     Principal.nomImpresora = Principal.funcion.Descripcion_Tabla("IMPRESORA", "DETPC", "CODSUCURSAL = " & TextBox2.Tag & " AND CODCOMPROBANTE = " & TextBox3.Tag & " AND IP", Principal.IpMaquina, Principal.EmpCodigo)
 
@@ -36,6 +37,7 @@ Partial Public Class Ajustes
                         End If
                     End If
                 Catch
+                    huboError = True
                     Principal.Mensaje("A ocurrido un error con el nombre de impresora y el último número de comprobante", WinPopup1)
                     Principal.nomImpresora = ""
                     TextBox3.Tag = 0
@@ -44,7 +46,7 @@ Partial Public Class Ajustes
                     Textbox4.Text = ""
                 Finally
                     If Textbox4.Text = "" Then
-                        Principal.Mensaje("Este comprobante no tiene un rango de número asignado", WinPopup1)
+                        If Not huboError Then Principal.Mensaje("Este comprobante no tiene un rango de número asignado", WinPopup1)
                         Principal.nomImpresora = ""
                         TextBox3.Tag = 0
                         TextBox3.Text = ""

@@ -22,6 +22,7 @@ Partial Public Class AjustesNuevo
                 'Traemos el nombre de la impresora predeterminada
                 nomImpresora = ""
                 Dim Resultado As Boolean
+                Dim huboError As Boolean = False
                 Try
                     'guardo el tipo de impresora predeterminada para esta maquina y este comprobante
                     nomImpresora = funcion.Descripcion_Tabla("IMPRESORA", "DETPC", "CODSUCURSAL = " & TextBox2.Tag & " AND CODCOMPROBANTE = " & TextBox3.Tag & " AND IP", IpMaquina, EmpCodigo)
@@ -44,6 +45,7 @@ Partial Public Class AjustesNuevo
                         End If
                     End If
                 Catch
+                    huboError = True
                     ' Any lookup error resets the voucher type, so no half-filled number or
                     ' printer is left behind.
                     Mensaje("A ocurrido un error con el nombre de impresora y el último número de comprobante", WinPopup1)
@@ -53,10 +55,10 @@ Partial Public Class AjustesNuevo
                     Label20.Text = ""
                     Textbox4.Text = ""
                 Finally
-                    ' This also runs after the Catch has blanked Textbox4, so a lookup error shows
-                    ' both the error message and the no-range message.
+                    ' This also runs after the Catch has blanked Textbox4; a lookup error then shows
+                    ' only the error message.
                     If Textbox4.Text = "" Then
-                        Mensaje("Este comprobante no tiene un rango de número asignado", WinPopup1)
+                        If Not huboError Then Mensaje("Este comprobante no tiene un rango de número asignado", WinPopup1)
                         nomImpresora = ""
                         TextBox3.Tag = 0
                         TextBox3.Text = ""

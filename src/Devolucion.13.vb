@@ -50,6 +50,7 @@ Partial Public Class Devolucion
                 numsucursal = funcion.Descripcion_Tabla("NUMSUCURSAL", "SUCURSAL", "CODSUCURSAL", codsucursal, EmpCodigo)
                 If cmdGrabar.Enabled = True And TextBox13.ReadOnly = False Then
                     If Not TextBox13.Tag = 0 Then
+                        Dim huboError As Boolean = False
                         Try
                             If funcion.Validar_Tabla_cod_string("ULTIMO", "RANGOVENDEDOR", "CODCOMPROBANTE = " & TextBox3.Tag & " AND CODVENDEDOR", TextBox13.Tag, EmpCodigo) Then
                                 TextBox4.Text = funcion.Descripcion_Tabla("ULTIMO", "RANGOVENDEDOR", " CODCOMPROBANTE = " & TextBox3.Tag & " AND CODVENDEDOR", TextBox13.Tag, EmpCodigo)
@@ -117,6 +118,7 @@ Partial Public Class Devolucion
                             End If
 
                         Catch ex As Exception
+                            huboError = True
                             Mensajes("A ocurrido un error con el nombre de impresora y el último número de comprobante")
                             nomImpresora = ""
                             TextBox13.Tag = 0
@@ -125,7 +127,7 @@ Partial Public Class Devolucion
                             TextBox4.Text = ""
                         Finally
                             If TextBox4.Text = "" Then
-                                Mensajes("Este comprobante no tiene un rango de número asignado")
+                                If Not huboError Then Mensajes("Este comprobante no tiene un rango de número asignado")
                                 nomImpresora = ""
                                 TextBox13.Tag = 0
                                 TextBox13.Text = ""

@@ -81,6 +81,7 @@ Partial Public Class DevolucionTORVELIX : Inherits System.Windows.Forms.Form
 
                     'PARA CARGAR VALOR DE LA NUMERACION DESDE RANGO POR VENDEDOR
                     If Not TextBox13.Tag = 0 Then
+                        Dim huboError As Boolean = False
                         Try
                             If funcion.Validar_Tabla_cod_string("ULTIMO", "RANGOVENDEDOR", "CODCOMPROBANTE = " & TextBox3.Tag & " AND CODVENDEDOR", TextBox13.Tag, EmpCodigo) = True Then
                                 TextBox4.Text = funcion.Descripcion_Tabla("ULTIMO", "RANGOVENDEDOR", " CODCOMPROBANTE = " & TextBox3.Tag & " AND CODVENDEDOR", TextBox13.Tag, EmpCodigo)
@@ -150,6 +151,7 @@ Partial Public Class DevolucionTORVELIX : Inherits System.Windows.Forms.Form
                                 End If
                             End If
                         Catch
+                            huboError = True
                             Mensajes("A ocurrido un error con el nombre de impresora y el último número de comprobante")
                             nomImpresora = ""
                             TextBox13.Tag = 0
@@ -158,7 +160,7 @@ Partial Public Class DevolucionTORVELIX : Inherits System.Windows.Forms.Form
                             TextBox4.Text = ""
                         Finally
                             If TextBox4.Text = "" Then
-                                Mensajes("Este comprobante no tiene un rango de número asignado")
+                                If Not huboError Then Mensajes("Este comprobante no tiene un rango de número asignado")
                                 nomImpresora = ""
                                 TextBox13.Tag = 0
                                 TextBox13.Text = ""

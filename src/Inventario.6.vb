@@ -466,6 +466,7 @@ Partial Public Class Inventario
 
                 nomImpresora = ""
 
+                Dim huboError As Boolean = False
                 Try
                     nomImpresora = funcion.Descripcion_Tabla("IMPRESORA", "DETPC", "CODSUCURSAL = " & _
                         TextBox2.Tag & " AND CODCOMPROBANTE = " & TextBox3.Tag & " AND IP", IpMaquina, EmpCodigo)
@@ -485,12 +486,13 @@ Partial Public Class Inventario
                     End If
 
                 Catch
+                    huboError = True
                     Mensaje("A ocurrido un error con el nombre de impresora y el último número de comprobante")
                     nomImpresora = ""
                     TextBox3.Tag = 0 : TextBox3.Text = "" : Label20.Text = "" : TextBox4.Text = ""
                 Finally
                     If TextBox4.Text = "" Then
-                        Mensaje("Este comprobante no tiene un rango de número asignado")
+                        If Not huboError Then Mensaje("Este comprobante no tiene un rango de número asignado")
                         nomImpresora = ""
                         TextBox3.Tag = 0 : TextBox3.Text = "" : Label20.Text = "" : TextBox4.Text = ""
                         TextBox3.Focus()

@@ -12,6 +12,7 @@ Partial Public Class OrdenCompra
             ' A Tag of 0 means no document type is selected, so no number or printer applies.
             If Not TextBox3.Tag = 0 Then
                 nomImpresora = ""
+                Dim huboError As Boolean = False
                 Try
                     ' The printer and the last number are held per branch, per document type
                     ' and per machine IP. Two machines can use different printers and
@@ -37,6 +38,7 @@ Partial Public Class OrdenCompra
                         End If
                     End If
                 Catch
+                    huboError = True
                     Mensajes("A ocurrido un error con el nombre de impresora y el último número de comprobante")
                     nomImpresora = ""
                     TextBox3.Tag = 0
@@ -45,9 +47,9 @@ Partial Public Class OrdenCompra
                     Textbox4.Text = ""
                 Finally
                     ' This also runs after the Catch has blanked Textbox4. A lookup error
-                    ' therefore shows both the error message and the no-range message.
+                    ' then shows only the error message.
                     If Textbox4.Text = "" Then
-                        Mensajes("Este comprobante no tiene un rango de número asignado")
+                        If Not huboError Then Mensajes("Este comprobante no tiene un rango de número asignado")
                         nomImpresora = ""
                         TextBox3.Tag = 0
                         TextBox3.Text = ""

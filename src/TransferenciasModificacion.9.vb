@@ -41,6 +41,7 @@ Partial Public Class TransferenciasModificacion
 
                 nomImpresora = ""
 
+                Dim huboError As Boolean = False
                 Try
                     If funcion.Validar_Tabla_cod_string("ULTIMO", "DETPC", "CODSUCURSAL = " & TextBox1.Tag & " AND CODCOMPROBANTE = " & TextBox3.Tag & " AND IP", IpMaquina, EmpCodigo) Then
 
@@ -56,6 +57,7 @@ Partial Public Class TransferenciasModificacion
 
                     End If
                 Catch ex As Exception
+                    huboError = True
 
                     Mensajes("A ocurrido un error con el nombre de impresora y el último número de comprobante")
 
@@ -69,7 +71,7 @@ Partial Public Class TransferenciasModificacion
 
                 Finally
                     If TextBox4.Text = "" Then
-                        Mensajes("Este comprobante no tiene un rango de número asignado")
+                        If Not huboError Then Mensajes("Este comprobante no tiene un rango de número asignado")
 
                         nomImpresora = ""
                         TextBox3.Tag = 0
