@@ -376,6 +376,29 @@ Public Class TransferenciasTests
         End Try
     End Sub
 
+    ' The same on modifying a saved transfer: the product box of TransferenciasModificacion answers
+    ' with the missing-rate message and does not fail on the empty rate.
+    <Fact>
+    Public Sub TransferenciaModificacion_ProductoEnMonedaSinCotizacion_Avisa()
+        Sesion.Iniciar()
+        Dim n = Datos()
+        Sql("INSERT INTO MONEDA (CODMONEDA, NUMMONEDA, DESMONEDA, CODEMPRESA) VALUES (" & n & ", 'M" & n & "', 'SIN COTIZACION', 1)", _
+            "UPDATE PRODUCTOS SET CODMONEDA = " & n & " WHERE CODPRODUCTO = " & n + 2)
+        Dim f = Cargar(n, {n + 1, 3})
+        f.cmdGrabar.PerformClick()
+        f.Close()
+        Dim m = Sesion.Abrir(Of Stock.TransferenciasModificacion)()
+        Try
+            m.cmdUltimo.PerformClick()
+            m.cmdModificar.PerformClick()
+            m.TextBox6.Text = "T" & n + 2
+            Llamar(m, "TextBox6_Validated")
+            Assert.StartsWith("No existe una cotización cargada", m.WinPopup1.WinPopupMensaje)
+        Finally
+            m.Close() : m.Dispose()
+        End Try
+    End Sub
+
     ' A batch order whose second product has no stock row at the delivery man's branch (the first
     ' has stock) records that product as not covered and generates no transfer.
     <Fact>
