@@ -76,6 +76,24 @@ Public Class AdministracionTests
         RestaurarSesion()
     End Sub
 
+    ' Three wrong current passwords in a row close the screen; the first two are each answered
+    ' with one message.
+    <Fact>
+    Public Sub UsuariosContraseña_TresClavesIncorrectasCierran()
+        Dim nombre = Unico("USU")
+        NuevoUsuario(nombre, "vieja1", 2)
+        Dim f = Sesion.Abrir(Of Stock.UsuariosContraseña)()
+        f.TextBox1.Text = nombre
+        For i As Integer = 1 To 3
+            f.TextBox4.Text = "otra" & i
+            Llamar(f, "TextBox4_Validated")
+        Next
+        Assert.Equal(2, Sesion.Mensajes.FindAll(Function(m) m.Contains("Verifique su clave")).Count)
+        Assert.True(f.IsDisposed)
+        f.Dispose()
+        RestaurarSesion()
+    End Sub
+
     Private Shared Function GrabarModulo(ByVal descripcion As String, ByVal sistema As String) As Stock.Modulos
         Dim f = Sesion.Abrir(Of Stock.Modulos)()
         f.cmdNuevo.PerformClick()
