@@ -43,9 +43,10 @@ Partial Public Class Ventas
         End If
         NumNotaCredito = TextBox33.Text
         For i = 0 To dtNotaCredito.Rows.Count - 1
-            If NumNotaCredito = dtNotaCredito.Rows(i)("Numero") Then
+            If (Not modificarNotaCredito OrElse dtFormaCobro.Rows(lineaCobro)("Linea") <> dtNotaCredito.Rows(i)("Linea")) AndAlso NumNotaCredito = dtNotaCredito.Rows(i)("Numero") Then
                 TabControl1.SelectedTab = TabPage5
                 Mensajes("Ya ha ingresado este Número")
+                aceptar = False
                 TextBox33.Focus()
                 Exit Sub
             End If
