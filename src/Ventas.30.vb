@@ -76,8 +76,8 @@ Partial Public Class Ventas
                         TextBox19.Tag = 0
 
                     End While
-                    dr.Close()
                 End If
+                dr.Close()
 
                 'si el producto es esn
             ElseIf detVentas.Rows(i)("CodLinea") = ESN Then
@@ -99,8 +99,8 @@ Partial Public Class Ventas
                         TextBox21.Tag = 0
 
                     End While
-                    dr.Close()
                 End If
+                dr.Close()
             End If
         Next
         ' This runs once, after every sale line has been reloaded.
