@@ -235,6 +235,7 @@ Partial Public Class Ventas
                         ImprimirComprobantegiros_recibo()
                     Else
                         Mensaje(" Operacion no guardada Consulte con Administrador!! ", Nothing)
+                        TextBox18.Text = ""
                     End If
                 End If
             End If
