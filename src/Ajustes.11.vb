@@ -261,6 +261,7 @@ Partial Public Class Ajustes
             calc.StartInfo.FileName = "calc.exe"  'abrimos aplicaciones de Windows
             calc.StartInfo.Arguments = "  "
             calc.Start()
+            calc.Dispose()
         End If
         ' F2 does the same as cmdMostrarTPY.
         If e.KeyCode = Keys.F2 Then

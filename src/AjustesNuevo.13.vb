@@ -251,6 +251,7 @@ Partial Public Class AjustesNuevo
             calc.StartInfo.FileName = "calc.exe"
             calc.StartInfo.Arguments = "  "
             calc.Start()
+            calc.Dispose()
         End If
         If e.KeyCode = Keys.F2 Then
             DeshabilitarPaneles()
