@@ -343,7 +343,7 @@ Partial Public Class AjustesNuevo
             Fecha3.Focus()
             Exit Sub
         Else
-            If Fecha3.ReadOnly = True Then Fecha3.Text = ""
+            If Fecha3.ReadOnly = True Then Fecha3.Text = "" : Exit Sub
         End If
         If Not Fecha3.Text = "  /  /    " Then
             Dim FecVenc As Date = Fecha3.Text
