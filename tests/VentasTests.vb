@@ -568,6 +568,42 @@ Public Class VentasTests
         End Try
     End Sub
 
+    ' The forms of payment panel: two cash payments, the first deleted (grid click, Yes) and another
+    ' added; the sale is saved with the two that remain.
+    <Fact>
+    Public Sub Venta_FormaDeCobroBorradaYOtraAgregadaSeGraban()
+        Dim d As New Venta.Datos
+        Dim f = Venta.Empezar(d)
+        Dim pagar = Sub(importe As String)
+                        f.TextBox23.Text = "EFE" : Validar(f, "TextBox23")
+                        f.TextBox24.Text = "1" : Validar(f, "TextBox24")
+                        If Val(f.TxtMoneda29.Text) = 0 Then f.TxtMoneda29.Text = "1"
+                        f.TxtMoneda28.Text = importe
+                        Llamar(f, "cmdAceptaFormaCobro_Click")
+                    End Sub
+        Try
+            Venta.Linea(f, d.Productos(0), 1)
+            Llamar(f, "cmdCobro_Click")
+            pagar("5000")
+            pagar("6000")
+            Dim celda = f.dgFormaCobro.GetCellBounds(0, 0)
+            Llamar(f, "dgFormaCobro_MouseUp", f.dgFormaCobro, New MouseEventArgs(MouseButtons.Left, 1, celda.X + 2, celda.Y + 2, 0))
+            Sesion.Responder(DialogResult.Yes)
+            Llamar(f, "cmdEliminaFormaCobro_Click")
+            pagar("5000")
+            Llamar(f, "cmdSalirFormaCobro_Click")
+            Sesion.Responder(DialogResult.No)
+            f.cmdGrabar.PerformClick()
+            Sesion.Esperar()
+            Dim pagos = BD.ABD.Consulta("SELECT F.IMPORTE FROM CAJAFORMACOBRO F, CAJAFACTURASCOBRADAS C WHERE F.CODINGRESO = C.CODINGRESO AND C.CODVENTA = " & Val(f.TextBox1.Text) & " ORDER BY F.IMPORTE").Tables(0)
+            Assert.Equal(New Decimal() {5000, 6000}, pagos.Rows.Cast(Of DataRow).Select(Function(r) CDec(r(0))))
+        Finally
+            Sesion.Responder(DialogResult.OK)
+            f.Close()
+            f.Dispose()
+        End Try
+    End Sub
+
     ' A saved taxed sale is loaded, a new one started and cancelled: the screen shows the saved sale again with its VAT.
     <Fact>
     Public Sub Venta_CargadaYCanceladaVuelveConSuIva()
