@@ -481,9 +481,10 @@ Public Class VentasTests
 
     ' F10 in the voucher box: an order of two lines, the second over the stock (asked in
     ' frmMensajeSiNo, answered SI, invoiced with what there is), is loaded into the sale and saved.
+    ' A third line, of a product sold by lot, takes 5 from a first lot of 6 and nothing from the next.
     <Fact>
     Public Sub Venta_F10CargaUnPedidoDeDosLineasYLoGraba()
-        Dim d As New Venta.Datos
+        Dim d As New Venta.Datos(New Decimal() {10000, 5000, 2000})
         Dim zona = Cod("ZONA", "CODZONA"), ped = Cod("PEDIDO", "CODPEDIDO"), num = Venta.Nuevo("N")
         ' Written here, not by Cargar Pedido: on a branch of its own, so that screen's browsing never meets it.
         Dim suc = ProductoTests.Fila("SUCURSAL", "CODSUCURSAL", "NUMSUCURSAL", "DESSUCURSAL")(0)
@@ -492,7 +493,11 @@ Public Class VentasTests
             "INSERT INTO PEDIDO (CODPEDIDO, NUMPEDIDO, CODCOMPROBANTE, CODSUCURSAL, CODCLIENTE, CODMONEDA, CODVENDEDOR, CODLISTA, FECHAPEDIDO, COTIZACION1, COTIZACION2, TOTALEXENTA, TOTALGRAVADA, TOTALIVA, TOTALDESCUENTO, TIPOPEDIDO, MODALIDADPAGO, ESTADO, CODEMPRESA) VALUES (" &
                 ped & ", '" & num & "', " & d.CodComprobante & ", " & suc & ", " & d.CodCliente & ", 1, " & d.CodVendedor & ", " & d.CodLista & ", GETDATE(), 1, 1, 0, 80000, 8000, 0, '', 0, 0, 1)",
             "INSERT INTO PEDIDODETALLE (CODPEDIDO, LINEANUMERO, CODPRODUCTO, CANTIDADPEDIDO, PRECIOVENTABRUTO, PORCENCOMI) VALUES (" & ped & ", 1, " & d.CodProductos(0) & ", 2, 10000, 0)",
-            "INSERT INTO PEDIDODETALLE (CODPEDIDO, LINEANUMERO, CODPRODUCTO, CANTIDADPEDIDO, PRECIOVENTABRUTO, PORCENCOMI) VALUES (" & ped & ", 2, " & d.CodProductos(1) & ", 12, 5000, 0)")
+            "INSERT INTO PEDIDODETALLE (CODPEDIDO, LINEANUMERO, CODPRODUCTO, CANTIDADPEDIDO, PRECIOVENTABRUTO, PORCENCOMI) VALUES (" & ped & ", 2, " & d.CodProductos(1) & ", 12, 5000, 0)",
+            "INSERT INTO PEDIDODETALLE (CODPEDIDO, LINEANUMERO, CODPRODUCTO, CANTIDADPEDIDO, PRECIOVENTABRUTO, PORCENCOMI) VALUES (" & ped & ", 3, " & d.CodProductos(2) & ", 5, 2000, 0)",
+            "UPDATE PRODUCTOS SET MANEJAVENC = 1 WHERE CODPRODUCTO = " & d.CodProductos(2),
+            "INSERT INTO PRODUCTOSUCURSALVENCIMIENTO (CODPRODUCTO, CODSUCURSAL, FECHAVCTO, LOTE, CANTIDAD, CODEMPRESA) VALUES (" & d.CodProductos(2) & ", 1, CONVERT(DATETIME, '01/01/2029', 103), 'L1', 6, 1)",
+            "INSERT INTO PRODUCTOSUCURSALVENCIMIENTO (CODPRODUCTO, CODSUCURSAL, FECHAVCTO, LOTE, CANTIDAD, CODEMPRESA) VALUES (" & d.CodProductos(2) & ", 1, CONVERT(DATETIME, '01/01/2030', 103), 'L2', 4, 1)")
         Dim f = Venta.Empezar(d)
         Dim pregunta As String = ""
         Stock.Principal.STOCKNEGATIVO = 1
@@ -523,6 +528,7 @@ Public Class VentasTests
             Assert.Equal(CDec(ped), Valor("SELECT CODPEDIDO FROM VENTAS WHERE CODVENTA = " & cod))
             Assert.Equal(2D, Valor("SELECT CANTIDADVENTA FROM VENTASDETALLE WHERE LINEA = 1 AND CODVENTA = " & cod))
             Assert.Equal(10D, Valor("SELECT CANTIDADVENTA FROM VENTASDETALLE WHERE LINEA = 2 AND CODVENTA = " & cod))
+            Assert.Equal(New Decimal() {5}, BD.ABD.Consulta("SELECT CANTIDADVENTA FROM VENTASDETALLE WHERE CODVENTA = " & cod & " AND CODPRODUCTO = " & d.CodProductos(2)).Tables(0).Rows.Cast(Of DataRow).Select(Function(r) CDec(r(0))))
             Assert.Equal(0D, Valor("SELECT CANTIDAD FROM PRODUCTOSUCURSAL WHERE CODSUCURSAL = 1 AND CODPRODUCTO = " & d.CodProductos(1)))
         Finally
             Stock.Principal.STOCKNEGATIVO = 0
