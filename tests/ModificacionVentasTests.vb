@@ -155,20 +155,23 @@ Public Class ModificacionVentasTests
     End Sub
 
     ' Ventas, Modificar of a saved credit sale: VentasTipoIngreso opens with the customer's DEBE line
-    ' and the product's HABER line, Aceptar, and GrabarMod stores both.
+    ' and a HABER line for each product's sales account, Aceptar, and GrabarMod stores them.
     <Fact>
     Public Sub Ventas_ModificarUnaVentaCreditoGuardaSusLineasDeIngreso()
-        Dim d As New Venta.Datos(New Decimal() {10000}, limite:=1000000)
+        Dim d As New Venta.Datos(New Decimal() {10000, 5000}, limite:=1000000)
         Dim iva = Cod("IVA", "CODIVA"), centro = Cod("CENTROCOSTO", "CODCENTRO"), grupo = Cod("TIPOGASTO", "CODTIPOGASTO"), ingreso = Cod("TIPOGASTODET", "CODTIPOGASTODET")
         Sql("INSERT INTO IVA (CODIVA, NUMIVA, DESIVA, PORCENTAJEIVA, COHEFICIENTE, PRIORIDAD, CODEMPRESA) VALUES (" & iva & ", 'G" & iva & "', 'IVA 10', 10, 1.1, 0, 1)",
             "INSERT INTO CENTROCOSTO (CODCENTRO, NUMCENTRO, DESCENTRO, CODEMPRESA) VALUES (" & centro & ", 'CC" & centro & "', 'CENTRAL', 1)",
             "INSERT INTO TIPOGASTO (CODTIPOGASTO, NUMTIPOGASTO, DESTIPOGASTO, CODEMPRESA) VALUES (" & grupo & ", 'IV" & grupo & "', 'INGRESOS POR VENTAS', 1)",
             "INSERT INTO TIPOGASTODET (CODTIPOGASTODET, CODTIPOGASTO, NUMTIPOGASTODET, DESTIPOGASTODET, CODPLANCUENTA, CODEMPRESA) VALUES (" & ingreso & ", " & grupo & ", 'VM" & ingreso & "', 'VENTA DE MERCADERIAS', 5, 1)",
             "UPDATE CLIENTES SET CODPLANCUENTA = 3 WHERE CODCLIENTE = " & d.CodCliente,
-            "UPDATE PRODUCTOS SET CODIVA = " & iva & ", CUENTAVENTAPUBLICO = 5, CODCENTRO = " & centro & " WHERE CODPRODUCTO = " & d.CodProductos(0))
+            "INSERT INTO TIPOGASTODET (CODTIPOGASTODET, CODTIPOGASTO, NUMTIPOGASTODET, DESTIPOGASTODET, CODPLANCUENTA, CODEMPRESA) VALUES (" & ingreso + 1 & ", " & grupo & ", 'VS" & ingreso & "', 'VENTA DE SERVICIOS', 6, 1)",
+            "UPDATE PRODUCTOS SET CODIVA = " & iva & ", CUENTAVENTAPUBLICO = 5, CODCENTRO = " & centro & " WHERE CODPRODUCTO = " & d.CodProductos(0),
+            "UPDATE PRODUCTOS SET CODIVA = " & iva & ", CUENTAVENTAPUBLICO = 6, CODCENTRO = " & centro & " WHERE CODPRODUCTO = " & d.CodProductos(1))
         Dim f = Venta.Empezar(d, credito:=True)
         Try
             Venta.Linea(f, d.Productos(0), 1)
+            Venta.Linea(f, d.Productos(1), 1)
             Llamar(f, "Opciones", f, New KeyEventArgs(Keys.F11))
             Sesion.Responder(DialogResult.No)
             f.cmdGrabar.PerformClick()
@@ -182,14 +185,15 @@ Public Class ModificacionVentasTests
                                                     CType(t, Stock.VentasTipoIngreso).cmdAceptar.PerformClick()
                                                 End Sub)
             f.cmdModificar.PerformClick()
-            Assert.Equal(2, lineas)
+            Assert.Equal(3, lineas)
             Venta.Escuchar(f)
             Sesion.Responder(DialogResult.No)
             f.cmdGrabar.PerformClick()
             Sesion.Responder(DialogResult.OK)
             Assert.Contains("Registro Modificado", Venta.Popups)
-            Assert.Equal(11000D, Valor("SELECT IMPORTEGRAVADA FROM VENTASTIPOINGRESO WHERE MOVIMIENTO = 0 AND CODPLANCUENTA = 3 AND CODVENTA = " & cod))
+            Assert.Equal(16500D, Valor("SELECT IMPORTEGRAVADA FROM VENTASTIPOINGRESO WHERE MOVIMIENTO = 0 AND CODPLANCUENTA = 3 AND CODVENTA = " & cod))
             Assert.Equal(10000D, Valor("SELECT IMPORTEGRAVADA FROM VENTASTIPOINGRESO WHERE MOVIMIENTO = 1 AND CODPLANCUENTA = 5 AND CODCENTRO = " & centro & " AND CODVENTA = " & cod))
+            Assert.Equal(5000D, Valor("SELECT IMPORTEGRAVADA FROM VENTASTIPOINGRESO WHERE MOVIMIENTO = 1 AND CODPLANCUENTA = 6 AND CODCENTRO = " & centro & " AND CODVENTA = " & cod))
         Finally
             f.Close()
             f.Dispose()
