@@ -154,6 +154,42 @@ Public Class ModificacionVentasTests
         f.Close()
     End Sub
 
+    ' Three payments, the first removed, then one more: the new line gets a Linea of its own and all are stored.
+    <Fact>
+    Public Sub VentasModifica_CobroAgregadoTrasBorrarElPrimeroSeGuarda()
+        Dim d As New Venta.Datos
+        Dim cod = Venta.Grabada(d)
+        Dim f = Sesion.Abrir(Of Stock.Ventas_modifica)()
+        Venta.Escuchar(f)
+        f.TextBox1.Text = cod.ToString
+        Llamar(f, "AsignarDataBindsBuscar", cod)
+        Sesion.Responder(DialogResult.Yes)
+        f.cmdModificar.PerformClick()
+        Llamar(f, "cmdCobro_Click", Nothing, EventArgs.Empty)
+        Venta.Campo(f, "lineaCobro", 0)
+        Llamar(f, "EliminarFormaCobro")
+        For Each importe In New String() {"5000", "10000", "10000", "-", "10000"}
+            If importe = "-" Then
+                Venta.Campo(f, "lineaCobro", 0)
+                Llamar(f, "EliminarFormaCobro")
+                Continue For
+            End If
+            f.TextBox23.Text = "EFE" : Venta.Validar(f, "TextBox23")
+            f.TextBox24.Text = "1" : Venta.Validar(f, "TextBox24")
+            If Val(f.TxtMoneda29.Text) = 0 Then f.TxtMoneda29.Text = "1"
+            f.TxtMoneda28.Text = importe
+            Llamar(f, "cmdAceptaFormaCobro_Click", Nothing, EventArgs.Empty)
+        Next
+        Llamar(f, "cmdSalirFormaCobro_Click", Nothing, EventArgs.Empty)
+        If Val(f.TxtMoneda2.Text) = 0 Then f.TxtMoneda2.Text = "1"
+        f.cmdGrabar.PerformClick()
+        Sesion.Responder(DialogResult.OK)
+        Assert.Contains("Registro Modificado", Venta.Popups)
+        Assert.Equal(3, Contar("CAJAFORMACOBRO F, CAJAFACTURASCOBRADAS C WHERE F.CODINGRESO = C.CODINGRESO AND C.CODVENTA = " & cod))
+        Assert.Equal(30000D, CDec(Sesion.Consultar("SELECT SUM(F.IMPORTE) FROM CAJAFORMACOBRO F, CAJAFACTURASCOBRADAS C WHERE F.CODINGRESO = C.CODINGRESO AND C.CODVENTA = " & cod)))
+        f.Close()
+    End Sub
+
     ' Ventas, Modificar of a saved credit sale: VentasTipoIngreso opens with the customer's DEBE line
     ' and a HABER line for each product's sales account, Aceptar, and GrabarMod stores them.
     <Fact>
