@@ -179,8 +179,10 @@ Public Class Zona
         ' dtCodigo is fetched again only when CargarDatos is True. Grabar, Cancelar and Eliminar
         ' set it so that the next navigation sees the changed list.
         If CargarDatos = True Then
+            Dim pos As Integer = BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = SentZona.DsRecorrerCodigo(EmpCodigo)
+            BindingContext(dtCodigo).Position = pos
             AsignarDataBinds()
             CargarDatos = False
         End If
