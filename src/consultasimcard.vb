@@ -228,11 +228,13 @@ Public Class ConsultaSimcard
             TextBox1.Text.Replace("'", "''"), EmpCodigo)
         If TextBox1.Tag > 0 Then
             dr = Me.sentconsultar.drSimcard(TextBox1.Tag)
-            If dr.HasRows Then
-                llenardatos()
-            Else
-                dr.Close()
-            End If
+            Try
+                If dr.HasRows Then
+                    llenardatos()
+                End If
+            Finally
+                If Not dr Is Nothing Then dr.Close()
+            End Try
         End If
     End Sub
     ''' <summary>
