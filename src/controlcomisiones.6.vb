@@ -113,7 +113,7 @@ Partial Public Class controlcomisiones
 
     Private Sub LinkLabel2_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
         If TextBox3.Text.Length > 0 Then
-            If ImportarExtractoCuenta.Desactivar(TextBox3.Text, CLng(TextBox2.Text), CLng(TextBox2.Text), UsuCodigo, EmpCodigo, dtDetalle) Then
+            If ImportarExtractoCuenta.Desactivar(TextBox3.Text, CLng(TextBox1.Text), CLng(TextBox2.Text), UsuCodigo, EmpCodigo, dtDetalle) Then
                 Mensajes("Registro Desactivado")
             Else
                 Mensajes("Registro No se Desactivó")
