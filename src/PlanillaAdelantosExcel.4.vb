@@ -458,7 +458,7 @@ Partial Public Class PlanillaAdelantosExcel
             ' and column 4 becomes the current cell.
             For i = 1 To dtDetalle.Rows.Count
                 bco = Funcion.Cadenas.AllTrim(dtDetalle.Rows(i - 1).Item("agecod"))
-                If bco = TextBox16.Text Then
+                If bco = TextBox16.Text.Trim Then
                     encontrado = 1
                     Exit For
                 End If
