@@ -630,7 +630,7 @@ Partial Public Class PlanillaAdelantosExcel
         Dim Result_desa As Boolean
         ' An operation code in TextBox3 is required before the sheet can be deactivated.
         If TextBox3.Text.Length > 0 Then
-            Result_desa = ImportarExtractoCuenta.Desactivar(TextBox3.Text, TextBox2.Text, TextBox2.Text, UsuCodigo, EmpCodigo, dtDetalle)
+            Result_desa = ImportarExtractoCuenta.Desactivar(TextBox3.Text, TextBox1.Text, TextBox2.Text, UsuCodigo, EmpCodigo, dtDetalle)
             If Result_desa Then
                 Mensajes("Registro Desactivado")
 
