@@ -460,9 +460,10 @@ Public Class ContablesTests
             H.Ctl(Of Control)(f, "Fecha2").Text = "01/01/2025"
             H.Ctl(Of Control)(f, "Fecha3").Text = "31/12/2025"
             H.Ctl(Of RadioButton)(f, "RadioButton1").Checked = True
+            H.Ctl(Of CheckBox)(f, "CheckBox2").Checked = True
             H.Pulsar(f, "cmdGrabar")
             Assert.Equal("Registro guardado correctamente", H.Aviso())
-            Assert.Equal(1, Contar("VENTASCONFIG WHERE CODEMPRESA = 2 AND VENCIMIENTOFACTURA = 45 AND SIMCARD = " & lineas(0) & " AND CARGA = " & carga & " AND RANGOCOMPROBANTE = " & factura & " AND CONTROLLIMITE = 1 AND NROTIMBRADO = '12345678'"))
+            Assert.Equal(1, Contar("VENTASCONFIG WHERE CODEMPRESA = 2 AND VENCIMIENTOFACTURA = 45 AND SIMCARD = " & lineas(0) & " AND CARGA = " & carga & " AND RANGOCOMPROBANTE = " & factura & " AND CONTROLLIMITE = 1 AND STOCKNEGATIVO = 1 AND NROTIMBRADO = '12345678'"))
             Assert.Equal(45L, Stock.Principal.VENCIMIENTOFACTURA)
             Assert.Equal(CLng(lineas(0)), Stock.Principal.SIMCARD)
             Assert.False(f.cmdNuevo.Enabled)
@@ -477,7 +478,7 @@ Public Class ContablesTests
             f.FlatComboBox1.SelectedIndex = 0
             H.Pulsar(f, "cmdGrabar")
             Assert.Equal("Registro Modificado", H.Aviso())
-            Assert.Equal(1, Contar("VENTASCONFIG WHERE CODEMPRESA = 2 AND VENCIMIENTOFACTURA = 60 AND MODIFICAPRECIO = 1"))
+            Assert.Equal(1, Contar("VENTASCONFIG WHERE CODEMPRESA = 2 AND VENCIMIENTOFACTURA = 60 AND MODIFICAPRECIO = 1 AND STOCKNEGATIVO = 1"))
             Assert.Equal(60L, Stock.Principal.VENCIMIENTOFACTURA)
 
             Dim t As DataTable = H.Informe(f, 0)
