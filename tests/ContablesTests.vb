@@ -327,15 +327,16 @@ Public Class ContablesTests
     End Sub
 
     ' The income split of a sale, built as Ventas builds it: the customer's account on the debit
-    ' side and, per income type of the sale, its account on the credit side.
+    ' side and, per income type of the sale (here two), its account on the credit side.
     <Fact>
     Public Sub VentasTipoIngreso_RepartoDeUnaVenta()
         Sesion.Iniciar()
-        Dim cliente = Cuenta("CLIENTE PRUEBA"), ingreso = Cuenta("VENTAS GRAVADAS")
+        Dim cliente = Cuenta("CLIENTE PRUEBA"), ingreso = Cuenta("VENTAS GRAVADAS"), servicio = Cuenta("SERVICIOS GRAVADOS")
         Dim n As String = H.Unico()
         Dim codCli As String = Fila("CLIENTES", "CODCLIENTE", "NUMCLIENTE, APELLIDO, CODPLANCUENTA", "'" & n & "', 'CLIENTE " & n & "', " & cliente(0))
         Dim grupo As String = Fila("TIPOGASTO", "CODTIPOGASTO", "NUMTIPOGASTO, DESTIPOGASTO", "'" & n & "', 'INGRESOS'")
         Fila("TIPOGASTODET", "CODTIPOGASTODET", "CODTIPOGASTO, NUMTIPOGASTODET, DESTIPOGASTODET, CODPLANCUENTA", grupo & ", '" & n & "', 'INGRESO " & n & "', " & ingreso(0))
+        Fila("TIPOGASTODET", "CODTIPOGASTODET", "CODTIPOGASTO, NUMTIPOGASTODET, DESTIPOGASTODET, CODPLANCUENTA", grupo & ", 'S" & n & "', 'SERVICIO " & n & "', " & servicio(0))
         Fila("CENTROCOSTO", "CODCENTRO", "NUMCENTRO, DESCENTRO, CODSUCURSAL", "'" & n & "', 'CENTRO " & n & "', 1")
 
         Dim f As New Stock.VentasTipoIngreso
@@ -351,18 +352,21 @@ Public Class ContablesTests
         For Each c As String In New String() {"NUMTIPOGASTO", "NUMCENTRO", "IMPORTEEXENTA", "IMPORTEGRAVADA"}
             aux.Columns.Add(c)
         Next
-        aux.Rows.Add(n, n, "0", "5500")
+        aux.Rows.Add(n, n, "0", "3000")
+        aux.Rows.Add("S" & n, n, "0", "2500")
         f.dtDetalleAux = aux
         f.codProveedor = CLng(codCli)
         f.modificar = 1
         f.Show()
         Sesion.Esperar()
-        Assert.Equal(2, f.dtDetalle.Rows.Count)
+        Assert.Equal(3, f.dtDetalle.Rows.Count)
         Assert.Equal(cliente(0), CStr(f.dtDetalle.Rows(0)("CODPLANCUENTA")))
         Assert.Equal(0, CInt(f.dtDetalle.Rows(0)("MOVIMIENTO")))
         Assert.Equal(ingreso(0), CStr(f.dtDetalle.Rows(1)("CODPLANCUENTA")))
         Assert.Equal(1, CInt(f.dtDetalle.Rows(1)("MOVIMIENTO")))
         Assert.Equal("INGRESO " & n, CStr(f.dtDetalle.Rows(1)("DESTIPOGASTO")))
+        Assert.Equal(servicio(0), CStr(f.dtDetalle.Rows(2)("CODPLANCUENTA")))
+        Assert.Equal(2500D, CDec(f.dtDetalle.Rows(2)("IMPORTEGRAVADA")))
         f.cmdAceptar.PerformClick()
         Assert.Equal(DialogResult.OK, f.DialogResult)
     End Sub
