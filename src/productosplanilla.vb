@@ -171,7 +171,7 @@ Public Class productosplanilla
     End Sub
 
     ''' <summary>
-    ''' Returns True only when a file was chosen. The dialog is disposed only on that path.
+    ''' Returns True only when a file was chosen. The dialog is disposed on both paths.
     ''' </summary>
     Private Function SeleccionarDirectorio() As Boolean
 
@@ -188,6 +188,7 @@ Public Class productosplanilla
 
             Return True
         Else
+            Archivos.Dispose()
             Return False
         End If
 
@@ -309,7 +310,8 @@ ErrLeer:
     End Sub
 
     Private Sub cmdCancelar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancelar.Click
-        Call LeerArchivo(TextBox1.Text, FlatComboBox1.Text, "")
+        Me.DialogResult = DialogResult.Cancel
+        Me.Close()
     End Sub
 
     Private Sub LeerArchivoT()
@@ -396,8 +398,8 @@ ErrLeer:
                         ' A row without a description is logged and counted as not loaded.
                         If tres.Trim <> "" Then
                             ' A new product is created only when no product has this value in
-                            ' CODIGOBARRA. Otherwise only the branch row below is touched.
-                            If funcion.Validar_Tabla("CODPRODUCTO", "PRODUCTOS", "CODIGOBARRA", uno, EmpCodigo) <= 0 Then
+                            ' CODIGOORIGINAL. Otherwise only the branch row below is touched.
+                            If funcion.Validar_Tabla("CODPRODUCTO", "PRODUCTOS", "CODIGOORIGINAL", uno, EmpCodigo) <= 0 Then
 
                                 ' Lookup rule for family, brand, line, category and the others:
                                 ' "Z" gives the code of record "001", an unknown number gives "",
@@ -591,7 +593,7 @@ ErrLeer:
                                                 If ProductoSucursal.GET_COD("CODPRODUCTO", "PRODUCTOSUCURSAL", "CODPRODUCTO", codigo_producto, codigo_sucursal) < 1 And codigo_producto <> 0 Then
                                                     ProductoSucursal.Insertar(codigo_producto, codigo_sucursal, "", "", "", "", "getdate()", "", "", once, doce, UsuCodigo, EmpCodigo)
                                                     persona_txt = persona_txt & ">>> En fila: " + (i + 1).ToString + ">>> INSERTADO REGISTRO EN PRODUCTOSUCURSAL! CON PRODUCTO [" + tres + "] Y SUCURSAL [" + hoja + "]<<<" & Environment.NewLine
-                                                Else
+                                                ElseIf codigo_producto <> 0 Then
                                                     ' Both prices are rounded to whole numbers here by
                                                     ' CLng, while Insertar above receives them as text.
                                                     ProductoSucursal.Actualizar(codigo_producto, codigo_sucursal, CLng(once), CLng(doce), UsuCodigo, EmpCodigo)
@@ -676,6 +678,8 @@ ErrLeer:
                     fs.Close()
                 Catch ex As Exception
                     System.Diagnostics.Debug.WriteLine(ex.ToString())
+                    MsgBox("No se pudo escribir el archivo " + txt_FILE + ": " + ex.Message, MsgBoxStyle.Exclamation)
+                    txt_FILE = ""
                 End Try
 
                 ' CONT is never negative here, so the summary always shows. It is reset so the
@@ -685,10 +689,10 @@ ErrLeer:
                     CONT = 0
                 End If
                 ' This overrides the check on error_txt, so the log opens whenever at least one
-                ' row was read.
+                ' row was read and the log file was written.
                 bandera = True
 
-                If bandera Then
+                If bandera And txt_FILE <> "" Then
                     ' The path is quoted so a base directory containing spaces still opens.
                     Shell("Notepad.exe """ + txt_FILE + """", AppWinStyle.NormalFocus)
                 End If
