@@ -403,6 +403,8 @@ ManErr:
                     cachalote.Close()
                 Catch ex As Exception
                     Debug.WriteLine(ex.ToString)
+                    MsgBox(ex.Message, MsgBoxStyle.Critical)
+                    Exit Sub
                 End Try
                 ' Shell starts Notepad and returns at once without waiting for it to close.
                 Dim I As Integer = Shell("Notepad.exe " & pathx, AppWinStyle.NormalFocus)
