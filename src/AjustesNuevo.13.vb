@@ -461,6 +461,7 @@ Partial Public Class AjustesNuevo
             MDI.Refresh()
             Return True
         Else
+            Archivos.Dispose()
             Return False
         End If
     End Function

@@ -217,6 +217,7 @@ Public Class ControlHechauka
             Principal.MDI.Refresh()
             Return True
         Else
+            Archivos.Dispose()
             Return False
         End If
     End Function

@@ -145,6 +145,7 @@ Public Class PlanillaAdelantos
             MDI.Refresh()
             Return True
         Else
+            Archivos.Dispose()
             Return False
         End If
 

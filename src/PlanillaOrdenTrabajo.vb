@@ -166,6 +166,7 @@ Public Class PlanillaOrdenTrabajo : Inherits System.Windows.Forms.Form
             MDI.Refresh()
             Return True
         Else
+            Archivos.Dispose()
             Return False
 
         End If

@@ -140,6 +140,7 @@ Public Class inventariomigr
             Principal.MDI.Refresh()
             Return True
         End If
+        Archivos.Dispose()
         Return False
     End Function
     Private Sub Leerotro(ByVal PathLibro As String)

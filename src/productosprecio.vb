@@ -122,6 +122,7 @@ Public Class productosprecio
             Principal.MDI.Refresh()
             Return True
         Else
+            Archivos.Dispose()
             Return False
         End If
 
