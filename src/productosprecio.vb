@@ -444,6 +444,8 @@ ErrLeer:
 
                     Catch ex As Exception
                         Debug.WriteLine(ex.ToString())
+                        MsgBox(ex.Message, MsgBoxStyle.Critical)
+                        Exit Sub
                     End Try
 
                     Shell("Notepad.exe " & nom_ar, vbNormalFocus)
