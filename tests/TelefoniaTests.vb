@@ -109,6 +109,38 @@ Public Class TelefoniaTests
         Assert.Equal(0, CInt(Sesion.Consultar("SELECT COUNT(*) FROM PRODUCTOS WHERE CODIGOBARRA = '" & b & "'")))
     End Sub
 
+    ' Cancelar after the workbook and its sheet are chosen closes the screen and loads nothing.
+    <Fact>
+    Public Sub ImportarProductos_CancelarNoCargaNada()
+        Sesion.Iniciar()
+        Dim b = "K" & Marca
+        Dim ruta = Libro(Sucursal, True, Fila(30), Fila(30, b, b, "NO DEBE ENTRAR"))
+        Dim f = Sesion.Abrir(Of Stock.productosplanilla)()
+        Elegir(f, ruta)
+        Sesion.Responder(DialogResult.Yes)
+        f.cmdCancelar.PerformClick()
+        Sesion.Esperar()
+        Assert.Equal(0, CInt(Sesion.Consultar("SELECT COUNT(*) FROM PRODUCTOS WHERE CODIGOBARRA = '" & b & "'")))
+    End Sub
+
+    ' A row whose article number is already a product's (under another barcode) is not loaded again.
+    <Fact>
+    Public Sub ImportarProductos_ArticuloExistenteNoSeRepite()
+        Sesion.Iniciar()
+        Dim a = "E" & Marca
+        Dim p = Producto("M" & Marca)
+        Ejecutar("UPDATE PRODUCTOS SET CODIGOORIGINAL = '" & a & "' WHERE CODPRODUCTO = " & p)
+        Dim ruta = Libro(Sucursal, False, Fila(30),
+            Fila(30, a, "N" & Marca, "TELEFONO REPETIDO", Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, 1500, 1650))
+        Dim f = Sesion.Abrir(Of Stock.productosplanilla)()
+        Elegir(f, ruta)
+        Sesion.Responder(DialogResult.Yes)
+        f.cmdAceptar.PerformClick()
+        Sesion.Esperar()
+        Assert.Contains(Sesion.Mensajes, Function(m) m.Contains("Fueron cargados 0 registros"))
+        Assert.Equal(1, CInt(Sesion.Consultar("SELECT COUNT(*) FROM PRODUCTOS WHERE CODIGOORIGINAL = '" & a & "'")))
+    End Sub
+
     ' productosprecio: the first row names the price lists (a new one is created), from the third
     ' row on each product's base and promotion price per list.
     <Fact>
