@@ -223,10 +223,10 @@ Partial Public Class Ventas
         totalFilas = detVentas.Rows.Count
         '** bucle que borra las dobonificaciones que existen sobrantes
         'verificando en dcumento detalle el codproducto y codproductopromociono ( el codproductopromocion es el aduuerente por asi decirlo)
-        For i = 1 To totalFilas
+        For i = totalFilas To 1 Step -1
             If Not IsDBNull(detVentas.Rows(i - 1).Item("CodProductopromocion")) Then
                 comprobar = 0
-                For VALOR = 1 To totalFilas
+                For VALOR = 1 To detVentas.Rows.Count
                     If detVentas.Rows(i - 1).Item("CodProductopromocion") = detVentas.Rows(VALOR - 1).Item("CodProducto") Then   'la comprobacion valia codproductopromocion
                         comprobar = 1
                         Exit For
@@ -271,7 +271,7 @@ Partial Public Class Ventas
             ' Lines are rewritten only while the invoice can still be saved.
             If Me.cmdGrabar.Enabled = True Then
                 For i = 0 To detVentas.Rows.Count - 1
-                    detVentas.Rows(i).Item("Descuento") = descuento
+                    detVentas.Rows(i).Item("Descuento") = Math.Round((CDec(detVentas.Rows(i).Item("Exenta")) + CDec(detVentas.Rows(i).Item("Gravada"))) * CDec(TxtMoneda17.Text) / 100, canDecimales)
 
                     PrecioNeto = 0
                     If detVentas.Rows(i).Item("PorIva") = "0" Then
