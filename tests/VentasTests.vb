@@ -245,6 +245,78 @@ Public Class VentasTests
             f.Dispose()
         End Try
     End Sub
+
+    ' A line with a promotion that gives a bonus product is changed to another product: the bonus line
+    ' left without its main product goes, and the line after it stays.
+    <Fact>
+    Public Sub Venta_LineaConBonificacionCambiadaDeProductoQuitaLaBonificacion()
+        Dim d As New Venta.Datos(New Decimal() {10000, 5000, 2000})
+        Sql("UPDATE PRODUCTOS SET CODSUBCATEGORIA = " & 900000 + d.CodProductos(0) & " WHERE CODPRODUCTO = " & d.CodProductos(0),
+            "INSERT INTO PROMOCIONES (CODPROMOCION, CODPRODUCTO, CODSUCURSAL, CODTIPOCLIENTE, FECHADESDE, FECHAHASTA, CODPRODUCTOREF, CANTIDADPRO, CANTIDADBON, CANTIDADLIMITE, CODEMPRESA) VALUES (" &
+            Cod("PROMOCIONES", "CODPROMOCION") & ", " & d.CodProductos(0) & ", 1, 0, CONVERT(DATETIME, '01/01/2020', 103), CONVERT(DATETIME, '31/12/2030', 103), " & d.CodProductos(1) & ", 1, 1, 100, 1)")
+        Dim f = Venta.Empezar(d)
+        Try
+            Venta.Linea(f, d.Productos(0), 1)
+            Venta.Linea(f, d.Productos(2), 1)
+            Dim det = CType(f.dgDetalle.DataSource, DataTable)
+            Assert.Equal(d.CodProductos(0), CLng(det.Rows(1)("CodProductoPromocion")))
+            ' What a click on the first line leaves.
+            Venta.Campo(f, "Linea", 1)
+            Llamar(f, "CargarLinea")
+            Venta.Linea(f, d.Productos(2), 2)
+            Assert.Equal(New Long() {d.CodProductos(2), d.CodProductos(2)}, det.Rows.Cast(Of DataRow).Select(Function(r) CLng(r("CodProducto"))))
+        Finally
+            f.Close()
+            f.Dispose()
+        End Try
+    End Sub
+
+    ' The quantity of a line with a promotion's discount is changed: the discount goes to that line, the first keeps its amounts.
+    <Fact>
+    Public Sub Venta_LineaConDescuentoModificadaLoDejaEnEsaLinea()
+        Dim d As New Venta.Datos
+        Sql("UPDATE PRODUCTOS SET CODSUBCATEGORIA = " & 900000 + d.CodProductos(1) & " WHERE CODPRODUCTO = " & d.CodProductos(1),
+            "INSERT INTO PROMOCIONES (CODPROMOCION, CODPRODUCTO, CODSUCURSAL, CODTIPOCLIENTE, FECHADESDE, FECHAHASTA, CANTIDADPRO, PORCENTAJEDESCUENTO, CODEMPRESA) VALUES (" &
+            Cod("PROMOCIONES", "CODPROMOCION") & ", " & d.CodProductos(1) & ", 1, 0, CONVERT(DATETIME, '01/01/2020', 103), CONVERT(DATETIME, '31/12/2030', 103), 1, 10, 1)")
+        Dim f = Venta.Empezar(d)
+        Try
+            Venta.Linea(f, d.Productos(0), 1)
+            Venta.Linea(f, d.Productos(1), 1)
+            Dim det = CType(f.dgDetalle.DataSource, DataTable)
+            Venta.Campo(f, "Linea", 2)
+            Llamar(f, "CargarLinea")
+            Venta.Linea(f, d.Productos(1), 3)
+            Assert.Equal(New Decimal() {11000, 1000, 10, 1350}, New Decimal() {CDec(det.Rows(0)("Gravada")), Math.Round(CDec(det.Rows(0)("Iva")), 2), CDec(det.Rows(1)("PorDesc")), Math.Round(CDec(det.Rows(1)("Iva")), 2)})
+        Finally
+            f.Close()
+            f.Dispose()
+        End Try
+    End Sub
+
+    ' The sale shown after a deletion is a voided one: it stays, as nobody was asked about it.
+    <Fact>
+    Public Sub Venta_EliminadaNoBorraLaAnuladaQueSeMuestraDespues()
+        Dim d As New Venta.Datos
+        Dim anulada = CLng(Sesion.Consultar("SELECT ISNULL(MIN(CODVENTA), 1) - 1 FROM VENTAS")), borrada = Cod("VENTAS", "CODVENTA")
+        For Each v In New Long()() {New Long() {anulada, 1}, New Long() {borrada, 0}}
+            Sql("INSERT INTO VENTAS (CODVENTA, NUMVENTA, CODCOMPROBANTE, CODSUCURSAL, CODCLIENTE, CODVENDEDOR, CODMONEDA, FECHAVENTA, MODALIDADPAGO, ESTADO, CODEMPRESA) VALUES (" &
+                v(0) & ", 'E" & v(0) & "', " & d.CodComprobante & ", 1, " & d.CodCliente & ", " & d.CodVendedor & ", 1, GETDATE(), 1, " & v(1) & ", 1)")
+        Next
+        Dim f = Sesion.Abrir(Of Stock.Ventas)()
+        Try
+            f.cmdUltimo.PerformClick()
+            Assert.Equal(CStr(borrada), f.TextBox1.Text)
+            Sesion.Responder(DialogResult.Yes)
+            f.cmdEliminar.PerformClick()
+            Assert.Equal(0, Contar("VENTAS WHERE CODVENTA = " & borrada))
+            Assert.Equal(1, Contar("VENTAS WHERE CODVENTA = " & anulada))
+        Finally
+            Sesion.Responder(DialogResult.OK)
+            Sql("DELETE FROM VENTAS WHERE CODVENTA = " & anulada)
+            f.Close()
+            f.Dispose()
+        End Try
+    End Sub
     <Fact>
     Public Sub Existencias_F7MuestraElStockDelProductoPorSucursal()
         Dim d As New Venta.Datos(New Decimal() {1000}, 8)
