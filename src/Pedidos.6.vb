@@ -410,10 +410,13 @@ Partial Public Class Pedidos
         ' Single quotes are doubled so a quote in the client number stays inside the SQL string
         ' literal.
         tipoatributo = funcion.ExecuteScalar("select RTRIM(ta1.DESTIPOATRIBUTO1) from clientes c join TIPOATRIBUTO1 ta1 on ta1.CODTIPOATRIBUTO1 = c.CODTIPOATRIBUTO1 where c.NUMCLIENTE = '" + TextBox2.Text.Replace("'", "''") + "' ")
-        ' An inactive customer blocks the order. Focus goes back to the field and no defaults are
-        ' loaded.
+        ' An inactive customer blocks the order: the field is cleared, focus goes back to it and
+        ' no defaults are loaded.
         If tipoatributo = "INACTIVO" Then
             Mensaje("Cliente inactivo, no puede realizar ventas ni pedidos..")
+            TextBox2.Tag = 0
+            TextBox2.Text = ""
+            Label19.Text = ""
             TextBox2.Focus()
             Exit Sub
         End If
