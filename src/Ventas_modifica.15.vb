@@ -61,7 +61,7 @@ Partial Public Class Ventas_modifica
 
         If Me.TxtMoneda13.Text.Length = 0 Then
             Mensajes("Debe cargar importe de Cuota")
-            TxtMoneda16.Focus()
+            TxtMoneda13.Focus()
         ElseIf Me.TextBox25.Text.Length = 0 Then
             Me.Mensajes("Ingrese Fecha de Vencimiento")
             TextBox25.Focus()
