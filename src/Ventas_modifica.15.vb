@@ -234,7 +234,7 @@ Partial Public Class Ventas_modifica
             ' If the hit test gives no usable row, the exception is swallowed by the empty Catch
             ' and the entry fields keep their values.
             Dim hti As DataGrid.HitTestInfo = dg.HitTest(e.X, e.Y)
-            Me.Linea_2 = CType(DgCuotas.Item(hti.Row, 0), Integer)
+            Me.Linea_2 = Math.Max(1, CType(DgCuotas.Item(hti.Row, 0), Integer))
             DgCuotas.Select(hti.Row)
             CargarLinea2()
         Catch
