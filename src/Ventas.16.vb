@@ -267,6 +267,7 @@ Partial Public Class Ventas
                     If precioventa < precioventalista Then
                         Mensajes("No puede ingresar precio menor al precio de lista sugerido")
                         Me.TxtMoneda4.TextoSQL(precioventalista)
+                        precioventa = precioventalista
                         TxtMoneda4.Focus()
                     End If
                 End If
