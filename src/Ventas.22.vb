@@ -56,9 +56,14 @@ Partial Public Class Ventas
                 DecimalMonedaCobro()
                 importeFormaCobro.Text = TxtMoneda28.Text
                 ' Removes this row's share from the running total so saving it again does not
-                ' count it twice. The share is amount × Cotizacion1 / TxtMoneda1, e.g. 100 × 40 /
-                ' 1 = 4000, rounded to canDecimalesRedondeo.
-                importeIngresado -= Math.Round(importeFormaCobro.Text * cotizacion1.Text / TxtMoneda1.Text, canDecimalesRedondeo)
+                ' count it twice. The share is taken as AgregarFormaCobro adds it: the amount itself in the
+                ' sale's currency, else amount × Cotizacion1 / TxtMoneda1, e.g. 100 × 40 / 1 = 4000,
+                ' rounded to canDecimalesRedondeo.
+                If Moneda = TextBox6.Text Then
+                    importeIngresado -= Math.Round(CDec(importeFormaCobro.Text), canDecimalesRedondeo)
+                Else
+                    importeIngresado -= Math.Round(importeFormaCobro.Text * cotizacion1.Text / TxtMoneda1.Text, canDecimalesRedondeo)
+                End If
                 CalcularVuelto()
                 TxtMoneda27.Text = vuelto
                 TxtMoneda27.TextoSQL(TxtMoneda27.Text)
