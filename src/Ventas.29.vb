@@ -120,7 +120,7 @@ Partial Public Class Ventas
 
     Private Sub cmdAceptarNumero_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAceptarNumero.Click
 
-        If TextBox38.Text.Trim.Length > 4 And TextBox38.Text.Trim.Length < 10 Then
+        If (TextBox38.Text.Trim.Length > 0 And TextBox38.Text.Trim.Length < 3) Or (TextBox38.Text.Trim.Length > 4 And TextBox38.Text.Trim.Length <> 10) Then
             Mensajes("El número debe tener 10 digitos...")
             Me.TextBox38.Focus()
             Exit Sub
