@@ -338,7 +338,7 @@ Partial Public Class Ventas
 
     Private Sub TextBox40_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox40.Validated
 
-        If detVentas.Rows.Count > 0 Then
+        If detVentas.Rows.Count > 0 And TextBox40.Text.Trim.Length > 0 Then
             Mensaje("El detalle de Ventas ya contiene Lineas...Verifique!!!", Nothing)
             Me.TextBox40.Text = ""
             TextBox9.Focus()
