@@ -4,8 +4,8 @@ Partial Public Class Ventas_modifica
 #Region "Nota de Crédito"
 
     ''' <summary>
-    ''' Adds a credit note from TextBox33. Empty input sets aceptar to False, and a number already
-    ''' in dtNotaCredito is reported and left out.
+    ''' Adds a credit note from TextBox33. Empty input, or a number already in dtNotaCredito (the
+    ''' row being edited skipped), is reported and sets aceptar to False.
     ''' </summary>
     Private Sub AgregarNotaCredito()
         Dim i As Integer
@@ -19,9 +19,10 @@ Partial Public Class Ventas_modifica
             ' the clear.
             NumNotaCredito = TextBox33.Text
             For i = 0 To dtNotaCredito.Rows.Count - 1
-                If NumNotaCredito = dtNotaCredito.Rows(i).Item("Numero") Then
+                If (modificarNotaCredito = False OrElse dtFormaCobro.Rows(lineaCobro).Item("Linea") <> dtNotaCredito.Rows(i).Item("Linea")) AndAlso NumNotaCredito = dtNotaCredito.Rows(i).Item("Numero") Then
                     TabControl1.SelectedTab = TabPage5
                     Mensajes("Ya ha ingresado este Número")
+                    aceptar = False
                     TextBox33.Focus()
                     Exit Sub
                 End If
