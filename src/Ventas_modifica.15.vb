@@ -606,7 +606,7 @@ Partial Public Class Ventas_modifica
                 End If
                 ' The phone number is fetched even when nothing was picked, using whatever code
                 ' TextBox7.Tag already holds.
-                NROCEL = funcion.Descripcion_Tabla("CODVENDEDOR", "VENDEDOR", "NROCELULAR", CType(TextBox7.Tag, String), EmpCodigo)
+                NROCEL = funcion.Descripcion_Tabla("NROCELULAR", "VENDEDOR", "CODVENDEDOR", CType(TextBox7.Tag, String), EmpCodigo)
                 ' The key is marked handled so the '*' is not typed into the box.
                 e.Handled = True
             Case 0
