@@ -473,6 +473,7 @@ Partial Public Class Ventas_modifica
             p.StartInfo.FileName = "calc.exe"
             p.StartInfo.Arguments = "  "
             p.Start()
+            p.Dispose()
         End If
 
         If e.KeyCode = Keys.F7 Then verexistencias(Val(TextBox9.Tag))
