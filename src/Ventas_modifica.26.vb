@@ -161,6 +161,7 @@ Partial Public Class Ventas_modifica
             If detVentas.Rows(i)("CodLinea") = TARJETAS Then
                 Dim dr As SqlDataReader
                 dr = sentVentas.ObtenerSubDetalles(TextBox40.Tag, 0, detVentas.Rows(i)("CodProducto"))
+                CantidadAux = 0
                 If dr.HasRows Then
                     Do While dr.Read
                         EstadoDetalle3 = 0
