@@ -16,6 +16,7 @@ Partial Public Class Ventas_modifica
             TextBox35.Text = funcion.Descripcion_Tabla("NUMSUCURSAL", "SUCURSAL", "CODSUCURSAL", TextBox35.Tag, EmpCodigo)
             If cmdGrabar.Enabled = True And TextBox7.ReadOnly = False Then
                 If Not TextBox7.Tag = 0 Then
+                    Dim huboError As Boolean = False
                     Try
 
                         If funcion.Validar_Tabla_cod_string("ULTIMO", "RANGOVENDEDOR", "CODCOMPROBANTE = " & TextBox3.Tag & " AND CODVENDEDOR", TextBox7.Tag, EmpCodigo) Then
@@ -85,6 +86,7 @@ Partial Public Class Ventas_modifica
                             End If
                         End If
                     Catch
+                        huboError = True
                         Mensajes("A ocurrido un error con el nombre de impresora y el último número de comprobante")
                         nomImpresora = ""
                         TextBox7.Tag = 0
@@ -95,7 +97,7 @@ Partial Public Class Ventas_modifica
                         If TextBox4.Text = "" Then
 
 
-                            Mensajes("Este comprobante no tiene un rango de número asignado")
+                            If Not huboError Then Mensajes("Este comprobante no tiene un rango de número asignado")
                             nomImpresora = ""
                             TextBox7.Tag = 0
                             TextBox7.Text = ""
