@@ -60,11 +60,11 @@ Partial Public Class Ventas
 
     ''' <summary>
     ''' Down cycles TextBox23, TextBox24, TxtMoneda30, TxtMoneda29, TxtMoneda28 and back. Up walks
-    ''' the same ring in reverse, except that from TextBox23 it goes to TextBox28.
+    ''' the same ring in reverse.
     ''' </summary>
     Private Sub TextBox23_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox23.KeyDown
         If e.KeyCode = Keys.Up Then
-            TextBox28.Focus()
+            TxtMoneda28.Focus()
         ElseIf e.KeyCode = Keys.Down Then
             TextBox24.Focus()
         End If
