@@ -283,9 +283,13 @@ Partial Public Class AjustesNuevo
                 'Pregunto si el costo del producto es en otra moneda que la predeterminada
                 'se suma al detalle el costo del ajuste en la moneda de la ventana
                 If TextBox10.Tag <> TextBox6.Tag Then
+                    If Not Decimal.TryParse(TxtMoneda15.Text, cotiproducto) OrElse Not Decimal.TryParse(TxtMoneda1.Text, cotizacion) OrElse cotizacion = 0 Then
+                        limpiarDetalle()
+                        Mensaje("No existe una cotización cargada para la fecha " & Fecha1.FechaCadena & " , por favor ingrese una", WinPopup1)
+                        TextBox9.Focus()
+                        Exit Sub
+                    End If
                     costo = CDec(TxtMoneda18.Text)
-                    cotiproducto = CDec(TxtMoneda15.Text)
-                    cotizacion = CDec(TxtMoneda1.Text)
                     TxtMoneda4.Text = CDec(costo * cotiproducto / cotizacion)
                     TxtMoneda4.TextoSQL(TxtMoneda4.Text)
 

@@ -75,10 +75,14 @@ Partial Public Class Devolucion
                     Dim cotmon2 As Decimal
                     Dim resultado As Decimal
 
+                    If Not Decimal.TryParse(TxtMoneda15.Text, cotmon1) OrElse Not Decimal.TryParse(TxtMoneda1.Text, cotmon2) OrElse cotmon2 = 0 Then
+                        Mensajes("No existe una cotización cargada para la fecha " + Fecha1.FechaCadena + " , por favor ingrese una")
+                        LimpiarDetalle()
+                        TextBox9.Focus()
+                        Exit Sub
+                    End If
                     precuniDev = CDec(TxtMoneda18.Text)
                     precosDev = CDec(TxtMoneda14.Text)
-                    cotmon1 = CDec(TxtMoneda15.Text)
-                    cotmon2 = CDec(TxtMoneda1.Text)
                     resultado = 0
                     resultado = precuniDev * cotmon1
                     resultado = resultado / cotmon2

@@ -56,6 +56,10 @@ Partial Public Class DevolucionCompra
                 Mensaje("Ingrese una Cotizacion")
                 txtFocus.Text = "nolimpia"
                 TxtMoneda1.Focus()
+            ElseIf TextBox10.Tag <> TextBox6.Tag AndAlso Not IsNumeric(TxtMoneda15.Text) Then
+                Mensaje("No existe una cotización cargada para la fecha " & Fecha1.FechaCadena & " , por favor ingrese una")
+                txtFocus.Text = "nolimpia"
+                TextBox9.Focus()
             Else
                 MakeDataSet()
                 MakeDataStyle()
@@ -200,10 +204,12 @@ Partial Public Class DevolucionCompra
         Dim cotizacion2, cotizacionNueva As Decimal
         ' Costs are rescaled only when the line currency differs from the document currency.
         ' Example: ultimo 50, cotizacion2 4, cotizacionNueva 2 gives 100. AgregarDetalle
-        ' rejects a blank or zero document rate before calling this.
+        ' rejects a blank or zero rate before calling this; a purchase being loaded is checked here.
         If TextBox10.Tag <> TextBox6.Tag Then
-            cotizacion2 = TxtMoneda15.Text
-            cotizacionNueva = TxtMoneda1.Text
+            If Not Decimal.TryParse(TxtMoneda15.Text, cotizacion2) OrElse Not Decimal.TryParse(TxtMoneda1.Text, cotizacionNueva) OrElse cotizacionNueva = 0 Then
+                Mensaje("No existe una cotización cargada para la fecha " & Fecha1.FechaCadena & " , por favor ingrese una")
+                Exit Sub
+            End If
             TxtMoneda18.TextoSQL(Math.Round(ultimo * cotizacion2 / cotizacionNueva, canDecimales))
             TxtMoneda14.TextoSQL(Math.Round(promedio * cotizacion2 / cotizacionNueva, canDecimales))
         End If

@@ -82,10 +82,15 @@ Partial Public Class DevolucionTORVELIX
                 Dim costoprom As Decimal
 
                 If TextBox10.Tag <> TextBox6.Tag Then
+                    Dim coti, nuev As Decimal
+                    If Not Decimal.TryParse(TxtMoneda15.Text, coti) OrElse Not Decimal.TryParse(TxtMoneda1.Text, nuev) OrElse nuev = 0 Then
+                        Mensajes("No existe una cotización cargada para la fecha " & Fecha1.FechaCadena & " , por favor ingrese una")
+                        LimpiarDetalle()
+                        TextBox9.Focus()
+                        Exit Sub
+                    End If
                     Dim costo As Decimal = CDec(TxtMoneda18.Text)
                     costoprom = CDec(TxtMoneda14.Text)
-                    Dim coti As Decimal = CDec(TxtMoneda15.Text)
-                    Dim nuev As Decimal = CDec(TxtMoneda1.Text)
 
                     Dim precioactual2 As Decimal = 0
 
