@@ -167,6 +167,7 @@ Partial Public Class Ajustes
     End Sub
 
     Private Sub CotizacionMonedaProducto()
+        TxtMoneda15.Text = ""
         Dim ds As New DataSet
         ds = Principal.funcion.Moneda_Cotizacion(Principal.EmpCodigo, TextBox10.Tag, Fecha1.FechaCadena)
 

@@ -194,6 +194,7 @@ Partial Public Class AjustesNuevo
         End Try
     End Sub
     Private Sub CotizacionMonedaProducto()
+        TxtMoneda15.Text = ""
         Dim ds1 As New DataSet
         ds1 = funcion.Moneda_Cotizacion(EmpCodigo, TextBox10.Tag, Fecha1.FechaCadena)
         TxtMoneda15.DataBindings.Clear()

@@ -118,6 +118,7 @@ Partial Public Class Devolucion
         TxtMoneda24.TextoSQL(TxtMoneda24.Text)
     End Sub
     Sub CotizacionMonedaProducto()
+        TxtMoneda15.Text = ""
         Dim ds As New DataSet
         ds = funcion.Moneda_Cotizacion(EmpCodigo, TextBox10.Tag, Fecha1.FechaCadena)
         TxtMoneda15.DataBindings.Clear()

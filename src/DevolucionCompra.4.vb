@@ -508,6 +508,7 @@ Partial Public Class DevolucionCompra
     End Sub
 
     Public Sub CotizacionMonedaProducto()
+        TxtMoneda15.Text = ""
 
         Dim dts As New DataSet
 

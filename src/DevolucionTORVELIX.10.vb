@@ -131,6 +131,7 @@ Partial Public Class DevolucionTORVELIX
 
     End Sub
     Public Sub CotizacionMonedaProducto()
+        TxtMoneda15.Text = ""
         Dim rsMoneda As New DataSet
         rsMoneda = funcion.Moneda_Cotizacion(EmpCodigo, CType(TextBox10.Tag, Long), Fecha1.FechaCadena)
         TxtMoneda15.DataBindings.Clear()

@@ -147,6 +147,7 @@ Partial Public Class Inventario
     End Sub
 
     Private Sub CotizacionMonedaProducto()
+        TxtMoneda15.Text = ""
         Dim dSmc As New DataSet
         dSmc = funcion.Moneda_Cotizacion(EmpCodigo, TextBox10.Tag, Fecha1.FechaCadena)
         TxtMoneda15.DataBindings.Clear()

@@ -175,6 +175,7 @@ Partial Public Class OrdenCompra
         End Try
     End Sub
     Public Sub CotizacionMonedaProducto()
+        TxtMoneda15.Text = ""
         Dim dtF As New DataSet
         dtF = funcion.Moneda_Cotizacion(EmpCodigo, TextBox10.Tag, Fecha1.FechaCadena)
         TxtMoneda15.DataBindings.Clear()

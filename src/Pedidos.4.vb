@@ -330,6 +330,7 @@ Partial Public Class Pedidos
         TxtMoneda24.TextoSQL(TxtMoneda24.Text)
     End Sub
     Public Sub CotizacionMonedaProducto()
+        TxtMoneda15.Text = ""
         Dim ds As New DataSet
         ds = Principal.funcion.Moneda_Cotizacion(Principal.EmpCodigo, TextBox10.Tag, Me.Fecha1.FechaCadena)
         TxtMoneda15.DataBindings.Clear()

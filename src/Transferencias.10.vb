@@ -145,6 +145,7 @@ Partial Public Class Transferencias
     End Sub
 
     Public Sub CotizacionMonedaProducto()
+        TxtMoneda15.Text = ""
         Dim dtCotizacion As New DataSet
         dtCotizacion = funcion.Moneda_Cotizacion(EmpCodigo, TextBox7.Tag, Fecha1.FechaCadena)
         TxtMoneda15.DataBindings.Clear()
