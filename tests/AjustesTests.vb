@@ -131,6 +131,23 @@ Public Class AjustesTests
         f.Close()
     End Sub
 
+    ' AjustesNuevo: a product in a currency with no rate for the date is answered with the
+    ' missing-rate message, and the line entry does not fail on the empty rate.
+    <Fact>
+    Public Sub AjustesNuevo_ProductoEnMonedaSinCotizacion_Avisa()
+        Sesion.Iniciar()
+        Dim n = Datos()
+        Sql("INSERT INTO MONEDA (CODMONEDA, NUMMONEDA, DESMONEDA, CODEMPRESA) VALUES (" & n & ", 'M" & n & "', 'SIN COTIZACION', 1)", _
+            "UPDATE PRODUCTOS SET CODMONEDA = " & n & " WHERE CODPRODUCTO = " & n + 1)
+        Dim f = Nuevo(Of Stock.AjustesNuevo)(n, True)
+        Try
+            f.TextBox9.Text = "A" & n + 1 : Llamar(f, "TextBox9_Validated")
+            Assert.StartsWith("No existe una cotización cargada", f.WinPopup1.WinPopupMensaje)
+        Finally
+            f.Close() : f.Dispose()
+        End Try
+    End Sub
+
     ' AjustesNuevo's Excel import: each row (barcode, ESN) of sheet "Hoja1" adds a unit of the
     ' product and its handset; saved en más, the handsets come into the branch. (Mono's DataGrid
     ' takes the focus when its list moves, validating the ESN box a second time: the grid is
