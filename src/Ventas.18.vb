@@ -24,6 +24,7 @@ Partial Public Class Ventas
 
                             If Me.cmdGrabar.Enabled And Not TextBox7.ReadOnly Then
                                 If Not TextBox7.Tag = 0 Then
+                                    Dim huboError As Boolean = False
                                     Try
                                         Dim cBanderita As Boolean
                                         cBanderita = funcion.Validar_Tabla_cod_string("ULTIMO", "RANGOVENDEDOR", "CODCOMPROBANTE = " & codcompro & " AND CODVENDEDOR", TextBox7.Tag, EmpCodigo)
@@ -86,6 +87,7 @@ Partial Public Class Ventas
                                             End If
                                         End If
                                     Catch
+                                        huboError = True
                                         Mensajes("Ha ocurrido un error con el nombre de impresora y el último número de comprobante")
                                         nomImpresora = ""
                                         TextBox7.Tag = 0
@@ -96,7 +98,7 @@ Partial Public Class Ventas
 
 
                                         If TextBox4.Text = "" Then
-                                            Mensajes("Este comprobante no tiene un rango de número asignado")
+                                            If Not huboError Then Mensajes("Este comprobante no tiene un rango de número asignado")
                                             nomImpresora = ""
                                             TextBox7.Tag = 0
                                             TextBox7.Text = ""
