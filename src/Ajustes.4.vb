@@ -337,8 +337,10 @@ Partial Public Class Ajustes
         ' The list is reloaded only when a change has flagged it, and the flag is then cleared
         ' until the next change.
         If CargarDatos Then
+            Dim posicion As Integer = Me.BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = sentAjustes.DsRecorrerCodigo(EmpCodigo)
+            Me.BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

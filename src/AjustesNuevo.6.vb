@@ -303,8 +303,10 @@ Partial Public Class AjustesNuevo
         If CargarDatos = True Then
             ' Rows of the old table are cleared before it is replaced, so dtCodigo must already
             ' exist when CargarDatos is True.
+            Dim posicion As Integer = Me.BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = sentAjustes.DsRecorrerCodigo(EmpCodigo)
+            Me.BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

@@ -167,10 +167,12 @@ Public Class CentroCosto
     Private Sub VerificarDatos()
         ' dtCodigo is reloaded only when CargarDatos is True. Grabar, Cancelar and Eliminar set
         ' it, so the next navigation picks up their changes. The reload builds a new table, so
-        ' BindingContext gives it a new position that starts at the first row.
+        ' BindingContext gives it a new position at the first row; the earlier one is carried over.
         If CargarDatos = True Then
+            Dim posicion As Integer = Me.BindingContext.Item(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = Me.SentCentroCosto.DsRecorrerCodigo(EmpCodigo)
+            Me.BindingContext.Item(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

@@ -156,8 +156,10 @@ Public Class Choferes
         ' The code list is re-queried only when CargarDatos is True. It starts True and is set
         ' again after save, cancel and delete. Plain navigation reuses the cached rows.
         If CargarDatos = True Then
+            Dim posicion As Integer = Me.BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = SentChofer.DsRecorrerCodigo(EmpCodigo)
+            Me.BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

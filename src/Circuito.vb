@@ -153,8 +153,10 @@ Public Class Circuito
         ' The list is fetched again only when CargarDatos is set: at start and after save, cancel
         ' or delete.
         If CargarDatos Then
+            Dim posicion As Integer = Me.BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = sentCircuito.DsRecorrerCodigo(EmpCodigo)
+            Me.BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

@@ -173,8 +173,10 @@ Public Class Ciudad
     ''' </summary>
     Private Sub VerificarDatos()
         If CargarDatos = True Then
+            Dim posicion As Integer = Me.BindingContext(Me.dtCodigo).Position
             Me.dtCodigo.Rows.Clear()
             Me.dtCodigo = Me.SentCiudad.DsRecorrerCodigo(EmpCodigo)
+            Me.BindingContext(Me.dtCodigo).Position = posicion
             Me.AsignarDataBinds()
             CargarDatos = False
         End If

@@ -251,8 +251,10 @@ Partial Public Class CobroAutomaticoCliente
     ''' </summary>
     Public Sub VerificarDatos()
         If CargarDatos = True Then
+            Dim posicion As Integer = If(ds.Tables.Contains("Table"), Me.BindingContext.Item(ds, "Table").Position, 0)
             ds.Clear()
             ds = SentCobranzas.DsRecorrerCodigo(Principal.EmpCodigo, "1", "1")
+            Me.BindingContext.Item(ds, "Table").Position = posicion
             AsignarDataBinds(ds)
             CargarDatos = False
         End If

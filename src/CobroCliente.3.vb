@@ -284,8 +284,10 @@ Partial Public Class CobroCliente
     ''' </summary>
     Public Sub VerificarDatos()
         If CargarDatos Then
+            Dim posicion As Integer = If(ds.Tables.Contains("Table"), Me.BindingContext(ds, "Table").Position, 0)
             ds.Clear()
             ds = SentCobranzas.DsRecorrerCodigo(Principal.EmpCodigo, 0, 1)
+            Me.BindingContext(ds, "Table").Position = posicion
             AsignarDataBinds(ds)
             CargarDatos = False
         End If

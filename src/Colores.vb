@@ -214,10 +214,12 @@ Public Class Colores
         'cargar datos solo cuando sea necesario
         If CargarDatos = True Then
             ' dtCodigo must already exist, so Texto has to run before the first call.
+            Dim posicion As Integer = BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = sentcolor.DsRecorrerCodigo(EmpCodigo)
-            ' A fresh dtCodigo gets a new binding manager starting at position 0, so a reload
-            ' shows the first row.
+            ' A fresh dtCodigo gets a new binding manager starting at position 0, so the earlier
+            ' position is carried over to it.
+            BindingContext(dtCodigo).Position = posicion
             Call AsignarDataBinds()
             CargarDatos = False
         End If
@@ -449,7 +451,7 @@ Public Class Colores
                                        UsuCodigo, _
                                        EmpCodigo) Then
 
-                    ' The reload that follows shows the first row of the updated list.
+                    ' The reload that follows keeps the earlier position in the updated list.
                     Call Limpiar()
                     CargarDatos = True
                     Call VerificarDatos()

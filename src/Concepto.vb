@@ -198,8 +198,10 @@ Public Class Concepto
         ' The list is read only when the flag is set; navigation then reuses the loaded rows until
         ' a save, cancel or delete sets the flag again.
         If Me.CargarDatos = True Then
+            Dim posicion As Integer = Me.BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = sentenciaConcepto.DsRecorrerCodigo(EmpCodigo)
+            Me.BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

@@ -168,8 +168,10 @@ Public Class Departamento
     Private Sub VerificarDatos()
         If CargarDatos = True Then
             'Lenar TERMINAL
+            Dim posicion As Integer = Me.BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = SentDepartamento.DsRecorrerCodigo(EmpCodigo)
+            Me.BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

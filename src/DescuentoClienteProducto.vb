@@ -186,8 +186,10 @@ Public Class DescuentoClienteProducto
         ' so the next navigation picks up changes from the database.
         If CargarDatos Then
 
+            Dim posicion As Integer = BindingContext.Item(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = SentDescuentoClienteProducto.DsRecorrerCodigo(EmpCodigo)
+            BindingContext.Item(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
 

@@ -175,8 +175,10 @@ Public Class DescuentoProducto
         If CargarDatos = True Then
             ' dtCodigo must already exist, so Texto has to run before the first VerificarDatos in
             ' _Load.
+            Dim posicion As Integer = BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             Me.dtCodigo = Me.sentDescuentoProducto.DsRecorrerCodigo(EmpCodigo)
+            BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

@@ -348,8 +348,10 @@ Partial Public Class Devolucion
     ''' </summary>
     Public Sub VerificarDatos()
         If CargarDatos = True Then
+            Dim posicion As Integer = Me.BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = sentDevolucion.DsRecorrerCodigo(Principal.EmpCodigo)
+            Me.BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

@@ -132,9 +132,11 @@ Partial Public Class DevolucionCompra
         ' save, a delete, a cancel or a search. Otherwise navigation uses the list already in
         ' memory.
         If CargarDatos = True Then
+            Dim posicion As Integer = Me.BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
 
             dtCodigo = sentDevolucion.DsRecorrerCodigo(EmpCodigo)
+            Me.BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
 
             CargarDatos = False

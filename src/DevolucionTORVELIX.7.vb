@@ -312,8 +312,10 @@ Partial Public Class DevolucionTORVELIX
 
     Public Sub VerificarDatos()
         If CargarDatos Then
+            Dim posicion As Integer = BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = sentDevolucion.DsRecorrerCodigo(EmpCodigo)
+            BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

@@ -197,8 +197,10 @@ Public Class EjecutivoCta
         If CargarDatos = True Then
             ' dtCodigo must already exist, which is why Texto runs before VerificarDatos in _Load.
             ' CargarDatos starts True, so the first call always loads.
+            Dim posicion As Integer = BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = SentEjecutivo.DsRecorrerCodigo(EmpCodigo)
+            BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

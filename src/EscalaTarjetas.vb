@@ -184,8 +184,10 @@ Public Class EscalaTarjetas
         If CargarDatos = True Then 'para cargar los datos
             ' Texto must have run first. dtCodigo is Nothing until then, and this line would
             ' throw.
+            Dim posicion As Integer = BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = SentEscalaTarjeta.DsRecorrerCodigo(EmpCodigo)
+            BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

@@ -166,8 +166,10 @@ Public Class EstadoProducto
     ''' </summary>
     Private Sub VerificarDatos() 'Verifica si se cargo o no el dataset
         If CargarDatos = True Then
+            Dim posicion As Integer = BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear() 'Limpio la tabla temporal
             dtCodigo = Me.sentEstadoProducto.DsRecorrerCodigo(EmpCodigo) 'Vuelco los datos en la tabla temporal
+            BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

@@ -180,10 +180,12 @@ Public Class Familia
     ''' </summary>
     Private Sub VerificarDatos()
         If CargarDatos = True Then
+            Dim posicion As Integer = Me.BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             ' Replacing dtCodigo with a new table gives it a new CurrencyManager in
-            ' BindingContext, so after every reload the position starts again at the first row.
+            ' BindingContext that starts at the first row, so the earlier position is carried over.
             dtCodigo = sentFam.DsRecorrerCodigo(EmpCodigo)
+            Me.BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

@@ -150,8 +150,10 @@ Public Class GastoCompra
         ' it back to True so the next navigation or save picks up changes; between them,
         ' navigation reuses the loaded dtCodigo.
         If CargarDatos = True Then
+            Dim posicion As Integer = BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = datosGastoCompra.DsRecorrerCodigo(EmpCodigo)
+            BindingContext(dtCodigo).Position = posicion
             Call AsignarDataBinds()
             CargarDatos = False
         End If

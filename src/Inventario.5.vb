@@ -434,11 +434,13 @@ Partial Public Class Inventario
 
         If CargarDatos Then
 
+            Dim posicion As Integer = BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
 
             ' The new table replaces the old one. Existing bindings still point at the old table,
             ' so they are rebuilt right after.
             dtCodigo = sentInventario.DsRecorrerCodigo(EmpCodigo)
+            BindingContext(dtCodigo).Position = posicion
 
             AsignarDataBinds()
 

@@ -171,8 +171,10 @@ Partial Public Class Linea
     ''' </summary>
     Private Sub VerificarDatos()
         If CargarDatos Then
+            Dim posicion As Integer = BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = sentLinea.DsRecorrerCodigo(EmpCodigo)
+            BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

@@ -171,8 +171,10 @@ Public Class LineaNegocio
 
     Private Sub VerificarDatos()
         If CargarDatos Then
+            Dim posicion As Integer = Me.BindingContext(dtCodigo).Position
             Me.dtCodigo.Rows.Clear()
             Me.dtCodigo = sentLinea.DsRecorrerCodigo(EmpCodigo)
+            Me.BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

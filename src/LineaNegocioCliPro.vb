@@ -141,8 +141,10 @@ Public Class LineaNegocioCliPro
         ' The list is fetched only when CargarDatos is set. Save, cancel and delete set it so the
         ' next load or navigation picks up the changes.
         If CargarDatos = True Then
+            Dim posicion As Integer = BindingContext.Item(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = sentLinea.DsRecorrerCodigo(EmpCodigo)
+            BindingContext.Item(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

@@ -169,8 +169,10 @@ Public Class MantenimientoCosto
 
     Public Sub VerificarDatos()
         If CargarDatos Then
+            Dim posicion As Integer = Me.BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = SentMantenimientoCosto.DsRecorrerCodigo(Principal.EmpCodigo)
+            Me.BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

@@ -159,8 +159,10 @@ Public Class MantenimientoListaVendedor
 
         If CargarDatos Then
             ' dtCodigo must already exist, so texto has to run before the first call.
+            Dim posicion As Integer = Me.BindingContext(dtCodigo).Position()
             dtCodigo.Rows.Clear()
             dtCodigo = SentMantenimientoCosto.DsRecorrerCodigo(EmpCodigo)
+            Me.BindingContext(dtCodigo).Position() = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

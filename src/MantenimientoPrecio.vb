@@ -162,8 +162,10 @@ Public Class MantenimientoPrecio
         If CargarDatos = True Then
             ' dtCodigo must already exist, so texto has to run before the first call. The table is
             ' then replaced by the one DsRecorrerCodigo returns.
+            Dim posicion As Integer = BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = SentPrecio.DsRecorrerCodigo(EmpCodigo)
+            BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

@@ -176,8 +176,10 @@ Public Class MantenimientoPrecioTelefonia
     Public Sub VerificarDatos()
         If CargarDatos Then
             ' Clears the rows of the table that is about to be replaced by the one returned below.
+            Dim posicion As Integer = BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = SentPrecioTelefonia.DsRecorrerCodigoTelefonia(EmpCodigo)
+            BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

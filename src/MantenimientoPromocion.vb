@@ -172,8 +172,10 @@ Public Class MantenimientoPromocion
         ' reloaded once, and then the flag is cleared so later navigation reuses it.
         If CargarDatos Then
             ' dtCodigo must already exist here, so texto has to run before the first call.
+            Dim posicion As Integer = Me.BindingContext.Item(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = Me.SentMantenimientoPromocion.DsRecorrerCodigo(EmpCodigo)
+            Me.BindingContext.Item(dtCodigo).Position = posicion
             Me.AsignarDataBinds()
 
             CargarDatos = False

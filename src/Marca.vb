@@ -144,8 +144,10 @@ Public Class Marca
         ' The list is reloaded only when CargarDatos is set. Grabar, Cancelar and Eliminar set it,
         ' so the next navigation sees the changed data.
         If CargarDatos Then
+            Dim posicion As Integer = BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = sentmarca.DsRecorrerCodigo(EmpCodigo)
+            BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

@@ -227,10 +227,12 @@ End Sub
         ' Only reloads when CargarDatos is set. Grabar, Cancelar and Eliminar set it so the next
         ' browse step picks up their changes.
         If CargarDatos Then
+            Dim posicion As Integer = If(ds.Tables.Contains("Table"), Me.BindingContext(ds, "Table").Position, 0)
             ds.Clear()
-            ' A new DataSet instance gets a new position manager from BindingContext, so after
-            ' each reload browsing restarts at row 0.
+            ' A new DataSet instance gets a new position manager from BindingContext, starting at
+            ' row 0, so the earlier position is carried over to it.
             ds = sentModulos.DsRecorrerCodigo(EmpCodigo)
+            Me.BindingContext(ds, "Table").Position = posicion
             AsignarDataBinds(ds)
             CargarDatos = False
         End If

@@ -209,8 +209,10 @@ Public Class Monedas
         If CargarDatos Then
             ' dtCodigo must already exist here, so Texto has to run before the first
             ' VerificarDatos, as it does in _Load.
+            Dim posicion As Integer = Me.BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = sentmoneda.DsRecorrerCodigo(EmpCodigo)
+            Me.BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If
@@ -498,8 +500,8 @@ Public Class Monedas
 
     Private Sub Primero()
         VerificarDatos()
-        ' BindingContext keys its manager on the table object. Each reload returns a new dtCodigo,
-        ' so the position starts again at the first row after any reload.
+        ' BindingContext keys its manager on the table object, and each reload returns a new dtCodigo
+        ' that VerificarDatos puts back at the earlier position; Primero moves to the first row.
         Me.BindingContext(dtCodigo).Position = 0
         AsignarDataBinds()
     End Sub

@@ -339,8 +339,10 @@ Partial Public Class OrdenCompra
     ''' </summary>
     Sub VerificarDatos()
         If CargarDatos Then
+            Dim posicion As Integer = Me.BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = sentOrdenCompra.DsRecorrerCodigo(EmpCodigo)
+            Me.BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

@@ -326,10 +326,12 @@ Partial Public Class Paganzas
         If CargarDatos = True Then
             ' Clears the old data before it is replaced. CargarDatos is then reset, so later
             ' navigation keeps using this dataset.
+            Dim posicion As Integer = If(ds.Tables.Contains("Table"), Me.BindingContext(ds, "Table").Position, 0)
             ds.Clear()
 
 
             ds = SentPaganzas.DsRecorrerCodigo(Principal.EmpCodigo, 0, 1)
+            Me.BindingContext(ds, "Table").Position = posicion
             AsignarDataBinds(ds)
 
             CargarDatos = False

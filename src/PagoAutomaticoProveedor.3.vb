@@ -266,8 +266,10 @@ Partial Public Class PagoAutomaticoProveedor
     Public Sub VerificarDatos()
 
         If CargarDatos Then
+            Dim posicion As Integer = If(ds.Tables.Contains("Table"), Me.BindingContext(ds, "Table").Position, 0)
             ds.Clear()
             ds = SentPaganzas.DsRecorrerCodigo(EmpCodigo, 1, 1)
+            Me.BindingContext(ds, "Table").Position = posicion
             AsignarDataBinds(ds)
             CargarDatos = False
         End If

@@ -169,10 +169,12 @@ Public Class Pais
     End Sub
     Private Sub VerificarDatos()
         If CargarDatos = True Then
+            Dim posicion As Integer = Me.BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
-            ' A new DataTable gets a new CurrencyManager from BindingContext, so after a reload
-            ' the position starts again at the first row.
+            ' A new DataTable gets a new CurrencyManager from BindingContext, starting at the first
+            ' row, so the earlier position is carried over to it.
             dtCodigo = SentPais.DsRecorrerCodigo(EmpCodigo)
+            Me.BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

@@ -182,8 +182,10 @@ Partial Public Class Pedidos
     ''' </summary>
     Public Sub VerificarDatos()
         If CargarDatos Then
+            Dim posicion As Integer = BindingContext(dtCodigo).Position
             dtCodigo.Clear()
             dtCodigo = sentPedidos.RecorrerCodigo(Principal.EmpCodigo, Principal.SucCodigo)
+            BindingContext(dtCodigo).Position = posicion
             Call AsignarDataBinds()
             CargarDatos = False
         End If

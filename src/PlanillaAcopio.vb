@@ -1001,8 +1001,10 @@ Public Class PlanillaAcopio
     Public Sub VerificarDatos()
         'Si es un nuevo dato, no se hace nada
         If Not CargarDatos Then Exit Sub
+        Dim posicion As Integer = BindingContext(dtCodigo).Position
         dtCodigo.Clear()
         dtCodigo = SentAcopio.RecorrerCodigo(EmpCodigo, SucCodigo)
+        BindingContext(dtCodigo).Position = posicion
         AsignarDataBinds()
         CargarDatos = False
     End Sub

@@ -153,8 +153,10 @@ Partial Public Class PlanillaAdelantosExcel
     ''' </summary>
     Private Sub VerificarDatos()
         If CargarDatos = True Then
+            Dim posicion As Integer = Me.BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = ImportarExtractoCuenta.DsRecorrerCodigo(EmpCodigo)
+            Me.BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

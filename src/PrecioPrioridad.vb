@@ -167,8 +167,10 @@ Public Class PrecioPrioridad
     ''' </summary>
     Private Sub VerificarDatos()
         If CargarDatos = True Then
+            Dim posicion As Integer = Me.BindingContext.Item(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = sentPrecioPrioridad.DsRecorrerCodigo(EmpCodigo)
+            Me.BindingContext.Item(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

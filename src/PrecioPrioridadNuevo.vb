@@ -170,8 +170,10 @@ Public Class PrecioPrioridadNuevo
         If CargarDatos Then
             ' dtCodigo must already exist here. Texto creates it, which is why _Load calls Texto
             ' before VerificarDatos.
+            Dim posicion As Integer = Me.BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = sentPrecioPrioridad.DsRecorrerCodigoNuevo(EmpCodigo)
+            Me.BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

@@ -174,10 +174,13 @@ Public Class RangodeComprobantes
 
     Sub VerificarDatos()
         If CargarDatos Then
-            ' Needs dtCodigo already created by texto. The table is then replaced, so the
-            ' BindingContext tracks a fresh list starting at position 0.
+            ' Needs dtCodigo already created by texto. The table is then replaced, and the
+            ' BindingContext tracks a fresh list starting at position 0, so the earlier position is
+            ' carried over to it.
+            Dim posicion As Integer = BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = SentRangoComprobante.DsRecorrerCodigo(Principal.EmpCodigo)
+            BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

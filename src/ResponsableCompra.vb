@@ -181,8 +181,10 @@ Public Class ResponsableCompra
     Private Sub VerificarDatos()
         If CargarDatos = True Then
             ' dtCodigo must already exist, which is why _Load calls Texto before VerificarDatos.
+            Dim posicion As Integer = BindingContext.Item(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = SentResponsable.DsRecorrerCodigo(EmpCodigo)
+            BindingContext.Item(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

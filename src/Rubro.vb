@@ -173,8 +173,10 @@ Public Class Rubro
         ' reloads the list from the store.
         If CargarDatos = True Then
             ' dtCodigo must already exist, which is why Texto runs before VerificarDatos in _Load.
+            Dim posicion As Integer = Me.BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = sentRubro.DsRecorrerCodigo(EmpCodigo)
+            Me.BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

@@ -165,10 +165,12 @@ Public Class Segmento
         ' CargarDatos is set again after a save, cancel or delete, so the next navigation reloads
         ' the list from the database.
         If CargarDatos Then
+            Dim posicion As Integer = Me.BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
-            ' Assigning a new table object gives it a fresh binding position of 0, so every reload
-            ' starts navigation from the first row.
+            ' Assigning a new table object gives it a fresh binding position of 0, so the earlier
+            ' position is carried over to it.
             dtCodigo = sentSEGMENTO.DsRecorrerCodigo(EmpCodigo)
+            Me.BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

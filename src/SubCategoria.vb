@@ -183,8 +183,10 @@ Public Class SubCategoria
         ' Otherwise navigation reuses the rows already loaded. dtCodigo must already exist, which
         ' is why Load calls Texto before this.
         If CargarDatos Then
+            Dim posicion As Integer = Me.BindingContext.Item(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = sentsubcategoria.DsRecorrerCodigo(EmpCodigo)
+            Me.BindingContext.Item(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

@@ -197,8 +197,10 @@ Public Class Sucursal
     Private Sub VerificarDatos()
 
         If CargarDatos Then
+            Dim posicion As Integer = BindingContext.Item(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = SentSucursal.DsRecorrerCodigo(EmpCodigo)
+            BindingContext.Item(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

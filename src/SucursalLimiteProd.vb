@@ -162,8 +162,10 @@ Public Class SucursalLimiteProd
     Private Sub VerificarDatos()
         If CargarDatos Then
             ' dtCodigo must already exist here, so Texto has to run before this is first called.
+            Dim posicion As Integer = Me.BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = SentLimiteProd.DsRecorrerCodigo(EmpCodigo)
+            Me.BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

@@ -145,9 +145,11 @@ Partial Public Class Talle
         If CargarDatos = True Then
             ' This expects dtCodigo to be non-null, so Texto must run before the first
             ' VerificarDatos in _Load. Each reload replaces the table instance, which gets a new
-            ' binding manager and starts at row 0.
+            ' binding manager starting at row 0, so the earlier position is carried over to it.
+            Dim posicion As Integer = Me.BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = sentTalle.DsRecorrerCodigo(EmpCodigo)
+            Me.BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
             ' Data is reloaded only after Grabar, Cancelar or Eliminar set this flag again, and
             ' browsing reuses the loaded table.

@@ -194,8 +194,10 @@ Public Class TipoAtributo1
         If CargarDatos Then
             ' dtCodigo must already exist, so Texto must run before the first call. _Load keeps
             ' that order.
+            Dim posicion As Integer = Me.BindingContext.Item(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = sentAtributo1.DsRecorrerCodigo(Principal.EmpCodigo)
+            Me.BindingContext.Item(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

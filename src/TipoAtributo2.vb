@@ -174,8 +174,10 @@ Partial Public Class TipoAtributo2
         ' The tables are fetched only when flagged stale. Navigation otherwise reuses the list
         ' loaded earlier.
         If CargarDatos Then
+            Dim posicion As Integer = Me.BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = sentTipoAtributo2.DsRecorrerCodigo(EmpCodigo)
+            Me.BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

@@ -159,8 +159,10 @@ Public Class TipoCliente
     Private Sub VerificarDatos()
         If CargarDatos = True Then
             ' dtCodigo must already exist, which is why Texto has to run before this during Load.
+            Dim posicion As Integer = Me.BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = sentTipoCliente.DsRecorrerCodigo(EmpCodigo)
+            Me.BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

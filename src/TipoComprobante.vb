@@ -189,8 +189,10 @@ Public Class TipoComprobante
         If CargarDatos = True Then
             ' dtCodigo must already exist here. Texto creates it, so _Load has to run Texto before
             ' VerificarDatos.
+            Dim posicion As Integer = Me.BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = SentComprobante.DsRecorrerCodigo(EmpCodigo)
+            Me.BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

@@ -432,8 +432,10 @@ Public Class TipoGasto
 
     Public Sub VerificarDatos()
         If CargarDatos Then
+            Dim posicion As Integer = If(ds.Tables.Contains("Table"), Me.BindingContext(ds, "Table").Position, 0)
             ds.Clear()
             ds = Me.sentTipoGasto.DsRecorrerCodigo(EmpCodigo)
+            Me.BindingContext(ds, "Table").Position = posicion
             CargarDatos = False
         End If
     End Sub

@@ -187,8 +187,10 @@ Public Class TipoListaPrecio
     ''' </summary>
     Private Sub VerificarDatos()
         If CargarDatos Then
+            Dim posicion As Integer = Me.BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = sentTipoListaPrecio.DsRecorrerCodigo(EmpCodigo)
+            Me.BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

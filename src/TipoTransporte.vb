@@ -174,8 +174,10 @@ Public Class TipoTransporte
         ' The table is reloaded only when the flag is set. Save, cancel and delete set it to True,
         ' so the next navigation picks up the changes.
         If CargarDatos Then 'Verifica si el dataset ya fue llenado
+            Dim posicion As Integer = BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = sentTransporte.DsRecorrerCodigo(EmpCodigo)
+            BindingContext(dtCodigo).Position = posicion
             Me.AsignarDataBinds()
             CargarDatos = False
         End If

@@ -161,8 +161,10 @@ Public Class TipoVendedor
     ''' </summary>
     Private Sub VerificarDatos()
         If CargarDatos = True Then
+            Dim posicion As Integer = BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = sentTipoVendedor.DsRecorrerCodigo(EmpCodigo)
+            BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

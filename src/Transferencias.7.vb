@@ -428,8 +428,10 @@ Partial Public Class Transferencias
         ' Save, delete and cancel set the flag again.
         If CargarDatos = True Then
             ' The old table's rows are cleared before the reference is replaced by the new table.
+            Dim posicion As Integer = Me.BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = SentTransferencias.DsRecorrerCodigo(EmpCodigo)
+            Me.BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

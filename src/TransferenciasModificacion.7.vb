@@ -348,8 +348,10 @@ Partial Public Class TransferenciasModificacion
     ''' </summary>
     Public Sub VerificarDatos()
         If Me.CargarDatos = True Then
+            Dim posicion As Integer = Me.BindingContext(dtCodigo).Position
             Me.dtCodigo.Rows.Clear()
             Me.dtCodigo = Me.SentTransferencias.DsRecorrerCodigo(EmpCodigo)
+            Me.BindingContext(dtCodigo).Position = posicion
             Me.AsignarDataBinds()
             Me.CargarDatos = False
         End If

@@ -136,8 +136,10 @@ Public Class UsuariosContraseña
 
     Private Sub VerificarDatos()
         If CargarDatos Then
+            Dim posicion As Integer = BindingContext.Item(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = sentUsuarios.DsRecorrerCodigo(EmpCodigo)
+            BindingContext.Item(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

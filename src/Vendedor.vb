@@ -162,8 +162,10 @@ Partial Public Class Vendedor
         ' refreshed once after a save, cancel or delete, not on every move.
         If CargarDatos = True Then
             ' Borrar registros anteriores
+            Dim posicion As Integer = BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = sentVendedor.DsRecorrerCodigo(EmpCodigo)
+            BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
             ' No cargar datos en siguiente ciclo
             CargarDatos = False

@@ -150,10 +150,12 @@ Partial Public Class Ventas
         End If
 
         If CargarDatos = True Then
+            Dim posicion As Integer = Me.BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             ' The new table replaces the reference, so bindings to the old table are stale.
             ' AsignarDataBinds right after rebinds everything to the new one.
             dtCodigo = sentVentas.DsRecorrerCodigo(EmpCodigo, Condicion)
+            Me.BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

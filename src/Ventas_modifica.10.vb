@@ -70,10 +70,12 @@ Partial Public Class Ventas_modifica
     End Sub
     Public Sub VerificarDatos()
         If CargarDatos Then
+            Dim posicion As Integer = BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             ' The flag is cleared only after reloading, so later navigation reuses this list until
             ' something sets it again.
             dtCodigo = sentVentas.DsRecorrerCodigo(EmpCodigo, "")
+            BindingContext(dtCodigo).Position = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If

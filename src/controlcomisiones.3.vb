@@ -180,8 +180,10 @@ Partial Public Class controlcomisiones
         ' CargarDatos marks the operation list as stale after save, cancel or delete. Navigation
         ' reloads it lazily, only once, on the next move.
         If CargarDatos Then
+            Dim posicion As Integer = Me.BindingContext(dtCodigo).Position()
             dtCodigo.Rows.Clear()
             dtCodigo = ImportarExtractoCuenta.DsRecorrerCodigo(EmpCodigo)
+            Me.BindingContext(dtCodigo).Position() = posicion
             AsignarDataBinds()
             CargarDatos = False
         End If
