@@ -102,7 +102,6 @@ Partial Public Class Ventas
                 ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
                 Dim LINEADENEGOS As String = Funcion.Validar_Tabla("CODLINEANEGOCIO", "PRODUCTOS", "CODPRODUCTO", TextBox9.Tag, EmpCodigo)
                 If Not kit Then
-                    LINEADENEGOS = Funcion.Validar_Tabla("CODLINEANEGOCIO", "PRODUCTOS", "CODPRODUCTO", TextBox9.Tag, EmpCodigo)
                     If LINEADENEGOS = 1 Then
                         TxtMoneda4.Text = SugerirPrecioTelefonia(TextBox9.Tag, sucursalCarga, TextBox14.Tag)
                     Else
