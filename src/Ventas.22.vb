@@ -473,7 +473,8 @@ Partial Public Class Ventas
         Else
             ' New lines are numbered one above the highest Linea. While editing, the line picked
             ' in the grid is kept.
-            If Not modificarFormaCobro Then lineaCobro = CInt(IIf(IsDBNull(dtFormaCobro.Compute("Max(Linea)", "")), 0, dtFormaCobro.Compute("Max(Linea)", ""))) + 1
+            Dim maxLinea As Object = dtFormaCobro.Compute("Max(Linea)", "")
+            If Not modificarFormaCobro Then lineaCobro = If(IsDBNull(maxLinea), 0, CInt(maxLinea)) + 1
             cotizacion1.Text = TxtMoneda30.Text
             cotizacion2.Text = TxtMoneda29.Text
             importeFormaCobro.Text = TxtMoneda28.Text
