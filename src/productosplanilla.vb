@@ -310,7 +310,6 @@ ErrLeer:
     End Sub
 
     Private Sub cmdCancelar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancelar.Click
-        Me.DialogResult = DialogResult.Cancel
         Me.Close()
     End Sub
 
