@@ -344,7 +344,7 @@ GO
 
 -- ==== PRODUCTO ====
 -- ---------------------------------------------------------------------------------------------
--- Producto (issue 11): the product file. CODPRODUCTO is the key the program numbers (MAX + 1);
+-- Producto: the product file. CODPRODUCTO is the key the program numbers (MAX + 1);
 -- CODIGOBARRA the code users type; the COD* columns point at the catalogues (FAMILIA, LINEA,
 -- RUBRO, CATEGORIAPRODUCTO, SUBCATEGORIAPRODUCTO, MARCA, UNIDADMEDIDA, ESTADOPRODUCTO, IVA,
 -- MONEDA, DESCUENTOPRODUCTO, PROVEEDOR, ATRIBUTO1PRO/2PRO, SEGMENTO, LINEANEGOCIO, CENTROCOSTO);
@@ -758,7 +758,7 @@ GO
 
 -- ==== CONTABLES ====
 -- ---------------------------------------------------------------------------------------------
--- Catálogos contables y de comprobantes (issue 9). Codes (COD*) are numbered by the program
+-- Catálogos contables y de comprobantes. Codes (COD*) are numbered by the program
 -- (MAX + 1); the number a user types (NUM*) is unique per company.
 -- ---------------------------------------------------------------------------------------------
 
@@ -1011,7 +1011,7 @@ GO
 
 -- ==== CATPRODUCTO ====
 -- ---------------------------------------------------------------------------------------------
--- Catálogos de producto (issue 10). Codes (COD*) are numbered by the program (MAX + 1); the
+-- Catálogos de producto. Codes (COD*) are numbered by the program (MAX + 1); the
 -- number a user types (NUM*) is unique per company. COLOR and TALLE are keyed by their number;
 -- their code only keeps the order they were created in.
 -- ---------------------------------------------------------------------------------------------
@@ -1155,7 +1155,7 @@ GO
 
 -- ==== PRECIOS ====
 -- ---------------------------------------------------------------------------------------------
--- Precios, costos y promociones (issue 12)
+-- Precios, costos y promociones
 -- ---------------------------------------------------------------------------------------------
 
 -- Order in which price priorities are tried (1 first). ESTADO 0 ("Habilitado" in PrecioPrioridadNuevo):
@@ -1275,7 +1275,7 @@ GO
 
 -- ==== VENTAS ====
 -- ---------------------------------------------------------------------------------------------
--- Ventas (issues 13, 14, 15): customers, the sale and its lines, the receivable (instalments),
+-- Ventas: customers, the sale and its lines, the receivable (instalments),
 -- the cash income of a cash sale with its forms of payment, reprint authorisations and closes.
 -- Amounts NUMERIC(18,5) in the sale's currency (CODMONEDA); COTIZACION1/2 its rates in the main
 -- and second currency. VENTAS.ESTADO: 0 valid, 1 void (Anular). MODALIDADPAGO: 0 cash, 1 credit.
@@ -1749,7 +1749,7 @@ GO
 
 -- ==== GEOGRAFIA ====
 -- ---------------------------------------------------------------------------------------------
--- Catálogos: geografía, sucursales y monedas (issue 7). A country has departments, a department
+-- Catálogos: geografía, sucursales y monedas. A country has departments, a department
 -- cities, a city zones, a zone branches (SUCURSAL.CODZONA); a row that another refers to is not
 -- deleted. SUBZONACLIENTE are the customers' segments; CIRCUITO the sellers' circuits, each on a
 -- route of CIRCUITORUTA (seeded: no screen keeps routes). SUCURSALLIMITEPROD: the most of a
@@ -2071,7 +2071,7 @@ GO
 
 -- ==== INFORMES ====
 -- ---------------------------------------------------------------------------------------------
--- Informes (issues 24, 25): what the report screens read that no other area keeps.
+-- Informes: what the report screens read that no other area keeps.
 -- ---------------------------------------------------------------------------------------------
 
 -- The listings' ranges: customers by date of entry, suppliers by zone.
@@ -2214,7 +2214,7 @@ GO
 
 -- ==== COMPRAS ====
 -- ---------------------------------------------------------------------------------------------
--- Compras (issue 18) and what the sub agents' commissions read of the purchases (issue 26).
+-- Compras and what the sub agents' commissions read of the purchases.
 -- ---------------------------------------------------------------------------------------------
 
 -- A purchase from a sub agent (his commission invoice) carries the agent's number NUMEROTOL
@@ -2349,7 +2349,7 @@ GO
 
 -- ==== COMISIONES ====
 -- ---------------------------------------------------------------------------------------------
--- Comisiones y sub agentes (issue 26). A sub agent is a supplier (PROVEEDOR) with an agent
+-- Comisiones y sub agentes. A sub agent is a supplier (PROVEEDOR) with an agent
 -- number NUMEROTOL; he invoices his commission as a purchase of family '500' products (COMPRAS
 -- with NUMEROTOL). He is paid to his bank account (NROCUENTA at CODBANCO), by mini-load
 -- (CELMINI) or by remittance (CELGIRO).
