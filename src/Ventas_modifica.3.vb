@@ -1,9 +1,0 @@
-Partial Public Class Ventas_modifica
-    Inherits System.Windows.Forms.Form
-
-#Region " Código generado por el Diseñador de Windows Forms "
-
-
-#End Region
-
-End Class
