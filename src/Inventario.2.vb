@@ -1,4 +1,0 @@
-Partial Public Class Inventario
-    Inherits System.Windows.Forms.Form
-
-End Class
