@@ -1,4 +1,0 @@
-Partial Public Class AjustesNuevo
-    Inherits System.Windows.Forms.Form
-
-End Class
