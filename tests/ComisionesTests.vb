@@ -21,6 +21,15 @@ Public Class ComisionesTests
         Sesion.AlAbrir("DialogForm", Sub(d) d.Controls.OfType(Of Button)().First(Function(b) b.Text = "Save").PerformClick())
         Return dialogo.FileName
     End Function
+    ''' <summary>
+    ''' Fills the sub agents' Desde/Hasta boxes in text order: the screens compare them as text, so
+    ''' "SA10" comes before "SA9".
+    ''' </summary>
+    Private Shared Sub Rango(ByVal desde As Control, ByVal hasta As Control, ByVal a As Long, ByVal b As Long)
+        Dim numeros = {"SA" & a, "SA" & b}
+        Array.Sort(numeros, StringComparer.Ordinal)
+        desde.Text = numeros(0) : hasta.Text = numeros(1)
+    End Sub
     Private Shared Sub Cerrar(ByVal f As Form)
         For Each v As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form))
             If TypeOf v Is Stock.VerInformes Then v.Close()
@@ -128,7 +137,7 @@ Public Class ComisionesTests
         Factura(b, "06/03/2024", 200000)
         Planilla(New Object() {a, True, 970000}, New Object() {b, False, 200000})
         Dim f = Sesion.Abrir(Of Stock.RangoComisionSubAgente)()
-        f.TextBox5.Text = "SA" & a : f.TextBox4.Text = "SA" & b
+        Rango(f.TextBox5, f.TextBox4, a, b)
         f.Fecha1.Text = "01/03/2024" : f.Fecha2.Text = "31/03/2024" : f.Fecha4.Text = ""
         f.RadioButton1.Checked = True
         f.cmdMostrar.PerformClick()
@@ -150,7 +159,7 @@ Public Class ComisionesTests
         Factura(b, "07/03/2024", 250000)
         Planilla(New Object() {a, False, 450000}, New Object() {b, False, 250000})
         Dim f = Sesion.Abrir(Of Stock.RangoComisionSubAgente_control)()
-        f.TextBox5.Text = "SA" & a : f.TextBox4.Text = "SA" & b
+        Rango(f.TextBox5, f.TextBox4, a, b)
         f.Fecha1.Text = "01/03/2024" : f.Fecha2.Text = "31/03/2024" : f.Fecha4.Text = ""
         f.cmdMostrar.PerformClick()
         Dim d = Detalle()
@@ -275,7 +284,7 @@ Public Class ComisionesTests
         Dim op = Adelantos("10/04/2024", New Object() {a, 40000, 0, 1}, New Object() {b, 60000, 0, 1})
         Sql("UPDATE ADELANTOSDETALLE SET SECUENCIAPAGO = 9999 WHERE CODOPERACION = " & op & " AND CODSECUENCIA = 2")
         Dim f = Sesion.Abrir(Of Stock.RangoAdelantoSubAgente)()
-        f.TextBox5.Text = "SA" & a : f.TextBox4.Text = "SA" & b
+        Rango(f.TextBox5, f.TextBox4, a, b)
         f.Fecha1.Text = "01/04/2024" : f.Fecha2.Text = "30/04/2024" : f.Fecha4.Text = ""
         f.RadioButton1.Checked = True : f.RadioButton9.Checked = True
         f.TextBox1.Text = CStr(op)
