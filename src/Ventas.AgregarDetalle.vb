@@ -431,7 +431,7 @@ Partial Public Class Ventas
         Else : UsuNvl = "Operador"
         End If
 
-        TextBox41.Text = funcion.Descripcion_Tabla("DESUSUARIO", "USUARIO", "CODUSUARIO", UsuCodigo, EmpCodigo) + " - " + (New String(UsuNvl.ToCharArray))
+        TextBox41.Text = funcion.Descripcion_Tabla("DESUSUARIO", "USUARIO", "CODUSUARIO", UsuCodigo, EmpCodigo) + " - " + UsuNvl
 
         CargarVentasConfig()
 
