@@ -123,7 +123,7 @@ Partial Public Class Ventas
 
                                     Dim gravada1 As Decimal = CDec(detVentas.Rows().Item(i).Item("Gravada"))
                                     Dim porcIva1 As Decimal = CDec(detVentas.Rows().Item(i).Item("PorIva"))
-                                    Dim porcDescuentoSKU1 As Decimal = CDec(0)
+                                    Dim porcDescuentoSKU1 As Decimal = 0
 
 
                                     Dim ivaCalculo1, importeIvaExcluido1 As Decimal

@@ -25,9 +25,9 @@ Partial Public Class Ventas
                 MakeTableTarjetas()
             End If
             codigo = ""
-            Desde = CDbl(Val(TextBox5.Text.Trim))
+            Desde = Val(TextBox5.Text.Trim)
             TextBox20.Text = CStr(Val(TextBox5.Text) + (contador - 1)).PadLeft(TextBox5.Text.Trim.Length, "0"c)
-            Hasta = CDbl(Val(TextBox20.Text.Trim))
+            Hasta = Val(TextBox20.Text.Trim)
             If CargarTarjetasValidadas(TextBox9.Tag, TextBox5.Text.Trim, TextBox20.Text.Trim, CDec(Val(TextBox20.Text.Trim) - Val(TextBox5.Text.Trim)) + 1, TextBox35.Tag) <> "0" Then
                 MsgBox(CargarTarjetasValidadas(TextBox9.Tag, TextBox5.Text.Trim, TextBox20.Text.Trim, CDec(Val(TextBox20.Text.Trim) - Val(TextBox5.Text.Trim)) + 1, TextBox35.Tag), MsgBoxStyle.Critical, "Tarjetas")
                 Return False
