@@ -3,6 +3,7 @@ Imports System.Data.SqlClient
 Imports System.Data.OleDb
 Imports System.Math
 Imports VB = Microsoft.VisualBasic
+Imports Utilidades
 Partial Public Class Ventas
     Inherits System.Windows.Forms.Form
 
@@ -209,7 +210,7 @@ Partial Public Class Ventas
 
         TxtMoneda13.Focus()
         ' 2 marks a loaded row under edit. GeneraCuotas and cancelling reset it to 0.
-        EstadoDetalle2 = 2
+        EstadoDetalle2 = estadoP.Modificar
     End Sub
 
     Private Sub txtmoneda16_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxtMoneda16.KeyPress
