@@ -384,14 +384,14 @@ Partial Public Class Ventas
             pross.Dispose()
         End If
 
-        If e.KeyCode = 113 Then
+        If e.KeyCode = Keys.F2 Then
             DeshabilitarPaneles()
             Panel6.Visible = True
             Panel6.BringToFront()
             cmdSalirRango.Focus()
         End If
 
-        If e.KeyCode = 114 Then
+        If e.KeyCode = Keys.F3 Then
             DeshabilitarPaneles()
             Panel8.Visible = True
             Panel8.BringToFront()
@@ -399,7 +399,7 @@ Partial Public Class Ventas
             Button4.Focus()
         End If
 
-        If e.KeyCode = 115 Then
+        If e.KeyCode = Keys.F4 Then
             DeshabilitarPaneles()
             Panel9.Visible = True
             Panel9.BringToFront()
@@ -407,13 +407,13 @@ Partial Public Class Ventas
             TextBox37.Enabled = False
             Button6.Focus()
         End If
-        If e.KeyCode = 121 Then
+        If e.KeyCode = Keys.F10 Then
             If cmdGrabar.Enabled = True Then
                 cmdGrabar_Click(sender, e)
                 Exit Sub
             End If
         End If
-        If e.KeyCode = 123 Then
+        If e.KeyCode = Keys.F12 Then
 
             If cmdGrabar.Enabled = True And RadioButton1.Checked = True Then
                 cmdCobro_Click(sender, e)
@@ -422,7 +422,7 @@ Partial Public Class Ventas
                 TxtMoneda28.Focus()
             End If
         End If
-        If e.KeyCode = 120 Then
+        If e.KeyCode = Keys.F9 Then
             detVentas.Clear()
             limpiar()
             limpiarDetalle()
@@ -437,7 +437,7 @@ Partial Public Class Ventas
             HabilitarShow()
             BuscarXNumero()
         Else
-            If e.KeyCode = 117 Then
+            If e.KeyCode = Keys.F6 Then
                 If TextBox4.Text.Length > 0 Then
                     CargarPedido()
                 Else
@@ -450,7 +450,7 @@ Partial Public Class Ventas
                     Nuevo()
                 End If
             End If
-            If e.KeyCode = 119 Then
+            If e.KeyCode = Keys.F8 Then
                 If RadioButton2.Checked = True And detCobranza.Rows.Count > 0 Then
                     DehabilitarPaneles()
                     PrimerVencimiento()
@@ -473,7 +473,7 @@ Partial Public Class Ventas
                     If cuentacuota > 0 Then btAceptar.Focus() Else NumericUpDown1.Focus()
                 End If
             End If
-            If e.KeyCode = 27 Then
+            If e.KeyCode = Keys.Escape Then
                 If Panel1.Visible = True Then
                     Panel1.Visible = False
 

@@ -205,9 +205,9 @@ Partial Public Class Ventas
 
     Private Sub TxtMoneda17_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtMoneda17.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 TextBox6.Focus()
-            Case 40
+            Case Keys.Down
                 TextBox44.Focus()
         End Select
     End Sub
@@ -261,18 +261,18 @@ Partial Public Class Ventas
 
     Private Sub TxtMoneda5_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtMoneda5.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 TxtMoneda4.Focus()
-            Case 40
+            Case Keys.Down
                 TxtMoneda6.Focus()
         End Select
     End Sub
 
     Private Sub Fecha1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Fecha1.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 TextBox3.Focus()
-            Case 40
+            Case Keys.Down
                 DateTimePicker1.Focus()
         End Select
     End Sub
@@ -280,9 +280,9 @@ Partial Public Class Ventas
 
     Private Sub NumericUpDown1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles NumericUpDown1.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 TextBox22.Focus()
-            Case 40
+            Case Keys.Down
                 TextBox22.Focus()
         End Select
     End Sub
@@ -290,9 +290,9 @@ Partial Public Class Ventas
 
     Private Sub TextBox22_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox22.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 NumericUpDown1.Focus()
-            Case 40
+            Case Keys.Down
                 NumericUpDown1.Focus()
         End Select
     End Sub
