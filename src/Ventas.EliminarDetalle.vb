@@ -107,8 +107,7 @@ Partial Public Class Ventas
                         Next
                         detVentas.DefaultView.RowFilter = ""
 
-                        Dim j As Integer
-                        Dim porcDescuento, descuento, cantidad, exento, venta, iva, descuentoTotal, porcIvaSubcat, base, montoReal As Decimal
+                        Dim porcDescuento, descuento, exento, venta, iva, descuentoTotal, porcIvaSubcat, base, montoReal As Decimal
 
 
                         ' i is reused as the row index. The earlier value (the deleted line's

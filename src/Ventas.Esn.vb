@@ -304,7 +304,6 @@ Partial Public Class Ventas : Inherits System.Windows.Forms.Form
 
     End Sub
     Private Sub TextBox36_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox36.Validated
-        Dim preciosugerido As Decimal
 
 
         TextBox36.Tag = funcion.Validar_Tabla("CODLISTA", "TIPOLISTA", "NUMLISTA", TextBox36.Text, EmpCodigo)

@@ -9,7 +9,7 @@ Partial Public Class Ventas
     ''' converting currency when no row matches the invoice currency.
     ''' </summary>
     Public Sub SugerirPrecioActual(ByVal codigo As Long, ByVal CODIGO_LISTA As Long)
-        Dim tasacambio As Decimal, tCambio As Decimal, dsQue As DataSet
+        Dim tasacambio As Decimal, tCambio As Decimal
         Dim prec As Integer, codm As Long, precioSugerido As Decimal
         Dim listaPrioridad As Decimal
         Dim retornaPrecio As Decimal = 0 'precio Actual

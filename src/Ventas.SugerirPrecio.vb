@@ -348,7 +348,6 @@ Partial Public Class Ventas
 
     End Sub
     Public Function verexistencias(ByVal codigo_producto As Long)
-        Dim x, y As Decimal
         Dim existe As New existencias
         ' The product code reaches the stock dialog through its Tag.
         existe.Tag = codigo_producto

@@ -85,7 +85,6 @@ Partial Public Class Ventas
     End Sub
 
     Private Sub IvaPredeterminado()
-        Dim estado As Long
 
         Try
             Dim Datos As New DataSet

@@ -219,7 +219,6 @@ Partial Public Class Ventas
     End Sub
 
     Private Sub TextBox3_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox3.Validated
-        Dim nomImpresora1 As String
         Dim PrintDoc As PrintDocument
 
         Mensajes(funcion.validacion_codigo_tabla_dependiente(cmdGrabar, TextBox3, Label20, "CODCOMPROBANTE", "TIPOCOMPROBANTE", "DESCOMPROBANTE", "NUMTIPOCOMPRO", EmpCodigo))

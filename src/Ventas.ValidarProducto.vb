@@ -195,7 +195,7 @@ Partial Public Class Ventas
                 If Not kit Then
                     If cmdGrabar.Enabled And TxtMoneda3.Text <> "" Then
 
-                        Dim iva, cantidad, precioventa As Decimal
+                        Dim cantidad, precioventa As Decimal
 
                         cantidad = TxtMoneda3.Text
                         precioventa = TxtMoneda4.Text
