@@ -239,9 +239,7 @@ Partial Public Class Ventas
             ' verifica el cargo del coc1 control de cobranza
             If detCobranza.Rows.Count <> 0 Then
 
-                Dim filas2 As Integer
                 Dim suma2, Total2 As Decimal
-                filas2 = Me.detCobranza.Rows.Count
                 suma2 = TxtMoneda14.Text
                 Total2 = TxtMoneda12.Text
                 ' Compares the displayed sum with the invoice total. On a mismatch CargarFormaPago

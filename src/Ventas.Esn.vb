@@ -399,7 +399,6 @@ Partial Public Class Ventas : Inherits System.Windows.Forms.Form
     Private Sub EliminarSimCard()
         Dim frm As frmMensaje
         Dim Linea, j As Integer
-        Dim Ds As DataSet
 
         If detSimcard.Rows.Count = 0 Then
             TextBox19.Focus()
@@ -415,7 +414,6 @@ Partial Public Class Ventas : Inherits System.Windows.Forms.Form
         frm.ShowDialog()
 
         If frm.DialogResult = Windows.Forms.DialogResult.Yes Then
-            Ds = New DataSet
             Linea = Linea_7 - 1
             detSimcard.Rows(Linea).Delete()
             EstadoDetalle7 = 0

@@ -444,7 +444,6 @@ Partial Public Class Ventas
             .lblMensaje.Text = "Desea eliminar el Detalle " & detDsn.Rows(Linea_6 - 1)("ESN") & " "
             .ShowDialog()
             If .DialogResult = DialogResult.Yes Then
-                Dim Dset As New DataSet
                 Dim fila As Integer
                 Dim LineDetalle, LineDetalleHasta As Integer
                 fila = Linea_6 - 1

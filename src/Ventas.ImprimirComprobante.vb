@@ -67,7 +67,6 @@ Partial Public Class Ventas
             Else
                 Mensajes("Imprimiendo Comprobante")
                 If TipoImpresion = "Ticket" Then
-                    Dim strFiscal As String = TextBox13.Text
                     informe.ImprimirBoletaVenta(nomImpresora, CLng(Val(TextBox1.Text)), SucCodigo, DesCobrador, canDecimales, EmpCodigo, "0", PuertoTicket, NroTimbrado, FechaValidez, FechaInicioValidez, " ", "")
                     contImpresion = contImpresion + 1
                 ElseIf TipoImpresion = "Factura" Then
@@ -125,7 +124,6 @@ Partial Public Class Ventas
             Else
                 Mensajes("Imprimiendo Comprobante")
                 If TipoImpresion = "Ticket" Then
-                    Dim strFiscal As String = TextBox13.Text
                     Dim datos_clienteR As New ClienteGirosR
 
                     Me.Enabled = False
@@ -212,7 +210,6 @@ Partial Public Class Ventas
             Else
                 Mensajes("Imprimiendo Comprobante")
                 If TipoImpresion = "Ticket" Then
-                    Dim strFiscal As String = TextBox13.Text
                     Dim datos_cliente As New ClienteGiros
 
                     Me.Enabled = False

@@ -224,7 +224,6 @@ Partial Public Class Ventas
             m.ShowDialog()
             If m.DialogResult = Windows.Forms.DialogResult.Yes Then
                 Dim fila As Integer
-                Dim ds As New DataSet
                 fila = Linea_3 - 1
                 detTarjeta.Rows(fila).Delete()
                 ' This returns to adding mode with no line selected.
@@ -417,8 +416,7 @@ Partial Public Class Ventas
                 TextBox5.Focus()
                 Exit Sub
             End If
-            Dim Rango, TarjetaCargadas, TarjetasRestantes As Decimal
-            Rango = CDec(Val(CuatroUltimo.Trim) - Val(CuatroPrimero.Trim)) + 1
+            Dim TarjetaCargadas As Decimal
             TarjetaCargadas = 0
             Dim i As Long
             For i = 0 To detTarjeta.Rows.Count - 1
@@ -443,7 +441,6 @@ Partial Public Class Ventas
             If IsDBNull(TarjetaCargadas) = True Then
                 TarjetaCargadas = Nothing
             End If
-            TarjetasRestantes = TarjetaCargadas + (CDec(Val(TextBox20.Text.Trim) - Val(TextBox5.Text.Trim)) + 1)
 
             ' The cards already loaded for this product plus the new range must not exceed
             ' CantidadAux. For example, 30 are loaded and 10000000050 to 10000000069 adds 20, for
@@ -456,10 +453,6 @@ Partial Public Class Ventas
                 TextBox5.Focus()
                 EstadoDetalle3 = 0
             Else
-                Dim dtTarjeta1 As New DataTable
-                If detTarjeta.Rows.Count > 0 Then
-                    dtTarjeta1 = detTarjeta.Copy
-                End If
                 ' The string "0" means success; any other value is a message. On failure the
                 ' function runs a second time with the same arguments to get the text shown. The
                 ' count passed is the last number minus the first plus one: 10000000010 to
@@ -525,9 +518,6 @@ Partial Public Class Ventas
         MakeStyleTpy()
         If detTpy.Rows.Count > 0 Then
             dgTpy.DataSource = detTpy
-            Dim ds As Integer
-            ds = detTpy.Rows.Count - 1
-            Dim d As DataGridCell = New DataGridCell(ds, 0)
         Else
             dgTpy.DataSource = Nothing
         End If
@@ -570,9 +560,6 @@ Partial Public Class Ventas
         MakeStyleTpy()
         If detTpy.Rows.Count > 0 Then
             dgTpy.DataSource = detTpy
-            Dim ds As Integer
-            ds = detTpy.Rows.Count - 1
-            Dim d As DataGridCell = New DataGridCell(ds, 0)
         Else
             dgTpy.DataSource = Nothing
         End If
