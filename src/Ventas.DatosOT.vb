@@ -559,8 +559,6 @@ Partial Public Class Ventas
 
         MostrarPaneles = False
 
-        ASR = 1
-
         Try
             For i As Long = 0 To dt.Rows.Count - 1
                 TextBox9.Text = dt.Rows(i).Item("CODIGOBARRA")
@@ -601,7 +599,6 @@ Partial Public Class Ventas
             Mensajes(ex.Message)
         Finally
             MostrarPaneles = True
-            ASR = 0
         End Try
 
         VerificarSubDetalles()

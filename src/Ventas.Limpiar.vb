@@ -289,7 +289,6 @@ Partial Public Class Ventas
         VectorProductoCantidad.Clear()
 
         DesBloquearControles()
-        ASR = 0
 
         ' TextBox35 is left enabled (above) but read-only. TextBox7 and TextBox2 are made editable
         ' again.

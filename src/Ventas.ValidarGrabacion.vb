@@ -71,10 +71,6 @@ Partial Public Class Ventas
 
                 cuentacuota += 1
 
-                If cuentacuota = 1 Then
-                    fechaPV = TextBox25.Text
-                End If
-
 
                 MakeDataSetCobranza()
                 LimpiaFormaPago()

@@ -20,7 +20,6 @@ Partial Public Class Ventas
     Private FechaPeriodo1 As Date
     Private FechaPeriodo2 As Date
     Private HOY As Date
-    Private FecValidez As Date
     Private validez As String
     Private tim As String
     ''' <summary>
@@ -108,18 +107,12 @@ Partial Public Class Ventas
     Dim cantidadcuotas As Decimal
     Dim cuentacuota As Long
     Dim Estado As Integer
-    ''' <summary>
-    ''' Dates kept as String convert implicitly under Option Strict Off, using the current culture's
-    ''' date format. The same text can be read as different dates under different regional settings.
-    ''' </summary>
-    Dim fechaPV As String
     Dim decimales As Integer
     Dim frecuencia As Decimal
 
     Dim descuentogra As Decimal
     Dim descuentoexe As Decimal
 
-    Dim nombrereport As String
     Dim numcompro As String
 
     Dim canDecimalesFormaCobro As Integer
@@ -167,8 +160,6 @@ Partial Public Class Ventas
     Private listaprecio As Long
 
     Private precioventalistaActual As Decimal
-    Private numTipoGastoDet As String
-    Private numCentroCosto As String
     Private precioventaNeto As Decimal
    
     Private TotalGravadaHaberAux As Decimal

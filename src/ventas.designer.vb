@@ -101,7 +101,6 @@ Partial Public Class Ventas
     Dim importeFactura As New TxtMoneda.TxtMoneda
     Dim importeFormaCobro As New TxtMoneda.TxtMoneda
     Dim contador As Long = 0
-    Dim cantidades_subcategoria As Long = 0
     Dim FechaActual As Date = Now.ToShortDateString
     Dim FechaMenor As Long = 1
     Dim FechaMayor As Long = 1
@@ -118,9 +117,7 @@ Partial Public Class Ventas
     Dim Ip As String = ""
     Dim MostrarPaneles As Boolean = True
     Public WithEvents sentEscalaTarjeta As SentEscalaTarjeta.EscalaTarjeta
-    Dim ASR As Integer = 0
     Dim NumeroSugerido As String = ""
-    Dim PrimerTpyObtenido As String = ""
     Dim detVencimientos As New DataTable
 
 
