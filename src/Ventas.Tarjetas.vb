@@ -340,7 +340,7 @@ Partial Public Class Ventas
         End Select
     End Sub
 
-    Private Sub _MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgtarjetas.MouseUp
+    Private Sub dgtarjetas_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgtarjetas.MouseUp
         Try
 
             Dim g As DataGrid = DirectCast(sender, DataGrid)
