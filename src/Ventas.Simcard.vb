@@ -373,7 +373,7 @@ Partial Public Class Ventas
             cmdNuevo.Focus()
         End If
     End Sub
-    Private Sub _KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub Ventas_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
 
 
         If e.Control = True And e.Alt = True And e.KeyCode = Keys.C Then
