@@ -74,12 +74,12 @@ Partial Public Class Ventas_modifica
             TxtMoneda4.TextoSQL(TxtMoneda4.Text)
             precioventalista = TxtMoneda4.Text
             If cmdGrabar.Enabled = True And TxtMoneda3.Text <> "" Then
-                Dim CANTIIDAAAA As Decimal
-                Dim PRECIOOO As Decimal
-                CANTIIDAAAA = TxtMoneda3.Text
-                PRECIOOO = TxtMoneda4.Text
+                Dim cantidad As Decimal
+                Dim preciosugerido1 As Decimal
+                cantidad = TxtMoneda3.Text
+                preciosugerido1 = TxtMoneda4.Text
                 If MODIFICAPRECIO = 2 Then
-                    If PRECIOOO < precioventalista Then
+                    If preciosugerido1 < precioventalista Then
                         Mensajes("No puede ingresar precio menor al precio de lista sugerido")
                         TxtMoneda4.TextoSQL(precioventalista)
                         TxtMoneda4.Focus()
@@ -87,14 +87,14 @@ Partial Public Class Ventas_modifica
                 End If
                 If ClienteExento <> 1 Then
                     If TxtMoneda19.Text = 0 Then
-                        TxtMoneda5.TextoSQL(CANTIIDAAAA * PRECIOOO)
+                        TxtMoneda5.TextoSQL(cantidad * preciosugerido1)
                         TxtMoneda6.Text = 0
                     Else
                         TxtMoneda5.Text = 0
-                        TxtMoneda6.TextoSQL(CANTIIDAAAA * PRECIOOO)
+                        TxtMoneda6.TextoSQL(cantidad * preciosugerido1)
                     End If
                 Else
-                    TxtMoneda5.TextoSQL(CANTIIDAAAA * PRECIOOO)
+                    TxtMoneda5.TextoSQL(cantidad * preciosugerido1)
                     TxtMoneda6.Text = 0
                 End If
             End If
