@@ -199,7 +199,7 @@ Partial Public Class Ventas_modifica
     End Sub
 
     'Eventos de Click
-    Private Sub _MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgtarjetas.MouseUp
+    Private Sub dgtarjetas_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgtarjetas.MouseUp
         Try
             Dim hi As DataGrid = CType(sender, DataGrid)
             Dim myHitTestInfo As DataGrid.HitTestInfo = hi.HitTest(e.X, e.Y)
