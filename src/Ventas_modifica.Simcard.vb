@@ -662,7 +662,7 @@ Partial Public Class Ventas_modifica
         End If
 
     End Sub
-    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdcancelaresn.Click
+    Private Sub cmdcancelaresn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdcancelaresn.Click
         Panel10.Visible = False
         MostrarPanel = False
         CargarCantidadesProducto()
