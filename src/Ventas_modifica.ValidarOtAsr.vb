@@ -173,18 +173,18 @@ Partial Public Class Ventas_modifica
     End Function
     Private Sub TextBox37_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox37.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 TextBox19.Focus()
-            Case 40
+            Case Keys.Down
                 TextBox19.Focus()
         End Select
     End Sub
 
     Private Sub TextBox19_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox19.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 TextBox37.Focus()
-            Case 40
+            Case Keys.Down
                 TextBox37.Focus()
         End Select
     End Sub

@@ -181,9 +181,9 @@ Partial Public Class Ventas_modifica
 
     Private Sub TxtMoneda17_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtMoneda17.KeyDown
         Select Case e.KeyCode
-            Case 38 'UP
+            Case Keys.Up
                 TextBox6.Focus()
-            Case 40 'DOWN
+            Case Keys.Down
                 TextBox2.Focus()
 
         End Select
@@ -243,36 +243,36 @@ Partial Public Class Ventas_modifica
 
     Private Sub TxtMoneda5_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtMoneda5.KeyDown
         Select Case e.KeyCode
-            Case 38 'UP
+            Case Keys.Up
                 TxtMoneda4.Focus()
-            Case 40 'DOWN
+            Case Keys.Down
                 TxtMoneda6.Focus()
         End Select
     End Sub
 
     Private Sub Fecha1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Fecha1.KeyDown
         Select Case e.KeyCode
-            Case 38 'Up
+            Case Keys.Up
                 TextBox3.Focus()
-            Case 40 'Down
+            Case Keys.Down
                 TextBox6.Focus()
         End Select
     End Sub
 
     Private Sub NumericUpDown1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles NumericUpDown1.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 TextBox22.Focus()
-            Case 40
+            Case Keys.Down
                 TextBox22.Focus()
         End Select
     End Sub
 
     Private Sub TextBox22_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox22.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 NumericUpDown1.Focus()
-            Case 40
+            Case Keys.Down
                 NumericUpDown1.Focus()
         End Select
     End Sub
