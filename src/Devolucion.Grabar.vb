@@ -39,13 +39,13 @@ Partial Public Class Devolucion
         ElseIf Me.TextBox6.Tag = 0 Then
             Mensajes("Ingrese una Moneda")
             Me.TextBox6.Focus()
-        ElseIf If(Me.TxtMoneda1.Text = Nothing, True, False) Then
+        ElseIf Me.TxtMoneda1.Text = Nothing Then
             Mensajes("Ingrese una Cotizacion")
             Me.TxtMoneda1.Focus()
         ElseIf Val(Me.TxtMoneda1.Text) = 0 Then
             Mensajes("La cotizacion no puede ser 0")
             Me.TxtMoneda1.Focus()
-        ElseIf If(Me.TxtMoneda2.Text = Nothing, True, False) Then
+        ElseIf Me.TxtMoneda2.Text = Nothing Then
             Mensajes("Ingrese una Cotizacion")
             Me.TxtMoneda2.Focus()
         ElseIf Val(Me.TxtMoneda2.Text) = 0 Then
