@@ -210,16 +210,16 @@ Partial Public Class Devolucion
                 Dim cant As Decimal = TxtMoneda3.Text
 
                 TxtMoneda4.TextoSQL(dr.Item("PRECIOBRUTO"))
-                Dim caparabrisa As Decimal = TxtMoneda4.Text
+                Dim precio As Decimal = TxtMoneda4.Text
 
                 ' A positive IVA puts price times quantity in the taxed box (TxtMoneda6) and zero
                 ' in the exempt box (TxtMoneda5). Otherwise the amounts are swapped. For example,
                 ' a price of 1500 with a quantity of 2 gives 3000 in only one of the two boxes.
                 If dr.Item("iva") > 0 Then
                     TxtMoneda5.Text = 0
-                    TxtMoneda6.TextoSQL(caparabrisa * cant)
+                    TxtMoneda6.TextoSQL(precio * cant)
                 Else
-                    TxtMoneda5.TextoSQL(caparabrisa * cant)
+                    TxtMoneda5.TextoSQL(precio * cant)
                     TxtMoneda6.Text = 0
                 End If
 
