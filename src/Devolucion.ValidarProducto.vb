@@ -14,8 +14,7 @@ Partial Public Class Devolucion
             Dim CodProd As Long = funcion.Validar_Tabla("CODPRODUCTO", "PRODUCTOS", "CODIGOBARRA", TextBox9.Text.Trim, EmpCodigo)
             If CodProd <> 0 Then
                 If EstadoDetalle = 0 Then
-                    Dim cantidadInicial As New Decimal(1)
-                    TxtMoneda3.Text = cantidadInicial
+                    TxtMoneda3.Text = 1
                     TxtMoneda3.TextoSQL(TxtMoneda3.Text)
                 End If
 
@@ -226,8 +225,7 @@ Partial Public Class Devolucion
                 If encontro = 1 Then
 
                     If TxtMoneda3.Text.Length = 0 Then
-                        Dim cantidadInicial As New Decimal(1)
-                        TxtMoneda3.Text = cantidadInicial
+                        TxtMoneda3.Text = 1
                         Me.TxtMoneda3.TextoSQL(TxtMoneda3.Text)
                     End If
                     Dim can As Decimal
