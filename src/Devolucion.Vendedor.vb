@@ -202,8 +202,7 @@ Partial Public Class Devolucion
     End Sub
 
     Private Sub TextBox13_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox13.KeyDown
-        Dim KeyCode As System.Windows.Forms.Keys = e.KeyCode
-        Select Case KeyCode
+        Select Case e.KeyCode
 
             Case Keys.Up
                 TextBox3.Focus()
@@ -217,8 +216,7 @@ Partial Public Class Devolucion
 
     Private Sub Label61_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Label61.KeyDown
 
-        Dim KeyCode As System.Windows.Forms.Keys = e.KeyCode
-        Select Case KeyCode
+        Select Case e.KeyCode
 
             Case Keys.Up
                 TextBox13.Focus()
@@ -269,8 +267,7 @@ Partial Public Class Devolucion
     End Sub
 
     Private Sub TextBox11_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox11.KeyDown
-        Dim KeyCode As System.Windows.Forms.Keys = e.KeyCode
-        Select Case KeyCode
+        Select Case e.KeyCode
             Case Keys.Up
                 TextBox7.Focus()
             Case Keys.Down
