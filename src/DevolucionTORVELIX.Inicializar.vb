@@ -433,8 +433,8 @@ Partial Public Class DevolucionTORVELIX
         Dim CohefIva As Decimal = CDec(TxtMoneda20.Text)
         Dim PorDe As Decimal = CDec(TxtMoneda17.Text)
         Dim PorIv As Decimal = CDec(TxtMoneda21.Text)
-        Dim COD As Decimal = CDec(TxtMoneda22.Text)
-        Dim Co As Decimal = CDec(TxtMoneda23.Text)
+        Dim PorIvaPredeterminado As Decimal = CDec(TxtMoneda22.Text)
+        Dim CohefPredeterminado As Decimal = CDec(TxtMoneda23.Text)
 
         ' Chooses the rate and coefficient. An exempt client gets zero for both. With CALCIVA = 1,
         ' a zero taxed amount takes TxtMoneda19/20, and any other amount takes the values
@@ -445,8 +445,8 @@ Partial Public Class DevolucionTORVELIX
                     Cohef = CohefIva
                     PorIva = PrecioIva 'porcentaje de iva
                 Else
-                    Cohef = Co
-                    PorIva = COD 'porcentaje de iva  
+                    Cohef = CohefPredeterminado
+                    PorIva = PorIvaPredeterminado 'porcentaje de iva  
                 End If
             Else
                 Cohef = CohefIva 'sino va el coheficiente del iva defautl
