@@ -584,17 +584,17 @@ Partial Public Class DevolucionTORVELIX
         ColumnaLN.HeaderText = ""
         ColumnaLN.Width = 20
         tsDetalle.GridColumnStyles.Add(ColumnaLN)
-        Dim ColumnaNumeroI As New DataGridTextBoxColumn
-        ColumnaNumeroI.MappingName = "Codigo"
-        ColumnaNumeroI.HeaderText = "Codigo"
-        ColumnaNumeroI.Width = 90
-        tsDetalle.GridColumnStyles.Add(ColumnaNumeroI)
-        Dim ColumnaColor As New DataGridTextBoxColumn
-        ColumnaColor.MappingName = "Descripcion"
-        ColumnaColor.HeaderText = "Descripción"
+        Dim ColumnaCodigo As New DataGridTextBoxColumn
+        ColumnaCodigo.MappingName = "Codigo"
+        ColumnaCodigo.HeaderText = "Codigo"
+        ColumnaCodigo.Width = 90
+        tsDetalle.GridColumnStyles.Add(ColumnaCodigo)
+        Dim ColumnaDescripcion As New DataGridTextBoxColumn
+        ColumnaDescripcion.MappingName = "Descripcion"
+        ColumnaDescripcion.HeaderText = "Descripción"
         ' The other six columns take 430 pixels, so the description gets the form width minus 530.
-        ColumnaColor.Width = Me.Width - 530
-        tsDetalle.GridColumnStyles.Add(ColumnaColor)
+        ColumnaDescripcion.Width = Me.Width - 530
+        tsDetalle.GridColumnStyles.Add(ColumnaDescripcion)
         Dim ColumnaCantidad As New DataGridTextBoxColumn
         ColumnaCantidad.MappingName = "Cantidad"
         ColumnaCantidad.HeaderText = "Cantidad"
