@@ -196,7 +196,6 @@ Partial Public Class DevolucionTORVELIX
                 Mensajes("Registro grabado correctamente")
             End If
         Else
-            Dim newFechaL As String
 
             If FEC_TEM1 <> Fecha1.Text Then
                 If PERIODO1 <> "0" And PERIODO2 <> "0" Then
@@ -205,8 +204,7 @@ Partial Public Class DevolucionTORVELIX
                     FECHA = Fecha1.Text
                     If FECHA < FechaPeriodo1 Or FECHA > FechaPeriodo2 Then
                         Mensaje("La Fecha no se encuentra dentro del periodo establecido")
-                        newFechaL = FEC_TEM1
-                        Fecha1.Text = newFechaL
+                        Fecha1.Text = FEC_TEM1
                         Fecha1.Focus()
                         Exit Sub
                     End If
