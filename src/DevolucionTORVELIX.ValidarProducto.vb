@@ -30,8 +30,7 @@ Partial Public Class DevolucionTORVELIX
                     End If
                 Next
                 If EstadoDetalle = 0 Then
-                    Dim cotcompra As Decimal = 1
-                    TxtMoneda3.Text = cotcompra
+                    TxtMoneda3.Text = 1
                     TxtMoneda3.TextoSQL(TxtMoneda3.Text)
                 End If
                 Dim dtProducto As New DataTable
@@ -216,8 +215,7 @@ Partial Public Class DevolucionTORVELIX
                 End If
                 If encontro = 1 Then
                     If TxtMoneda3.Text.Length = 0 Then
-                        Dim canttraido As Decimal = 1
-                        TxtMoneda3.Text = canttraido
+                        TxtMoneda3.Text = 1
                         TxtMoneda3.TextoSQL(TxtMoneda3.Text)
                     End If
 
