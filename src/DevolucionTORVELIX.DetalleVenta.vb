@@ -163,31 +163,31 @@ Partial Public Class DevolucionTORVELIX
     Private Sub MakeTableVenta()
         detVentas = New DataTable("detVentas")
 
-        Dim colum1 As New DataColumn("CodProducto", GetType(Long))
+        Dim dcCodProducto As New DataColumn("CodProducto", GetType(Long))
 
-        Dim colum As DataColumn
-        Dim Cantidadventas As New DataColumn("CodMoneda", GetType(Long))
-        colum = New DataColumn("Cantidad", GetType(String))
+        Dim dcCantidad As DataColumn
+        Dim dcCodMoneda As New DataColumn("CodMoneda", GetType(Long))
+        dcCantidad = New DataColumn("Cantidad", GetType(String))
         Dim UltimoCosto As New DataColumn("UltimoCosto", GetType(String))
         Dim CostoPromedio As New DataColumn("Costopromedio", GetType(String))
         Dim precioventabruto As New DataColumn("Precioventabruto", GetType(String))
         Dim precioventaneto As New DataColumn("Precioventaneto", GetType(String))
         Dim precioventalista As New DataColumn("Precioventalista", GetType(String))
-        Dim porDivisa As DataColumn
-        porDivisa = New DataColumn("PorIva", GetType(String))
+        Dim dcPorIva As DataColumn
+        dcPorIva = New DataColumn("PorIva", GetType(String))
         Dim porDesc As DataColumn
         porDesc = New DataColumn("PorDesc", GetType(String))
         Dim porComi As DataColumn
         porComi = New DataColumn("Porcencomi", GetType(String))
-        detVentas.Columns.Add(colum1)
-        detVentas.Columns.Add(Cantidadventas)
-        detVentas.Columns.Add(colum)
+        detVentas.Columns.Add(dcCodProducto)
+        detVentas.Columns.Add(dcCodMoneda)
+        detVentas.Columns.Add(dcCantidad)
         detVentas.Columns.Add(precioventabruto)
         detVentas.Columns.Add(precioventaneto)
         detVentas.Columns.Add(precioventalista)
         detVentas.Columns.Add(CostoPromedio)
         detVentas.Columns.Add(UltimoCosto)
-        detVentas.Columns.Add(porDivisa)
+        detVentas.Columns.Add(dcPorIva)
         detVentas.Columns.Add(porDesc)
         detVentas.Columns.Add(porComi)
 
