@@ -17,7 +17,7 @@ Partial Public Class DevolucionTORVELIX : Inherits System.Windows.Forms.Form
 
 #End Region
 
-#Region "Losfuletes"
+#Region "SaldoFactura"
 
     Private Sub saldofactura()
 
@@ -39,7 +39,7 @@ Partial Public Class DevolucionTORVELIX : Inherits System.Windows.Forms.Form
 
 #End Region
 
-#Region "Cargardatooss"
+#Region "Vendedor_Sucursal"
     Private Sub TextBox13_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox13.Validated
 
 #Region "Declaracion_varTextBox13_Validated"
