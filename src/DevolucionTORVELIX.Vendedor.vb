@@ -110,14 +110,14 @@ Partial Public Class DevolucionTORVELIX : Inherits System.Windows.Forms.Form
                                         Next
                                     End If
                                     Ip = ipboleta
-                                    Dim Cnumero_Coemp As String = TextBox4.Text.Trim
-                                    If Cnumero_Coemp.Trim.Length < 7 Then
+                                    Dim numeroComprobante As String = TextBox4.Text.Trim
+                                    If numeroComprobante.Trim.Length < 7 Then
                                         Dim i As Long = 1
-                                        For i = i To 7 - Cnumero_Coemp.Trim.Length
-                                            Cnumero_Coemp = "0" & Cnumero_Coemp
+                                        For i = i To 7 - numeroComprobante.Trim.Length
+                                            numeroComprobante = "0" & numeroComprobante
                                         Next
                                     End If
-                                    Label61.Text = NumsucursalTimb & ipboleta & Cnumero_Coemp
+                                    Label61.Text = NumsucursalTimb & ipboleta & numeroComprobante
                                     TextBox20.Text = TimbradoVendedor
                                     FechaValidez = funcion.Descripcion_Tabla("FECHAVALIDEZ", "RANGOVENDEDOR", "CODCOMPROBANTE = " & TextBox3.Tag & " AND NROTIMBRADO", TimbradoVendedor, EmpCodigo)
                                     Resolucion = funcion.Descripcion_Tabla("CONTROLTIMBRADO", "TIPOCOMPROBANTE", " CODCOMPROBANTE ", TextBox3.Tag, EmpCodigo)
