@@ -96,24 +96,21 @@ Partial Public Class DevolucionTORVELIX : Inherits System.Windows.Forms.Form
                                 If TextBox3.Tag <> RANGOTICKET Then
                                     NumsucursalTimb = numsucursalTimbrado
                                     If NumsucursalTimb.Trim.Length < 3 Then
-                                        Dim i As Long = 1
-                                        For i = i To 3 - NumsucursalTimb.Trim.Length
+                                        For i As Long = 1 To 3 - NumsucursalTimb.Trim.Length
                                             NumsucursalTimb = "0" & NumsucursalTimb
                                         Next
                                     End If
                                     Sucursal = NumsucursalTimb
                                     ipboleta = funcion.Descripcion_Tabla("PUNTOEXPEDISION", "RANGOVENDEDOR", "CODCOMPROBANTE = " & TextBox3.Tag & " AND CODVENDEDOR", TextBox13.Tag, EmpCodigo)
                                     If ipboleta.Trim.Length < 3 Then
-                                        Dim i As Long = 1
-                                        For i = i To 3 - ipboleta.Trim.Length
+                                        For i As Long = 1 To 3 - ipboleta.Trim.Length
                                             ipboleta = "0" & ipboleta
                                         Next
                                     End If
                                     Ip = ipboleta
                                     Dim numeroComprobante As String = TextBox4.Text.Trim
                                     If numeroComprobante.Trim.Length < 7 Then
-                                        Dim i As Long = 1
-                                        For i = i To 7 - numeroComprobante.Trim.Length
+                                        For i As Long = 1 To 7 - numeroComprobante.Trim.Length
                                             numeroComprobante = "0" & numeroComprobante
                                         Next
                                     End If
