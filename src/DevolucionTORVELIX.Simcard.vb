@@ -345,10 +345,10 @@ Partial Public Class DevolucionTORVELIX
             Exit Sub
         End If
         If Linea_7 <> 0 Then
-            Dim oClien As New frmMensaje
-            oClien.lblMensaje.Text = "Desea eliminar el Detalle " & detSimcard.Rows(Linea_7 - 1).Item("NUMSIMCARD") & " "
-            oClien.ShowDialog()
-            If oClien.DialogResult = Windows.Forms.DialogResult.Yes Then
+            Dim pregunta As New frmMensaje
+            pregunta.lblMensaje.Text = "Desea eliminar el Detalle " & detSimcard.Rows(Linea_7 - 1).Item("NUMSIMCARD") & " "
+            pregunta.ShowDialog()
+            If pregunta.DialogResult = Windows.Forms.DialogResult.Yes Then
                 Dim dtsProducto As New DataSet
                 Dim z As Integer = Linea_7 - 1
                 detSimcard.Rows.RemoveAt(z)
@@ -370,7 +370,7 @@ Partial Public Class DevolucionTORVELIX
             Else
                 EstadoDetalle7 = 2
             End If
-            oClien.Dispose()
+            pregunta.Dispose()
 
         End If
     End Sub
@@ -421,10 +421,10 @@ Partial Public Class DevolucionTORVELIX
             Exit Sub
         End If
         If Linea_8 <> 0 Then
-            Dim oClien As New frmMensaje
-            oClien.lblMensaje.Text = "Desea eliminar el Detalle " & detTarjetas.Rows(Linea_8 - 1).Item("NUMTPY") & " "
-            oClien.ShowDialog()
-            If oClien.DialogResult = Windows.Forms.DialogResult.Yes Then
+            Dim pregunta As New frmMensaje
+            pregunta.lblMensaje.Text = "Desea eliminar el Detalle " & detTarjetas.Rows(Linea_8 - 1).Item("NUMTPY") & " "
+            pregunta.ShowDialog()
+            If pregunta.DialogResult = Windows.Forms.DialogResult.Yes Then
                 Dim dtsProducto As New DataSet
                 Dim z As Integer = Linea_8 - 1
                 detTarjetas.Rows.RemoveAt(z)
@@ -445,7 +445,7 @@ Partial Public Class DevolucionTORVELIX
             Else
                 EstadoDetalle8 = 2
             End If
-            oClien.Dispose()
+            pregunta.Dispose()
 
         End If
     End Sub
