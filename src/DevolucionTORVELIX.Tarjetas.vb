@@ -322,13 +322,13 @@ Partial Public Class DevolucionTORVELIX
         ' CDate here and CDbl below throw if Fecha1 or TextBox4 do not hold a date and a number.
         HOY = CDate(Fecha1.Text)
 
-        Dim Cve1 As Long
-        Dim Cve2 As Long
+        Dim vrango1 As Long
+        Dim vrango2 As Long
         Dim PorControl As String
 
 
-        Cve1 = funcion.Validar_Tabla("RANGO1", "RANGOVENDEDOR", "CODCOMPROBANTE=" & TextBox3.Tag & " AND NROTIMBRADO =" & Val(TextBox20.Text) & " AND CODVENDEDOR ", TextBox13.Tag, EmpCodigo)
-        Cve2 = funcion.Validar_Tabla("RANGO2", "RANGOVENDEDOR", "CODCOMPROBANTE=" & TextBox3.Tag & " AND NROTIMBRADO =" & Val(TextBox20.Text) & " AND CODVENDEDOR ", TextBox13.Tag, EmpCodigo)
+        vrango1 = funcion.Validar_Tabla("RANGO1", "RANGOVENDEDOR", "CODCOMPROBANTE=" & TextBox3.Tag & " AND NROTIMBRADO =" & Val(TextBox20.Text) & " AND CODVENDEDOR ", TextBox13.Tag, EmpCodigo)
+        vrango2 = funcion.Validar_Tabla("RANGO2", "RANGOVENDEDOR", "CODCOMPROBANTE=" & TextBox3.Tag & " AND NROTIMBRADO =" & Val(TextBox20.Text) & " AND CODVENDEDOR ", TextBox13.Tag, EmpCodigo)
 
         ' NroTimbrado takes the typed stamp before the range check, so it keeps that value even
         ' when the number is refused.
@@ -336,7 +336,7 @@ Partial Public Class DevolucionTORVELIX
 
         ' The receipt number must lie in RANGO1..RANGO2, inclusive, for this voucher type, stamp
         ' and seller. With a range of 1 to 500, receipt 500 passes and 501 is refused.
-        If CDbl(Me.TextBox4.Text) < Cve1 Or CDbl(Me.TextBox4.Text) > Cve2 Then
+        If CDbl(Me.TextBox4.Text) < vrango1 Or CDbl(Me.TextBox4.Text) > vrango2 Then
             Mensajes("El numero de comprobante no esta dentro del rango de ese timbrado. Favor verificar!")
             TextBox20.Focus()
             Exit Sub
