@@ -342,31 +342,31 @@ Partial Public Class DevolucionCompra
     End Sub
 
     Private Function MakeTableDsn()
-        Dim et As DataColumn
-        Dim cl As DataColumn
-        Dim cc As DataColumn
-        Dim cr As DataColumn
-        Dim cd As DataColumn
-        Dim csc As DataColumn
-        Dim cs As DataColumn
+        Dim dcCantidad As DataColumn
+        Dim dcLin As DataColumn
+        Dim dcCodProducto As DataColumn
+        Dim dcDescripcion As DataColumn
+        Dim dcCodDsn As DataColumn
+        Dim dcCodSucursal As DataColumn
+        Dim dcEsn As DataColumn
         ' The table name must match the MappingName in MakeStyleDSN, or the style is not applied.
         detDsn = New DataTable("detEsn")
-        cl = New DataColumn("Lin", GetType(Long))
-        cd = New DataColumn("CodDsn", GetType(String))
-        cc = New DataColumn("CodProducto", GetType(String))
-        cr = New DataColumn("Descripcion", GetType(String))
-        cs = New DataColumn("ESN", GetType(String))
-        et = New DataColumn("Cantidad", GetType(String))
-        csc = New DataColumn("CodSucursal", GetType(String))
+        dcLin = New DataColumn("Lin", GetType(Long))
+        dcCodDsn = New DataColumn("CodDsn", GetType(String))
+        dcCodProducto = New DataColumn("CodProducto", GetType(String))
+        dcDescripcion = New DataColumn("Descripcion", GetType(String))
+        dcEsn = New DataColumn("ESN", GetType(String))
+        dcCantidad = New DataColumn("Cantidad", GetType(String))
+        dcCodSucursal = New DataColumn("CodSucursal", GetType(String))
         ' Lin must remain the first column, because the grid click handlers read column 0 as the
         ' line number.
-        detDsn.Columns.Add(cl)
-        detDsn.Columns.Add(cc)
-        detDsn.Columns.Add(cd)
-        detDsn.Columns.Add(cr)
-        detDsn.Columns.Add(cs)
-        detDsn.Columns.Add(et)
-        detDsn.Columns.Add(csc)
+        detDsn.Columns.Add(dcLin)
+        detDsn.Columns.Add(dcCodProducto)
+        detDsn.Columns.Add(dcCodDsn)
+        detDsn.Columns.Add(dcDescripcion)
+        detDsn.Columns.Add(dcEsn)
+        detDsn.Columns.Add(dcCantidad)
+        detDsn.Columns.Add(dcCodSucursal)
     End Function
 
     Private Sub dgDsn_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgDsn.MouseUp
