@@ -145,8 +145,6 @@ Partial Public Class DevolucionCompra
         MakeStyleTpy()
         If Me.detTpy.Rows.Count > 0 Then
             Me.dgTpy.DataSource = Me.detTpy
-            Dim RowProducto As Integer = detTpy.Rows.Count - 1
-            Dim numBook1 As New DataGridCell(RowProducto, 0)
         Else
             Me.dgTpy.DataSource = Nothing
         End If
@@ -181,8 +179,6 @@ Partial Public Class DevolucionCompra
         MakeStyleTpy()
         If Me.detTpy.Rows.Count > 0 Then
             Me.dgTpy.DataSource = Me.detTpy
-            Dim RowProducto As Integer = detTpy.Rows.Count - 1
-            Dim numBook1 As New DataGridCell(RowProducto, 0)
         Else
             Me.dgTpy.DataSource = Nothing
         End If
