@@ -275,8 +275,8 @@ Partial Public Class DevolucionCompra
             MakeStyleTarjetas()
             Try
                 Dim RowTarjeta As Integer = detTarjeta.Rows.Count - 1
-                Dim numBook As New DataGridCell(RowTarjeta, 0)
-                Me.dgtarjetas.CurrentCell = numBook
+                Dim Celda As New DataGridCell(RowTarjeta, 0)
+                Me.dgtarjetas.CurrentCell = Celda
             Catch ex As Exception
             End Try
             Return True
