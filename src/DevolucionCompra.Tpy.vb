@@ -316,22 +316,19 @@ Partial Public Class DevolucionCompra
     Private Sub TextBox5_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox5.Validated
         Dim i As Long
         Dim ii As Long
-        Dim res As Boolean
         Dim cantReferencia As Decimal
         Dim CantidadRango As Integer
         cantReferencia = 0
 
         If TextBox5.Text.Trim.Length > 0 Then
-            res = (IsNumeric(TextBox5.Text.Trim))
-            If res = True Then
+            If IsNumeric(TextBox5.Text.Trim) Then
                 detTarjeta.DefaultView.RowFilter = "CodProducto = " & TextBox9.Tag & " "
                 For i = 0 To detTarjeta.DefaultView.Count - 1
                     cantReferencia = cantReferencia + detTarjeta.DefaultView(i).Item("Cantidad")
                 Next
                 detTarjeta.DefaultView.RowFilter = ""
 
-                res = CantidadAux <= cantReferencia
-                If res = True Then
+                If CantidadAux <= cantReferencia Then
                     Mensaje("La cantidad no puede sobrepasar el Total devuelto...")
                     TextBox5.Text = ""
                     TextBox20.Text = ""
@@ -339,11 +336,9 @@ Partial Public Class DevolucionCompra
                     Exit Sub
                 End If
 
-                res = EstadoDetalle3 = 0
-                If res = True Then
+                If EstadoDetalle3 = 0 Then
                     TextBox20.Text = (CDec(TextBox5.Text.Trim) + CDec(CantidadAux - 1 - cantReferencia)).ToString("0")
-                    res = TextBox20.Text.Trim.Length <> TextBox5.Text.Trim.Length
-                    If res = True Then
+                    If TextBox20.Text.Trim.Length <> TextBox5.Text.Trim.Length Then
                         For ii = 1 To TextBox5.Text.Trim.Length - TextBox20.Text.Trim.Length
                             TextBox20.Text = "0" + TextBox20.Text
                         Next
