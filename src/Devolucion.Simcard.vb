@@ -593,7 +593,7 @@ Partial Public Class Devolucion
         End Try
     End Sub
 
-    Private Sub _MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgTarjeta.MouseUp
+    Private Sub dgTarjeta_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgTarjeta.MouseUp
         Try
             Dim myControl As DataGrid = CType(sender, DataGrid)
             Dim myHitTest As DataGrid.HitTestInfo = myControl.HitTest(e.X, e.Y)
