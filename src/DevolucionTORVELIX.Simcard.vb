@@ -516,7 +516,7 @@ Partial Public Class DevolucionTORVELIX
         End Try
     End Sub
 
-    Private Sub _MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgTarjeta.MouseUp
+    Private Sub dgTarjeta_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgTarjeta.MouseUp
         Try
             Dim myGrid As DataGrid = CType(sender, DataGrid)
             Dim myHitTest As DataGrid.HitTestInfo
