@@ -49,12 +49,12 @@ Partial Public Class Transferencias
             Exit Sub
         End If
 
-        Dim LargoDeLaFecha As String = Fecha1.Text
-        Dim Longitud As Integer = LargoDeLaFecha.Length
+        Dim textoFecha As String = Fecha1.Text
+        Dim Longitud As Integer = textoFecha.Length
 
         ' An untouched mask reads "  /  /    ". Any shorter text is a partial date, since
         ' DD/MM/AAAA needs all 10 characters.
-        If LargoDeLaFecha = "  /  /    " Or Longitud < 10 Then
+        If textoFecha = "  /  /    " Or Longitud < 10 Then
             Mensajes("Ingrese la fecha (DD/MM/AAAA)")
             Fecha1.Focus()
             Exit Sub
