@@ -60,8 +60,6 @@ Partial Public Class Transferencias
             Exit Sub
         End If
 
-        Dim Cerrado As New frmMensaje
-
         ' In this branch the pending-uncovered check runs in the database by conAcopio. Otherwise
         ' it uses the in-memory detNoCubierto table.
         If cmdGrabar.Text = "&Grabar Mod." Then
