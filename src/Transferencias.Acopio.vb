@@ -65,7 +65,8 @@ Partial Public Class Transferencias
             Dim noEncontrado As Boolean = False
 
             ' Checks every row before any slip is built. If one product is short, no slip is saved
-            ' for the whole batch order; only the not-covered list is stored at 303.
+            ' for the whole batch order; only the not-covered list is stored, by the
+            ' Insertar_No_Cubiertos call below.
             For i = 0 To dtToCargar.Rows.Count - 1
 
                 Dim CODPRODUCTO As Integer = dtToCargar.Rows(i)("CODPRODUCTO")
@@ -99,8 +100,9 @@ Partial Public Class Transferencias
             If Not noEncontrado Then
                 MsgBox("Se detectan " & contarDetalleAgrupado & " artículos diferentes,  Se generará/n " & contarRemision & " Remision/es para este Acopio...", MsgBoxStyle.Information)
 
-                ' The upper bound is read once, when the loop starts. Raising contarRemision at
-                ' 217-225 changes the message count only, not how many slips this loop makes.
+                ' The upper bound is read once, when the loop starts. Raising contarRemision in
+                ' the lot loop below changes the message count only, not how many slips this
+                ' loop makes.
                 For a As Integer = 1 To contarRemision
                     limpiar()
                     limpiarDetalle()
@@ -236,7 +238,8 @@ Partial Public Class Transferencias
                             ' Lots are consumed in the order the reader returns them. With a row
                             ' quantity of 10 and lots of 4 and 6, the lines are 4 and 6, and the
                             ' second adds one to contarDetalleAgrupado. If the quantity is smaller
-                            ' than a lot, one line is written and the loop stops at 277.
+                            ' than a lot, one line is written and the loop stops at the Exit
+                            ' While below.
                             While dr_venc.Read
                                 cantidadVencimiento = dr_venc("CANTIDAD")
 
@@ -255,7 +258,7 @@ Partial Public Class Transferencias
 
                                     ' Each lot after the first that is used up adds one more line
                                     ' than the row count planned. The count and the slip total are
-                                    ' recomputed with the same rounding as at 48.
+                                    ' recomputed with the same rounding as at the top of the method.
                                     If contadorPaso > 1 Then
                                         contarDetalleAgrupado = contarDetalleAgrupado + 1
                                         If contarDetalleAgrupado <= 30 Then
@@ -325,8 +328,8 @@ Partial Public Class Transferencias
                             End While
                             dr_venc.Close()
 
-                            ' Same exit as 192. The loop bound keeps y from passing the last row
-                            ' of dtToCargar.
+                            ' Same exit as the non-lot branch above. The loop bound keeps y from
+                            ' passing the last row of dtToCargar.
                             If ContadorTotal = contarDetalleAgrupado Then
                                 Exit For
                             End If
@@ -336,7 +339,7 @@ Partial Public Class Transferencias
                     Next
 
                     ' conAcopio holds the batch order only while its slips are saved. It is set
-                    ' back to 0 at 309.
+                    ' back to 0 at the end of the method.
                     conAcopio = MdBuscador.Campo_clave_tablas
 
                     ' A slip with no detail lines is not saved.
@@ -351,8 +354,8 @@ Partial Public Class Transferencias
                 Next
             Else
 
-                ' Saves all not-covered rows collected at 85 in one call, and only when at least
-                ' one row was short.
+                ' Saves, in one call, all not-covered rows collected by the stock check loop
+                ' above, and only when at least one row was short.
                 SentTransferencias.Insertar_No_Cubiertos(detNoCubierto)
 
                 MsgBox("Se detectaron artículos que no cumplen con la existencia, favor verificar.", MsgBoxStyle.Information)
