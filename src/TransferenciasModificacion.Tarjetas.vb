@@ -133,7 +133,7 @@ Partial Public Class TransferenciasModificacion
             End If
 
 
-            Dim total As Decimal = CDec(Val(CuatroUltimo.Trim) - Val(CuatroPrimero.Trim)) + CDec(1)
+            Dim total As Decimal = CDec(Val(CuatroUltimo.Trim) - Val(CuatroPrimero.Trim)) + 1
 
             Dim suma As Decimal = 0
             For A As Long = 0 To detTarjeta.Rows.Count - 1
@@ -152,13 +152,13 @@ Partial Public Class TransferenciasModificacion
             Next
             If IsDBNull(suma) Then suma = 0
 
-            Dim TotalGrilla As Decimal = suma + (CDec(Val(TextBox20.Text.Trim) - Val(TextBox9.Text.Trim)) + CDec(1))
+            Dim TotalGrilla As Decimal = suma + (CDec(Val(TextBox20.Text.Trim) - Val(TextBox9.Text.Trim)) + 1)
 
 
             ' Rejects the range when the grid total would go over CantidadAux. Example: with suma
             ' 50 and CantidadAux 100, the range 10000000100..10000000149 adds 50 cards, making
             ' 100, which is accepted. One more card would be rejected.
-            If (suma + (CDec(Val(TextBox20.Text.Trim) - Val(TextBox9.Text.Trim)) + CDec(1))) > CantidadAux And EstadoDetalle2 = 0 Then
+            If (suma + (CDec(Val(TextBox20.Text.Trim) - Val(TextBox9.Text.Trim)) + 1)) > CantidadAux And EstadoDetalle2 = 0 Then
                 Mensajes("El rango no corresponde a la cantidad ingresada...Verifique!!!")
                 TextBox9.Text = ""
                 TextBox20.Text = ""
@@ -196,8 +196,8 @@ Partial Public Class TransferenciasModificacion
                 End Select
                 ' CargarTarjetas returns "0" on success or an error message otherwise. The message
                 ' is shown by calling it again, which runs the query a second time.
-                If CargarTarjetas(TextBox6.Tag, TextBox9.Text.Trim, TextBox20.Text.Trim, CDec(Val(TextBox20.Text.Trim) - Val(TextBox9.Text.Trim)) + CDec(1), Val(CodigoSucursal)) <> "0" Then
-                    MsgBox(CargarTarjetas(TextBox6.Tag, TextBox9.Text.Trim, TextBox20.Text.Trim, CDec(Val(TextBox20.Text.Trim) - Val(TextBox9.Text.Trim)) + CDec(1), Val(CodigoSucursal)), MsgBoxStyle.Critical, "Tarjetas")
+                If CargarTarjetas(TextBox6.Tag, TextBox9.Text.Trim, TextBox20.Text.Trim, CDec(Val(TextBox20.Text.Trim) - Val(TextBox9.Text.Trim)) + 1, Val(CodigoSucursal)) <> "0" Then
+                    MsgBox(CargarTarjetas(TextBox6.Tag, TextBox9.Text.Trim, TextBox20.Text.Trim, CDec(Val(TextBox20.Text.Trim) - Val(TextBox9.Text.Trim)) + 1, Val(CodigoSucursal)), MsgBoxStyle.Critical, "Tarjetas")
                 Else
                     ' GenerarTarjetas uses contador as set by the load that just ran.
                     If GenerarTarjetas() Then
@@ -262,9 +262,9 @@ Partial Public Class TransferenciasModificacion
             End Select
 
             ' CargarTarjetasValidadas sets contador again before contador is written to the row.
-            If CargarTarjetasValidadas(TextBox6.Tag, TextBox9.Text.Trim, TextBox20.Text.Trim, CDec(Val(TextBox20.Text.Trim) - Val(TextBox9.Text.Trim)) + CDec(1), Val(CodigoSucursal)) <> "0" Then
+            If CargarTarjetasValidadas(TextBox6.Tag, TextBox9.Text.Trim, TextBox20.Text.Trim, CDec(Val(TextBox20.Text.Trim) - Val(TextBox9.Text.Trim)) + 1, Val(CodigoSucursal)) <> "0" Then
 
-                MsgBox(CargarTarjetasValidadas(TextBox6.Tag, TextBox9.Text.Trim, TextBox20.Text.Trim, CDec(Val(TextBox20.Text.Trim) - Val(TextBox9.Text.Trim)) + CDec(1), Val(CodigoSucursal)), MsgBoxStyle.Critical, "Tarjetas")
+                MsgBox(CargarTarjetasValidadas(TextBox6.Tag, TextBox9.Text.Trim, TextBox20.Text.Trim, CDec(Val(TextBox20.Text.Trim) - Val(TextBox9.Text.Trim)) + 1, Val(CodigoSucursal)), MsgBoxStyle.Critical, "Tarjetas")
                 Return False
             End If
 
