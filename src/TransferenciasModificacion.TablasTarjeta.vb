@@ -532,8 +532,8 @@ Partial Public Class TransferenciasModificacion
 
     Private Sub _MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgTarjeta.MouseUp
         Try
-            Dim postEscalon As DataGrid = CType(sender, DataGrid)
-            Dim myHitTestInfo As DataGrid.HitTestInfo = postEscalon.HitTest(e.X, e.Y)
+            Dim GridEx As DataGrid = CType(sender, DataGrid)
+            Dim myHitTestInfo As DataGrid.HitTestInfo = GridEx.HitTest(e.X, e.Y)
             ' Stores the Lin value from column 0, so Lin must stay the first column style of
             ' dgTarjeta. A click that hits no row makes this lookup throw, and the empty Catch
             ' then keeps the previous selection.
