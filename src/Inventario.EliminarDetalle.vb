@@ -462,7 +462,7 @@ Partial Public Class Inventario
                 "TIPOCOMPROBANTE", "DESCOMPROBANTE", "NUMTIPOCOMPRO", EmpCodigo))
 
         If cmdGrabar.Enabled = True And TextBox3.ReadOnly = False And cmdGrabar.Text <> "&Grabar Mod." Then
-            If (TextBox3.Tag <> 0) = True Then
+            If TextBox3.Tag <> 0 Then
 
                 nomImpresora = ""
 
@@ -478,7 +478,7 @@ Partial Public Class Inventario
                     Else
                         TextBox4.Text = ""
                     End If
-                    If (TextBox4.Text <> "") = True Then
+                    If TextBox4.Text <> "" Then
                         TextBox4.Text = Val(TextBox4.Text) + 1
                         If Val(TextBox4.Text) > funcion.Validar_Tabla("RANGO2", "DETPC", "CODSUCURSAL = " & TextBox2.Tag & " AND CODCOMPROBANTE = " & TextBox3.Tag & " AND IP", IpMaquina, EmpCodigo) Then
                             TextBox4.Text = ""
