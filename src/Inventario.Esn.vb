@@ -174,27 +174,27 @@ Partial Public Class Inventario
 
     Private Sub TextBox2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox2.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 Fecha1.Focus()
-            Case 40
+            Case Keys.Down
                 TextBox3.Focus()
         End Select
     End Sub
 
     Private Sub TextBox3_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox3.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 TextBox2.Focus()
-            Case 40
+            Case Keys.Down
                 TextBox4.Focus()
         End Select
     End Sub
 
     Private Sub TextBox4_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox4.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 TextBox3.Focus()
-            Case 40
+            Case Keys.Down
                 Fecha1.Focus()
         End Select
     End Sub
@@ -215,9 +215,9 @@ Partial Public Class Inventario
 
     Private Sub Fecha1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Fecha1.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 TextBox4.Focus()
-            Case 40
+            Case Keys.Down
                 RadioButton1.Focus()
         End Select
     End Sub
@@ -248,18 +248,18 @@ Partial Public Class Inventario
 
     Private Sub RadioButton1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles RadioButton1.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 Fecha1.Focus()
-            Case 40
+            Case Keys.Down
                 RadioButton2.Focus()
         End Select
     End Sub
 
     Private Sub RadioButton2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles RadioButton2.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 RadioButton1.Focus()
-            Case 40
+            Case Keys.Down
                 txtFocus.Focus()
         End Select
     End Sub
