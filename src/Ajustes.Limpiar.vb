@@ -1,3 +1,4 @@
+Imports SentAjustes.Ajustes
 Partial Public Class Ajustes
     Inherits System.Windows.Forms.Form
 
@@ -155,7 +156,7 @@ Partial Public Class Ajustes
         EstadoDetalle = 0
         EstadoDetalle6 = 0
         EstadoDetalle7 = 0
-        EstadoDetalle8 = 0
+        EstadoDetalle8 = ESt_Detalle.Llenar
         EstadoDetalle9 = 0
         EstadoDetalle10 = 0
         EstadoDetalle11 = 0

@@ -9,6 +9,7 @@ Imports Fecha.Fecha
 Imports TxtMoneda.TxtMoneda
 Imports Funcion.Funcion
 Imports BD.BD
+Imports SentAjustes.Ajustes
 
 
 Partial Public Class Ajustes
@@ -103,7 +104,7 @@ Partial Public Class Ajustes
             For j = 0 To detTarjetas.Rows.Count - 1
 
                 If (TextBox5.Text.Trim <= detTarjetas.Rows(j)("HastaCodigo") And TextBox20.Text.Trim >= detTarjetas.Rows(j)("DesdeCodigo")) _
-                  And (EstadoDetalle8 = 0) And detTarjetas.Rows(j)("CodProducto") = TextBox9.Tag Then
+                  And (EstadoDetalle8 = ESt_Detalle.Llenar) And detTarjetas.Rows(j)("CodProducto") = TextBox9.Tag Then
                     Principal.Mensaje("El Rango ingresado no es válido...", WinPopup1)
                     TextBox5.Focus()
 
@@ -129,7 +130,7 @@ Partial Public Class Ajustes
             ' The running total for the product plus the new range may not exceed CantidadAux.
             ' With 30 cards already entered, 1000 to 1019 adds 20, giving 50. Both fields are
             ' cleared on rejection.
-            If (AuxCantidadTotal + (CDec(Val(TextBox20.Text.Trim) - Val(TextBox5.Text.Trim)) + 1)) > CantidadAux And EstadoDetalle8 = 0 Then
+            If (AuxCantidadTotal + (CDec(Val(TextBox20.Text.Trim) - Val(TextBox5.Text.Trim)) + 1)) > CantidadAux And EstadoDetalle8 = ESt_Detalle.Llenar Then
                 Principal.Mensaje("El rango no corresponde a la cantidad ingresada...Verifique!!!", WinPopup1)
 
                 TextBox5.Text = ""
@@ -219,7 +220,7 @@ Partial Public Class Ajustes
             For j = 0 To detTarjetas.Rows.Count - 1
 
                 If (TextBox5.Text.Trim <= detTarjetas.Rows(j)("HastaCodigo") And TextBox20.Text.Trim >= detTarjetas.Rows(j)("DesdeCodigo")) _
-                  And (EstadoDetalle8 = 0) And detTarjetas.Rows(j)("CodProducto") = TextBox9.Tag Then
+                  And (EstadoDetalle8 = ESt_Detalle.Llenar) And detTarjetas.Rows(j)("CodProducto") = TextBox9.Tag Then
                     Principal.Mensaje("El Rango ingresado no es válido...", WinPopup1)
                     TextBox5.Focus()
 
@@ -242,7 +243,7 @@ Partial Public Class Ajustes
 
             Cantidad_8 = AuxCantidadTotal + (CDec(Val(TextBox20.Text.Trim) - Val(TextBox5.Text.Trim)) + 1)
 
-            If (AuxCantidadTotal + (CDec(Val(TextBox20.Text.Trim) - Val(TextBox5.Text.Trim)) + 1)) > CantidadAux And EstadoDetalle8 = 0 Then
+            If (AuxCantidadTotal + (CDec(Val(TextBox20.Text.Trim) - Val(TextBox5.Text.Trim)) + 1)) > CantidadAux And EstadoDetalle8 = ESt_Detalle.Llenar Then
                 Principal.Mensaje("El rango no corresponde a la cantidad ingresada...Verifique!!!", WinPopup1)
 
                 TextBox5.Text = ""
@@ -314,7 +315,7 @@ Partial Public Class Ajustes
 
             ' EstadoDetalle8 = 2 rewrites the existing row Linea_8, counted from 1, instead of
             ' adding one. Both values are reset to 0 so the next range adds a new row.
-            If EstadoDetalle8 = 2 Then
+            If EstadoDetalle8 = ESt_Detalle.Modificar Then
                 CodigoAux = ""
                 ' Val drops leading zeros, so they are put back up to the first serial's length:
                 ' "00012345678" gives 12345678, three zeros are added, and the code is
@@ -358,7 +359,7 @@ Partial Public Class Ajustes
                 detTarjetas.Rows(Linea_8 - 1)("Anteriores") = 1
                 detTarjetas.Rows(Linea_8 - 1)("Despues") = 1
                 Linea_8 = 0
-                EstadoDetalle8 = 0
+                EstadoDetalle8 = ESt_Detalle.Llenar
 
 
             Else

@@ -1,4 +1,5 @@
 Imports System.Data.SqlClient
+Imports SentAjustes.Ajustes
 Partial Public Class Ajustes
     Inherits System.Windows.Forms.Form
 
@@ -106,7 +107,7 @@ Partial Public Class Ajustes
         TextBox5.Text = detTarjetas.Rows(Linea_8 - 1).Item("DesdeCodigo")
         TextBox20.Text = detTarjetas.Rows(Linea_8 - 1).Item("HastaCodigo")
         TextBox5.Focus()
-        EstadoDetalle8 = 2
+        EstadoDetalle8 = ESt_Detalle.Modificar
 
     End Sub
 
@@ -192,7 +193,7 @@ Partial Public Class Ajustes
         End If
 
         detTarjetas.DefaultView.RowFilter = "CodProducto = " & TextBox9.Tag & ""
-        If detTarjetas.DefaultView.Count = CantidadAux And EstadoDetalle8 = 0 Then
+        If detTarjetas.DefaultView.Count = CantidadAux And EstadoDetalle8 = ESt_Detalle.Llenar Then
 
             Principal.Mensaje("La cantidad de Tpy´s cargada no puede superar a la Cantidad de Ajuste...", WinPopup1)
             TextBox5.Text = ""
@@ -282,7 +283,7 @@ Partial Public Class Ajustes
             MakeTableTarjeta()
         End If
 
-        If EstadoDetalle8 = 2 Then
+        If EstadoDetalle8 = ESt_Detalle.Modificar Then
 
             detTarjetas.Rows(Linea_8 - 1).Item("CodProducto") = Panel1.Tag
             detTarjetas.Rows(Linea_8 - 1).Item("CodTpy") = TextBox5.Tag
@@ -290,7 +291,7 @@ Partial Public Class Ajustes
             detTarjetas.Rows(Linea_8 - 1).Item("NUMTPY") = TextBox5.Text
             detTarjetas.Rows(Linea_8 - 1).Item("Cantidad") = 1
             Linea_8 = 0
-            EstadoDetalle8 = 0
+            EstadoDetalle8 = ESt_Detalle.Llenar
 
         Else
             Dim NumFila As Integer = detTarjetas.Rows.Count + 1

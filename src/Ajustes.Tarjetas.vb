@@ -2,6 +2,7 @@ Imports System.Data.SqlClient
 Imports System
 Imports Stock.Funciones
 Imports Stock.BD
+Imports SentAjustes.Ajustes
 
 Partial Public Class Ajustes
     Inherits System.Windows.Forms.Form
@@ -28,7 +29,7 @@ Partial Public Class Ajustes
             hastaNum = Val(TextBox20.Text.Trim)
             ' State 2 means the selected line Linea_8 (1-based) is rewritten in place. Any other
             ' state appends a new line.
-            If EstadoDetalle8 = 2 Then
+            If EstadoDetalle8 = ESt_Detalle.Modificar Then
                 desde = "" : hasta = ""
                 ' Val drops leading zeros, so zeros are added back up to the typed length of
                 ' TextBox5. For example, "000123" gives 123 and three zeros, which rebuilds
@@ -63,7 +64,7 @@ Partial Public Class Ajustes
                 detTarjetas.Rows(Linea_8 - 1).Item("Anteriores") = 1
                 detTarjetas.Rows(Linea_8 - 1).Item("Despues") = 1
                 ' Clear the selection so the next call appends instead of overwriting this line.
-                Linea_8 = 0 : EstadoDetalle8 = 0
+                Linea_8 = 0 : EstadoDetalle8 = ESt_Detalle.Llenar
             Else
                 ' Lin is 1-based and the new row is assumed to be the last one, so its index is
                 ' lineaGrilla - 1.
@@ -138,7 +139,7 @@ Partial Public Class Ajustes
                 Dim iReg As Integer
                 iReg = Linea_8 - 1
                 detTarjetas.Rows(iReg).Delete()
-                EstadoDetalle8 = 0
+                EstadoDetalle8 = ESt_Detalle.Llenar
                 Linea_8 = 0
                 ''Refrescar Codigo de la Grilla
                 For iReg = 0 To detTarjetas.Rows.Count - 1
@@ -155,7 +156,7 @@ Partial Public Class Ajustes
                 TextBox5.Focus()
             Else
                 ' Declining the deletion puts the selected line back into edit mode.
-                EstadoDetalle8 = 2
+                EstadoDetalle8 = ESt_Detalle.Modificar
             End If
             frm.Dispose()
         End If
