@@ -13,7 +13,7 @@ Partial Public Class Ajustes
 #Region "TELECEL TPY"
     Private Sub TextBox5_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox5.Validated
         Dim dec As Long
-        Dim ACtpmVtpY As Decimal
+        Dim SaldoStockTpy As Decimal
         Dim inicio As Long
         Dim NumTPYExistente As String
         Dim fin As Long
@@ -35,7 +35,7 @@ Partial Public Class Ajustes
                     Mensaje("Tpy Nº " & TextBox5.Text.Trim & " no existe o no se encuentra en la Sucursal " & Label1.Text, WinPopup1) : TextBox5.Focus() : Exit Sub
                 End If
 
-                ACtpmVtpY = 0
+                SaldoStockTpy = 0
                 'buscamos la cantidad en la ventana
                 If TextBox5.Text.Trim.Length > 0 And TextBox20.Text.Trim.Length = 0 And EstadoDetalle8 = ESt_Detalle.Llenar Then
                     'si es un estado llenar cargamos en la lista yasignamos la cantidad llenada en cantidad
@@ -45,14 +45,14 @@ Partial Public Class Ajustes
                         'BUSCAR EN LA LISTA SI YA CARGAMOS EL PRODUCTO TPY QUE ESTAMOS QUERIENDO CARGAR
                         For cont = 0 To Me.detTarjetas.DefaultView.Count - 1
 
-                            ACtpmVtpY = ACtpmVtpY + Me.detTarjetas.DefaultView(cont).Item("Cantidad")
+                            SaldoStockTpy = SaldoStockTpy + Me.detTarjetas.DefaultView(cont).Item("Cantidad")
 
                         Next
                         'QUITAMOS EL FILTRO
                         Me.detTarjetas.DefaultView.RowFilter = ""
 
                         'ASIGNAR LA CANTIDAD
-                        TextBox20.Text = Val(TextBox5.Text) + (CantidadAux - 1 - (ACtpmVtpY))
+                        TextBox20.Text = Val(TextBox5.Text) + (CantidadAux - 1 - (SaldoStockTpy))
 
                         'PARA QUE COINCIDA EN NRO DE CARACTERES
                         If TextBox20.Text.Trim.Length <> TextBox5.Text.Trim.Length Then
@@ -72,7 +72,7 @@ Partial Public Class Ajustes
                 'Validar la Existencia de tpy la primera vez
                 If funcion.Validar_Tabla("CODTPY", "TPYSTOCK", "NUMPTY", TextBox5.Text.Trim.Replace("'", "''") & "' AND  CODPRODUCTO = " & TextBox9.Tag & " AND ESTADO = 0 ----", EmpCodigo) > 0 Then Mensaje("Número de Tpy ya se encuentra cargado en el Stock de Tpy...", WinPopup1) : TextBox5.Focus() : Exit Sub
             End If
-            ACtpmVtpY = 0
+            SaldoStockTpy = 0
             'buscamos la cantidad en la ventana
             If TextBox5.Text.Trim.Length > 0 And TextBox20.Text.Trim.Length = 0 And EstadoDetalle8 = ESt_Detalle.Llenar Then
                 'si es un estado llenar cargamos en la lista yasignamos la cantidad llenada en cantidad
@@ -82,14 +82,14 @@ Partial Public Class Ajustes
                     'BUSCAR EN LA LISTA SI YA CARGAMOS EL PRODUCTO TPY QUE ESTAMOS QUERIENDO CARGAR
                     For cont = 0 To Me.detTarjetas.DefaultView.Count - 1
 
-                        ACtpmVtpY = ACtpmVtpY + Me.detTarjetas.DefaultView(cont).Item("Cantidad")
+                        SaldoStockTpy = SaldoStockTpy + Me.detTarjetas.DefaultView(cont).Item("Cantidad")
 
                     Next
                     'QUITAMOS EL FILTRO
                     Me.detTarjetas.DefaultView.RowFilter = ""
 
                     'ASIGNAR LA CANTIDAD
-                    TextBox20.Text = Val(TextBox5.Text) + (CantidadAux - 1 - ACtpmVtpY)
+                    TextBox20.Text = Val(TextBox5.Text) + (CantidadAux - 1 - SaldoStockTpy)
 
                     If TextBox20.Text.Length > 0 Then
                         NumTPYExistente = ""
