@@ -109,14 +109,14 @@ Partial Public Class Pedidos
 
 
                 '***reasigna: los descuentos x el total de la cantidad
-                Dim cantidadx, porDesc, porIva, megaExenta, bruto_unitario As Decimal
-                Dim IVACOMP, megaIva, megaIvaInicial, cantiaux, cantiauxInicial As Decimal
+                Dim porcentajeDescuento, porDesc, porIva, megaExenta, bruto_unitario As Decimal
+                Dim IVACOMP, tasaiva, tasaivaexento, Porcentaiva, Porcentaivaexento As Decimal
                 Dim precio_descuento, MontoDescuento, Exe2, Gra2, Iva2, PrecioDL As Decimal
 
                 For x = 0 To Me.dtDetalle.Rows.Count - 1
 
 
-                    cantidadx = 0
+                    porcentajeDescuento = 0
                     cantidad = Me.dtDetalle.Rows(x)("cantidad")
                     bruto_unitario = Me.dtDetalle.Rows(x)("precioventabruto")
                     porDesc = 0
@@ -125,21 +125,21 @@ Partial Public Class Pedidos
                     ' The rate with IVA included, e.g. porIva 10 gives 1.10. It is used to strip
                     ' IVA from a price that already contains it.
                     IVACOMP = 1 + (porIva / 100) 'iva comprendido...
-                    cantiauxInicial = 0
-                    megaIvaInicial = 1
+                    Porcentaivaexento = 0
+                    tasaivaexento = 1
                     ' With CALCIVA = 1 an exempt line (gravada 0) takes divisor 1 and rate 0. In every
                     ' other case the line's own IVA is used.
                     If Principal.CALCIVA = 1 Then
                         If CDec(Me.dtDetalle.Rows(x)("Gravada")) <> 0 Then
-                            megaIva = IVACOMP
-                            cantiaux = porIva
+                            tasaiva = IVACOMP
+                            Porcentaiva = porIva
                         Else
-                            megaIva = megaIvaInicial
-                            cantiaux = cantiauxInicial
+                            tasaiva = tasaivaexento
+                            Porcentaiva = Porcentaivaexento
                         End If
                     Else
-                        megaIva = IVACOMP
-                        cantiaux = porIva
+                        tasaiva = IVACOMP
+                        Porcentaiva = porIva
                     End If
 
 
@@ -151,11 +151,11 @@ Partial Public Class Pedidos
 
                         ' The discount is a percentage of the unit price. With bruto 100 and 5%,
                         ' precio_descuento is 5 and MontoDescuento for 3 units is 15. Here
-                        ' cantidadx stays 0, so both are 0 and PrecioDL equals bruto_unitario.
-                        precio_descuento = (bruto_unitario * cantidadx) / 100
+                        ' porcentajeDescuento stays 0, so both are 0 and PrecioDL equals bruto_unitario.
+                        precio_descuento = (bruto_unitario * porcentajeDescuento) / 100
                         precio_descuento = Math.Round(precio_descuento, canDecimales)
 
-                        MontoDescuento = ((cantidad * bruto_unitario) * cantidadx) / 100
+                        MontoDescuento = ((cantidad * bruto_unitario) * porcentajeDescuento) / 100
                         MontoDescuento = Math.Round(MontoDescuento, canDecimales)
 
                         ' The line's own gravada, read before it is overwritten below, keeps an
@@ -174,7 +174,7 @@ Partial Public Class Pedidos
 
                             ' For an exempt client the price is kept whole, with no IVA taken out.
                             If ClienteExento <> 1 Then
-                                PrecioDL = PrecioDL / megaIva
+                                PrecioDL = PrecioDL / tasaiva
                             Else
                                 PrecioDL = (PrecioDL)
                             End If
@@ -182,7 +182,7 @@ Partial Public Class Pedidos
                             ' Example: bruto 100, cantidad 3, porIva 10, non-exempt client.
                             ' PrecioDL is 100 / 1.10 = 90.909, so Iva2 is 3 * 90.909 * 10 / 100 =
                             ' 27.27.
-                            Iva2 = ((cantidad * PrecioDL) * cantiaux) / 100
+                            Iva2 = ((cantidad * PrecioDL) * Porcentaiva) / 100
                         End If
 
 
@@ -190,7 +190,7 @@ Partial Public Class Pedidos
                         Me.TxtMoneda6.Text = Gra2
                         Me.TxtMoneda5.TextoSQL(Me.TxtMoneda5.Text)
                         Me.TxtMoneda6.TextoSQL(Me.TxtMoneda6.Text)
-                        Me.dtDetalle.Rows(x)("PorDesc") = cantidadx 'PORCENTAJE DE DESCUENTO
+                        Me.dtDetalle.Rows(x)("PorDesc") = porcentajeDescuento 'PORCENTAJE DE DESCUENTO
                         Me.dtDetalle.Rows(x)("Descuento") = MontoDescuento 'SUMA DE DESCUENTOS DEL PRODUCTO
                         Me.dtDetalle.Rows(x)("Exenta") = Me.TxtMoneda5.Text
                         Me.dtDetalle.Rows(x)("Gravada") = Me.TxtMoneda6.Text
