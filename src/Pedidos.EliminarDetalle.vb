@@ -109,7 +109,7 @@ Partial Public Class Pedidos
 
 
                 '***reasigna: los descuentos x el total de la cantidad
-                Dim porcentajeDescuento, porDesc, porIva, megaExenta, bruto_unitario As Decimal
+                Dim porcentajeDescuento, porIva, bruto_unitario As Decimal
                 Dim IVACOMP, tasaiva, tasaivaexento, Porcentaiva, Porcentaivaexento As Decimal
                 Dim precio_descuento, MontoDescuento, Exe2, Gra2, Iva2, PrecioDL As Decimal
 
@@ -119,7 +119,6 @@ Partial Public Class Pedidos
                     porcentajeDescuento = 0
                     cantidad = Me.dtDetalle.Rows(x)("cantidad")
                     bruto_unitario = Me.dtDetalle.Rows(x)("precioventabruto")
-                    porDesc = 0
                     ultimocosto = Me.dtDetalle.Rows(x)("UltimoCosto")
                     porIva = Me.dtDetalle.Rows(x)("PorIva")
                     ' The rate with IVA included, e.g. porIva 10 gives 1.10. It is used to strip
