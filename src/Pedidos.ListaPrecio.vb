@@ -69,10 +69,7 @@ Partial Public Class Pedidos
 
             End If
 
-            Dim Precio__ As Decimal
             Dim IvaEmp As Decimal
-
-            Precio__ = TxtMoneda4.Text
 
             TxtMoneda4.TextoSQL(TxtMoneda4.Text)
 
