@@ -228,8 +228,7 @@ Partial Public Class Pedidos
             Dim i As Integer
             Dim cantidad As Decimal
             Dim precioDescuento2 As Decimal
-            Dim v_bool As Boolean = True
-            Dim precioNetoTemp, porcentajeDescuentoTemp, poriva, precioIvaDescuento2Temp As Decimal
+            Dim precioNetoTemp, poriva, precioIvaDescuento2Temp As Decimal
             For i = 0 To dtDetalle.Rows.Count - 1
                 codProducto = dtDetalle.Rows(i).Item("codproducto")
                 Dim est As Long = funcion.Validar_Tabla("CODESTADOPRODUCTO", "PRODUCTOS", "CODPRODUCTO", codProducto, EmpCodigo)
@@ -240,7 +239,6 @@ Partial Public Class Pedidos
                 precioDescuento2 = precioNetoBrutoTemp * porcen / 100
                 precioDescuento2 = Math.Round(precioDescuento2, canDecimales)
                 dtDetalle.Rows(i).Item("precioventaneto") = dtDetalle.Rows(i).Item("precioventabruto") - precioDescuento2
-                Dim temp_precio As Decimal
                 precioNetoTemp = dtDetalle.Rows(i).Item("precioventaneto")
 
                 If dtDetalle.Rows(i).Item("iva") > 0 Then
