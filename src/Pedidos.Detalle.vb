@@ -383,15 +383,13 @@ Partial Public Class Pedidos
         ' Net taxed base is the displayed taxed total minus the rounded tax, for example 1100 −
         ' 100 = 1000.
         Dim Gra As Decimal = CType(TxtMoneda8.Text, Decimal) - Iva
-        Dim Gra_S As String = CType(Gra, String)
-        Gra_S = funcion.Ajuste(CType(Gra_S, Decimal), canDecimales)
+        Dim Gra_S As String = funcion.Ajuste(Gra, canDecimales)
         Gra_S = Gra_S.Replace(".", "")
         Gra_S = Gra_S.Replace(",", ".")
         TxtMoneda8.Tag = Gra_S
 
         Dim Exe As Decimal = CType(TxtMoneda7.Text, Decimal)
-        Dim Exe_S As String = CType(Exe, String)
-        Exe_S = Math.Round(CType(Exe_S, Decimal), canDecimales)
+        Dim Exe_S As String = Math.Round(Exe, canDecimales)
         Exe_S = Exe_S.Replace(".", "")
         Exe_S = Exe_S.Replace(",", ".")
         TxtMoneda7.Tag = Exe_S
