@@ -174,8 +174,6 @@ Partial Public Class Pedidos
                             ' For an exempt client the price is kept whole, with no IVA taken out.
                             If ClienteExento <> 1 Then
                                 PrecioDL = PrecioDL / tasaiva
-                            Else
-                                PrecioDL = (PrecioDL)
                             End If
 
                             ' Example: bruto 100, cantidad 3, porIva 10, non-exempt client.
