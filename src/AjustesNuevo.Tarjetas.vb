@@ -13,7 +13,7 @@ Partial Public Class AjustesNuevo
             If detTarjetas.Rows.Count = 0 Then
                 MakeTableTarjeta()
             End If
-            Dim ast As Integer
+            Dim ultimaFila As Integer
             Dim Numero As String = ""
             Dim NuevaLinea As Integer
             Dim TarjetaD As Long
@@ -97,11 +97,11 @@ Partial Public Class AjustesNuevo
             dgTarjeta.DataSource = detTarjetas
             MakeStyleTarjeta()
             ' After rebinding, the current cell is moved to the first column of the last row.
-            ast = detTarjetas.Rows.Count - 1
+            ultimaFila = detTarjetas.Rows.Count - 1
             Dim CeldaD As DataGridCell
             Dim Column As Integer
             Column = 0
-            CeldaD = New DataGridCell(ast, Column)
+            CeldaD = New DataGridCell(ultimaFila, Column)
             Me.dgTarjeta.CurrentCell = CeldaD
             Return True
         Catch ex As Exception
@@ -225,12 +225,12 @@ Partial Public Class AjustesNuevo
             MakeStyleTarjeta()
             If detTarjetas.Rows.Count > 0 Then
                 dgTarjeta.DataSource = detTarjetas
-                Dim ast As Integer
+                Dim ultimaFila As Integer
                 Dim CeldaD As DataGridCell
                 Dim Column As Integer
                 Column = 0
-                ast = detTarjetas.Rows.Count - 1
-                CeldaD = New DataGridCell(ast, Column)
+                ultimaFila = detTarjetas.Rows.Count - 1
+                CeldaD = New DataGridCell(ultimaFila, Column)
             Else
                 dgTarjeta.DataSource = Nothing
             End If
