@@ -62,9 +62,9 @@ Partial Public Class AjustesNuevo
                             NumPtyTmp = funcion.Validar_Tabla("NUMPTY", "TPYSTOCK", "NUMPTY = '" & tpy.ToString.PadLeft(TextBox5.Text.Trim.Length, "0"c) & "'  AND ESTADO = 0 AND CODPRODUCTO = " & TextBox9.Tag & " ----", "", EmpCodigo)
                             If NumPtyTmp <> "0" Then
                                 Mensaje("El número de TPY " & NumPtyTmp & " ya existe en su stock")
-                                Dim flagpty As Int64 = tpy - 1
-                                If funcion.Validar_Tabla("NUMPTY", "TPYSTOCK", "NUMPTY = '" & flagpty.ToString.PadLeft(TextBox5.Text.Trim.Length, "0"c) & "' AND ESTADO = 0 AND CODPRODUCTO = " & TextBox9.Tag & " ----", "", EmpCodigo) = "0" Then
-                                    TextBox20.Text = flagpty.ToString.PadLeft(TextBox5.Text.Trim.Length, "0"c)
+                                Dim tpyAnterior As Int64 = tpy - 1
+                                If funcion.Validar_Tabla("NUMPTY", "TPYSTOCK", "NUMPTY = '" & tpyAnterior.ToString.PadLeft(TextBox5.Text.Trim.Length, "0"c) & "' AND ESTADO = 0 AND CODPRODUCTO = " & TextBox9.Tag & " ----", "", EmpCodigo) = "0" Then
+                                    TextBox20.Text = tpyAnterior.ToString.PadLeft(TextBox5.Text.Trim.Length, "0"c)
                                 Else
                                     TextBox20.Text = ""
                                     TextBox5.Focus()
