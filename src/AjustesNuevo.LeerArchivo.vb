@@ -25,30 +25,30 @@ Partial Public Class AjustesNuevo
                 For i = 0 To detalleS.Rows.Count - 1
                     If Not IsDBNull(detalleS.Rows(i)(0)) Then
                         If IsDBNull(detalleS.Rows(i)(0)) Then
-                            uno = ""
+                            codigoBarraImportado = ""
                         Else
-                            uno = detalleS.Rows(i)(0)
-                            If uno.Trim.Length > 25 Then
-                                uno = Funcion.Cadenas.Truncar(uno, 25)
+                            codigoBarraImportado = detalleS.Rows(i)(0)
+                            If codigoBarraImportado.Trim.Length > 25 Then
+                                codigoBarraImportado = Funcion.Cadenas.Truncar(codigoBarraImportado, 25)
                             End If
-                            uno = uno.Replace("'", "`")
+                            codigoBarraImportado = codigoBarraImportado.Replace("'", "`")
                         End If
                         If IsDBNull(detalleS.Rows(i)(1)) Then
-                            dos = ""
+                            serieImportada = ""
                         Else
-                            dos = detalleS.Rows(i)(1)
-                            If dos.Trim.Length > 80 Then
-                                dos = Funcion.Cadenas.Truncar(dos, 80)
+                            serieImportada = detalleS.Rows(i)(1)
+                            If serieImportada.Trim.Length > 80 Then
+                                serieImportada = Funcion.Cadenas.Truncar(serieImportada, 80)
                             End If
-                            dos = dos.Replace("'", "`")
+                            serieImportada = serieImportada.Replace("'", "`")
                         End If
                         Dim fechoy = Today
                         Dim fechita As String = fechoy.ToShortDateString
-                        pro = funcion.Validar_Tabla("CODPRODUCTO", "PRODUCTOS", "CODIGOBARRA", uno, "" & EmpCodigo)
+                        pro = funcion.Validar_Tabla("CODPRODUCTO", "PRODUCTOS", "CODIGOBARRA", codigoBarraImportado, "" & EmpCodigo)
                         marca = False
                         For y = 0 To detAjustes.Rows.Count - 1
 
-                            If detAjustes.Rows(y)("codigo") = uno Then
+                            If detAjustes.Rows(y)("codigo") = codigoBarraImportado Then
                                 lineaEncontrada = y
                                 Dim cant As Decimal = detAjustes.Rows(y)("Cantidad")
                                 Dim cantp As Decimal = 1
@@ -60,7 +60,7 @@ Partial Public Class AjustesNuevo
                         Next
                         If marca = False Then
                             marca = True
-                            TextBox9.Text = uno
+                            TextBox9.Text = codigoBarraImportado
                             TextBox9_Validated(Nothing, Nothing)
                             TxtMoneda3.Text = 1
                             TxtMoneda3.TextoSQL(TxtMoneda3.Text)
@@ -80,7 +80,7 @@ Partial Public Class AjustesNuevo
 
                         End If
                         EstadoDetalle6 = 0
-                        TextBox21.Text = dos
+                        TextBox21.Text = serieImportada
                         TextBox21_Validated(Nothing, Nothing)
                         If funcion.Validar_Tabla("CODEQUIPO", "EQUIPOSSTOCK", "ESN", TextBox21.Text.Trim & "'AND  CODPRODUCTO = " & TextBox9.Tag & "  AND ESTADO = 0 ----", "" & EmpCodigo) > 0 Then
                             noIngresados = noIngresados + 1
