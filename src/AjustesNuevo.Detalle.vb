@@ -280,7 +280,6 @@ Partial Public Class AjustesNuevo
 
             If frm.DialogResult = DialogResult.Yes Then
 
-                Dim dts As New DataSet
                 ' Linea is 1-based and DataTable rows are 0-based. Linea is cleared before the
                 ' delete so a repeated call cannot remove another line.
                 Dim fila As Integer = Linea - 1

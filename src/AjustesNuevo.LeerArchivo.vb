@@ -42,8 +42,6 @@ Partial Public Class AjustesNuevo
                             End If
                             serieImportada = serieImportada.Replace("'", "`")
                         End If
-                        Dim fechoy = Today
-                        Dim fechita As String = fechoy.ToShortDateString
                         pro = funcion.Validar_Tabla("CODPRODUCTO", "PRODUCTOS", "CODIGOBARRA", codigoBarraImportado, "" & EmpCodigo)
                         marca = False
                         For y = 0 To detAjustes.Rows.Count - 1
@@ -103,10 +101,7 @@ Partial Public Class AjustesNuevo
     End Sub
     Private Sub EliminarDetalleSinSerie()
         Dim lineaBorrar, n As Integer
-        Dim frtBkp As DataSet
         If Me.Linea Then
-            frtBkp = New DataSet
-
             lineaBorrar = Me.Linea - 1
             Me.Linea = 0
             Try

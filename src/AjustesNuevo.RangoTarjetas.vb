@@ -242,12 +242,6 @@ Partial Public Class AjustesNuevo
                 Exit Sub
             End If
 
-            Dim TablaTemp As New DataTable
-
-            If Me.detTarjetas.Rows.Count > 0 Then
-                TablaTemp = Me.detTarjetas.Copy
-            End If
-
             ' Returns "0" when stock was found. Any other value is the message to show, so on
             ' failure the call is made again to display it. A successful call leaves contador set
             ' for GenerarTarjetasMenos.
@@ -393,8 +387,6 @@ Partial Public Class AjustesNuevo
     ''' TextBox9.Tag is not 0.
     ''' </summary>
     Private Function CargarTarjetas(ByVal codigo As Long, ByVal desde As String, ByVal hasta As String, ByVal cantotal As Long, ByVal sucursal As Long) As String
-        Dim TableTemp As New DataTable
-
         If Me.TextBox9.Tag = 0 Then
             Return "No existen Números de TPY´S en el rango ingresado....Verifique!!!"
         Else

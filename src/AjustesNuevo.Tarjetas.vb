@@ -126,7 +126,6 @@ Partial Public Class AjustesNuevo
             msg.lblMensaje.Text = "Desea eliminar el Detalle " & detTarjetas.Rows(Linea_8 - 1).Item("NUMTPY") & " "
             msg.ShowDialog()
             If msg.DialogResult = DialogResult.Yes Then
-                Dim AuxD As New DataSet
                 Dim i As Integer
                 i = Linea_8 - 1
                 detTarjetas.Rows(i).Delete()
@@ -198,11 +197,8 @@ Partial Public Class AjustesNuevo
     ''' when no product is selected in TextBox9.
     ''' </summary>
     Private Function CargarTarjetasValidadas(ByVal codigo As Long, ByVal desde As String, ByVal hasta As String, ByVal cantotal As Long, ByVal sucursal As Long) As String
-        Dim Auxdet As New DataTable
         If TextBox9.Tag = 0 Then Exit Function
-        If detTarjetas.Rows.Count > 0 Then
-            Auxdet = detTarjetas.Copy
-        Else
+        If detTarjetas.Rows.Count = 0 Then
             MakeTableTarjeta()
         End If
         dr = sentAjustes.CargarTarjetasValidadas(codigo, desde.Trim, hasta.Trim, sucursal)

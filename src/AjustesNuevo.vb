@@ -14,7 +14,7 @@ Partial Public Class AjustesNuevo
     ''' Unlike directorio, these start as Nothing rather than an empty string, so string members
     ''' called on them before the first assignment throw.
     ''' </summary>
-    Private serieImportada, codigoBarraImportado, tres, cuatro, cinco, seis, siete, ocho As String
+    Private serieImportada, codigoBarraImportado As String
 
     ''' <summary>
     ''' VB runs field initializers right after MyBase.New, so these helper objects exist before
