@@ -14,10 +14,7 @@ Partial Public Class AjustesNuevo
         Dim i As Integer = 0
         Dim y As Integer = 0
         Dim noIngresados As Integer = 0
-        Dim detalleS As DataTable
-        detalleS = New DataTable
-        detalleS.Clear()
-        detalleS = SentOrdenTrabajo.Importar(libro, hoja, rango)
+        Dim detalleS As DataTable = SentOrdenTrabajo.Importar(libro, hoja, rango)
         CONT = 0
         noIngresados = 0
         Try
