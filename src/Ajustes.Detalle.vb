@@ -299,7 +299,6 @@ Partial Public Class Ajustes
 
             If ventanaMensaje.DialogResult = Windows.Forms.DialogResult.Yes Then
                 'eliminacion de la fila correspondiente a la pk
-                Dim tabla As New DataSet
                 ' currentrow is the 0-based index of the selected line. Linea is reset before
                 ' deleting, so a repeated click does not remove a second line.
                 Dim currentrow As Integer = Linea - 1

@@ -361,7 +361,6 @@ Partial Public Class Ajustes
             Exit Sub
         End If
         Dim msg As frmMensaje
-        Dim elDataSet As DataSet
         Dim Linea As Integer
         If Not Linea_6 = 0 Then
             msg = New frmMensaje
@@ -370,8 +369,6 @@ Partial Public Class Ajustes
             msg.ShowDialog()
 
             If msg.DialogResult = Windows.Forms.DialogResult.Yes Then
-                elDataSet = New DataSet
-
                 Linea = Linea_6 - 1
 
                 detDsn.Rows(Linea).Delete()
@@ -515,7 +512,6 @@ Partial Public Class Ajustes
             Exit Sub
         End If
         Dim msg As frmMensaje
-        Dim elDataSet As DataSet
         Dim Linea As Integer
         If Not Linea_7 = 0 Then
             msg = New frmMensaje
@@ -524,7 +520,6 @@ Partial Public Class Ajustes
             msg.ShowDialog()
 
             If msg.DialogResult = Windows.Forms.DialogResult.Yes Then
-                elDataSet = New DataSet
                 Linea = Linea_7 - 1
 
                 detSimcard.Rows(Linea).Delete()

@@ -89,13 +89,8 @@ Partial Public Class Ajustes
                 Exit Sub
             End If
 
-            Dim Cantidad_8 As Decimal 'Cantidad de tarjetas
             Dim j As Long
-            Dim CantiaAuxProducto As Decimal
             Dim AuxCantidadTotal As Decimal
-            ' Count taken from the last four digits only: ...0010 to ...0025 gives 16.
-            CantiaAuxProducto = CDec(Val(CuatroUltimo.Trim) - Val(CuatroPrimero.Trim)) + 1
-
             AuxCantidadTotal = 0
 
             ' A range is rejected when it overlaps a range already
@@ -124,8 +119,6 @@ Partial Public Class Ajustes
 
             Next
             If IsDBNull(AuxCantidadTotal) Then AuxCantidadTotal = 0
-
-            Cantidad_8 = AuxCantidadTotal + (CDec(Val(TextBox20.Text.Trim) - Val(TextBox5.Text.Trim)) + 1)
 
             ' The running total for the product plus the new range may not exceed CantidadAux.
             ' With 30 cards already entered, 1000 to 1019 adds 20, giving 50. Both fields are
@@ -209,12 +202,8 @@ Partial Public Class Ajustes
                 Exit Sub
             End If
 
-            Dim Cantidad_8 As Decimal 'Cantidad de tarjetas
             Dim j As Long
-            Dim CantiaAuxProducto As Decimal
             Dim AuxCantidadTotal As Decimal
-            CantiaAuxProducto = CDec(Val(CuatroUltimo.Trim) - Val(CuatroPrimero.Trim)) + 1
-
             AuxCantidadTotal = 0
 
             For j = 0 To detTarjetas.Rows.Count - 1
@@ -241,8 +230,6 @@ Partial Public Class Ajustes
             Next
             If IsDBNull(AuxCantidadTotal) Then AuxCantidadTotal = 0
 
-            Cantidad_8 = AuxCantidadTotal + (CDec(Val(TextBox20.Text.Trim) - Val(TextBox5.Text.Trim)) + 1)
-
             If (AuxCantidadTotal + (CDec(Val(TextBox20.Text.Trim) - Val(TextBox5.Text.Trim)) + 1)) > CantidadAux And EstadoDetalle8 = ESt_Detalle.Llenar Then
                 Principal.Mensaje("El rango no corresponde a la cantidad ingresada...Verifique!!!", WinPopup1)
 
@@ -252,10 +239,6 @@ Partial Public Class Ajustes
                 Exit Sub
 
             End If
-
-            Dim detTarjetaDuplicado As New DataTable
-
-            If detTarjetas.Rows.Count > 0 Then detTarjetaDuplicado = detTarjetas.Copy
 
             ' CargarTarjetas has to run before GenerarTarjetasMenos because it sets contador. Any
             ' result other than "0" is a message for the user, and on failure the server is
@@ -427,8 +410,6 @@ Partial Public Class Ajustes
     ''' count in contador. Returns "0" on success, otherwise a message for the user.
     ''' </summary>
     Private Function CargarTarjetas(ByVal codigo As Long, ByVal desde As String, ByVal hasta As String, ByVal cantotal As Long, ByVal sucursal As Long) As String
-
-        Dim dtAux As New DataTable
 
         ' With TextBox9.Tag at 0 no query runs and the result is Nothing rather than "0", which
         ' the caller treats as a failure.

@@ -212,11 +212,8 @@ Partial Public Class Ajustes
     ''' </summary>
     Private Function CargarTarjetasValidadas(ByVal codigo As Long, ByVal desde As String, ByVal hasta As String, ByVal cantotal As Long, ByVal sucursal As Long) As String
         Dim LineaPos As Integer
-        Dim dt As New DataTable
         If TextBox9.Tag = 0 Then Exit Function
-        If detTarjetas.Rows.Count > 0 Then
-            dt = detTarjetas.Copy
-        Else
+        If detTarjetas.Rows.Count = 0 Then
             MakeTableTarjeta()
         End If
 

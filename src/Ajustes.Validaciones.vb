@@ -235,9 +235,6 @@ Partial Public Class Ajustes
 
             If Val(TextBox9.Tag) <> 0 Then
 
-                Dim dt2 As New DataTable
-                If dt2.Rows.Count > 0 Then dt2.Rows.Clear()
-
                 dt = sentAjustes.Productos_Datos(TextBox9.Tag, Principal.EmpCodigo, Principal.SucCodigo, tipocliente, TextBox6.Tag)
                 Call LimpiarDatabinds()
                 Call LimpiarDatabindsMoneda()
