@@ -167,7 +167,6 @@ Partial Public Class StockValorizado
 
 
     Public Sub CreaObjetoExcel(ByVal dsEx As DataSet, ByVal fileName As String)
-        Dim dtb As New DataTable
         ' This is a late-bound COM call, so Excel must be installed on the machine. Option Strict
         ' Off allows the returned Object to be assigned to Excel.Application.
         Dim objWorkBookExcel As Excel.Application = CreateObject("Excel.Application")
