@@ -81,9 +81,7 @@ Partial Public Class Producto
     End Sub
 
     Private Sub CargarPrecio()
-        Dim dt As New DataTable, ds As DataSet, canItem As Integer
-        dt.Rows.Clear()
-        ds = New DataSet
+        Dim dt As New DataTable, canItem As Integer
         ' Empties the table from the previous product before it is rebuilt.
         If dtListaPrecio.Rows.Count > 0 Then dtListaPrecio.Rows.Clear()
         ' Price lists load only when the barcode in TextBox1 matches a product; otherwise only the
