@@ -145,27 +145,27 @@ Partial Public Class Promociones
     Private Sub dGdetalle_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dGdetalle.MouseUp
         Try
             Dim grilla As DataGrid = CType(sender, DataGrid)
-            Dim prueba As DataGrid.HitTestInfo = grilla.HitTest(e.X, e.Y)
+            Dim hti As DataGrid.HitTestInfo = grilla.HitTest(e.X, e.Y)
             ' HitTest returns -1 for clicks on headers or empty space, which are ignored.
-            If prueba.Row > -1 Then
+            If hti.Row > -1 Then
 
-                TextBox5.Text = dGdetalle.Item(prueba.Row, 0)
-                TextBox2.Text = dGdetalle.Item(prueba.Row, 4) ' FECHA DESDE
-                TextBox6.Text = dGdetalle.Item(prueba.Row, 5) 'FECHA HASTA
-                TextBox4.Text = dGdetalle.Item(prueba.Row, 6) 'MONEDA
+                TextBox5.Text = dGdetalle.Item(hti.Row, 0)
+                TextBox2.Text = dGdetalle.Item(hti.Row, 4) ' FECHA DESDE
+                TextBox6.Text = dGdetalle.Item(hti.Row, 5) 'FECHA HASTA
+                TextBox4.Text = dGdetalle.Item(hti.Row, 6) 'MONEDA
 
 
-                TxtMoneda1.Text = dGdetalle.Item(prueba.Row, 7) 'PORCENTAJE DESCUENTO
-                TextBox3.Text = dGdetalle.Item(prueba.Row, 8) ' CODIGO DE PRODUCTO
+                TxtMoneda1.Text = dGdetalle.Item(hti.Row, 7) 'PORCENTAJE DESCUENTO
+                TextBox3.Text = dGdetalle.Item(hti.Row, 8) ' CODIGO DE PRODUCTO
                 ' Columns by position: 12 is CantidadPro, 13 PorcentajeDescuento, 14 CantidadBon,
                 ' 15 the hidden Codpromocion and 16 CantidadLimite.
-                TxtMoneda2.Text = dGdetalle.Item(prueba.Row, 12)
-                TxtMoneda3.Text = dGdetalle.Item(prueba.Row, 14)
-                TxtMoneda4.Text = dGdetalle.Item(prueba.Row, 13)
-                TextBox7.Text = dGdetalle.Item(prueba.Row, 15)
-                TxtMoneda5.Text = dGdetalle.Item(prueba.Row, 16)
-                TextBox9.Text = dGdetalle.Item(prueba.Row, 1)
-                TextBox8.Text = dGdetalle.Item(prueba.Row, 10) 'SUBCATEGORIA
+                TxtMoneda2.Text = dGdetalle.Item(hti.Row, 12)
+                TxtMoneda3.Text = dGdetalle.Item(hti.Row, 14)
+                TxtMoneda4.Text = dGdetalle.Item(hti.Row, 13)
+                TextBox7.Text = dGdetalle.Item(hti.Row, 15)
+                TxtMoneda5.Text = dGdetalle.Item(hti.Row, 16)
+                TextBox9.Text = dGdetalle.Item(hti.Row, 1)
+                TextBox8.Text = dGdetalle.Item(hti.Row, 10) 'SUBCATEGORIA
 
                 ' The Tags hold the internal codes looked up from the numbers shown, and saving
                 ' and deleting pass these Tags, not the text. Branch, client type and subcategory
@@ -186,7 +186,7 @@ Partial Public Class Promociones
                 TextBox8.Tag = Principal.funcion.Validar_Tabla("CODSUBCATEGORIA", "SUBCATEGORIAPRODUCTO", "NUMSUBCATEGORIA", TextBox8.Text, Principal.EmpCodigo)
                 Label23.Text = Principal.funcion.Descripcion_Tabla("DESSUBCATEGORIA", "SUBCATEGORIAPRODUCTO", "CODSUBCATEGORIA", TextBox8.Tag, Principal.EmpCodigo)
 
-                Me.dGdetalle.Select(prueba.Row)
+                Me.dGdetalle.Select(hti.Row)
                 Me.cmdSiguiente.Enabled = True
 
                 TxtMoneda1.TextoSQL(Me.TxtMoneda1.Text)
