@@ -271,58 +271,58 @@ Partial Public Class Pedidos
 
 
     Private Sub TextBox17_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox17.KeyDown
-        ' Key codes 38 and 40 are Up and Down arrow. Together these handlers move focus through a
+        ' Together these handlers move focus with Up and Down arrow through a
         ' fixed chain of fields, and Down from TxtMoneda30 wraps back to TextBox17.
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 TxtMoneda30.Focus()
 
-            Case 40
+            Case Keys.Down
                 TextBox3.Focus()
         End Select
     End Sub
 
     Private Sub TextBox3_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox3.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 TextBox17.Focus()
-            Case 40
+            Case Keys.Down
                 TextBox4.Focus()
         End Select
     End Sub
 
     Private Sub TextBox4_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox4.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 TextBox3.Focus()
-            Case 40
+            Case Keys.Down
                 Fecha1.Focus()
         End Select
     End Sub
 
     Private Sub Fecha1_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Fecha1.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 TextBox4.Focus()
-            Case 40
+            Case Keys.Down
                 TextBox7.Focus()
         End Select
     End Sub
 
     Private Sub TextBox7_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox7.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 Fecha1.Focus()
-            Case 40
+            Case Keys.Down
                 TextBox2.Focus()
         End Select
     End Sub
 
     Private Sub TextBox2_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox2.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 TextBox7.Focus()
-            Case 40
+            Case Keys.Down
                 TextBox9.Focus()
         End Select
     End Sub
@@ -334,64 +334,64 @@ Partial Public Class Pedidos
     ''' </summary>
     Private Sub TextBox24_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox24.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 TextBox2.Focus()
 
-            Case 40
+            Case Keys.Down
                 TextBox18.Focus()
         End Select
     End Sub
 
     Private Sub TextBox18_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox18.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 TextBox2.Focus()
-            Case 40
+            Case Keys.Down
                 TextBox6.Focus()
         End Select
     End Sub
 
     Private Sub TextBox6_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox6.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 TextBox18.Focus()
-            Case 40
+            Case Keys.Down
                 TextBox9.Focus()
         End Select
     End Sub
 
     Private Sub TextBox9_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox9.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 TextBox6.Focus()
-            Case 40
+            Case Keys.Down
                 TextBox5.Focus()
         End Select
     End Sub
 
     Private Sub txtmoneda3_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtMoneda3.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 TextBox5.Focus()
-            Case 40
+            Case Keys.Down
                 TxtMoneda29.Focus()
         End Select
     End Sub
 
     Private Sub TxtMoneda29_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtMoneda29.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 TxtMoneda3.Focus()
-            Case 40
+            Case Keys.Down
                 TxtMoneda30.Focus()
         End Select
     End Sub
 
     Private Sub TxtMoneda30_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtMoneda30.KeyDown
         Select Case e.KeyCode
-            Case 38
+            Case Keys.Up
                 TxtMoneda29.Focus()
-            Case 40
+            Case Keys.Down
                 TextBox17.Focus()
         End Select
     End Sub
