@@ -97,7 +97,7 @@ Partial Public Class PagoAutomaticoProveedor
     Private Sub TextBox51_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox51.Validated
         Dim sCodTipoPago As Long, sDesTipoPago As String
         ' Nothing is validated until an amount is in TxtMoneda1; focus is sent back there instead.
-        If CType(TxtMoneda1, System.Windows.Forms.TextBox).Text.Length = 0 Then Call Mensaje("Ingrese Importe") : CType(TxtMoneda1, System.Windows.Forms.Control).Focus() : Exit Sub
+        If TxtMoneda1.Text.Length = 0 Then Call Mensaje("Ingrese Importe") : TxtMoneda1.Focus() : Exit Sub
 
         If TextBox51.Text.Length > 0 Then
             ' Upper-cased before the lookup, so the code is matched in upper case.
@@ -125,7 +125,7 @@ Partial Public Class PagoAutomaticoProveedor
         Dim sKeyAscii As Short = Asc(e.KeyChar)
 
         If sKeyAscii = 13 Then ' pulsó la tecla enter
-            CType(TxtMoneda5, System.Windows.Forms.Control).Focus()
+            TxtMoneda5.Focus()
         End If
 
         If sKeyAscii = 42 And cmdGrabar.Enabled = True Then ' asterisco
@@ -169,25 +169,25 @@ Partial Public Class PagoAutomaticoProveedor
         Try
             Dim dtsDatos As New DataSet
             dtsDatos = sentFuncion.Moneda_Cotizacion(EmpCodigo, Me.TextBox50.Tag, Me.TextBox9.Text)
-            CType(TxtMoneda5, System.Windows.Forms.Control).DataBindings.Clear()
-            CType(TxtMoneda6, System.Windows.Forms.Control).DataBindings.Clear()
+            TxtMoneda5.DataBindings.Clear()
+            TxtMoneda6.DataBindings.Clear()
 
             ' Adding the binding copies the current row's rate into Text, and clearing it right
             ' after keeps only that copy. Later edits are not written back to the dataset.
-            CType(TxtMoneda5, System.Windows.Forms.Control).DataBindings.Add(New System.Windows.Forms.Binding("Text", dtsDatos, "Table.Cotizacion1Compra"))
-            CType(TxtMoneda6, System.Windows.Forms.Control).DataBindings.Add(New System.Windows.Forms.Binding("Text", dtsDatos, "Table.Cotizacion2Compra"))
+            TxtMoneda5.DataBindings.Add(New System.Windows.Forms.Binding("Text", dtsDatos, "Table.Cotizacion1Compra"))
+            TxtMoneda6.DataBindings.Add(New System.Windows.Forms.Binding("Text", dtsDatos, "Table.Cotizacion2Compra"))
 
-            CType(TxtMoneda5, System.Windows.Forms.Control).DataBindings.Clear()
-            CType(TxtMoneda6, System.Windows.Forms.Control).DataBindings.Clear()
+            TxtMoneda5.DataBindings.Clear()
+            TxtMoneda6.DataBindings.Clear()
 
-            Me.TxtMoneda5.TextoSQL(CType(TxtMoneda5, System.Windows.Forms.TextBox).Text)
-            Me.TxtMoneda6.TextoSQL(CType(TxtMoneda6, System.Windows.Forms.TextBox).Text)
+            Me.TxtMoneda5.TextoSQL(TxtMoneda5.Text)
+            Me.TxtMoneda6.TextoSQL(TxtMoneda6.Text)
         Catch
-            CType(TxtMoneda5, System.Windows.Forms.TextBox).Text = ""
-            CType(TxtMoneda6, System.Windows.Forms.TextBox).Text = ""
+            TxtMoneda5.Text = ""
+            TxtMoneda6.Text = ""
         Finally
             ' Only empty text counts as missing; a "0" left by limpiarFP passes as loaded.
-            If CType(TxtMoneda5, System.Windows.Forms.TextBox).Text.Length = 0 Or CType(TxtMoneda6, System.Windows.Forms.TextBox).Text.Length = 0 Then
+            If TxtMoneda5.Text.Length = 0 Or TxtMoneda6.Text.Length = 0 Then
                 Call Mensaje("No existe una cotización cargada para la fecha " & Me.TextBox9.Text & " , por favor ingrese una")
             End If
 
@@ -198,7 +198,7 @@ Partial Public Class PagoAutomaticoProveedor
         Dim sKeyAscii As Short = Asc(e.KeyChar)
 
         If sKeyAscii = 13 Then ' pulsó la tecla enter
-            CType(TxtMoneda6, System.Windows.Forms.Control).Focus()
+            TxtMoneda6.Focus()
         End If
 
         If sKeyAscii = 0 Then ' si es una ctrl+tecla especial, no la esta tecleando el usuario
@@ -211,7 +211,7 @@ Partial Public Class PagoAutomaticoProveedor
         Dim sKeyAscii As Short = Asc(e.KeyChar)
 
         If sKeyAscii = 13 Then ' pulsó la tecla enter
-            CType(TxtMoneda4, System.Windows.Forms.Control).Focus()
+            TxtMoneda4.Focus()
         End If
 
         If sKeyAscii = 0 Then ' si es una ctrl+tecla especial, no la esta tecleando el usuario
@@ -249,16 +249,16 @@ Partial Public Class PagoAutomaticoProveedor
         Dim sCotizacion1 As Decimal
         ' The amount and rate are parsed before the checks below. A non-empty but non-numeric
         ' value throws here instead of showing a message.
-        If CType(TxtMoneda4, System.Windows.Forms.TextBox).Text.Length > 0 Then sTotalFP = CType(CType(TxtMoneda4, System.Windows.Forms.TextBox).Text, Decimal)
-        If CType(TxtMoneda5, System.Windows.Forms.TextBox).Text.Length > 0 Then sCotizacion1 = CType(CType(TxtMoneda5, System.Windows.Forms.TextBox).Text, Decimal)
+        If TxtMoneda4.Text.Length > 0 Then sTotalFP = CType(TxtMoneda4.Text, Decimal)
+        If TxtMoneda5.Text.Length > 0 Then sCotizacion1 = CType(TxtMoneda5.Text, Decimal)
         ' The checks run in screen order, so focus lands on the first missing field: method,
         ' currency, amount, positive amount, rate.
         If TextBox51.Text.Length = 0 Then Call Mensaje("Ingrese Forma de Pago") : TextBox51.Focus() : Exit Sub
         If TextBox50.Text.Length = 0 Then Call Mensaje("Ingrese la Moneda") : TextBox50.Focus() : Exit Sub
-        If CType(TxtMoneda4, System.Windows.Forms.TextBox).Text.Length = 0 Then Call Mensaje("Ingrese Importe de Forma de Pago") : CType(TxtMoneda4, System.Windows.Forms.Control).Focus() : Exit Sub
+        If TxtMoneda4.Text.Length = 0 Then Call Mensaje("Ingrese Importe de Forma de Pago") : TxtMoneda4.Focus() : Exit Sub
         ' Zero and negative amounts are refused the same way as an empty one.
-        If sTotalFP <= 0 Then Call Mensaje("Ingrese Importe de Forma de Pago") : CType(TxtMoneda4, System.Windows.Forms.Control).Focus() : Exit Sub
-        If CType(TxtMoneda5, System.Windows.Forms.TextBox).Text.Length = 0 Then Call Mensaje("Ingrese Cotizacion") : CType(TxtMoneda5, System.Windows.Forms.Control).Focus() : Exit Sub
+        If sTotalFP <= 0 Then Call Mensaje("Ingrese Importe de Forma de Pago") : TxtMoneda4.Focus() : Exit Sub
+        If TxtMoneda5.Text.Length = 0 Then Call Mensaje("Ingrese Cotizacion") : TxtMoneda5.Focus() : Exit Sub
 
         Call MakeDatasetFormaPago()
         Call MakeStyleFormaPago()
@@ -280,9 +280,9 @@ Partial Public Class PagoAutomaticoProveedor
         TextBox51.Text = ""
         ' The integer 0 becomes the text "0", so the rate and amount boxes are never left empty
         ' after clearing.
-        CType(TxtMoneda5, System.Windows.Forms.TextBox).Text = 0
-        CType(TxtMoneda6, System.Windows.Forms.TextBox).Text = 0
-        CType(TxtMoneda4, System.Windows.Forms.TextBox).Text = 0
+        TxtMoneda5.Text = 0
+        TxtMoneda6.Text = 0
+        TxtMoneda4.Text = 0
         TextBox24.Text = ""
         TextBox25.Text = ""
         Label22.Text = "Total " & SimboloMonedaRecibo
@@ -311,9 +311,9 @@ Partial Public Class PagoAutomaticoProveedor
         ' column read here fails the conversion to text.
         TextBox51.Text = detFormaPago.Rows(LineaFP - 1)("TipoPago")
         TextBox50.Text = detFormaPago.Rows(LineaFP - 1)("Moneda")
-        CType(TxtMoneda5, System.Windows.Forms.TextBox).Text = detFormaPago.Rows(LineaFP - 1)("Cotizacion1")
-        CType(TxtMoneda6, System.Windows.Forms.TextBox).Text = detFormaPago.Rows(LineaFP - 1)("Cotizacion2")
-        CType(TxtMoneda4, System.Windows.Forms.TextBox).Text = detFormaPago.Rows(LineaFP - 1)("Importe")
+        TxtMoneda5.Text = detFormaPago.Rows(LineaFP - 1)("Cotizacion1")
+        TxtMoneda6.Text = detFormaPago.Rows(LineaFP - 1)("Cotizacion2")
+        TxtMoneda4.Text = detFormaPago.Rows(LineaFP - 1)("Importe")
 
         ' Set once the payment fields are loaded; EstadoChe below is set the same way after the
         ' cheque fields.
