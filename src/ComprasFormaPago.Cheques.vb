@@ -294,7 +294,7 @@ Partial Public Class ComprasFormaPago
         End If
         ' Values are copied from the controls into fields because LimpiarCheque clears the
         ' controls before MakeDatasetCheque reads the fields.
-        codBanco = CObj(TextBox30.Tag)
+        codBanco = TextBox30.Tag
         Banco = Label67.Text.Trim
         CodTipoDebito = TextBox3.Tag
         NumTipoDebito = TextBox3.Text
