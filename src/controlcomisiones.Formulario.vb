@@ -323,7 +323,7 @@ Partial Public Class controlcomisiones
             dtverifica.Rows.Clear()
             ' The duplicate check uses the month in TextBox1 and the year in TextBox2, so both
             ' must be filled before importing. The check runs per agent code (agecod).
-            dtverifica = ImportarExtractoCuenta.DsVerifica(CStr(TextBox1.Text), CStr(TextBox2.Text), CStr(dtExtractoCuenta.Rows(x).Item("agecod")))
+            dtverifica = ImportarExtractoCuenta.DsVerifica(TextBox1.Text, TextBox2.Text, CStr(dtExtractoCuenta.Rows(x).Item("agecod")))
             If dtverifica.Rows.Count = 0 Then
 
 
@@ -515,7 +515,7 @@ Partial Public Class controlcomisiones
 
         Else
 
-            If ImportarExtractoCuenta.Modificar(Me.TextBox3.Text, EmpCodigo, UsuCodigo, CStr(Me.TextBox1.Text), CStr(Me.TextBox2.Text), dtDetalle) Then
+            If ImportarExtractoCuenta.Modificar(Me.TextBox3.Text, EmpCodigo, UsuCodigo, Me.TextBox1.Text, Me.TextBox2.Text, dtDetalle) Then
                 Mensajes("Registro Modificado")
 
             Else
@@ -597,7 +597,7 @@ Partial Public Class controlcomisiones
         dtValidarparaEliminar.Rows.Clear()
         ' Val returns 0 for a non-numeric operation number. Any row returned means the import was
         ' reconciled, which blocks deletion.
-        dtValidarparaEliminar = ImportarExtractoCuenta.DsValidarparaEliminar(Val(CStr(Me.TextBox3.Text)))
+        dtValidarparaEliminar = ImportarExtractoCuenta.DsValidarparaEliminar(Val(Me.TextBox3.Text))
 
         If dtValidarparaEliminar.Rows.Count >= 1 Then
             Mensaje("Esta Importacion no puede ser eliminado por que ya fue Conciliado.", WinPopup1)
@@ -608,7 +608,7 @@ Partial Public Class controlcomisiones
 
             ' The detail table is passed along with the operation number, so it must still hold
             ' the loaded rows. Limpiar runs only after a successful delete.
-            If ImportarExtractoCuenta.Eliminar(Val(CStr(Me.TextBox3.Text)), dtDetalle, UsuCodigo, EmpCodigo) Then
+            If ImportarExtractoCuenta.Eliminar(Val(Me.TextBox3.Text), dtDetalle, UsuCodigo, EmpCodigo) Then
 
                 Limpiar()
 
