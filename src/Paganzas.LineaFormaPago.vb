@@ -93,14 +93,14 @@ Partial Public Class Paganzas
             ' form.
             TextBox51.Text = TextBox51.Text.ToUpper
             TextBox24.Text = ""
-            code = sentFuncion.Validar_Tabla("CODTIPOPAGO", "TIPOPAGO", "NUMTIPOPAGO", CStr(TextBox51.Text), EmpCodigo)
+            code = sentFuncion.Validar_Tabla("CODTIPOPAGO", "TIPOPAGO", "NUMTIPOPAGO", TextBox51.Text, EmpCodigo)
             ' The Tag holds the looked-up code, and 0 means the code was not found.
             TextBox51.Tag = code
             If code = 0 Then
                 Call Mensaje("Codigo no existe...Verifique!!!")
                 TextBox51.Focus()
             Else
-                Text = sentFuncion.Descripcion_Tabla("DESTIPOPAGO", "TIPOPAGO", "NUMTIPOPAGO", CStr(TextBox51.Text), EmpCodigo)
+                Text = sentFuncion.Descripcion_Tabla("DESTIPOPAGO", "TIPOPAGO", "NUMTIPOPAGO", TextBox51.Text, EmpCodigo)
                 TextBox24.Text = Text
             End If
         End If
@@ -125,13 +125,13 @@ Partial Public Class Paganzas
             TextBox25.Text = ""
 
             If TextBox50.Text.Length > 0 Then
-                code = sentFuncion.Validar_Tabla("CODMONEDA", "MONEDA", "NUMMONEDA", CStr(TextBox50.Text), EmpCodigo)
+                code = sentFuncion.Validar_Tabla("CODMONEDA", "MONEDA", "NUMMONEDA", TextBox50.Text, EmpCodigo)
                 TextBox50.Tag = code 'CODMONEDA VE GUARDANDO EN EL TAG
                 If code = 0 Then
                     Call Mensaje("Codigo no existe...Verifique!!!")
                     TextBox50.Focus()
                 Else
-                    Text = sentFuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "NUMMONEDA", CStr(TextBox50.Text), EmpCodigo)
+                    Text = sentFuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "NUMMONEDA", TextBox50.Text, EmpCodigo)
                     TextBox25.Text = Text
                     ' MonedaCotizacion reads the currency code from TextBox50.Tag, so the Tag must
                     ' be set before this call.
