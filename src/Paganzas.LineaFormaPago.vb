@@ -81,7 +81,7 @@ Partial Public Class Paganzas
     End Sub
 
     Private Sub TextBox51_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox51.Validated
-        Dim code As Long, Text As String
+        Dim sCodTipoPago As Long, sDesTipoPago As String
         ' Payment-method validation stops until the receipt amount in TxtMoneda1 is filled in.
         If TxtMoneda1.Text.Length = 0 Then
             Call Mensaje("Ingrese del Recibo")
@@ -93,15 +93,15 @@ Partial Public Class Paganzas
             ' form.
             TextBox51.Text = TextBox51.Text.ToUpper
             TextBox24.Text = ""
-            code = sentFuncion.Validar_Tabla("CODTIPOPAGO", "TIPOPAGO", "NUMTIPOPAGO", TextBox51.Text, EmpCodigo)
+            sCodTipoPago = sentFuncion.Validar_Tabla("CODTIPOPAGO", "TIPOPAGO", "NUMTIPOPAGO", TextBox51.Text, EmpCodigo)
             ' The Tag holds the looked-up code, and 0 means the code was not found.
-            TextBox51.Tag = code
-            If code = 0 Then
+            TextBox51.Tag = sCodTipoPago
+            If sCodTipoPago = 0 Then
                 Call Mensaje("Codigo no existe...Verifique!!!")
                 TextBox51.Focus()
             Else
-                Text = sentFuncion.Descripcion_Tabla("DESTIPOPAGO", "TIPOPAGO", "NUMTIPOPAGO", TextBox51.Text, EmpCodigo)
-                TextBox24.Text = Text
+                sDesTipoPago = sentFuncion.Descripcion_Tabla("DESTIPOPAGO", "TIPOPAGO", "NUMTIPOPAGO", TextBox51.Text, EmpCodigo)
+                TextBox24.Text = sDesTipoPago
             End If
         End If
     End Sub
@@ -116,7 +116,7 @@ Partial Public Class Paganzas
 
 
     Private Sub TextBox50_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox50.Validated
-        Dim code As Long, Text As String
+        Dim sCodMoneda As Long, sDesMoneda As String
 
         ' Currency is validated only while cmdGrabar is enabled. The description is cleared before
         ' each lookup.
@@ -125,14 +125,14 @@ Partial Public Class Paganzas
             TextBox25.Text = ""
 
             If TextBox50.Text.Length > 0 Then
-                code = sentFuncion.Validar_Tabla("CODMONEDA", "MONEDA", "NUMMONEDA", TextBox50.Text, EmpCodigo)
-                TextBox50.Tag = code 'CODMONEDA VE GUARDANDO EN EL TAG
-                If code = 0 Then
+                sCodMoneda = sentFuncion.Validar_Tabla("CODMONEDA", "MONEDA", "NUMMONEDA", TextBox50.Text, EmpCodigo)
+                TextBox50.Tag = sCodMoneda 'CODMONEDA VE GUARDANDO EN EL TAG
+                If sCodMoneda = 0 Then
                     Call Mensaje("Codigo no existe...Verifique!!!")
                     TextBox50.Focus()
                 Else
-                    Text = sentFuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "NUMMONEDA", TextBox50.Text, EmpCodigo)
-                    TextBox25.Text = Text
+                    sDesMoneda = sentFuncion.Descripcion_Tabla("DESMONEDA", "MONEDA", "NUMMONEDA", TextBox50.Text, EmpCodigo)
+                    TextBox25.Text = sDesMoneda
                     ' MonedaCotizacion reads the currency code from TextBox50.Tag, so the Tag must
                     ' be set before this call.
                     MonedaCotizacion()
