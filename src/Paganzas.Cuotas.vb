@@ -63,9 +63,9 @@ Partial Public Class Paganzas
                             Exit Sub
                         End If
 
-                        Dim dbnumber As Decimal
+                        Dim MontoCotizacion As Decimal
                         If TextBox12.Text.Length > 0 Then
-                            dbnumber = TxtMoneda11.Text
+                            MontoCotizacion = TxtMoneda11.Text
                         End If
 
                         TxtMoneda14.DataBindings.Clear()
@@ -192,9 +192,9 @@ Partial Public Class Paganzas
                             TextBox18.Focus()
                             Exit Sub
                         End If
-                        Dim dbnumber As Decimal
+                        Dim MontoCotizacion As Decimal
                         If TextBox12.Text.Length > 0 Then
-                            dbnumber = TxtMoneda11.Text
+                            MontoCotizacion = TxtMoneda11.Text
                         End If
                         TxtMoneda13.Tag = DecimalMoneda(TextBox20.Tag)
 
