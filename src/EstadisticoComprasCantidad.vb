@@ -80,16 +80,16 @@ Public Class EstadisticoComprasCantidad
     ''' or an "add" node without key or value throws.
     ''' </summary>
     Private Sub Configuraciones()
-        Dim osouredir, sDir As String
+        Dim sRuta, sDir As String
         Dim oNodoUsuario, oNodo As XmlNode
-        osouredir = Reflection.Assembly.GetExecutingAssembly.Location
-        sDir = osouredir
-        sDir = System.IO.Path.GetDirectoryName(osouredir)
-        Dim aymrch As New System.IO.FileInfo(sDir & "\ElriVo.xml")
+        sRuta = Reflection.Assembly.GetExecutingAssembly.Location
+        sDir = sRuta
+        sDir = System.IO.Path.GetDirectoryName(sRuta)
+        Dim oArchivo As New System.IO.FileInfo(sDir & "\ElriVo.xml")
 
         Dim oXmlCongif As Xml.XmlDocument
         oXmlCongif = New Xml.XmlDocument
-        oXmlCongif.Load(aymrch.FullName)
+        oXmlCongif.Load(oArchivo.FullName)
 
         oNodoUsuario = oXmlCongif("configuration")
         For Each oNodo In oNodoUsuario("Usuario")
@@ -119,16 +119,16 @@ Public Class EstadisticoComprasCantidad
     ''' same file.
     ''' </summary>
     Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
-        Dim osouredir, sDir As String
+        Dim sRuta, sDir As String
         Dim oNodoUsuario, oNodo As XmlNode
-        osouredir = Reflection.Assembly.GetExecutingAssembly.Location
-        sDir = osouredir
-        sDir = System.IO.Path.GetDirectoryName(osouredir)
-        Dim aymrch As New System.IO.FileInfo(sDir & "\ElriVo.xml")
+        sRuta = Reflection.Assembly.GetExecutingAssembly.Location
+        sDir = sRuta
+        sDir = System.IO.Path.GetDirectoryName(sRuta)
+        Dim oArchivo As New System.IO.FileInfo(sDir & "\ElriVo.xml")
 
         Dim oXmlCongif As Xml.XmlDocument
         oXmlCongif = New Xml.XmlDocument
-        oXmlCongif.Load(aymrch.FullName)
+        oXmlCongif.Load(oArchivo.FullName)
 
         oNodoUsuario = oXmlCongif("configuration")
         For Each oNodo In oNodoUsuario("Usuario")
@@ -151,7 +151,7 @@ Public Class EstadisticoComprasCantidad
             End If
         Next
 
-        oXmlCongif.Save(aymrch.FullName)
+        oXmlCongif.Save(oArchivo.FullName)
     End Sub
 
     ''' <summary>
