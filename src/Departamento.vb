@@ -72,11 +72,11 @@ Public Class Departamento
         Dim Director As String = v
         Director = Path.GetDirectoryName(v)
         Dim Lector As New FileInfo(Director & "\ElriVo.xml")
-        Dim hidoc As New XmlDocument()
-        hidoc.Load(Lector.FullName)
+        Dim xmlDoc As New XmlDocument()
+        xmlDoc.Load(Lector.FullName)
 
         Dim ConfigNode As XmlNode
-        For Each ConfigNode In hidoc.Item("configuration").Item("Usuario")
+        For Each ConfigNode In xmlDoc.Item("configuration").Item("Usuario")
             If ConfigNode.Name = "add" Then
                 If ConfigNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString Then
                     If ConfigNode.Attributes.GetNamedItem("value").Value = "1" Then
@@ -100,11 +100,11 @@ Public Class Departamento
         Dim Director As String = v
         Director = Path.GetDirectoryName(v)
         Dim Lector As New FileInfo(Director & "\ElriVo.xml")
-        Dim hidoc As New XmlDocument()
-        hidoc.Load(Lector.FullName)
+        Dim xmlDoc As New XmlDocument()
+        xmlDoc.Load(Lector.FullName)
 
         Dim ConfigNode As XmlNode
-        For Each ConfigNode In hidoc.Item("configuration").Item("Usuario")
+        For Each ConfigNode In xmlDoc.Item("configuration").Item("Usuario")
             If ConfigNode.Name = "add" Then
                 If ConfigNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString Then
                     If Me.WindowState = FormWindowState.Maximized Then
@@ -118,7 +118,7 @@ Public Class Departamento
             End If
         Next
 
-        hidoc.Save(Lector.FullName)
+        xmlDoc.Save(Lector.FullName)
     End Sub
     Private Sub Salir(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
