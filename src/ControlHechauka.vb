@@ -390,9 +390,9 @@ ErrLeer:
 
         ' Concatenating onto an unassigned String treats it as empty, so when nothing is missing
         ' the report section is just blank.
-        Dim primeroJ As String
-        Dim todos As String
-        Dim TvTOTAL As String
+        Dim faltantesEnSistema As String
+        Dim faltantesEnTxt As String
+        Dim diffTotal As String
         Dim total_sistema As Decimal = 0
         Dim diff10, diff5, diffExenta As Decimal
 
@@ -417,111 +417,111 @@ ErrLeer:
                 Dim TotalVenta5SIS As Decimal
                 Dim TotalIVA5SIS As Decimal
 
-                Dim ihata As Integer
+                Dim fila As Integer
                 Dim arrow_txt As DataRow()
                 Dim arrow_sis As DataRow()
 
-                For ihata = 0 To dt.Rows.Count - 1
-                    If Not IsDBNull(dt.Rows(ihata)(0)) Then
+                For fila = 0 To dt.Rows.Count - 1
+                    If Not IsDBNull(dt.Rows(fila)(0)) Then
                         ' A first column equal to 2 marks a detail row. Any other non-null value
                         ' is a header row whose column 12 becomes the ledger total, and the last
                         ' such row wins.
-                        If dt.Rows(ihata)(0) = 2 Then
-                            If IsDBNull(dt.Rows(ihata)(0)) Then
+                        If dt.Rows(fila)(0) = 2 Then
+                            If IsDBNull(dt.Rows(fila)(0)) Then
                                 tipo_registro = "0"
                             Else
-                                tipo_registro = dt.Rows(ihata)(0)
+                                tipo_registro = dt.Rows(fila)(0)
                             End If
 
-                            If IsDBNull(dt.Rows(ihata)(1)) Then
+                            If IsDBNull(dt.Rows(fila)(1)) Then
                                 ruc = ""
                             Else
-                                ruc = dt.Rows(ihata)(1)
+                                ruc = dt.Rows(fila)(1)
                             End If
 
-                            If IsDBNull(dt.Rows(ihata)(2)) Then
+                            If IsDBNull(dt.Rows(fila)(2)) Then
                                 dv = "0"
                             Else
-                                dv = dt.Rows(ihata)(2)
+                                dv = dt.Rows(fila)(2)
                             End If
 
-                            If IsDBNull(dt.Rows(ihata)(3)) Then
+                            If IsDBNull(dt.Rows(fila)(3)) Then
                                 denom = ""
                             Else
-                                denom = dt.Rows(ihata)(3)
+                                denom = dt.Rows(fila)(3)
                             End If
 
-                            If IsDBNull(dt.Rows(ihata)(4)) Then
+                            If IsDBNull(dt.Rows(fila)(4)) Then
                                 tipo_doc = "0"
                             Else
-                                tipo_doc = dt.Rows(ihata)(4)
+                                tipo_doc = dt.Rows(fila)(4)
                             End If
 
-                            If IsDBNull(dt.Rows(ihata)(5)) Then
+                            If IsDBNull(dt.Rows(fila)(5)) Then
                                 nro_doc = ""
                             Else
-                                nro_doc = dt.Rows(ihata)(5)
+                                nro_doc = dt.Rows(fila)(5)
                             End If
 
-                            If IsDBNull(dt.Rows(ihata)(6)) Then
+                            If IsDBNull(dt.Rows(fila)(6)) Then
                                 fecha_doc = ""
                             Else
-                                fecha_doc = dt.Rows(ihata)(6)
+                                fecha_doc = dt.Rows(fila)(6)
                             End If
 
-                            If IsDBNull(dt.Rows(ihata)(7)) Then
+                            If IsDBNull(dt.Rows(fila)(7)) Then
                                 monto_iva10 = "0"
                             Else
 
-                                monto_iva10 = dt.Rows(ihata)(7)
+                                monto_iva10 = dt.Rows(fila)(7)
                             End If
 
-                            If IsDBNull(dt.Rows(ihata)(8)) Then
+                            If IsDBNull(dt.Rows(fila)(8)) Then
                                 imp_iva10 = "0"
                             Else
-                                imp_iva10 = dt.Rows(ihata)(8)
+                                imp_iva10 = dt.Rows(fila)(8)
                             End If
 
-                            If IsDBNull(dt.Rows(ihata)(9)) Then
+                            If IsDBNull(dt.Rows(fila)(9)) Then
                                 monto_iva5 = "0"
                             Else
-                                monto_iva5 = dt.Rows(ihata)(9)
+                                monto_iva5 = dt.Rows(fila)(9)
                             End If
 
-                            If IsDBNull(dt.Rows(ihata)(10)) Then
+                            If IsDBNull(dt.Rows(fila)(10)) Then
                                 imp_iva5 = "0"
                             Else
-                                imp_iva5 = dt.Rows(ihata)(10)
+                                imp_iva5 = dt.Rows(fila)(10)
                             End If
 
-                            If IsDBNull(dt.Rows(ihata)(11)) Then
+                            If IsDBNull(dt.Rows(fila)(11)) Then
                                 monto_exenta = "0"
                             Else
-                                monto_exenta = dt.Rows(ihata)(11)
+                                monto_exenta = dt.Rows(fila)(11)
                             End If
 
-                            If IsDBNull(dt.Rows(ihata)(12)) Then
+                            If IsDBNull(dt.Rows(fila)(12)) Then
                                 monto_total = ""
                             Else
-                                monto_total = dt.Rows(ihata)(12)
+                                monto_total = dt.Rows(fila)(12)
                             End If
 
-                            If IsDBNull(dt.Rows(ihata)(13)) Then
+                            If IsDBNull(dt.Rows(fila)(13)) Then
                                 condicion_venta = "0"
                             Else
-                                condicion_venta = dt.Rows(ihata)(13)
+                                condicion_venta = dt.Rows(fila)(13)
                             End If
 
-                            If IsDBNull(dt.Rows(ihata)(14)) Then
+                            If IsDBNull(dt.Rows(fila)(14)) Then
                                 cant_cuotas = "0"
                             Else
-                                cant_cuotas = dt.Rows(ihata)(14)
+                                cant_cuotas = dt.Rows(fila)(14)
                             End If
 
-                            If IsDBNull(dt.Rows(ihata)(15)) Then
+                            If IsDBNull(dt.Rows(fila)(15)) Then
                                 timbrado = "0"
                             Else
-                                timbrado = dt.Rows(ihata)(15)
+                                timbrado = dt.Rows(fila)(15)
                             End If
 
                             ' Ledger amounts are summed only when the system query returned rows,
@@ -540,7 +540,7 @@ ErrLeer:
                                     If arrow_sis Is Nothing OrElse arrow_sis.Length = 0 Then
                                         cont_error = cont_error + 1
 
-                                        primeroJ = primeroJ & nro_doc & " - " & timbrado & " - " & fecha_doc & " - " & denom & " - " & tipo_doc & vbNewLine
+                                        faltantesEnSistema = faltantesEnSistema & nro_doc & " - " & timbrado & " - " & fecha_doc & " - " & denom & " - " & tipo_doc & vbNewLine
                                     Else
                                         ' CONT counts matches from both passes. It is public and
                                         ' reset only after the report text is built, so a run that
@@ -559,38 +559,38 @@ ErrLeer:
                                 total_exenta_txt = total_exenta_txt + monto_exenta
                             End If
                         Else
-                            monto_total_cab = dt.Rows(ihata)(12)
+                            monto_total_cab = dt.Rows(fila)(12)
                         End If
                     End If
                 Next
 
-                For ihata = 0 To dt_sis.Rows.Count - 1
-                    If Not IsDBNull(dt_sis.Rows(ihata)(0)) Then
+                For fila = 0 To dt_sis.Rows.Count - 1
+                    If Not IsDBNull(dt_sis.Rows(fila)(0)) Then
 
                         ' Only TIPO 2 system rows are matched against the ledger and added to the
                         ' per-rate totals.
-                        If dt_sis.Rows(ihata)("TIPO") = 2 Then
+                        If dt_sis.Rows(fila)("TIPO") = 2 Then
                             If dt.Rows.Count > 0 Then
                                 ' System rows with the same RUC value are added into totalTXT
                                 ' instead of being looked up. This mirrors the ledger side, where
                                 ' those rows are not matched one by one.
-                                If dt_sis.Rows(ihata)("RUC") = "44444401" Then
-                                    ImporteExentaSIS = dt_sis.Rows(ihata)("IMPORTEEXENTA")
-                                    TotalVenta10SIS = dt_sis.Rows(ihata)("TOTALVENTA10")
-                                    TotalIVA10SIS = dt_sis.Rows(ihata)("TOTALIVA10")
-                                    TotalVenta5SIS = dt_sis.Rows(ihata)("TOTALVENTA5")
-                                    TotalIVA5SIS = dt_sis.Rows(ihata)("TOTALIVA5")
+                                If dt_sis.Rows(fila)("RUC") = "44444401" Then
+                                    ImporteExentaSIS = dt_sis.Rows(fila)("IMPORTEEXENTA")
+                                    TotalVenta10SIS = dt_sis.Rows(fila)("TOTALVENTA10")
+                                    TotalIVA10SIS = dt_sis.Rows(fila)("TOTALIVA10")
+                                    TotalVenta5SIS = dt_sis.Rows(fila)("TOTALVENTA5")
+                                    TotalIVA5SIS = dt_sis.Rows(fila)("TOTALIVA5")
 
                                     totalTXT = totalTXT + ImporteExentaSIS + TotalVenta10SIS + TotalIVA10SIS + TotalVenta5SIS + TotalIVA5SIS
                                 Else
                                     ' The imported table must expose NRODOC, NROTIMBRADO and
                                     ' TIPODOC columns. If one is absent, Select throws and the
                                     ' outer Catch shows it.
-                                    arrow_txt = dt.Select("NRODOC = '" & dt_sis.Rows(ihata)("NUMVENTA") & "' AND NROTIMBRADO = '" & dt_sis.Rows(ihata)("NROTIMBRADO") & "' AND TIPODOC = '" & dt_sis.Rows(ihata)("TIPODOCUMENTO") & "'")
+                                    arrow_txt = dt.Select("NRODOC = '" & dt_sis.Rows(fila)("NUMVENTA") & "' AND NROTIMBRADO = '" & dt_sis.Rows(fila)("NROTIMBRADO") & "' AND TIPODOC = '" & dt_sis.Rows(fila)("TIPODOCUMENTO") & "'")
                                     If arrow_txt Is Nothing OrElse arrow_txt.Length = 0 Then
                                         cont_error = cont_error + 1
 
-                                        todos = todos & dt_sis.Rows(ihata)("NUMVENTA") & " - " & dt_sis.Rows(ihata)("NROTIMBRADO") & " - " & dt_sis.Rows(ihata)("FECHAVENTA") & " - " & dt_sis.Rows(ihata)("NOMBRE") & " - " & dt_sis.Rows(ihata)("TIPODOCUMENTO") & vbNewLine
+                                        faltantesEnTxt = faltantesEnTxt & dt_sis.Rows(fila)("NUMVENTA") & " - " & dt_sis.Rows(fila)("NROTIMBRADO") & " - " & dt_sis.Rows(fila)("FECHAVENTA") & " - " & dt_sis.Rows(fila)("NOMBRE") & " - " & dt_sis.Rows(fila)("TIPODOCUMENTO") & vbNewLine
 
                                     Else
                                         CONT = CONT + 1
@@ -602,11 +602,11 @@ ErrLeer:
                             End If
 
                             ' These sums include the rows with the special RUC value as well.
-                            total_iva10_sis = total_iva10_sis + dt_sis.Rows(ihata)("TOTALVENTA10")
-                            iva10_sis = iva10_sis + dt_sis.Rows(ihata)("TOTALIVA10")
-                            total_iva5_sis = total_iva5_sis + dt_sis.Rows(ihata)("TOTALVENTA5")
-                            iva5_sis = iva5_sis + dt_sis.Rows(ihata)("TOTALIVA5")
-                            total_exenta_sis = total_exenta_sis + dt_sis.Rows(ihata)("IMPORTEEXENTA")
+                            total_iva10_sis = total_iva10_sis + dt_sis.Rows(fila)("TOTALVENTA10")
+                            iva10_sis = iva10_sis + dt_sis.Rows(fila)("TOTALIVA10")
+                            total_iva5_sis = total_iva5_sis + dt_sis.Rows(fila)("TOTALVENTA5")
+                            iva5_sis = iva5_sis + dt_sis.Rows(fila)("TOTALIVA5")
+                            total_exenta_sis = total_exenta_sis + dt_sis.Rows(fila)("IMPORTEEXENTA")
 
 
                         End If
@@ -614,11 +614,11 @@ ErrLeer:
                         ' whatever its TIPO, while the per-rate totals above take only TIPO 2
                         ' rows. Example: exenta 100, venta 10 1000, IVA 10 100, venta 5 0, IVA 5 0
                         ' adds 1200.
-                        ImporteExentaSIS = dt_sis.Rows(ihata)("IMPORTEEXENTA")
-                        TotalVenta10SIS = dt_sis.Rows(ihata)("TOTALVENTA10")
-                        TotalIVA10SIS = dt_sis.Rows(ihata)("TOTALIVA10")
-                        TotalVenta5SIS = dt_sis.Rows(ihata)("TOTALVENTA5")
-                        TotalIVA5SIS = dt_sis.Rows(ihata)("TOTALIVA5")
+                        ImporteExentaSIS = dt_sis.Rows(fila)("IMPORTEEXENTA")
+                        TotalVenta10SIS = dt_sis.Rows(fila)("TOTALVENTA10")
+                        TotalIVA10SIS = dt_sis.Rows(fila)("TOTALIVA10")
+                        TotalVenta5SIS = dt_sis.Rows(fila)("TOTALVENTA5")
+                        TotalIVA5SIS = dt_sis.Rows(fila)("TOTALIVA5")
 
                         total_sistema = total_sistema + ImporteExentaSIS + TotalVenta10SIS + TotalIVA10SIS + TotalVenta5SIS + TotalIVA5SIS
                     End If
@@ -632,7 +632,7 @@ ErrLeer:
                 End If
                 ' monto_total_cab is a field set only by header rows. A sheet without one is
                 ' compared against zero, and an empty value makes CDec throw.
-                TvTOTAL = Math.Abs(CDec(monto_total_cab) - total_sistema)
+                diffTotal = Math.Abs(CDec(monto_total_cab) - total_sistema)
 
                 ' Differences are absolute, so the report does not say which side is higher.
                 ' Example: TXT 1000 against system 1200 and TXT 1200 against system 1000 both give
@@ -664,12 +664,12 @@ ErrLeer:
                 ' File.Create overwrites any existing file of the same name.
                 file = System.IO.File.Create(nombre)
 
-                Dim t_periodo As String = "No se encontraron en el sistema las siguientes ventas del TXT: " & System.Environment.NewLine & primeroJ & System.Environment.NewLine & System.Environment.NewLine & "===================================================================" & System.Environment.NewLine & "No se encontraron en el TXT las siguientes ventas del sistema: " & System.Environment.NewLine & todos & System.Environment.NewLine & System.Environment.NewLine & "===================================================================" & System.Environment.NewLine & "Total - TXT                                :" & monto_total_cab & System.Environment.NewLine & "Total - Sistema                            :" & total_sistema & System.Environment.NewLine & "Diferencias entre totales                  :" & TvTOTAL & System.Environment.NewLine & System.Environment.NewLine & "Total Venta IVA 10 - TXT                   :" & total_iva10_txt & System.Environment.NewLine & "Total Venta IVA 10 - Sistema               :" & total_iva10_sis & System.Environment.NewLine & "Diferencias entre totales                  :" & diff10 & System.Environment.NewLine & System.Environment.NewLine & "Total Venta IVA 5  - TXT                   :" & total_iva5_txt & System.Environment.NewLine & "Total Venta IVA 5 - Sistema                :" & total_iva5_sis & System.Environment.NewLine & "Diferencias entre totales                  :" & diff5 & System.Environment.NewLine & System.Environment.NewLine & "Total Exenta - TXT                         :" & total_exenta_txt & System.Environment.NewLine & "Total Exenta - Sistema                     :" & total_exenta_sis & System.Environment.NewLine & "Diferencias entre totales                  :" & diffExenta & System.Environment.NewLine & System.Environment.NewLine & "===================================================================" & System.Environment.NewLine & vbTab & ">>> Periodo del " & fecha_desde & " al " & fecha_hasta & " <<<" & System.Environment.NewLine & "===================================================================" & System.Environment.NewLine
+                Dim textoInforme As String = "No se encontraron en el sistema las siguientes ventas del TXT: " & System.Environment.NewLine & faltantesEnSistema & System.Environment.NewLine & System.Environment.NewLine & "===================================================================" & System.Environment.NewLine & "No se encontraron en el TXT las siguientes ventas del sistema: " & System.Environment.NewLine & faltantesEnTxt & System.Environment.NewLine & System.Environment.NewLine & "===================================================================" & System.Environment.NewLine & "Total - TXT                                :" & monto_total_cab & System.Environment.NewLine & "Total - Sistema                            :" & total_sistema & System.Environment.NewLine & "Diferencias entre totales                  :" & diffTotal & System.Environment.NewLine & System.Environment.NewLine & "Total Venta IVA 10 - TXT                   :" & total_iva10_txt & System.Environment.NewLine & "Total Venta IVA 10 - Sistema               :" & total_iva10_sis & System.Environment.NewLine & "Diferencias entre totales                  :" & diff10 & System.Environment.NewLine & System.Environment.NewLine & "Total Venta IVA 5  - TXT                   :" & total_iva5_txt & System.Environment.NewLine & "Total Venta IVA 5 - Sistema                :" & total_iva5_sis & System.Environment.NewLine & "Diferencias entre totales                  :" & diff5 & System.Environment.NewLine & System.Environment.NewLine & "Total Exenta - TXT                         :" & total_exenta_txt & System.Environment.NewLine & "Total Exenta - Sistema                     :" & total_exenta_sis & System.Environment.NewLine & "Diferencias entre totales                  :" & diffExenta & System.Environment.NewLine & System.Environment.NewLine & "===================================================================" & System.Environment.NewLine & vbTab & ">>> Periodo del " & fecha_desde & " al " & fecha_hasta & " <<<" & System.Environment.NewLine & "===================================================================" & System.Environment.NewLine
 
                 CONT = 0
 
-                Dim dTS() As Byte = New System.Text.UTF8Encoding(True).GetBytes("Control realizado al : " & Date.Now.ToString & System.Environment.NewLine & t_periodo)
-                file.Write(dTS, 0, dTS.Length)
+                Dim bytesInforme() As Byte = New System.Text.UTF8Encoding(True).GetBytes("Control realizado al : " & Date.Now.ToString & System.Environment.NewLine & textoInforme)
+                file.Write(bytesInforme, 0, bytesInforme.Length)
                 file.Close()
 
             Catch ex As Exception
