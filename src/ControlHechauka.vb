@@ -374,7 +374,6 @@ ErrLeer:
     ''' </summary>
     Private Sub LeerArchivo(ByVal libro As String, ByVal hoja As String, ByVal rango As String, ByVal fecha_desde As String, ByVal fecha_hasta As String)
         Dim cont_error As Integer = 0
-        Dim i As Integer = 0
         Dim dt As New DataTable
         Dim dt_sis As New DataTable
         total_iva10_txt = 0
@@ -649,8 +648,6 @@ ErrLeer:
                 ' and blank or zero totals.
                 Call Mensajes("No hay registros.. que procesar.. verifique..")
             End If
-
-            Dim primero As Boolean = True
 
             Dim file As System.IO.FileStream
             Dim ruta As String
