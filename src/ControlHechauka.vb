@@ -21,32 +21,7 @@ Public Class ControlHechauka
 
     Private dos As String
     Private uno As String
-    Private tres As String
-    Private cuatro As String
-    Private cinco As String
-    Private seis As String
-    Private siete As String
-    Private ocho As String
     Private cero As String
-    Private nueve As String
-    Private diez As String
-    Private once As String
-    Private doce As String
-    Private trece As String
-    Private catorce As String
-    Private quince As String
-    Private dieciseis As String
-    Private _17 As String
-    Private _18 As String
-    Private _19 As String
-    Private _20 As String
-    Private _21 As String
-    Private _22 As String
-    Private _23 As String
-    Private _24 As String
-    Private _25 As String
-    Private _26 As String
-    Private _27 As String
 
     Private tipo_registro As String
     Private ruc As String
