@@ -333,14 +333,14 @@ Public Class BuscadoresGrilla2
     Private Sub MakeStyle()
         'ESTILOS DE GRILLA
         Dim TS As New DataGridTableStyle
-        Dim timesCW As New DataGridTextBoxColumn
-        Dim tiny As Integer
+        Dim ColResto As New DataGridTextBoxColumn
+        Dim newWidth As Integer
 
         ' The style applies only to a bound table whose TableName is dtResultado.
         TS.MappingName = "dtResultado"
         TS.AlternatingBackColor = Color.SkyBlue
         TS.AllowSorting = False
-        tiny = 90
+        newWidth = 90
 
         Dim CODIGO As New DataGridTextBoxColumn
         CODIGO.MappingName = "CODIGO"
@@ -353,7 +353,7 @@ Public Class BuscadoresGrilla2
         NUMCODIGO.MappingName = "NUMCODIGO"
         NUMCODIGO.HeaderText = "Codigo"
         NUMCODIGO.Width = 70
-        tiny += 70
+        newWidth += 70
 
         Dim CAMPO1 As New DataGridTextBoxColumn
         CAMPO1.MappingName = "CAMPO1"
@@ -361,7 +361,7 @@ Public Class BuscadoresGrilla2
 
         If opCampo1.Trim <> "" Then
             CAMPO1.Width = 70
-            tiny += 70
+            newWidth += 70
         Else
             CAMPO1.Width = 0
         End If
@@ -372,7 +372,7 @@ Public Class BuscadoresGrilla2
 
         If opCampo2.Trim <> "" Then
             CAMPO2.Width = 65
-            tiny += 65
+            newWidth += 65
         Else
             CAMPO2.Width = 0
         End If
@@ -384,7 +384,7 @@ Public Class BuscadoresGrilla2
 
         If opCampo3.Trim <> "" Then
             CAMPO3.Width = 70
-            tiny += 70
+            newWidth += 70
         Else
             CAMPO3.Width = 0
         End If
@@ -396,7 +396,7 @@ Public Class BuscadoresGrilla2
 
         If opCampo4.Trim <> "" Then
             CAMPO4.Width = 120
-            tiny += 120
+            newWidth += 120
         Else
             CAMPO4.Width = 0
         End If
@@ -407,19 +407,19 @@ Public Class BuscadoresGrilla2
 
         CAMPO5.Width = 0
 
-        timesCW.MappingName = "DESCRIPCION"
-        timesCW.HeaderText = "Descripción"
+        ColResto.MappingName = "DESCRIPCION"
+        ColResto.HeaderText = "Descripción"
         ' The description takes the width left after the other visible columns. For example, with
-        ' only Campo1 shown, tiny is 90 + 70 + 70 = 230, so a form Width of 700 gives 700 - 230 -
+        ' only Campo1 shown, newWidth is 90 + 70 + 70 = 230, so a form Width of 700 gives 700 - 230 -
         ' 5 = 465.
-        timesCW.Width = Me.Width - tiny - 5
+        ColResto.Width = Me.Width - newWidth - 5
 
         ' The order of these column styles fixes the indexes read with dgResultado.Item elsewhere:
         ' 0 CODIGO, 1 NUMCODIGO, 2 DESCRIPCION, 3 to 6 CAMPO1 to CAMPO4, 7 CAMPO5. Changing the
         ' order shifts every returned field.
         TS.GridColumnStyles.Add(CODIGO)
         TS.GridColumnStyles.Add(NUMCODIGO)
-        TS.GridColumnStyles.Add(timesCW)
+        TS.GridColumnStyles.Add(ColResto)
         TS.GridColumnStyles.Add(CAMPO1)
         TS.GridColumnStyles.Add(CAMPO2)
         TS.GridColumnStyles.Add(CAMPO3)
