@@ -601,10 +601,10 @@ Public Class MantenimientoPromocion
     End Sub
 
     Public Sub EliminarPrecio()
-        Dim ArticuloBarrin As frmMensaje = New frmMensaje
-        ArticuloBarrin.lblMensaje.Text = "Desea eliminar esta promocion ?"
-        ArticuloBarrin.ShowDialog()
-        If ArticuloBarrin.DialogResult = System.Windows.Forms.DialogResult.Yes Then
+        Dim frmConfirma As frmMensaje = New frmMensaje
+        frmConfirma.lblMensaje.Text = "Desea eliminar esta promocion ?"
+        frmConfirma.ShowDialog()
+        If frmConfirma.DialogResult = System.Windows.Forms.DialogResult.Yes Then
             ' The product check runs only after the user has confirmed.
             If TextBox1.Text = "" Then
                 mensaje("No ha seleccionado una producto", Nothing)
@@ -619,7 +619,7 @@ Public Class MantenimientoPromocion
             End If
         End If
         'Liberar el formulario de la memoria.
-        ArticuloBarrin.Dispose()
+        frmConfirma.Dispose()
     End Sub
 
     Private Sub cmdGrilla_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdGrilla.Click
