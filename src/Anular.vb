@@ -11,7 +11,6 @@ Public Class Anular
     Private dtCobranza As New DataTable("COBRANZA")
     Private color1 As String
     Private color2 As String
-    Private funcionMelnelin As Funcion.Funcion
 
     Public Sub New()
         MyBase.New()
