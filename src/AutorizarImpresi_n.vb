@@ -11,7 +11,6 @@ Public Class AutorizarImpresión
     Dim dtDetalle As New DataTable("DETALLE")
     Dim dtCobranza As New DataTable("COBRANZA")
     Dim color1, color2 As String
-    Dim funcionMelnelin As Funcion.Funcion
     Dim Loco As New SentVentas.Ventas
 
     Public Sub New()
