@@ -9,7 +9,6 @@ Partial Public Class CobroAutomaticoCliente
     ''' </summary>
     Dim sentFuncion As New Funcion.Funcion
     Dim sentFuncion2 As New Funcion.Cadenas
-    Dim ann As New Funcion.Sistema
     Dim SentCobranzas As New SentCobranzas.Cobranzas
     ''' <summary>
     ''' Starts True before InitializeComponent runs, so any handler raised while the controls are

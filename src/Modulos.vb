@@ -13,7 +13,6 @@ Partial Public Class Modulos
 #Region " Atributos "
     Private sentModulos As New SentModulos.Modulos
     Private sentFuncion As New Funcion.Funcion
-    Private ann As New Funcion.Sistema
     ''' <summary>
     ''' True forces VerificarDatos to reload on its next call.
     ''' </summary>

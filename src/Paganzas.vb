@@ -11,7 +11,6 @@ Partial Public Class Paganzas
     Dim sentFuncion As New Funcion.Funcion
     Dim Funcion As New Funcion.Funcion
     Dim sentFuncion2 As New Funcion.Cadenas
-    Dim ann As New Funcion.Sistema
     ''' <summary>
     ''' The field has the same name as the namespace used in its type, so inside this class the name
     ''' SentPaganzas refers to the field.

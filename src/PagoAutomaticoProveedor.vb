@@ -10,7 +10,6 @@ Partial Public Class PagoAutomaticoProveedor
     ''' </summary>
     Dim sentFuncion As New Funcion.Funcion
     Dim sentFuncion2 As New Funcion.Cadenas
-    Dim ann As New Funcion.Sistema
     Dim SentPaganzas As New SentPaganzas.Paganzas
     ''' <summary>
     ''' Starts True on every new instance of the form.

@@ -21,7 +21,6 @@ Public Class ProcesoActualizacionPrecio
     Private orden As String = ""
     Private decimales As Integer
     Private canDecimales As Integer
-    Private ann As New Funcion.Sistema
     Private CargarDatos As Boolean = True
     Private ds As New DataSet
     Private DsMover As New DataSet

@@ -13,7 +13,6 @@ Public Class RangoComprobantesVendedores
     Private decimales As Integer
     Private canDecimales As Integer
     Private condiciones As String
-    Dim ann As New Funcion.Sistema
     Private ds As New DataSet
     Private DsMover As New DataSet
     Private Color1 As String

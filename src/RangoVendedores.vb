@@ -16,7 +16,6 @@ Public Class RangoVendedores
     Dim sentFuncion As New Funcion.Funcion
     Dim sentNumero As New SentRangoVendedor.SentRangoVendedor
     Dim SentDetNumeroRecibo As New SentRangoVendedor.SentRangoVendedor
-    Dim ann As New Funcion.Sistema
 
 
     Dim sentDetalleNumeroRecibo As New SentRangoVendedor.SentRangoVendedor

@@ -18,7 +18,6 @@ Public Class VerificarVencimientos
     Dim sentFuncion As New Funcion.Funcion
     Dim sentProducto As New SentProducto.Producto
     Dim sentClientes As New SentClientes.Clientes
-    Private ann As New Funcion.Sistema
     Private CargarDatos As Boolean = True
     Dim ds As New DataSet
 

@@ -12,7 +12,6 @@ Public Class existencias
 
     Private sentFuncion As New Funcion.Funcion
     Private objVentas As New SentVentas.Ventas
-    Private ann As New Funcion.Sistema
     Private CargarDatos As Boolean = True
     Private ds As New DataSet
     Private DsMover As New DataSet

@@ -1,7 +1,6 @@
 Imports System.Data.SqlClient
 Imports System.Drawing.Drawing2D
 Public Class frmMensajeSiNo
-    Dim ann As New Funcion.Sistema
     Dim CargarDatos As Boolean = True
     Dim ds, ds2, DsMover As New DataSet
     Private color1, color2 As String
