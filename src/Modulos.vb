@@ -740,11 +740,11 @@ End Sub
     End Sub
 
     Public Sub InformeModulos()
-        Dim ann As New Funcion.Sistema
+        Dim sistema As New Funcion.Sistema
         Dim path$
         Dim Informe As New SentInformes.Informes
         Dim vistaInforme As New VerInformes
-        path = ann.AppPath(False)
+        path = sistema.AppPath(False)
         Try
             ' For example, "C:\App\bin" becomes "C:\App" by dropping "\bin", which is 4
             ' characters.
