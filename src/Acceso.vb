@@ -219,12 +219,12 @@ Partial Public Class Acceso
     ''' swallowed.
     ''' </summary>
     Private Sub Evento_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox1.KeyPress
-        Dim cara As Short
-        cara = Asc(e.KeyChar)
-        If cara = 42 Then
+        Dim tecla As Short
+        tecla = Asc(e.KeyChar)
+        If tecla = 42 Then
             TextBox2.Focus()
         End If
-        If cara = 0 Then
+        If tecla = 0 Then
             e.Handled = True
         End If
     End Sub
@@ -248,9 +248,9 @@ Partial Public Class Acceso
     ''' Esc ends the whole process, not just this window.
     ''' </summary>
     Private Sub Salir(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
-        Dim cara As Short
-        cara = Asc(e.KeyChar)
-        If cara = 27 Then
+        Dim tecla As Short
+        tecla = Asc(e.KeyChar)
+        If tecla = 27 Then
             End
         End If
     End Sub
@@ -305,29 +305,29 @@ Partial Public Class Acceso
     End Sub
 
     Private Sub TextBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox1.KeyPress
-        Dim cara As Short
-        cara = Asc(e.KeyChar)
+        Dim tecla As Short
+        tecla = Asc(e.KeyChar)
         ' Characters absent from StringCadena are swallowed. Enter (13) must be in StringCadena as
         ' well, or it is swallowed before the ElseIf can move focus.
-        If InStr(StringCadena, Chr(cara)) = 0 Then
-            cara = 0
-        ElseIf cara = 13 Then
+        If InStr(StringCadena, Chr(tecla)) = 0 Then
+            tecla = 0
+        ElseIf tecla = 13 Then
             TextBox2.Focus()
         End If
-        If cara = 0 Then
+        If tecla = 0 Then
             e.Handled = True
         End If
     End Sub
 
     Private Sub TextBox2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox2.KeyPress
-        Dim cara As Short
-        cara = Asc(e.KeyChar)
-        If InStr(StringCadena, Chr(cara)) = 0 Then
-            cara = 0
-        ElseIf cara = 13 Then
+        Dim tecla As Short
+        tecla = Asc(e.KeyChar)
+        If InStr(StringCadena, Chr(tecla)) = 0 Then
+            tecla = 0
+        ElseIf tecla = 13 Then
             btnAceptar.Focus()
         End If
-        If cara = 0 Then
+        If tecla = 0 Then
             e.Handled = True
         End If
     End Sub
@@ -596,9 +596,9 @@ Partial Public Class Acceso
     End Sub
 
     Private Sub ComboBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox1.KeyPress
-        Dim cara As Short
-        cara = Asc(e.KeyChar)
-        If cara = 13 Then
+        Dim tecla As Short
+        tecla = Asc(e.KeyChar)
+        If tecla = 13 Then
             ' The last Focus call wins over the one in CargarSucursal, so focus stays on ComboBox2
             ' even when there is only one branch.
             CargarSucursal(ComboBox1.SelectedValue)
@@ -607,9 +607,9 @@ Partial Public Class Acceso
     End Sub
 
     Private Sub ComboBox2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox2.KeyPress
-        Dim cara As Short
-        cara = Asc(e.KeyChar)
-        If cara = 13 Then
+        Dim tecla As Short
+        tecla = Asc(e.KeyChar)
+        If tecla = 13 Then
             TextBox1.Focus()
         End If
     End Sub
