@@ -33,10 +33,10 @@ Partial Public Class Acceso
     Private BottomRightColor As New LaMarvin.Windows.Forms.ColorPicker
     Dim dr As SqlDataReader
     ''' <summary>
-    ''' total holds the connection string edited by the hidden shortcuts. It stays Nothing until the
+    ''' cadenaConexion holds the connection string edited by the hidden shortcuts. It stays Nothing until the
     ''' first Ctrl+Alt+S or Ctrl+Alt+B, and VB treats Nothing = "" as True.
     ''' </summary>
-    Dim color1, color2, total, servidor, base, aux As String
+    Dim color1, color2, cadenaConexion, servidor, base, aux As String
     Dim longitud, i As Integer
 
     ''' <summary>
@@ -479,17 +479,17 @@ Partial Public Class Acceso
     ''' </summary>
     Private Sub CambiaServidor()
         servidor = InputBox("Ingrese el Nombre del Servidor", "Acceso")
-        ' Cancelling the InputBox returns "", which leaves total unchanged.
+        ' Cancelling the InputBox returns "", which leaves cadenaConexion unchanged.
         If servidor <> "" Then
-            i = total.IndexOf(";")
-            total = total.Remove(0, i)
-            total = "workstation id=" + servidor + total
-            i = total.IndexOf("data source=")
-            longitud = total.IndexOf(";", i)
-            aux = total.Substring(i, longitud - i)
+            i = cadenaConexion.IndexOf(";")
+            cadenaConexion = cadenaConexion.Remove(0, i)
+            cadenaConexion = "workstation id=" + servidor + cadenaConexion
+            i = cadenaConexion.IndexOf("data source=")
+            longitud = cadenaConexion.IndexOf(";", i)
+            aux = cadenaConexion.Substring(i, longitud - i)
             ' Replace changes every occurrence of the old "data source=..." text, not just the
             ' first.
-            total = total.Replace(aux, "data source=" + servidor)
+            cadenaConexion = cadenaConexion.Replace(aux, "data source=" + servidor)
         End If
     End Sub
 
@@ -501,21 +501,21 @@ Partial Public Class Acceso
     Private Sub CambiaBase()
         base = InputBox("Ingrese el Nombre de la Base de Datos", "Acceso")
         If base <> "" Then
-            i = total.IndexOf("catalog=")
-            longitud = total.Length
-            aux = total.Substring(i, longitud - i)
-            total = total.Replace(aux, "catalog=" + base)
+            i = cadenaConexion.IndexOf("catalog=")
+            longitud = cadenaConexion.Length
+            aux = cadenaConexion.Substring(i, longitud - i)
+            cadenaConexion = cadenaConexion.Replace(aux, "catalog=" + base)
         End If
     End Sub
 
     Private Sub Acceso_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         If (e.Control And e.Alt And e.KeyCode = Keys.S) Or (e.Control And e.Alt And e.KeyCode = Keys.B) Then
             ' The current connection is read once, on the first server or database shortcut. Later
-            ' edits build on the value already in total.
-            If total = "" Then
+            ' edits build on the value already in cadenaConexion.
+            If cadenaConexion = "" Then
                 Dim abd As New BD.ABD
                 abd.Leer()
-                total = abd.Conect
+                cadenaConexion = abd.Conect
             End If
         End If
         If e.Control And e.Alt And e.KeyCode = Keys.S Then
@@ -526,7 +526,7 @@ Partial Public Class Acceso
             CambiaBase()
             e.Handled = True
         End If
-        ' Ctrl+Alt+G saves only if total was loaded by Ctrl+Alt+S or Ctrl+Alt+B; otherwise Grabar
+        ' Ctrl+Alt+G saves only if cadenaConexion was loaded by Ctrl+Alt+S or Ctrl+Alt+B; otherwise Grabar
         ' does nothing.
         If e.Control And e.Alt And e.KeyCode = Keys.G Then
             Grabar()
@@ -553,7 +553,7 @@ Partial Public Class Acceso
     ''' against the new server.
     ''' </summary>
     Sub Grabar()
-        If total <> "" Then
+        If cadenaConexion <> "" Then
             Dim ExcAsm As Assembly = Assembly.GetExecutingAssembly
             Dim configFileName As String = ExcAsm.Location
             Dim info As IO.FileInfo = New IO.FileInfo(GetDirectoryName(configFileName) + "\Total.xml")
@@ -566,7 +566,7 @@ Partial Public Class Acceso
             For Each xmlNode In xmlConfig("configuration")("Usuario")
                 If xmlNode.Name = "add" Then
                     If xmlNode.Attributes.GetNamedItem("key").Value = "Conect" Then
-                        xmlNode.Attributes.GetNamedItem("value").Value = total
+                        xmlNode.Attributes.GetNamedItem("value").Value = cadenaConexion
                     End If
                 End If
             Next
