@@ -365,12 +365,12 @@ Public Class BuscarCuenta
     ''' swallowed.
     ''' </summary>
     Private Sub txtBuscarCodigo_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress, txtResultado.KeyPress, txtBuscarCodigo.KeyPress, lstDetalle4.KeyPress, lstDetalle3.KeyPress, lstDetalle2.KeyPress, lstDetalle1.KeyPress, TopLeftColor.KeyPress, BottomRightColor.KeyPress
-        Dim lar As Short
-        lar = Asc(e.KeyChar)
-        If lar = 27 Then
+        Dim tecla As Short
+        tecla = Asc(e.KeyChar)
+        If tecla = 27 Then
             Me.Close()
         End If
-        If lar = 0 Then
+        If tecla = 0 Then
             e.Handled = True
         End If
     End Sub
