@@ -60,10 +60,10 @@ Public Class Imagen
     End Sub
 
     Private Sub Salir(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
-        Dim kAsi As Short
-        kAsi = Asc(e.KeyChar())
+        Dim KeyAscii As Short
+        KeyAscii = Asc(e.KeyChar())
         ' 27 is the Escape character.
-        If kAsi = 27 Then
+        If KeyAscii = 27 Then
             Me.Close()
         End If
     End Sub
