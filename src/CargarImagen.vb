@@ -134,14 +134,14 @@ Public Class CargarImagen
     Sub Cargar()
 
         Dim di As System.IO.DirectoryInfo
-        Dim diar1 As System.IO.FileInfo
+        Dim archivoImagen As System.IO.FileInfo
         ' Direccion must hold a folder; an empty path makes DirectoryInfo throw.
         If Direccion = "" Then
             Mensaje("No ha Seleccionado directorio Válido para la Carga de Imagenes", Nothing)
             Exit Sub
         End If
         di = New System.IO.DirectoryInfo(Direccion)
-        Dim diar As System.IO.FileInfo
+        Dim archivoJpg As System.IO.FileInfo
         Dim i As Integer = 0
         Dim fila As DataRow
 
@@ -151,14 +151,14 @@ Public Class CargarImagen
         ' ahead of the row count across all three loops.
         i = dtImagen.Rows.Count + 1
 
-        For Each diar In di.GetFiles("*.jpg")
-            Nombre = diar.Name
+        For Each archivoJpg In di.GetFiles("*.jpg")
+            Nombre = archivoJpg.Name
             ' The DateTime is turned into text in the current culture's format, to match the
             ' String date columns.
-            FechaCreacion = diar.CreationTime
-            FechaModificacion = diar.LastWriteTime
+            FechaCreacion = archivoJpg.CreationTime
+            FechaModificacion = archivoJpg.LastWriteTime
             ' The hidden picture box holds the current image and, in Tag, its bytes for the row.
-            MostrarImagen(diar.FullName)
+            MostrarImagen(archivoJpg.FullName)
             PictureBox1.Tag = SentCompra.ImageToByteArray(PictureBox1.Image)
 
             fila = dtImagen.NewRow
@@ -172,11 +172,11 @@ Public Class CargarImagen
 
         Next
 
-        For Each diar1 In di.GetFiles("*.bmp")
-            Nombre = diar1.Name
-            FechaCreacion = diar1.CreationTime
-            FechaModificacion = diar1.LastWriteTime
-            MostrarImagen(diar1.FullName)
+        For Each archivoImagen In di.GetFiles("*.bmp")
+            Nombre = archivoImagen.Name
+            FechaCreacion = archivoImagen.CreationTime
+            FechaModificacion = archivoImagen.LastWriteTime
+            MostrarImagen(archivoImagen.FullName)
             PictureBox1.Tag = SentCompra.ImageToByteArray(PictureBox1.Image)
 
             fila = dtImagen.NewRow
@@ -189,11 +189,11 @@ Public Class CargarImagen
             i = i + 1
         Next
 
-        For Each diar1 In di.GetFiles("*.png")
-            Nombre = diar1.Name
-            FechaCreacion = diar1.CreationTime
-            FechaModificacion = diar1.LastWriteTime
-            MostrarImagen(diar1.FullName)
+        For Each archivoImagen In di.GetFiles("*.png")
+            Nombre = archivoImagen.Name
+            FechaCreacion = archivoImagen.CreationTime
+            FechaModificacion = archivoImagen.LastWriteTime
+            MostrarImagen(archivoImagen.FullName)
             PictureBox1.Tag = SentCompra.ImageToByteArray(PictureBox1.Image)
 
             fila = dtImagen.NewRow
