@@ -543,8 +543,8 @@ Public Class ControlRentabilidad
             ' Drops a trailing "bin" and its separator, e.g. "C:\App\bin" (10 chars) becomes
             ' "C:\App". A path shorter than 3 chars throws here, and the Finally without Catch
             ' lets it propagate.
-            Dim po As String = AppPath.Substring(AppPath.Length - 3, 3)
-            If po = "bin" Then
+            Dim fin As String = AppPath.Substring(AppPath.Length - 3, 3)
+            If fin = "bin" Then
                 AppPath = AppPath.Substring(0, AppPath.Length - 4)
             End If
         Finally
