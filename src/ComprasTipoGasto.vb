@@ -610,78 +610,78 @@ Partial Public Class ComprasTipoGasto
         ts.AllowSorting = False
         ts.ReadOnly = True
 
-        Dim mChk As DataGridTextBoxColumn
+        Dim columna As DataGridTextBoxColumn
 
-        mChk = New DataGridTextBoxColumn
-        mChk.MappingName = "DESMOVIMIENTO"
-        mChk.HeaderText = "Mov."
-        mChk.Width = 70
-        ts.GridColumnStyles.Add(mChk)
+        columna = New DataGridTextBoxColumn
+        columna.MappingName = "DESMOVIMIENTO"
+        columna.HeaderText = "Mov."
+        columna.Width = 70
+        ts.GridColumnStyles.Add(columna)
 
         'Numero Sucursal column
-        mChk = New DataGridTextBoxColumn
-        mChk.MappingName = "NUMSUCURSAL"
-        mChk.HeaderText = "Sucursal"
-        mChk.Width = 55
-        ts.GridColumnStyles.Add(mChk)
+        columna = New DataGridTextBoxColumn
+        columna.MappingName = "NUMSUCURSAL"
+        columna.HeaderText = "Sucursal"
+        columna.Width = 55
+        ts.GridColumnStyles.Add(columna)
 
         'Numero Tipo de Gasto column
-        mChk = New DataGridTextBoxColumn
-        mChk.MappingName = "NUMTIPOGASTO"
-        mChk.HeaderText = "Gasto"
-        mChk.Width = 50
-        ts.GridColumnStyles.Add(mChk)
+        columna = New DataGridTextBoxColumn
+        columna.MappingName = "NUMTIPOGASTO"
+        columna.HeaderText = "Gasto"
+        columna.Width = 50
+        ts.GridColumnStyles.Add(columna)
 
         'Descripcion Tipo de Gasto column
-        mChk = New DataGridTextBoxColumn
-        mChk.MappingName = "DESTIPOGASTO"
-        mChk.HeaderText = ""
-        mChk.Width = 140
-        ts.GridColumnStyles.Add(mChk)
+        columna = New DataGridTextBoxColumn
+        columna.MappingName = "DESTIPOGASTO"
+        columna.HeaderText = ""
+        columna.Width = 140
+        ts.GridColumnStyles.Add(columna)
 
         'Numero Centro column
-        mChk = New DataGridTextBoxColumn
-        mChk.MappingName = "NUMCENTRO"
-        mChk.HeaderText = "Centro"
-        mChk.Width = 50
-        ts.GridColumnStyles.Add(mChk)
+        columna = New DataGridTextBoxColumn
+        columna.MappingName = "NUMCENTRO"
+        columna.HeaderText = "Centro"
+        columna.Width = 50
+        ts.GridColumnStyles.Add(columna)
 
         'Descripcion Centro de Costo column
-        mChk = New DataGridTextBoxColumn
-        mChk.MappingName = "DESCENTRO"
-        mChk.HeaderText = ""
-        mChk.Width = 140
-        ts.GridColumnStyles.Add(mChk)
+        columna = New DataGridTextBoxColumn
+        columna.MappingName = "DESCENTRO"
+        columna.HeaderText = ""
+        columna.Width = 140
+        ts.GridColumnStyles.Add(columna)
 
         'Numero Cuenta column
-        mChk = New DataGridTextBoxColumn
-        mChk.MappingName = "NUMPLANCUENTA"
-        mChk.HeaderText = "Cuenta"
-        mChk.Width = 85
-        ts.GridColumnStyles.Add(mChk)
+        columna = New DataGridTextBoxColumn
+        columna.MappingName = "NUMPLANCUENTA"
+        columna.HeaderText = "Cuenta"
+        columna.Width = 85
+        ts.GridColumnStyles.Add(columna)
 
         'Descripcion Cuenta column
-        mChk = New DataGridTextBoxColumn
-        mChk.MappingName = "DESPLANCUENTA"
-        mChk.HeaderText = ""
-        mChk.Width = 140
-        ts.GridColumnStyles.Add(mChk)
+        columna = New DataGridTextBoxColumn
+        columna.MappingName = "DESPLANCUENTA"
+        columna.HeaderText = ""
+        columna.Width = 140
+        ts.GridColumnStyles.Add(columna)
 
         'Importe Exenta column
-        mChk = New DataGridTextBoxColumn
-        mChk.MappingName = "IMPORTEEXENTA"
-        mChk.HeaderText = "Exenta "
-        mChk.Width = 90
-        mChk.Alignment = HorizontalAlignment.Right
-        ts.GridColumnStyles.Add(mChk)
+        columna = New DataGridTextBoxColumn
+        columna.MappingName = "IMPORTEEXENTA"
+        columna.HeaderText = "Exenta "
+        columna.Width = 90
+        columna.Alignment = HorizontalAlignment.Right
+        ts.GridColumnStyles.Add(columna)
 
         'Importe Gravada column
-        mChk = New DataGridTextBoxColumn
-        mChk.MappingName = "IMPORTEGRAVADA"
-        mChk.HeaderText = "Gravada "
-        mChk.Width = 90
-        mChk.Alignment = HorizontalAlignment.Right
-        ts.GridColumnStyles.Add(mChk)
+        columna = New DataGridTextBoxColumn
+        columna.MappingName = "IMPORTEGRAVADA"
+        columna.HeaderText = "Gravada "
+        columna.Width = 90
+        columna.Alignment = HorizontalAlignment.Right
+        ts.GridColumnStyles.Add(columna)
 
 
         ts.SelectionBackColor = Color.PaleGreen
