@@ -63,8 +63,8 @@ Public Class Madre
         If bandera = False Then
             ' The grab point is recorded only while no button is held, so it stays fixed for the
             ' whole drag.
-            valx = CDbl(e.X.ToString) + ImagenEncabezado.Location.X
-            valy = CDbl(e.Y.ToString) + ImagenEncabezado.Location.Y
+            valx = e.X + ImagenEncabezado.Location.X
+            valy = e.Y + ImagenEncabezado.Location.Y
         End If
     End Sub
     Private Sub ImagenEncabezado_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ImagenEncabezado.MouseDown
@@ -78,14 +78,14 @@ Public Class Madre
     End Sub
 
     Private Sub Madre_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
-        valx = CDbl(e.X.ToString) + ImagenEncabezado.Location.X
-        valy = CDbl(e.Y.ToString) + ImagenEncabezado.Location.Y
+        valx = e.X + ImagenEncabezado.Location.X
+        valy = e.Y + ImagenEncabezado.Location.Y
     End Sub
 
     Private Sub Linea2_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Linea2.MouseMove
         ' Right edge: the width follows the cursor and the current height is passed back
         ' unchanged. With e.X = 1 on Linea2 at X = 286, the new width is 287.
-        tamano(CDbl(e.X.ToString) + Linea2.Location.X, Me.Height)
+        tamano(e.X + Linea2.Location.X, Me.Height)
     End Sub
 
     Private Sub Linea1_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Linea1.MouseLeave
@@ -95,7 +95,7 @@ Public Class Madre
 
     Private Sub Label1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label1.MouseMove
         ' Corner grip: both dimensions follow the cursor.
-        tamano(CDbl(e.X.ToString) + Label1.Location.X, CDbl(e.Y.ToString) + Label1.Location.Y)
+        tamano(e.X + Label1.Location.X, e.Y + Label1.Location.Y)
     End Sub
 
     Private Sub Label1_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label1.MouseLeave
@@ -103,7 +103,7 @@ Public Class Madre
     End Sub
 
     Private Sub Label2_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Label2.MouseMove
-        tamano(CDbl(e.X.ToString) + Label2.Location.X, CDbl(e.Y.ToString) + Label2.Location.Y)
+        tamano(e.X + Label2.Location.X, e.Y + Label2.Location.Y)
     End Sub
     ''' <summary>
     ''' Resizes only while bandera is set. Width is applied only from 250 up and height only from
@@ -173,7 +173,7 @@ Public Class Madre
 
     Private Sub Linea3_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Linea3.MouseMove
         ' Bottom edge: the current width is passed back so only the height changes.
-        tamano(Me.Width, CDbl(e.Y.ToString) + Linea3.Location.Y)
+        tamano(Me.Width, e.Y + Linea3.Location.Y)
     End Sub
 
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) _
