@@ -110,10 +110,10 @@ Public Class Madre
     ''' 100 up, which sets the minimum size. Each SetBounds keeps the other current dimension, so
     ''' the two calls do not undo each other.
     ''' </summary>
-    Public Sub tamano(ByVal ex As String, ByVal ey As String)
+    Public Sub tamano(ByVal nuevoAncho As String, ByVal nuevoAlto As String)
         If bandera = True Then
-            valx = ex
-            valy = ey
+            valx = nuevoAncho
+            valy = nuevoAlto
             If valx < 250 Then
                 banderaX = False
             Else
