@@ -11,7 +11,7 @@ Public Class AutorizarImpresión
     Dim dtDetalle As New DataTable("DETALLE")
     Dim dtCobranza As New DataTable("COBRANZA")
     Dim color1, color2 As String
-    Dim Loco As New SentVentas.Ventas
+    Dim sentFacturas As New SentVentas.Ventas
 
     Public Sub New()
         MyBase.New()
@@ -166,7 +166,7 @@ Public Class AutorizarImpresión
         ' The reader is opened before the confirmation is asked. condicion is either empty or a
         ' chain of clauses that each start with AND, built by ArmarCondicion just before this
         ' call.
-        Dim sdr As SqlClient.SqlDataReader = Loco.ObtenerFacturas(condicion, EmpCodigo)
+        Dim sdr As SqlClient.SqlDataReader = sentFacturas.ObtenerFacturas(condicion, EmpCodigo)
         Dim frm As New frmMensaje
         frm.lblMensaje.Text = "Desea autorizar la impresión del rango de Comprobantes?"
         frm.ShowDialog()

@@ -17,10 +17,10 @@ Public Class RangoImpresionFacturas
     End Sub
 
     ''' <summary>
-    ''' objVentas writes reprint state, and Loco supplies the invoice readers.
+    ''' objVentas writes reprint state, and sentFacturas supplies the invoice readers.
     ''' </summary>
     Private objVentas As New SentVentas.Ventas
-    Private Loco As New SentVentas.Ventas
+    Private sentFacturas As New SentVentas.Ventas
     ''' <summary>
     ''' condicion holds the WHERE fragment shared by the range check and every print and export
     ''' path. Color1 and Color2 hold the color names saved on close.
@@ -596,7 +596,7 @@ Public Class RangoImpresionFacturas
         Cont = 0
         Dim noImpreso As Decimal = 0.0
         Dim nom = ""
-        Dim reader As SqlClient.SqlDataReader = Loco.ObtenerFacturas(condicion, EmpCodigo)
+        Dim reader As SqlClient.SqlDataReader = sentFacturas.ObtenerFacturas(condicion, EmpCodigo)
         ' These literals are compared with the typed code, not the Tag. CharacterCasing.Upper on
         ' TextBox4 keeps the comparison from depending on what case was typed. These types need a
         ' real operation number in DIRENVIO. A value that holds only one of the two bare prefixes
@@ -782,7 +782,7 @@ Public Class RangoImpresionFacturas
     Private Sub Imprimir()
         ' The counter is reset for each run, so the total shown covers only this batch.
         Cont = 0
-        Dim reader As SqlClient.SqlDataReader = Loco.ObtenerFacturas(condicion, EmpCodigo)
+        Dim reader As SqlClient.SqlDataReader = sentFacturas.ObtenerFacturas(condicion, EmpCodigo)
         Try
             While reader.Read
                 Impfactura(nomImpresora, reader("CODVENTA"), reader("NUMVENTA"))
@@ -877,7 +877,7 @@ Public Class RangoImpresionFacturas
         Cont = 0
         Dim noImpreso As Decimal = 0.0
         Dim nom = ""
-        Dim reader As SqlClient.SqlDataReader = Loco.ObtenerFacturas(condicion, EmpCodigo)
+        Dim reader As SqlClient.SqlDataReader = sentFacturas.ObtenerFacturas(condicion, EmpCodigo)
         If TextBox4.Text = "GIRC" Or TextBox4.Text = "RC" Or TextBox4.Text = "RCS" Then
             Try
                 While reader.Read
@@ -1031,7 +1031,7 @@ Public Class RangoImpresionFacturas
         Dim i As Boolean = True
         Dim anterior, actual As String
         Dim msg As String = "0"
-        Dim reader As SqlClient.SqlDataReader = Loco.ObtenerFacturas(condicion, EmpCodigo)
+        Dim reader As SqlClient.SqlDataReader = sentFacturas.ObtenerFacturas(condicion, EmpCodigo)
         Try
             While reader.Read
                 If i = True Then

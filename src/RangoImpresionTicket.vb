@@ -6,7 +6,7 @@ Imports System.Data.SqlClient
 ''' </summary>
 Public Class RangoImpresionTicket
     Inherits System.Windows.Forms.Form
-    Dim Loco As New SentVentas.Ventas
+    Dim sentFacturas As New SentVentas.Ventas
     Dim Color1 As String
     Dim Color2 As String
     Dim condicion As String
@@ -604,7 +604,7 @@ Public Class RangoImpresionTicket
         Dim Cont1 As Decimal = 0
         Dim dr As SqlDataReader
         Dim fact As String = ""
-        dr = Loco.ObtenerFacturas(condicion, EmpCodigo)
+        dr = sentFacturas.ObtenerFacturas(condicion, EmpCodigo)
         If TextBox4.Text = "GIRC" Or TextBox4.Text = "RC" Or TextBox4.Text = "RCS" Then
             Try
                 Do While dr.Read
@@ -806,7 +806,7 @@ Public Class RangoImpresionTicket
         Dim Cont1 As Decimal = 0
         Dim dr As SqlDataReader
         Dim fact As String = ""
-        dr = Loco.ObtenerFacturas(condicion, EmpCodigo)
+        dr = sentFacturas.ObtenerFacturas(condicion, EmpCodigo)
         If TextBox4.Text = "GIRC" Or TextBox4.Text = "RC" Or TextBox4.Text = "RCS" Then
             Try
                 Do While dr.Read
@@ -1021,7 +1021,7 @@ Public Class RangoImpresionTicket
         Dim Cont1 As Decimal = 0
         Dim dr As SqlDataReader
         Dim fact As String = ""
-        dr = Loco.ObtenerFacturas(condicion, EmpCodigo)
+        dr = sentFacturas.ObtenerFacturas(condicion, EmpCodigo)
         If TextBox4.Text = "GIRC" Or TextBox4.Text = "RC" Or TextBox4.Text = "RCS" Then
             Try
                 Do While dr.Read

@@ -11,7 +11,7 @@ Public Class RangoImpresionTransferencia
 
 #Region " Variables privadas "
 
-    Private Loco As SentVentas.Ventas = New SentVentas.Ventas
+    Private sentFacturas As SentVentas.Ventas = New SentVentas.Ventas
     Dim Color1, Color2 As String
     Dim condicion As String
     Dim Cont As Long = 0
@@ -541,7 +541,7 @@ Public Class RangoImpresionTransferencia
         Cont = 0
         Dim cont2 As Decimal = 0
         Dim cadenanofue As String = ""
-        Dim drPedidos As SqlClient.SqlDataReader = Loco.ObtenerFacturas(condicion, EmpCodigo)
+        Dim drPedidos As SqlClient.SqlDataReader = sentFacturas.ObtenerFacturas(condicion, EmpCodigo)
         If TextBox4.Text = "GIRC" Or TextBox4.Text = "RC" Then
             Try
                 While drPedidos.Read()
