@@ -19,7 +19,6 @@ Public Class RangoImpresionTransferencia
     Dim sentVentas As New SentVentas.Ventas
 #End Region
 
-    Private LocoPelravio As New SentTransferencias.Transferencias
     Private sentTransferencia As New SentTransferencias.Transferencias
 
 #Region " Métodos públicos"
@@ -846,7 +845,7 @@ Public Class RangoImpresionTransferencia
         Cont = 0
         Dim cont2 As Decimal = 0
         Dim cadenanofue As String = ""
-        Dim drPedidos As SqlClient.SqlDataReader = LocoPelravio.ObtenerTransferencias(condicion, EmpCodigo)
+        Dim drPedidos As SqlClient.SqlDataReader = sentTransferencia.ObtenerTransferencias(condicion, EmpCodigo)
         Try
             While drPedidos.Read()
                 Label16.Text = funcion.Validar_Tabla("ESTADO", "TRANFERENCIA", "CODTRANSFERENCIA", drPedidos.Item("CODTRANSFERENCIA"), "" & EmpCodigo)
