@@ -15,7 +15,6 @@ Public Class TipoGasto
     Dim tableGasto As DataTable = New DataTable("TipoGasto")
     Private myDataSet = New DataSet("myDataSet")
     Private Linea As Decimal = -1
-    Dim FuckIt As Integer
     Dim EstadoDetalle As Integer
     Dim DesPlanCuentas As String = ""
     Dim sentencia_where As String
@@ -991,8 +990,6 @@ Public Class TipoGasto
             End If
             If txtFocus.Text = "agregarNuevoDetalle()" Then
                 Me.agregarNuevoDetalle()
-                If Not FuckIt = 0 Then
-                End If
             End If
         Else
             Mensaje("No ha seleccionado ningún Tipo de Gasto")
