@@ -728,7 +728,7 @@ Public Class TipoGasto
         ' de las mismas para obtener el total del "RowHeader"
         Dim myTable As DataTable = DataGrid1.DataSource
         Dim i, columnaWidth, RowTotal As Integer
-        Dim lncms As Integer
+        Dim anchoMaximoGrid As Integer
         Try
             RowTotal = myTable.Columns.Count
         Catch ex As Exception
@@ -738,9 +738,9 @@ Public Class TipoGasto
         'El formulario puede tener barras de desplazamiento,
         'por eso se reserva un margen en el ancho disponible.
         If tableGasto.Rows.Count < 7 Then
-            lncms = DataGrid1.ClientSize.Width - i - 4 + 35
+            anchoMaximoGrid = DataGrid1.ClientSize.Width - i - 4 + 35
         Else
-            lncms = DataGrid1.ClientSize.Width - i - 4 + 18
+            anchoMaximoGrid = DataGrid1.ClientSize.Width - i - 4 + 18
         End If
         columnaWidth = DataGrid1.TableStyles("TipoGasto").RowHeaderWidth
 
@@ -750,9 +750,9 @@ Public Class TipoGasto
         ' Si la suma de los anchos de columnas deja un hueco,
         ' se agrega a la última columna
         Try
-            If columnaWidth < lncms Then
+            If columnaWidth < anchoMaximoGrid Then
                 ' Establecer ancho de ultima columna en el tableStyle
-                DataGrid1.TableStyles("TipoGasto").GridColumnStyles(RowTotal - 1).Width = (lncms - columnaWidth)
+                DataGrid1.TableStyles("TipoGasto").GridColumnStyles(RowTotal - 1).Width = (anchoMaximoGrid - columnaWidth)
             End If
         Catch ex As Exception
         End Try
