@@ -394,14 +394,14 @@ ManErr:
                 ' culture's date format.
                 Dim pathx As String = path + ("Inventario_" + (System.DateTime.Now.ToString.Replace("/", ".").Replace(":", ".") + ".txt"))
                 Try
-                    Dim cachalote As FileStream = File.Create(pathx)
+                    Dim archivoInforme As FileStream = File.Create(pathx)
                     Informe = "Ingresados: " & CONT & Environment.NewLine & "No ingresados:" & row2 & Environment.NewLine & _
                     Environment.NewLine & "==============================================================================" & Environment.NewLine & ">>> Sucursal: " & hoja & " <<<" & Environment.NewLine & _
                     Mnsj & Environment.NewLine & "==============================================================================" & Environment.NewLine & Informe
                     CONT = 0
                     Dim InfoM As Byte() = New UTF8Encoding(True).GetBytes("Operacion de migrar inventario realizado al : " & Date.Now.ToString() & Environment.NewLine & Informe)
-                    cachalote.Write(InfoM, 0, InfoM.Length)
-                    cachalote.Close()
+                    archivoInforme.Write(InfoM, 0, InfoM.Length)
+                    archivoInforme.Close()
                 Catch ex As Exception
                     Debug.WriteLine(ex.ToString)
                     MsgBox(ex.Message, MsgBoxStyle.Critical)
