@@ -407,23 +407,23 @@ Public Class RangoAdelantoSubAgente
         End If
 
 
-        Dim fec As String
-        Dim her As String
+        Dim fecDesde As String
+        Dim fecHasta As String
         ' Each recording bound joins a date with the time text shown in its picker. For example,
         ' Fecha4's date plus textbox21's time gives the upper bound. An unchecked picker's time
         ' is left out, so that bound takes in the whole day.
-        fec = Me.Fecha3.FechaCadena + " " + If(Me.textbox20.Checked, Me.textbox20.Text, "00:00:00")
-        her = Me.Fecha4.FechaCadena + " " + If(Me.textbox21.Checked, Me.textbox21.Text, "23:59:59")
+        fecDesde = Me.Fecha3.FechaCadena + " " + If(Me.textbox20.Checked, Me.textbox20.Text, "00:00:00")
+        fecHasta = Me.Fecha4.FechaCadena + " " + If(Me.textbox21.Checked, Me.textbox21.Text, "23:59:59")
 
         If Me.Fecha3.FechaCadena <> "" And Me.Fecha4.FechaCadena <> "" Then
             ' BETWEEN includes both ends.
-            Me.condicionVenta = Me.condicionVenta + " AND V.FECGRA BETWEEN CAST('" + fec + "' AS DATETIME ) AND CAST('" + her + "' AS DATETIME ) "
+            Me.condicionVenta = Me.condicionVenta + " AND V.FECGRA BETWEEN CAST('" + fecDesde + "' AS DATETIME ) AND CAST('" + fecHasta + "' AS DATETIME ) "
         End If
         If Me.Fecha3.FechaCadena <> "" And Me.Fecha4.FechaCadena = "" Then
-            Me.condicionVenta = Me.condicionVenta + " AND  V.FECGRA  >= CAST('" + fec + "' AS DATETIME ) "
+            Me.condicionVenta = Me.condicionVenta + " AND  V.FECGRA  >= CAST('" + fecDesde + "' AS DATETIME ) "
         End If
         If Me.Fecha3.FechaCadena = "" And Me.Fecha4.FechaCadena <> "" Then
-            Me.condicionVenta = Me.condicionVenta + " AND V.FECGRA   <= CAST('" + her + "' AS DATETIME ) "
+            Me.condicionVenta = Me.condicionVenta + " AND V.FECGRA   <= CAST('" + fecHasta + "' AS DATETIME ) "
         End If
 
         ' Status and payment type work together. "Autorizado/NO PAG." means the chosen type's flag
