@@ -139,21 +139,21 @@ Public Class Verificacion
         cmdSalir.ForeColor = System.Drawing.Color.LightSeaGreen
     End Sub
     Public Sub Verificar()
-        Dim dataset As Long, recfecha As String, mipos As String
+        Dim dataset As Long, recfecha As String, condicionSucursal As String
         Dim Result As Long
         If TextBox2.Text.Trim = "" Then
-            mipos = " "
+            condicionSucursal = " "
         Else
             ' Quotes in the branch number are doubled so they stay inside the SQL literal, e.g. 12
             ' gives WHERE NUMSUCURSAL IN ('12 '). A blank box sends a single space instead of a
             ' WHERE clause.
-            mipos = "WHERE NUMSUCURSAL IN " & "('" & TextBox2.Text.Trim.Replace("'", "''") & " ')"
+            condicionSucursal = "WHERE NUMSUCURSAL IN " & "('" & TextBox2.Text.Trim.Replace("'", "''") & " ')"
 
         End If
 
         ' VerificacionGeneral returns 0 for done, 1 for failed and 2 for nothing to check; any
         ' other value shows no message.
-        Result = sentVerificacion.VerificacionGeneral(EmpCodigo, mipos)
+        Result = sentVerificacion.VerificacionGeneral(EmpCodigo, condicionSucursal)
         Select Case Result
             Case 0
                 Mensaje("La verificación se ha realizado correctamente")

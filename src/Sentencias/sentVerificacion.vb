@@ -2,16 +2,16 @@ Imports System.Data.SqlClient
 
 Namespace Global.sentVerificacion
     ''' <summary>
-    ''' The stock check of the branches that mipos picks ("WHERE NUMSUCURSAL IN ('1 ')", or blank
+    ''' The stock check of the branches that condicionSucursal picks ("WHERE NUMSUCURSAL IN ('1 ')", or blank
     ''' for all): every product of the company gets its PRODUCTOSUCURSAL row in each branch
     ''' (quantity 0 when missing), and the stock of the products kept one by one (EQUIPOSSTOCK,
     ''' SIMCCARDSTOCK, TPYSTOCK) is rebuilt as the count of their items still in the branch
     ''' (ESTADO 0). All or nothing: 0 done, 1 failed, 2 no branch or no product to check.
     ''' </summary>
     Public Class Verificacion
-        Public Function VerificacionGeneral(ByVal EmpCodigo As Long, ByVal mipos As String) As Long
+        Public Function VerificacionGeneral(ByVal EmpCodigo As Long, ByVal condicionSucursal As String) As Long
             ' Trailing blanks of a compared literal do not count in T-SQL: they are dropped.
-            Dim donde As String = Text.RegularExpressions.Regex.Replace(mipos, " +'", "'").Trim
+            Dim donde As String = Text.RegularExpressions.Regex.Replace(condicionSucursal, " +'", "'").Trim
             donde = If(donde = "", "WHERE ", donde & " AND ") & "CODEMPRESA = " & EmpCodigo
             Dim sucursales As String = "SELECT CODSUCURSAL FROM SUCURSAL " & donde
             Dim series As String = ""
