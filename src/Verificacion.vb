@@ -104,7 +104,6 @@ Public Class Verificacion
     End Sub
     Private Function funFecha() As String
         Dim dtmFec As String
-        Dim Seg As Integer
 
         dtmFec = Format(Now, "dd")
         dtmFec = dtmFec & "/" & Format(Now, "MM")
@@ -139,7 +138,7 @@ Public Class Verificacion
         cmdSalir.ForeColor = System.Drawing.Color.LightSeaGreen
     End Sub
     Public Sub Verificar()
-        Dim dataset As Long, recfecha As String, condicionSucursal As String
+        Dim condicionSucursal As String
         Dim Result As Long
         If TextBox2.Text.Trim = "" Then
             condicionSucursal = " "
