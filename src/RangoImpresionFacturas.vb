@@ -1028,15 +1028,15 @@ Public Class RangoImpresionFacturas
     ''' print run will use, so condicion must be built first.
     ''' </summary>
     Private Function ValidarRangosFacturas() As String
-        Dim i As Boolean = True
+        Dim primeraFila As Boolean = True
         Dim anterior, actual As String
         Dim msg As String = "0"
         Dim reader As SqlClient.SqlDataReader = sentFacturas.ObtenerFacturas(condicion, EmpCodigo)
         Try
             While reader.Read
-                If i = True Then
+                If primeraFila = True Then
                     anterior = reader("NUMVENTA").ToString.Trim
-                    i = Not (i)
+                    primeraFila = Not (primeraFila)
                 Else
                     actual = reader("NUMVENTA").ToString.Trim
 
