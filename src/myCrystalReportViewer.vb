@@ -45,29 +45,29 @@ Partial Public Class myCrystalReportViewer
     Public Property DisplayStatusbar() As Boolean
         Get
             Dim obj As Object
-            Dim edobj As New StatusBar
+            Dim barraMuestra As New StatusBar
             For Each obj In Me.CrystalReportViewer1.Controls
                 ' This compares exact types rather than using TypeOf, so a subclass of StatusBar
                 ' is not matched. If no child matches, the getter falls through and returns False.
-                If obj.GetType Is edobj.GetType Then
+                If obj.GetType Is barraMuestra.GetType Then
                     Return CType(obj, StatusBar).Visible
                 End If
             Next
-            edobj.Dispose()
-            edobj = Nothing
+            barraMuestra.Dispose()
+            barraMuestra = Nothing
         End Get
         Set(ByVal Value As Boolean)
             Dim obj As Object
-            Dim edobj As New StatusBar
+            Dim barraMuestra As New StatusBar
             ' Only the first match is changed. With no StatusBar child, the value is dropped
             ' without error.
             For Each obj In Me.CrystalReportViewer1.Controls
-                If obj.GetType Is edobj.GetType Then
+                If obj.GetType Is barraMuestra.GetType Then
                     CType(obj, StatusBar).Visible = Value
                     Exit For
                 End If
             Next
-            edobj = Nothing
+            barraMuestra = Nothing
         End Set
     End Property
 
