@@ -807,9 +807,9 @@ ErrLeer:
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Me.Cursor = Cursors.WaitCursor
-        Dim thdelemento As New Threading.Thread(AddressOf Me.LeerArchivoTEMPORAL_LLAMAR)
-        thdelemento.Start()
-        thdelemento.Join()
+        Dim hilo As New Threading.Thread(AddressOf Me.LeerArchivoTEMPORAL_LLAMAR)
+        hilo.Start()
+        hilo.Join()
         Me.Cursor = Cursors.Default
     End Sub
     Private Sub LeerArchivoTEMPORAL_LLAMAR()
