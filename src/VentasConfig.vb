@@ -433,7 +433,7 @@ Public Class VentasConfig
                     ' Keys are passed from Tag, not the number shown in Text. Tag is set by
                     ' binding or by the '*' lookup. Val turns an empty Tag into 0.
                     Grabar = t.Insertar(Me.TextBox4.Text, Me.TxtMoneda1.TxtMonedaBase, Me.TextBox7.Text, modificarprecio, stocknegativo, Val(Me.TextBox1.Tag), Val(Me.TextBox2.Tag), Val(Me.TextBox3.Tag), Val(Me.TextBox9.Tag), Val(Me.TextBox5.Tag), UsuCodigo, EmpCodigo, CType(Me.TextBox10.Tag, Long), CType(Me.TextBox11.Tag, Long), CType(Me.TextBox12.Tag, Long), Me.TextBox13.Text, Me.Fecha1.FechaCadena, UsuCodigo, _
-                    CType(Me.Fecha2.Text, String), CType(Me.Fecha3.Text, String))
+                    Me.Fecha2.Text, Me.Fecha3.Text)
 
                     If Grabar = True Then
                         Mensaje("Registro guardado correctamente")
@@ -449,7 +449,7 @@ Public Class VentasConfig
                     ' tags, while Insertar takes it right after the price rule. Keep each call in
                     ' its own argument order.
                     Grabar = t.Modificar(Val(Me.Tag), Me.TextBox4.Text, Me.TxtMoneda1.TxtMonedaBase, Me.TextBox7.Text, modificarprecio, Val(Me.TextBox1.Tag), Val(Me.TextBox2.Tag), Val(Me.TextBox3.Tag), Val(Me.TextBox9.Tag), stocknegativo, Val(Me.TextBox5.Tag), UsuCodigo, EmpCodigo, CType(Me.TextBox10.Tag, Long), CType(Me.TextBox11.Tag, Long), CType(Me.TextBox12.Tag, Long), Me.TextBox13.Text, Me.Fecha1.FechaCadena, UsuCodigo, _
-                    CType(Me.Fecha2.Text, String), CType(Me.Fecha3.Text, String))
+                    Me.Fecha2.Text, Me.Fecha3.Text)
 
                     If Grabar = True Then
                         Mensaje("Registro Modificado")
