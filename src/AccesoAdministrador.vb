@@ -203,7 +203,7 @@ Public Class AccesoAdministrador : Inherits System.Windows.Forms.Form
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) _
                 Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         ' Repaints so the gradient shows the new colours. color1 and color2 hold the names that
-        ' _Closing writes to the settings file.
+        ' AccesoAdministrador_Closing writes to the settings file.
         Me.Refresh()
         color1 = Me.TopLeftColor.Color.Name.ToString
         color2 = Me.BottomRightColor.Color.Name.ToString
@@ -277,7 +277,7 @@ Public Class AccesoAdministrador : Inherits System.Windows.Forms.Form
     ''' Writes back only keys already present and creates no add entry, so a setting absent from the
     ''' file is never saved. The whole document is rewritten on every close.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As _
+    Private Sub AccesoAdministrador_Closing(ByVal sender As Object, ByVal e As _
        System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim assembly As System.Reflection.Assembly = _
         System.Reflection.Assembly.GetExecutingAssembly

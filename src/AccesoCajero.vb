@@ -264,7 +264,7 @@ Public Class AccesoCajero
         Next
     End Sub
 
-    Private Sub _Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub AccesoCajero_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
 
         'Grabado de cuando se cierra el formulario
         Dim ensamblado As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()

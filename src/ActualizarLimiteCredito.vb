@@ -17,7 +17,7 @@ Public Class ActualizarLimiteCredito
     Dim Color2 As String
 
     ''' <summary>
-    ''' Repaints with the new colours and keeps their names so _Closing can write them to the
+    ''' Repaints with the new colours and keeps their names so ActualizarLimiteCredito_Closing can write them to the
     ''' settings file.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, _
@@ -50,7 +50,7 @@ TopLeftColor.ColorChanged
     ''' Rebuilds the grid style because the description column width depends on the form width.
     ''' Refresh then repaints the gradient at the new size.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub ActualizarLimiteCredito_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Try
             Me.MakeStyleDetalle()
         Catch ex As Exception
@@ -102,7 +102,7 @@ TopLeftColor.ColorChanged
     ''' Writes back only keys that already exist in the file; missing keys are not added. Any state
     ''' other than maximized is saved as "0".
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub ActualizarLimiteCredito_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim ensamblado As System.Reflection.Assembly
         ensamblado = System.Reflection.Assembly.GetExecutingAssembly()
         Dim fi As System.IO.FileInfo
@@ -214,7 +214,7 @@ TopLeftColor.ColorChanged
     ''' placeholder text and selects the amount mode. Configuraciones runs last so the saved window
     ''' state and colours replace the designer defaults.
     ''' </summary>
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ActualizarLimiteCredito_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         AsignarEventos(Me)
         Me.Texto()
         Limpiar()

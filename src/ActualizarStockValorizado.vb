@@ -52,7 +52,7 @@ Public Class ActualizarStockValorizado
 
     End Sub
 
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub ActualizarStockValorizado_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' The gradient is stretched over the whole client area, so any size change needs a full
         ' repaint, not just the newly exposed strip.
         Me.Refresh()
@@ -88,7 +88,7 @@ Public Class ActualizarStockValorizado
         Next
     End Sub
 
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub ActualizarStockValorizado_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim assembly As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
         'se carga el archivo de la configuracion
         Dim file As System.IO.FileInfo = New System.IO.FileInfo(System.IO.Path.GetDirectoryName(assembly.Location) & "\ElriVo.xml")
@@ -255,7 +255,7 @@ Public Class ActualizarStockValorizado
 
     End Sub
 
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ActualizarStockValorizado_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         'Cargamos los controles del formulario con las tradicionales clases del proyecto .
         Texto()

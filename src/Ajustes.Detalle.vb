@@ -440,11 +440,11 @@ Partial Public Class Ajustes
         Nuevo1.Visible = True
         Nuevo2.Visible = False
     End Sub
-    Private Sub _MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Borrar1.MouseMove
+    Private Sub Borrar1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Borrar1.MouseMove
         Borrar1.Visible = False
         Borrar2.Visible = True
     End Sub
-    Private Sub _MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Borrar2.MouseLeave
+    Private Sub Borrar2_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Borrar2.MouseLeave
         Borrar1.Visible = True
         Borrar2.Visible = False
     End Sub

@@ -3,7 +3,7 @@ Partial Public Class Ajustes
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Refresh repaints the gradient. The colour names are kept so _Closing can write them to the
+    ''' Refresh repaints the gradient. The colour names are kept so Ajustes_Closing can write them to the
     ''' settings file.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
@@ -83,7 +83,7 @@ Partial Public Class Ajustes
     ''' This only updates "add" entries that already exist. A form with no entry in the file is
     ''' never saved, because no entry is ever created here.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub Ajustes_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim currentAssem As System.Reflection.Assembly
         currentAssem = System.Reflection.Assembly.GetExecutingAssembly()
         Dim seteo As System.IO.FileInfo
@@ -332,7 +332,7 @@ Partial Public Class Ajustes
         Me.Borrar2.Visible = True
     End Sub
 
-    Private Sub _Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Ajustes_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Texto runs before Limpiar so the tables and labels exist. Configuraciones runs last, so
         ' the saved window state and colours override the defaults.
         AsignarEventos(Me)

@@ -76,7 +76,7 @@ Partial Public Class Ajustes
         End Try
     End Sub
 
-    Private Sub _MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgTarjeta.MouseUp
+    Private Sub dgTarjeta_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgTarjeta.MouseUp
         Try
 
             Dim myDataGrid As DataGrid = CType(sender, DataGrid)

@@ -36,7 +36,7 @@ Public Class AjustesGirosTigo
                                          BottomRightColor.ColorChanged
         Me.Refresh()
 
-        ' These names are what _Closing writes back. They are set only when a picker actually
+        ' These names are what AjustesGirosTigo_Closing writes back. They are set only when a picker actually
         ' changes.
         Me.Color1 = TopLeftColor.Color.Name.ToString()
         Me.Color2 = BottomRightColor.Color.Name.ToString()
@@ -68,7 +68,7 @@ Public Class AjustesGirosTigo
     ''' The gradient depends on the full client size, so the whole form is repainted on every
     ''' resize.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub AjustesGirosTigo_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         Me.Refresh()
     End Sub
 
@@ -110,7 +110,7 @@ Public Class AjustesGirosTigo
     ''' <summary>
     ''' Only keys already present in the file are updated; no new entries are ever added.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub AjustesGirosTigo_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim Asm As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly()
 
         Dim s As String = Asm.Location

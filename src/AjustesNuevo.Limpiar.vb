@@ -10,8 +10,8 @@ Partial Public Class AjustesNuevo
 #Region "VARIOS"
 
     ''' <summary>
-    ''' Repaints the gradient with the new colours and keeps their names for _Closing to save.
-    ''' Color1 and Color2 are assigned only in this handler, and _Closing writes them to the
+    ''' Repaints the gradient with the new colours and keeps their names for AjustesNuevo_Closing to save.
+    ''' Color1 and Color2 are assigned only in this handler, and AjustesNuevo_Closing writes them to the
     ''' settings file as they stand.
     ''' </summary>
     Private Sub ColorChanged( _
@@ -120,7 +120,7 @@ Partial Public Class AjustesNuevo
     ''' keys already exist are updated; missing keys are not created. The whole document is saved
     ''' again even when nothing changed.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, _
+    Private Sub AjustesNuevo_Closing(ByVal sender As Object, _
     ByVal e As System.ComponentModel.CancelEventArgs) _
     Handles Me.Closing
         Dim oAssembly As Assembly = Assembly.GetExecutingAssembly()
@@ -401,7 +401,7 @@ Partial Public Class AjustesNuevo
     ''' Texto must come before Limpiar, because Limpiar clears the tables that Texto's MakeTable
     ''' calls create.
     ''' </summary>
-    Private Sub _Load(ByVal sender As System.Object, _
+    Private Sub AjustesNuevo_Load(ByVal sender As System.Object, _
     ByVal e As System.EventArgs) Handles MyBase.Load
 
         AsignarEventos(Me)

@@ -177,7 +177,7 @@ Partial Public Class AjustesNuevo
 #End Region
 
 #Region " LINEA DOBLE CLICK TARJETA "
-    Private Sub _MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgTarjeta.MouseUp
+    Private Sub dgTarjeta_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgTarjeta.MouseUp
         Try
             Dim grilla As DataGrid = CType(sender, DataGrid)
             Dim hti As DataGrid.HitTestInfo

@@ -58,7 +58,7 @@ Public Class Anular
 
     End Sub
 
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub Anular_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
 
@@ -129,7 +129,7 @@ Public Class Anular
         Next
 
     End Sub
-    Private Sub _Closing(ByVal sender As Object, ByVal e As CancelEventArgs) Handles MyBase.Closing
+    Private Sub Anular_Closing(ByVal sender As Object, ByVal e As CancelEventArgs) Handles MyBase.Closing
         Dim mytransAssembly As Assembly
         Dim fi As FileInfo
         Dim directorio As String

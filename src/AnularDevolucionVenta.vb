@@ -39,7 +39,7 @@ Public Class AnularDevolucionVenta
             End If
         End Try
     End Sub
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub AnularDevolucionVenta_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
     Private Sub AnularDevolucionVenta_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -97,7 +97,7 @@ Public Class AnularDevolucionVenta
             End If
         Next rootnode
     End Sub
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub AnularDevolucionVenta_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim xmlDocu As XmlDocument
         Dim rootnode As XmlNode
         Dim configFile As FileInfo

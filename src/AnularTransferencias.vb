@@ -36,7 +36,7 @@ Public Class AnularTransferencias
         End Try
     End Sub
 
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub AnularTransferencias_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
 
@@ -112,7 +112,7 @@ Public Class AnularTransferencias
             End If
         Next
     End Sub
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub AnularTransferencias_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
 
         Dim objConf As Reflection.Assembly
         Dim objArchivoConfiguracion As IO.FileInfo

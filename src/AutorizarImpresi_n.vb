@@ -25,7 +25,7 @@ Public Class AutorizarImpresión
 
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
-        ' These names are what _Closing writes back to the settings file.
+        ' These names are what AutorizarImpresi_Closing writes back to the settings file.
         color1 = TopLeftColor.Color.Name.ToString
         color2 = BottomRightColor.Color.Name.ToString
     End Sub
@@ -50,7 +50,7 @@ Public Class AutorizarImpresión
     ''' <summary>
     ''' The gradient depends on ClientRectangle, so a resize has to repaint the whole form.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub AutorizarImpresi_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
 
@@ -119,7 +119,7 @@ Public Class AutorizarImpresión
         Next
 
     End Sub
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub AutorizarImpresi_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim ensb As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
         Dim ubicacion As String = ensb.Location
         Dim rutaXML As String = ubicacion

@@ -8,7 +8,7 @@ Public Class Backup
         If Tecla = 27 Then Me.Close()
     End Sub
 
-    Private Sub _Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Backup_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call limpiar()
         Call Texto()
     End Sub
@@ -55,7 +55,7 @@ Public Class Backup
         End If
     End Sub
 
-    Private Sub _Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBackup.Click
+    Private Sub cmdBackup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBackup.Click
         ' Direccion is taken from TextBox3, which holds either a typed path or the folder
         ' picked in the dialog. An empty path makes Directory.Exists return
         ' False.

@@ -105,7 +105,7 @@ Public Class BuscadoresGrilla
             If nodo.Name = "add" Then
                 If nodo.Attributes.GetNamedItem("key").Value = "BuscarCodigo" Then
                     ' "2" selects code mode and "1" selects description mode, the same values
-                    ' written back in _Closing.
+                    ' written back in BuscadoresGrilla_Closing.
                     If nodo.Attributes.GetNamedItem("value").Value = "2" Then
                         selectCodigo = True
                     End If
@@ -126,7 +126,7 @@ Public Class BuscadoresGrilla
 
     End Sub
 
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub BuscadoresGrilla_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         ' The caller gets OK only after a row was chosen. Escape clears encontrado first, so it
         ' always returns Cancel.
         If encontrado = True Then
@@ -167,14 +167,14 @@ Public Class BuscadoresGrilla
         doc.Save(archivoConfig.FullName)
     End Sub
 
-    Private Sub _KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub BuscadoresGrilla_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.Escape Then
             encontrado = False
             Me.Close()
         End If
     End Sub
 
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub BuscadoresGrilla_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         'Se hace para crear los elementos del degrade y no se vea obsoleta
         Me.Refresh()
     End Sub
@@ -232,7 +232,7 @@ Public Class BuscadoresGrilla
 
     End Sub
 
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub BuscadoresGrilla_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Limpiar()
         Texto()
         'Entra a hacer consultas si selecciono una caracter antes que se abriera esta ventana.
@@ -663,7 +663,7 @@ Public Class BuscadoresGrilla
     ''' CheckedChanged also fires for the button that loses the check, so switching mode runs the
     ''' load for both buttons.
     ''' </summary>
-    Private Sub _CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles opCodigo.CheckedChanged, optCampo1.CheckedChanged, optCampo2.CheckedChanged, optCampo3.CheckedChanged, optCampo4.CheckedChanged, opDescripcion.CheckedChanged
+    Private Sub opCodigo_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles opCodigo.CheckedChanged, optCampo1.CheckedChanged, optCampo2.CheckedChanged, optCampo3.CheckedChanged, optCampo4.CheckedChanged, opDescripcion.CheckedChanged
         CargarGrillaRegistros()
     End Sub
 

@@ -48,7 +48,7 @@ Public Class BuscadoresGrilla2
     End Sub
 
     ''' <summary>
-    ''' Color1 and Color2 are set only here, and _Closing saves them.
+    ''' Color1 and Color2 are set only here, and BuscadoresGrilla2_Closing saves them.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
 
@@ -113,7 +113,7 @@ Public Class BuscadoresGrilla2
     ''' DialogResult comes only from encontrado, whichever way the form was closed. The search
     ''' option and colours are then written back to ElriVo.xml.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub BuscadoresGrilla2_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         If encontrado Then
             Me.DialogResult = DialogResult.OK
         Else
@@ -146,13 +146,13 @@ Public Class BuscadoresGrilla2
         Next
         myXmlDocument.Save(myFile.FullName)
     End Sub
-    Private Sub _KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
+    Private Sub BuscadoresGrilla2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         If e.KeyCode = Keys.Escape Then
             encontrado = False
             Me.Close()
         End If
     End Sub
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub BuscadoresGrilla2_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' Repaints so the gradient covers the new size.
         Me.Refresh()
     End Sub
@@ -222,7 +222,7 @@ Public Class BuscadoresGrilla2
     End Sub
 
 
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub BuscadoresGrilla2_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Limpiar()
         Me.Texto() 'Pasar los nombres correctos. 
@@ -668,7 +668,7 @@ Public Class BuscadoresGrilla2
         Label2.Text = dgResultado.CurrentRowIndex + 1 & "  de " & dtResultado.Rows.Count
     End Sub
 
-    Private Sub _CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles opDescripcion.CheckedChanged, opCodigo.CheckedChanged, optCampo1.CheckedChanged, optCampo2.CheckedChanged, optCampo3.CheckedChanged, optCampo4.CheckedChanged
+    Private Sub opDescripcion_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles opDescripcion.CheckedChanged, opCodigo.CheckedChanged, optCampo1.CheckedChanged, optCampo2.CheckedChanged, optCampo3.CheckedChanged, optCampo4.CheckedChanged
         CargarGrillaRegistros()
     End Sub
 

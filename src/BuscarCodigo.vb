@@ -396,7 +396,7 @@ Public Class BuscarCodigo
     ''' All three lists hold the same rows in the same order, so one shared index keeps description,
     ''' numeric code and code on the same record.
     ''' </summary>
-    Private Sub _SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstDetalle1.SelectedIndexChanged, lstDetalle2.SelectedIndexChanged
+    Private Sub lstDetalle1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstDetalle1.SelectedIndexChanged, lstDetalle2.SelectedIndexChanged
         On Error Resume Next
         lstDetalle1.SelectedIndex = sender.selectedindex
 
@@ -412,7 +412,7 @@ Public Class BuscarCodigo
         End If
     End Sub
 
-    Private Sub _Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstDetalle1.Click, lstDetalle2.Click
+    Private Sub lstDetalle1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstDetalle1.Click, lstDetalle2.Click
         ' Copying the clicked value reruns the search and sets encontrado, so a later Enter or
         ' double-click counts as a match.
         txtBuscar.Text = sender.SelectedValue

@@ -275,7 +275,7 @@ Public Class BuscarCuenta
     ''' <summary>
     ''' FindString is a case-insensitive prefix match that returns the first matching index, or -1.
     ''' Only the list for the checked order is searched, so encontrado reflects that list alone.
-    ''' Selecting the match syncs the other lists through _SelectedIndexChanged.
+    ''' Selecting the match syncs the other lists through lstDetalle2_SelectedIndexChanged.
     ''' </summary>
     Private Sub FindMyString(ByVal searchString As String)
 
@@ -316,7 +316,7 @@ Public Class BuscarCuenta
 
     ''' <summary>
     ''' Fills the four lists in lockstep, one entry per row in each. Row i in every list is the same
-    ''' account, and _SelectedIndexChanged and ResultadoBusqueda rely on this. A DBNull in any
+    ''' account, and lstDetalle2_SelectedIndexChanged and ResultadoBusqueda rely on this. A DBNull in any
     ''' column fails the String assignment. The Finally still closes the reader, and rows already
     ''' added stay in the lists.
     ''' </summary>
@@ -379,7 +379,7 @@ Public Class BuscarCuenta
     ''' Copies the sender's row index to all four lists. The lists already at that index raise no
     ''' further event, so this does not recurse. lstDetalle4 is hidden and holds the account code.
     ''' </summary>
-    Private Sub _SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstDetalle2.SelectedIndexChanged, lstDetalle1.SelectedIndexChanged, lstDetalle3.SelectedIndexChanged
+    Private Sub lstDetalle2_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstDetalle2.SelectedIndexChanged, lstDetalle1.SelectedIndexChanged, lstDetalle3.SelectedIndexChanged
         lstDetalle1.SelectedIndex = sender.selectedindex
         lstDetalle2.SelectedIndex = sender.SelectedIndex
         lstDetalle3.SelectedIndex = sender.SelectedIndex
@@ -398,7 +398,7 @@ Public Class BuscarCuenta
     ''' Putting the clicked text in the search box runs FindMyString through TextChanged. encontrado
     ''' therefore depends on whether that text matches in the list of the checked order.
     ''' </summary>
-    Private Sub _Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstDetalle1.Click, lstDetalle3.Click, lstDetalle2.Click
+    Private Sub lstDetalle1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstDetalle1.Click, lstDetalle3.Click, lstDetalle2.Click
         txtBuscarCodigo.Text = sender.SelectedItem
         txtBuscarCodigo.Focus()
     End Sub
@@ -424,7 +424,7 @@ Public Class BuscarCuenta
 
     ''' <summary>
     ''' Arrow keys in the search box move through lstDetalle1 only. The other lists follow through
-    ''' _SelectedIndexChanged. With no selection (index -1), Down goes to row 0 and Up does nothing.
+    ''' lstDetalle2_SelectedIndexChanged. With no selection (index -1), Down goes to row 0 and Up does nothing.
     ''' </summary>
     Private Sub txtBuscarCodigo_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtBuscarCodigo.KeyUp
         If e.KeyCode = Keys.Up Then

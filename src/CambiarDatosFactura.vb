@@ -23,7 +23,7 @@ Public Class CambiarDatosFactura
 
 #End Region
     ''' <summary>
-    ''' Refresh repaints the gradient and keeps the colour names. _Closing stores the current colours.
+    ''' Refresh repaints the gradient and keeps the colour names. CambiarDatosFactura_Closing stores the current colours.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) _
     Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
@@ -57,7 +57,7 @@ Public Class CambiarDatosFactura
         End Try
     End Sub
 
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub CambiarDatosFactura_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
 
@@ -153,7 +153,7 @@ Public Class CambiarDatosFactura
     ''' Only entries that already exist are rewritten. No key is added, and the whole file is saved
     ''' back.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub CambiarDatosFactura_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim oAsm As System.Reflection.Assembly
         oAsm = System.Reflection.Assembly.GetExecutingAssembly()
         Dim Fi As System.IO.FileInfo = New FileInfo(System.IO.Path.GetDirectoryName(oAsm.Location) + "\ElriVo.xml")

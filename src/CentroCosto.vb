@@ -16,7 +16,7 @@ Public Class CentroCosto
     Dim Color1, Color2 As String
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
-        ' _Closing writes the current colour names to the settings file. Configuraciones
+        ' CentroCosto_Closing writes the current colour names to the settings file. Configuraciones
         ' reads them back by name, or as ARGB hex for colours without a name.
         Me.Color1 = TopLeftColor.Color.Name.ToString
         Me.Color2 = BottomRightColor.Color.Name.ToString
@@ -37,7 +37,7 @@ Public Class CentroCosto
         End Try
     End Sub
 
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub CentroCosto_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' Refresh repaints the whole client area, so the diagonal gradient is drawn again over the
         ' new size.
         Me.Refresh()
@@ -84,7 +84,7 @@ Public Class CentroCosto
         Next
     End Sub
 
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub CentroCosto_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim dg As System.Reflection.Assembly
         Dim fiArchivos As System.IO.FileInfo
         Dim xmldoc As System.Xml.XmlDocument
@@ -221,7 +221,7 @@ Public Class CentroCosto
         AddHandler Me.KeyPress, AddressOf Salir
     End Sub
 
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub CentroCosto_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Limpiar()
         AsignarEventos(Me)
         ' Texto must run before VerificarDatos because it creates dtCodigo and dtDescripcion, and

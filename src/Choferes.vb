@@ -34,7 +34,7 @@ Public Class Choferes
     ''' <summary>
     ''' Repainting on resize stretches the gradient to the new client area.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub Choferes_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         Me.Refresh()
     End Sub
     ''' <summary>
@@ -74,7 +74,7 @@ Public Class Choferes
     ''' Only "add" entries that already exist are rewritten; no entry is created. The file is saved
     ''' on every close.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub Choferes_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim miAssembly As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
         Dim Ruta As String = miAssembly.Location
         Dim RutaCarpeta As String = Ruta
@@ -209,7 +209,7 @@ Public Class Choferes
     ''' Texto must run before VerificarDatos, because it creates dtCodigo and dtDescripcion.
     ''' HabilitarBotones puts the form in browse state before the first record is shown.
     ''' </summary>
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub Choferes_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Call Limpiar()
         AsignarEventos(Me)
         Call Texto()

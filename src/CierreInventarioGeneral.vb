@@ -24,7 +24,7 @@ Public Class CierreInventarioGeneral
     End Sub
 
     ''' <summary>
-    ''' Color1 and Color2 are only assigned here; _Closing writes the current colours instead.
+    ''' Color1 and Color2 are only assigned here; CierreInventarioGeneral_Closing writes the current colours instead.
     ''' Refresh repaints the gradient with the new colours.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
@@ -91,7 +91,7 @@ Public Class CierreInventarioGeneral
     ''' Rewrites only entries that already exist in the file and never adds new ones, then saves the
     ''' whole document back.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub CierreInventarioGeneral_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim MiAsem As Assembly = Assembly.GetExecutingAssembly
         Dim exePath As String = MiAsem.Location
         Dim CarpetaAct As String = exePath
@@ -179,7 +179,7 @@ Public Class CierreInventarioGeneral
         If KeyAscii = 0 Then e.Handled = True
     End Sub
 
-    Private Sub _KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Fecha1.KeyPress
+    Private Sub Fecha1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Fecha1.KeyPress
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
         Select Case KeyAscii
             Case Keys.Enter
@@ -200,7 +200,7 @@ Public Class CierreInventarioGeneral
         End Select
     End Sub
 
-    Private Sub _KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Fecha1.KeyDown
+    Private Sub Fecha1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Fecha1.KeyDown
         Select Case e.KeyCode
             Case Is = Keys.Up
                 Me.TextBox2.Focus()
@@ -218,7 +218,7 @@ Public Class CierreInventarioGeneral
         Mensaje(Principal.funcion.validacion_codigo_tabla_dependiente(Me.cmdCierre, Me.TextBox2, Me.Label5, "CODSUCURSAL", "SUCURSAL", "DESSUCURSAL", "NUMSUCURSAL", Principal.EmpCodigo))
     End Sub
 
-    Private Sub _Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Fecha1.Validated
+    Private Sub Fecha1_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Fecha1.Validated
         Mensaje(Me.Fecha1.Mensaje)
     End Sub
 

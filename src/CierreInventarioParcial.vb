@@ -15,7 +15,7 @@ Public Class CierreInventarioParcial
 #End Region
     Dim Color1, Color2 As String
     Private Sub ColorChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
-        ' Refresh repaints the gradient with the new colour. The colour names are kept so _Closing
+        ' Refresh repaints the gradient with the new colour. The colour names are kept so CierreInventarioParcial_Closing
         ' can write them back to the settings file.
         Refresh()
         Color1 = TopLeftColor.Color.Name.ToString
@@ -77,7 +77,7 @@ Public Class CierreInventarioParcial
     ''' Rewrites the same file on every close. Only keys that already exist are updated; missing
     ''' keys are never added.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub CierreInventarioParcial_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim AppPath, PathElrivo As String
         Dim App As System.Reflection.Assembly
         App = App.GetExecutingAssembly
@@ -167,7 +167,7 @@ Public Class CierreInventarioParcial
 
     End Sub
 
-    Private Sub _KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Fecha1.KeyPress
+    Private Sub Fecha1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Fecha1.KeyPress
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
         If KeyAscii = 13 Then cmdCierre.Focus()
 
@@ -186,7 +186,7 @@ Public Class CierreInventarioParcial
                 Fecha1.Focus()
         End Select
     End Sub
-    Private Sub _KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Fecha1.KeyDown
+    Private Sub Fecha1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Fecha1.KeyDown
         Select Case e.KeyCode
             Case Keys.Up
                 TextBox2.Focus()
@@ -205,7 +205,7 @@ Public Class CierreInventarioParcial
 
 
     End Sub
-    Private Sub _Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Fecha1.Validated
+    Private Sub Fecha1_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Fecha1.Validated
         Principal.Mensaje(Fecha1.Mensaje)
     End Sub
 

@@ -31,7 +31,7 @@ Public Class CierreTicket
         End Try
     End Sub
 
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub CierreTicket_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
 
@@ -62,7 +62,7 @@ Public Class CierreTicket
             End If
         Next
     End Sub
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub CierreTicket_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim ensamblado As Assembly = Assembly.GetExecutingAssembly
         Dim archXML As System.IO.FileInfo
         Dim xmlelemento As System.Xml.XmlNode

@@ -44,7 +44,7 @@ Public Class Circuito
             End If
         End Try
     End Sub
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub Circuito_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' Repaints the whole form so the diagonal gradient is redrawn across the new size, not
         ' only the exposed strip.
         Me.Refresh()
@@ -78,7 +78,7 @@ Public Class Circuito
             End If
         Next
     End Sub
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub Circuito_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim Ensamblado As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
         Dim Archivo As IO.FileInfo = New IO.FileInfo(IO.Path.GetDirectoryName(Ensamblado.Location) & "\ElriVo.xml")
         Dim XmlDoc As System.Xml.XmlDocument = New System.Xml.XmlDocument()
@@ -204,7 +204,7 @@ Public Class Circuito
         AddHandler Me.KeyPress, AddressOf Salir
 
     End Sub
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Circuito_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Limpiar()
         AsignarEventos(Me)
         ' Texto creates dtCodigo and dtDescripcion, so it must run before VerificarDatos and

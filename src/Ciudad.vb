@@ -58,7 +58,7 @@ Public Class Ciudad
     ''' A full repaint is needed because the gradient depends on the whole client size. Without it
     ''' only the newly exposed strip would be painted.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub Ciudad_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
     ''' <summary>
@@ -99,7 +99,7 @@ Public Class Ciudad
     ''' Only keys that already exist in the file are updated; none are added. The whole file is
     ''' saved back on every close.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub Ciudad_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim Asm As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
         Dim AsmPath As String = Asm.Location
         Dim AsmDir As String = AsmPath
@@ -246,7 +246,7 @@ Public Class Ciudad
     ''' Order matters. Texto creates the tables, and VerificarDatos runs last because CargarDatos
     ''' starts True, so it loads the list and shows the first record.
     ''' </summary>
-    Private Sub _Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Ciudad_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Texto()
         Limpiar()
         AsignarEventos(Me)

@@ -21,7 +21,7 @@ Partial Public Class ClienteGirosR
     Dim Color2 As String
 
     ''' <summary>
-    ''' Color1 and Color2 are filled only here, and _Closing writes them back to the settings file.
+    ''' Color1 and Color2 are filled only here, and ClienteGirosR_Closing writes them back to the settings file.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Refresh()
@@ -48,7 +48,7 @@ Partial Public Class ClienteGirosR
         End Try
     End Sub
 
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub ClienteGirosR_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' The gradient is stretched over the whole client area, so a resize must repaint all of
         ' it.
         Refresh()
@@ -106,7 +106,7 @@ Partial Public Class ClienteGirosR
     ''' Runs on every close, including Cancel and Escape. It updates only entries that already exist
     ''' and never adds missing keys, then rewrites the whole file.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub ClienteGirosR_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim Executable As Reflection.Assembly
         'path del archivo Configuracion 
         Dim RutaArchivo As System.IO.FileInfo

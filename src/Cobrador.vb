@@ -20,7 +20,7 @@ Partial Public Class Cobrador
     Dim dtDescripcion As DataTable
 
     ''' <summary>
-    ''' Repaints the gradient and keeps the colour names. _Closing writes the current colour names to the file.
+    ''' Repaints the gradient and keeps the colour names. Cobrador_Closing writes the current colour names to the file.
     ''' Configuraciones reads them back with ColorGuardado. Color1 and Color2 stay Nothing until a
     ''' colour is changed.
     ''' </summary>
@@ -55,7 +55,7 @@ Partial Public Class Cobrador
     ''' <summary>
     ''' The gradient depends on the client size, so the whole background is redrawn on resize.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub Cobrador_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
 
@@ -106,7 +106,7 @@ Partial Public Class Cobrador
     ''' Rewrites only keys that already exist in ElriVo.xml and never adds new ones. WindowState 2
     ''' is Maximized.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub Cobrador_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim Assembly1 As System.Reflection.Assembly
         Assembly1 = System.Reflection.Assembly.GetExecutingAssembly()
         Dim Fil As IO.FileInfo
@@ -241,7 +241,7 @@ Partial Public Class Cobrador
     ''' Order matters: Texto creates the tables and adds the Esc handler before Configuraciones and
     ''' VerificarDatos use them.
     ''' </summary>
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Cobrador_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Limpiar()
         Principal.AsignarEventos(Me)
         Texto()

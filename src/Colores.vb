@@ -54,7 +54,7 @@ Public Class Colores
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
 
         Me.Refresh()
-        ' These names are what _Closing stores under the Color1 and Color2 keys. Configuraciones
+        ' These names are what Colores_Closing stores under the Color1 and Color2 keys. Configuraciones
         ' reads them back by name, or as ARGB hex for colours without a known name.
         Me.Color1 = TopLeftColor.Color.Name.ToString
         Me.Color2 = BottomRightColor.Color.Name.ToString
@@ -84,7 +84,7 @@ Public Class Colores
     ''' <summary>
     ''' The gradient is stretched over ClientRectangle, so every resize needs a full repaint.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub Colores_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         Me.Refresh()
     End Sub
 
@@ -134,7 +134,7 @@ Public Class Colores
     ''' Only entries that already exist are updated. Keys absent from the file are never created, so
     ''' their settings are not kept.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub Colores_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim ASSEMBLY As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly()
         Dim Ruta As String = ASSEMBLY.Location
         Dim dirViewer As String = Ruta
@@ -279,7 +279,7 @@ Public Class Colores
     ''' Texto creates dtCodigo and dtDescripcion, and VerificarDatos needs them, so Texto must run
     ''' first.
     ''' </summary>
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Colores_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call Limpiar()
         AsignarEventos(Me)
         Me.Texto()

@@ -7,7 +7,7 @@ Partial Public Class ComprasFormaPago
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Keeps the colour names for _Closing to write back. The refresh repaints the gradient with
+    ''' Keeps the colour names for ComprasFormaPago_Closing to write back. The refresh repaints the gradient with
     ''' the new colours.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
@@ -33,14 +33,14 @@ Partial Public Class ComprasFormaPago
         End Try
     End Sub
 
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub ComprasFormaPago_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         ' The gradient depends on ClientRectangle, so a resize must repaint it.
         Me.Refresh()
     End Sub
 
     ''' <summary>
     ''' Reads the gradient colours from ElriVo.xml next to the executing assembly. A missing file
-    ''' or missing configuration/Usuario element throws here and aborts _Load.
+    ''' or missing configuration/Usuario element throws here and aborts ComprasFormaPago_Load.
     ''' </summary>
     Private Sub Configuraciones()
         Dim Assembly As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
@@ -71,7 +71,7 @@ Partial Public Class ComprasFormaPago
     ''' Updates only "add" entries whose keys already exist; no new keys are created. The file is
     ''' rewritten on every close.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub ComprasFormaPago_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         e.Cancel = False
         Dim Assembly As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
         Dim dirName As String = Assembly.Location.ToString
@@ -170,7 +170,7 @@ Partial Public Class ComprasFormaPago
     ''' Order matters here. The colours load first, the tables must exist before the Cargar calls
     ''' fill them, and decimals are set before amounts are loaded.
     ''' </summary>
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ComprasFormaPago_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Configuraciones()
         MakeTableFormaPago()
         MakeTableCheque()

@@ -70,7 +70,7 @@ Partial Public Class ComprasTipoGasto
             If Not brush Is Nothing Then brush.Dispose()
         End Try
     End Sub
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub ComprasTipoGasto_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' The gradient spans the whole client area, so the form is repainted on each resize.
         Me.Refresh()
     End Sub
@@ -103,7 +103,7 @@ Partial Public Class ComprasTipoGasto
             End If
         Next nodo
     End Sub
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub ComprasTipoGasto_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim execAssembly As System.Reflection.Assembly
         Dim Ruta As String
         Dim FI As System.IO.FileInfo
@@ -197,7 +197,7 @@ Partial Public Class ComprasTipoGasto
         AddHandler Me.KeyPress, AddressOf Salir
     End Sub
 
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ComprasTipoGasto_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         AsignarEventos(Me)
         Configuraciones()
         ' Decimals are set before any amount is loaded, since CargarDetalle and Totales format

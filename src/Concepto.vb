@@ -15,7 +15,7 @@ Public Class Concepto
     Dim Color2 As String
 
     ''' <summary>
-    ''' The colour names are kept as strings so that _Closing can write them to the settings file,
+    ''' The colour names are kept as strings so that Concepto_Closing can write them to the settings file,
     ''' and Configuraciones reads them back with ColorGuardado.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As System.Object, ByVal e As EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
@@ -47,7 +47,7 @@ Public Class Concepto
     ''' <summary>
     ''' Redraw the whole window so the gradient spans the new size.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub Concepto_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
         Refresh()
     End Sub
     ''' <summary>
@@ -104,7 +104,7 @@ Public Class Concepto
     ''' Only existing "add" entries with matching keys are updated; keys missing from the file are
     ''' not created.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub Concepto_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
 
         Dim appAssembly As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
         Dim directorioApplicacion As String = appAssembly.Location
@@ -255,7 +255,7 @@ Public Class Concepto
     ''' Texto must run before VerificarDatos because it creates the tables that VerificarDatos
     ''' fills.
     ''' </summary>
-    Private Sub _Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Concepto_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Call Limpiar()
         Call AsignarEventos(Me)

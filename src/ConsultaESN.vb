@@ -42,7 +42,7 @@ Public Class ConsultaESN
 
     End Sub
 
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub ConsultaESN_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
 
@@ -91,7 +91,7 @@ Public Class ConsultaESN
 
     End Sub
 
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub ConsultaESN_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
         Dim A As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
         Dim Arch As String = A.Location
@@ -192,7 +192,7 @@ Public Class ConsultaESN
         AddHandler Me.KeyPress, AddressOf Salir
     End Sub
 
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ConsultaESN_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         texto()
         limpiar()
         Principal.AsignarEventos(Me)

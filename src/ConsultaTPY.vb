@@ -50,7 +50,7 @@ Public Class ConsultaTPY
             End If
         End Try
     End Sub
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub ConsultaTPY_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Refresh()
     End Sub
     Private Sub Configuraciones()
@@ -82,7 +82,7 @@ Public Class ConsultaTPY
             End If
         Next
     End Sub
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub ConsultaTPY_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
         Dim MiAssembly As [Assembly] = [Assembly].GetExecutingAssembly()
         Dim MiPath As String = MiAssembly.Location
@@ -187,7 +187,7 @@ Public Class ConsultaTPY
     '     M E T O D O    L O A D
     '----------------------------------------
 
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ConsultaTPY_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call texto()
         Call limpiar()
         AsignarEventos(Me)

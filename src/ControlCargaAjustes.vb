@@ -21,7 +21,7 @@ Public Class ControlCargaAjustes
     Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Refresh() ' Trigger a repaint when the user selects a color
 
-        ' The names are kept so _Closing can write them to the file and Configuraciones can read
+        ' The names are kept so ControlCargaAjustes_Closing can write them to the file and Configuraciones can read
         ' them back with ColorGuardado.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
@@ -68,7 +68,7 @@ Public Class ControlCargaAjustes
     ''' The gradient is sized to the client area, so a resize must repaint all of it, not only the
     ''' newly exposed part.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub ControlCargaAjustes_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
 
         Me.Refresh()
 
@@ -122,7 +122,7 @@ Public Class ControlCargaAjustes
     ''' Writes back only keys that already exist in the file; absent keys are not added. The whole
     ''' document is saved on every close.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub ControlCargaAjustes_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim Archivos As Reflection.Assembly
         Dim myFile As IO.FileInfo
         Dim Carpeta As String
@@ -247,7 +247,7 @@ Public Class ControlCargaAjustes
 
     End Sub
 
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ControlCargaAjustes_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' The order matters. Limpiar sets Fecha2 to today before MonedaPredeterminada reads the
         ' rate for that date. Then texto replaces the designer texts. Configuraciones runs last,

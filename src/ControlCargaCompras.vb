@@ -40,7 +40,7 @@ Public Class ControlCargaCompras
 
 	End Sub
 
-	Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+	Private Sub ControlCargaCompras_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
 		' The gradient depends on the client size, so the whole area is repainted.
 		Me.Refresh()
 	End Sub
@@ -78,7 +78,7 @@ Public Class ControlCargaCompras
 		Next element
 
 	End Sub
-	Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+	Private Sub ControlCargaCompras_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
 		Dim oAssembly As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
 		Dim lnStrAssembly As String = oAssembly.Location
@@ -203,16 +203,16 @@ Public Class ControlCargaCompras
 		Tool.SetToolTip(cmdMostrar, "Muestra el Informe")
 		cmdLimpiar.Text = "&Limpiar"
 		Tool.SetToolTip(cmdLimpiar, "Limpia todos los criterios de seleccion")
-		' The handler is attached once per load, since texto runs only from _Load.
+		' The handler is attached once per load, since texto runs only from ControlCargaCompras_Load.
 		AddHandler Me.KeyPress, AddressOf Salir
 	End Sub
 
-	Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+	Private Sub ControlCargaCompras_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 		AsignarEventos(Me)
 		Limpiar()
 		texto()
 
-		' This runs last in _Load, so saved window state and colours apply after the fields are
+		' This runs last in ControlCargaCompras_Load, so saved window state and colours apply after the fields are
 		' reset.
 		Configuraciones()
 

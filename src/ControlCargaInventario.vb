@@ -32,7 +32,7 @@ Public Class ControlCargaInventario
 
     ''' <summary>
     ''' Refresh repaints the whole gradient with the new colour. Color1 and Color2 are only assigned
-    ''' here, and they are the values _Closing writes back to the settings file.
+    ''' here, and they are the values ControlCargaInventario_Closing writes back to the settings file.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) _
      Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
@@ -75,7 +75,7 @@ Public Class ControlCargaInventario
     ''' The gradient depends on the client rectangle, so a resize must repaint everything. Otherwise
     ''' only newly exposed strips would be redrawn and the bands would not line up.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub ControlCargaInventario_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
 #Region "Configuraciones"
@@ -126,7 +126,7 @@ Public Class ControlCargaInventario
     ''' Writes the current window state and colours into the same add entries Configuraciones reads,
     ''' then saves the whole file. Keys that are not already in the file are not created.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub ControlCargaInventario_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         'necesitamos la referencia a la info del assembly
         'cuando ejecutamos un proyecto windows form desde la consola
         '(por ejemplo cuando NO usamos Visual Studio) la propiedad
@@ -222,7 +222,7 @@ Public Class ControlCargaInventario
 
     End Sub
     ''' <summary>
-    ''' Sets the captions and attaches the Escape handler. It is called only from _Load; a second
+    ''' Sets the captions and attaches the Escape handler. It is called only from ControlCargaInventario_Load; a second
     ''' call would attach Salir again.
     ''' </summary>
     Sub texto()
@@ -256,7 +256,7 @@ Public Class ControlCargaInventario
     ''' Limpiar runs before Configuraciones, so the saved window state and colours are applied after
     ''' the fields are filled.
     ''' </summary>
-    Private Sub _Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ControlCargaInventario_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         AsignarEventos(Me)
         Limpiar()
         texto()

@@ -37,7 +37,7 @@ Public Class ControlRentabilidad
     Private GuardaDw As Integer
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         ' Repaints at once so the gradient shows the new colour. The names stored below are what
-        ' _Closing writes back.
+        ' ControlRentabilidad_Closing writes back.
         Refresh()
         color1 = TopLeftColor.Color.Name.ToString
         color2 = BottomRightColor.Color.Name.ToString
@@ -64,7 +64,7 @@ Public Class ControlRentabilidad
             If br IsNot Nothing Then br.Dispose()
         End Try
     End Sub
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub ControlRentabilidad_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' Without a full repaint, only the newly exposed strip would be painted, and the gradient
         ' would not stretch to the new size.
         Refresh()
@@ -113,7 +113,7 @@ Public Class ControlRentabilidad
     ''' Writes the window state and colour names back into existing keys only. A key that is not
     ''' already in the file is never created.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub ControlRentabilidad_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim assem As System.Reflection.Assembly
         Dim archivoNombre As String
         Dim archivo As System.IO.FileInfo
@@ -236,7 +236,7 @@ Public Class ControlRentabilidad
         Me.Tool.SetToolTip(cmdLimpiar, "Limpia todos los criterios de seleccion")
         AddHandler MyBase.KeyPress, AddressOf Salir
     End Sub
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ControlRentabilidad_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Events are wired before Limpiar sets values. Configuraciones runs last so the saved
         ' window state and colours win over the defaults.
         Call Principal.AsignarEventos(Me)

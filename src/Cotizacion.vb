@@ -56,7 +56,7 @@ Public Class Cotizacion
         End Try
     End Sub
 
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub Cotizacion_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
 
         ' Repaints everything so the gradient stretches over the new client area, instead of
         ' redrawing only the exposed strip.
@@ -112,7 +112,7 @@ Public Class Cotizacion
     Private dtCodigo As DataTable
     Private dtCotizacion As DataTable
 
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub Cotizacion_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim myAssembly As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
 
         Dim strAssemblyLocation As String
@@ -235,7 +235,7 @@ Public Class Cotizacion
     End Sub
 
     ''EVENTOS PRINCIPALES DEL FORM "LOAD"
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Cotizacion_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Principal.AsignarEventos(Me)
         Me.Texto()
 

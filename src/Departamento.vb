@@ -55,7 +55,7 @@ Public Class Departamento
     ''' The gradient is stretched over ClientRectangle, so the whole background must be repainted
     ''' whenever the size changes, not only the newly exposed strip.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Resize
+    Private Sub Departamento_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Resize
         ' Call refresh to throw off the Paint event to repaint our background
         Me.Refresh()
     End Sub
@@ -93,7 +93,7 @@ Public Class Departamento
     ''' <summary>
     ''' Writes back only entries that already exist in the file; no new keys are added.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub Departamento_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
 
         Dim ensamblado As [Assembly] = [Assembly].GetExecutingAssembly()
         Dim v As String = ensamblado.Location
@@ -231,7 +231,7 @@ Public Class Departamento
         ' Texto runs once per Load. Calling it again would attach Salir a second time.
         AddHandler Me.KeyPress, AddressOf Salir
     End Sub
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Departamento_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Texto must run first, because Limpiar and VerificarDatos use the tables it creates.
         Texto()
         Limpiar()

@@ -42,7 +42,7 @@ Public Class DescuentoClienteProducto
     ''' <summary>
     ''' The gradient depends on ClientRectangle, so every resize must repaint it.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub DescuentoClienteProducto_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
     Private Sub Configuraciones()
@@ -90,7 +90,7 @@ Public Class DescuentoClienteProducto
         End With
     End Sub
 
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub DescuentoClienteProducto_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim fileName As [String] = System.Reflection.Assembly.GetExecutingAssembly.Location
         Dim UnDir As [String] = fileName
         UnDir = System.IO.Path.GetDirectoryName(fileName)
@@ -208,7 +208,7 @@ Public Class DescuentoClienteProducto
     End Sub
     Private Sub Texto()
 
-        ' Both tables are created here, before _Load calls VerificarDatos. Without them, the
+        ' Both tables are created here, before DescuentoClienteProducto_Load calls VerificarDatos. Without them, the
         ' Rows.Clear calls in VerificarDatos and AsignarDataBinds would hit Nothing.
         dtCodigo = New DataTable("CODIGO")
         dtDescripcion = New DataTable("DESCRIPCION")
@@ -245,7 +245,7 @@ Public Class DescuentoClienteProducto
 
     End Sub
 
-    Private Sub _Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub DescuentoClienteProducto_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' Texto must run before VerificarDatos. VerificarDatos then shows the first entry of the
         ' company's list.

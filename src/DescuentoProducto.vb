@@ -50,7 +50,7 @@ Public Class DescuentoProducto
         End Try
     End Sub
 
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub DescuentoProducto_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' The gradient is sized to ClientRectangle, so any resize must repaint the whole
         ' background.
         Me.Refresh()
@@ -96,7 +96,7 @@ Public Class DescuentoProducto
     ''' Writes back only into add nodes that already exist; no new keys are created. The colours
     ''' written are the names last captured by ColorChanged.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub DescuentoProducto_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim asm As Assembly = Assembly.GetExecutingAssembly()
         Dim path As String = asm.Location
         Dim dirPath As String = path
@@ -174,7 +174,7 @@ Public Class DescuentoProducto
     Private Sub VerificarDatos()
         If CargarDatos = True Then
             ' dtCodigo must already exist, so Texto has to run before the first VerificarDatos in
-            ' _Load.
+            ' DescuentoProducto_Load.
             Dim posicion As Integer = BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             Me.dtCodigo = Me.sentDescuentoProducto.DsRecorrerCodigo(EmpCodigo)
@@ -213,7 +213,7 @@ Public Class DescuentoProducto
         AddHandler KeyPress, AddressOf Salir
     End Sub
 
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub DescuentoProducto_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Limpiar()
         AsignarEventos(Me)
         Me.Texto()

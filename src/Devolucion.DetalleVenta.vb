@@ -234,7 +234,7 @@ Partial Public Class Devolucion
         Next
     End Sub
 
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub Devolucion_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim asm As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
         Dim archivo As IO.FileInfo
         Dim nodo As Xml.XmlNode

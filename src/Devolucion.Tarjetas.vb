@@ -194,7 +194,7 @@ Partial Public Class Devolucion
 
     End Sub
 
-    Private Sub _KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
+    Private Sub Devolucion_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         If e.Control = True And e.Alt = True And e.KeyCode = Keys.C Then
             Dim Calculadora As New Process
             Calculadora.StartInfo.FileName = "calc.exe"

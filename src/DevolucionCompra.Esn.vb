@@ -26,7 +26,7 @@ Partial Public Class DevolucionCompra
     ''' F2, F3 and F4 open the range, ESN and SIM card panels. Each one first disables the other
     ''' panels.
     ''' </summary>
-    Private Sub _KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub DevolucionCompra_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.F2 Then
             If e.KeyCode = Keys.F2 Then
                 DeshabilitarPaneles()

@@ -4,7 +4,7 @@ Partial Public Class DevolucionCompra
     Inherits System.Windows.Forms.Form
 
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
-        ' _Closing writes these strings to the settings file. What is kept is Color.Name, which
+        ' DevolucionCompra_Closing writes these strings to the settings file. What is kept is Color.Name, which
         ' Configuraciones reads back with ColorGuardado.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
@@ -28,7 +28,7 @@ Partial Public Class DevolucionCompra
         End Try
     End Sub
 
-    Private Sub _Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub DevolucionCompra_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
         ' Any failure while rebuilding a grid style is shown to the user instead of stopping the
         ' resize.
         Try
@@ -57,7 +57,7 @@ Partial Public Class DevolucionCompra
         Ruta = Assem.Location
         Dim RutaApp As String = Ruta
         RutaApp = System.IO.Path.GetDirectoryName(Ruta)
-        ' The settings file sits beside the running assembly. _Closing must build the same path,
+        ' The settings file sits beside the running assembly. DevolucionCompra_Closing must build the same path,
         ' and saving needs write access to that folder.
         Archivo = New System.IO.FileInfo(RutaApp & "\ElriVo.xml")
         Dom = New Xml.XmlDocument
@@ -89,7 +89,7 @@ Partial Public Class DevolucionCompra
 
     End Sub
 
-    Private Sub _Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub DevolucionCompra_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim Dom As Xml.XmlDocument
         Dim Archivo As IO.FileInfo
         Dim Assem As System.Reflection.Assembly

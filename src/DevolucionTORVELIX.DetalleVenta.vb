@@ -288,7 +288,7 @@ Partial Public Class DevolucionTORVELIX
 
     End Sub
 
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub DevolucionTORVELIX_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim Assembly As Assembly = System.Reflection.Assembly.GetExecutingAssembly()
         Dim file As FileInfo
         Dim path As String = Assembly.Location

@@ -245,7 +245,7 @@ Partial Public Class DevolucionTORVELIX
             Mensajes("Número nuevo")
         End If
     End Sub
-    Private Sub _KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
+    Private Sub DevolucionTORVELIX_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         If e.Control And e.Alt And e.KeyCode = Keys.C Then
 
             Dim Calcu As System.Diagnostics.Process = New System.Diagnostics.Process()

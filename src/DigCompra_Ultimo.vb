@@ -48,7 +48,7 @@ Public Class DigCompra_Ultimo
             If Not paintBrush Is Nothing Then paintBrush.Dispose()
         End Try
     End Sub
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub DigCompra_Ultimo_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Refresh()
     End Sub
 
@@ -86,7 +86,7 @@ Public Class DigCompra_Ultimo
             End If
         Next
     End Sub
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub DigCompra_Ultimo_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
         Dim reflectionAssembly As Reflection.Assembly = reflectionAssembly.GetExecutingAssembly
         Dim location As String = reflectionAssembly.Location

@@ -31,7 +31,7 @@ Public Class EjecutivoCta
         ' a WM_PAINT que a la vez llama al método OnPaintBackground.
         Me.Refresh()
 
-        ' The names are kept so _Closing can store them. Configuraciones turns them back into
+        ' The names are kept so EjecutivoCta_Closing can store them. Configuraciones turns them back into
         ' colours with ColorGuardado.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
@@ -67,7 +67,7 @@ Public Class EjecutivoCta
 
     End Sub
 
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub EjecutivoCta_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' Repaints so the gradient is rebuilt for the new client size.
         Me.Refresh()
     End Sub
@@ -109,7 +109,7 @@ Public Class EjecutivoCta
 
     End Sub
 
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub EjecutivoCta_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim Nodo As Xml.XmlNode
         Dim ensamblado As System.Reflection.Assembly
         Dim actualizador As System.IO.FileInfo
@@ -195,7 +195,7 @@ Public Class EjecutivoCta
 
     Private Sub VerificarDatos()
         If CargarDatos = True Then
-            ' dtCodigo must already exist, which is why Texto runs before VerificarDatos in _Load.
+            ' dtCodigo must already exist, which is why Texto runs before VerificarDatos in EjecutivoCta_Load.
             ' CargarDatos starts True, so the first call always loads.
             Dim posicion As Integer = BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
@@ -247,7 +247,7 @@ Public Class EjecutivoCta
 
     End Sub
 
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub EjecutivoCta_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Limpiar()
         AsignarEventos(Me)
         ' Texto creates dtCodigo and dtDescripcion, and VerificarDatos and AsignarDataBinds clear

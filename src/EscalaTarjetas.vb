@@ -31,7 +31,7 @@ Public Class EscalaTarjetas
     End Sub
 
     ''' <summary>
-    ''' Repaints with the new colours and keeps their names in Color1 and Color2, which _Closing
+    ''' Repaints with the new colours and keeps their names in Color1 and Color2, which EscalaTarjetas_Closing
     ''' writes to the settings file.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) _
@@ -60,7 +60,7 @@ Public Class EscalaTarjetas
         End Try
     End Sub
 
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub EscalaTarjetas_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' The gradient spans ClientRectangle, so the whole form is repainted after a resize to
         ' keep it continuous.
         Me.Refresh()
@@ -105,7 +105,7 @@ Public Class EscalaTarjetas
     ''' Writes back only to add elements that already exist for this form; no keys are ever created.
     ''' The whole file is loaded and saved again on every close.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub EscalaTarjetas_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         'Configuraciones del Color de Pantalla
         Dim a As Assembly = Assembly.GetExecutingAssembly()
         Dim Directorio As String = a.Location

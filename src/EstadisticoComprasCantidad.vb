@@ -27,7 +27,7 @@ Public Class EstadisticoComprasCantidad
 #Region "Configuraciones Iniciales"
 
     ''' <summary>
-    ''' Refresh repaints the background with the new colours. The two names are kept for _Closing,
+    ''' Refresh repaints the background with the new colours. The two names are kept for EstadisticoComprasCantidad_Closing,
     ''' which writes them back to ElriVo.xml.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) _
@@ -69,7 +69,7 @@ Public Class EstadisticoComprasCantidad
     ''' The gradient depends on the size of ClientRectangle. Without a full Refresh only newly
     ''' exposed strips would repaint and leave visible seams.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub EstadisticoComprasCantidad_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         Me.Refresh()
     End Sub
 
@@ -118,7 +118,7 @@ Public Class EstadisticoComprasCantidad
     ''' form with no entries in ElriVo.xml saves nothing. The whole document is saved back over the
     ''' same file.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub EstadisticoComprasCantidad_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim sRuta, sDir As String
         Dim oNodoUsuario, oNodo As XmlNode
         sRuta = Reflection.Assembly.GetExecutingAssembly.Location
@@ -230,7 +230,7 @@ Public Class EstadisticoComprasCantidad
         cmdLimpiar.Text = "&Limpiar"
         Tool1.SetToolTip(cmdMostrar, "Muestra el Informe en Formato de Impresion")
         Tool1.SetToolTip(cmdLimpiar, "Limpia la pantalla")
-        ' Texto runs once from _Load. Calling it again would attach Salir a second time.
+        ' Texto runs once from EstadisticoComprasCantidad_Load. Calling it again would attach Salir a second time.
         AddHandler KeyPress, AddressOf Salir
     End Sub
 
@@ -238,7 +238,7 @@ Public Class EstadisticoComprasCantidad
     ''' Configuraciones runs last so that the saved window state and colours override the designer
     ''' defaults. Limpiar runs after Texto and sets the initial field values and focus.
     ''' </summary>
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub EstadisticoComprasCantidad_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Texto()
         Limpiar()
         AsignarEventos(Me)

@@ -15,7 +15,7 @@ Public Class EstadisticoComprasImporte
 
     End Sub
     ''' <summary>
-    ''' Color1 and Color2 keep the names _Closing writes back to the settings file. Refresh repaints
+    ''' Color1 and Color2 keep the names EstadisticoComprasImporte_Closing writes back to the settings file. Refresh repaints
     ''' the gradient with the new colors.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
@@ -44,14 +44,14 @@ Public Class EstadisticoComprasImporte
     ''' <summary>
     ''' The gradient is sized to the client rectangle, so any resize forces a full repaint.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub EstadisticoComprasImporte_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
     ''' <summary>
     ''' This reads ElriVo.xml from the assembly's folder. Entries under configuration/Usuario are
     ''' keyed by the form's Name: the bare name holds "1" for maximized, and the names ending in
     ''' Color1 and Color2 hold color names. There is no handler here, so a missing file or node
-    ''' propagates to _Load.
+    ''' propagates to EstadisticoComprasImporte_Load.
     ''' </summary>
     Private Sub Configuraciones()
         Dim ArchivoInfo As System.IO.FileInfo
@@ -91,7 +91,7 @@ Public Class EstadisticoComprasImporte
     ''' Only keys already present in the file are updated. Nothing is ever added, so a form without
     ''' entries saves nothing.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub EstadisticoComprasImporte_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim ArchivoInfo As System.IO.FileInfo
         Dim objDom As Xml.XmlDocument
         Dim objCar As Xml.XmlNode
@@ -264,7 +264,7 @@ Public Class EstadisticoComprasImporte
     ''' Configuraciones runs last, so the saved window state and colors are applied on top of the
     ''' defaults.
     ''' </summary>
-    Private Sub _Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub EstadisticoComprasImporte_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call Texto()
         Call Limpiar()
         Call AsignarEventos(Me)

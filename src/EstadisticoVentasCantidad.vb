@@ -27,7 +27,7 @@ Public Class EstadisticoVentasCantidad
 
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         ' The repaint picks up the new gradient colours at once. Color1 and Color2 are assigned
-        ' only here, and _Closing writes them back as they are.
+        ' only here, and EstadisticoVentasCantidad_Closing writes them back as they are.
         Refresh()
         Me.Color1 = TopLeftColor.Color.Name.ToString
         Me.Color2 = BottomRightColor.Color.Name.ToString
@@ -58,7 +58,7 @@ Public Class EstadisticoVentasCantidad
         End Try
 
     End Sub
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub EstadisticoVentasCantidad_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' The gradient is stretched over the whole ClientRectangle, so the full form must repaint
         ' on resize. Otherwise only the newly exposed strips are redrawn with the new geometry.
         Me.Refresh()
@@ -110,7 +110,7 @@ Public Class EstadisticoVentasCantidad
     ''' This updates only the entries already in the file. A form or colour key that is missing is
     ''' not created, and the whole document is saved back.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub EstadisticoVentasCantidad_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim asembly As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly()
         Dim archivo As New IO.FileInfo(IO.Path.GetDirectoryName(asembly.Location) & "\ElriVo.xml")
         Dim lector As New Xml.XmlDocument
@@ -213,7 +213,7 @@ Public Class EstadisticoVentasCantidad
         Tool1.SetToolTip(Me.cmdMostrar, "Muestra el Informe en Formato de Impresion")
         Tool1.SetToolTip(Me.cmdLimpiar, "Limpia la pantalla")
 
-        ' The handler is attached once per call. Texto runs only from _Load, so Esc is handled
+        ' The handler is attached once per call. Texto runs only from EstadisticoVentasCantidad_Load, so Esc is handled
         ' once.
         AddHandler Me.KeyPress, AddressOf Salir
     End Sub
@@ -221,7 +221,7 @@ Public Class EstadisticoVentasCantidad
     ''' Texto runs before Limpiar, which sets focus and defaults. Configuraciones runs last, so
     ''' stored window state and colours override the designer values.
     ''' </summary>
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub EstadisticoVentasCantidad_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call Texto()
         Call Limpiar()
         Call Principal.AsignarEventos(Me)

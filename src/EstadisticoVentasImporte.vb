@@ -29,7 +29,7 @@ Public Class EstadisticoVentasImporte
         End Try
     End Sub
 
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub EstadisticoVentasImporte_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         Refresh()
     End Sub
     Private Sub Configuraciones()
@@ -60,7 +60,7 @@ Public Class EstadisticoVentasImporte
         Next
     End Sub
 
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub EstadisticoVentasImporte_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim assem As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
         Dim AssemblyFolder As String = System.IO.Path.GetDirectoryName(assem.Location)
         Dim fi2 As System.IO.FileInfo = New System.IO.FileInfo(AssemblyFolder + "\ElriVo.xml")
@@ -204,7 +204,7 @@ Public Class EstadisticoVentasImporte
         End If
         If funcion.Descripcion_Tabla("DECIMALES", "MONEDA", "CODMONEDA", TextBox19.Tag, EmpCodigo) = "0" Then canDecimales = 0 Else canDecimales = CANDECIMALESIMPORTE
     End Sub
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub EstadisticoVentasImporte_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call Texto()
         Call Limpiar()
         AsignarEventos(Me)

@@ -7,7 +7,7 @@ Partial Public Class EstadisticoVentasVendedor
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
 
         ' Repainting right away redraws the gradient with the new colour. Color1 and Color2 keep
-        ' the colour names that _Closing writes back, and only this handler assigns them here.
+        ' the colour names that EstadisticoVentasVendedor_Closing writes back, and only this handler assigns them here.
         Refresh()
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
@@ -38,7 +38,7 @@ Partial Public Class EstadisticoVentasVendedor
     ''' A plain resize would repaint only the newly exposed strip. Refreshing recomputes the
     ''' gradient across the new size.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub EstadisticoVentasVendedor_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
 
         Refresh()
 
@@ -86,7 +86,7 @@ Partial Public Class EstadisticoVentasVendedor
     ''' Rewrites only "add" entries that already exist for this form. Missing keys are not created,
     ''' so nothing is saved for them.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub EstadisticoVentasVendedor_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
 
         Dim Asm As Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
         Dim sArchivo As String = Asm.Location.ToString()
@@ -235,7 +235,7 @@ Partial Public Class EstadisticoVentasVendedor
         Tool1.SetToolTip(cmdMostrar, "Muestra el Informe en Formato de Impresion")
         Tool1.SetToolTip(cmdLimpiar, "Limpia la pantalla")
 
-        ' Texto runs once from _Load. Calling it again would attach Salir a second time.
+        ' Texto runs once from EstadisticoVentasVendedor_Load. Calling it again would attach Salir a second time.
         AddHandler KeyPress, AddressOf Salir
 
     End Sub
@@ -313,7 +313,7 @@ Partial Public Class EstadisticoVentasVendedor
     ''' Order matters. Texto sets captions and the Esc handler, Limpiar loads the default dates and
     ''' currency, and Configuraciones runs last so the stored window state and colours win.
     ''' </summary>
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub EstadisticoVentasVendedor_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Texto()
         Limpiar()

@@ -53,7 +53,7 @@ Public Class EstadoProducto
     ''' The gradient is sized to ClientRectangle, so it has to be repainted whenever the size
     ''' changes.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub EstadoProducto_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
 
@@ -91,7 +91,7 @@ Public Class EstadoProducto
         Next
     End Sub
 
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub EstadoProducto_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim asm As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
         Dim sAssemblyPath As String = asm.Location
         ' Cortar el nombre del archivo (y la barra invertida)
@@ -212,7 +212,7 @@ Public Class EstadoProducto
     End Sub
 #End Region
 #Region " Eventos de los Controles "
-    Private Sub _Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub EstadoProducto_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Limpiar()
         Call AsignarEventos(Me)
         ' Texto must run before VerificarDatos because it creates dtCodigo and dtDescripcion,

@@ -32,7 +32,7 @@ Public Class Familia
         ' The gradient depends on the whole client area, so everything is repainted instead of
         ' only the exposed strip.
         Me.Refresh()
-        ' These are the values _Closing writes to the settings file.
+        ' These are the values Familia_Closing writes to the settings file.
         Color1 = TopLeftColor.Color.Name.ToString()
         Color2 = BottomRightColor.Color.Name.ToString()
     End Sub
@@ -53,7 +53,7 @@ Public Class Familia
             End If
         End Try
     End Sub
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub Familia_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
 #End Region
@@ -95,7 +95,7 @@ Public Class Familia
     End Sub
 #End Region
 #Region "Guardar configuracion"
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub Familia_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim ass As System.Reflection.Assembly
         ass = System.Reflection.Assembly.GetExecutingAssembly
 
@@ -236,7 +236,7 @@ Public Class Familia
 
 #Region "Botones"
     'Cargando Formulario
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Familia_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Limpiar()
         AsignarEventos(Me)
         Texto()

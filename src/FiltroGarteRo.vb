@@ -96,7 +96,7 @@ Public Class FiltroGarteRo
     ''' <summary>
     ''' Settings are written back on every close, including Escape and Cancel.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub FiltroGarteRo_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim a As Assembly = Assembly.GetExecutingAssembly
         Dim cfgFile As String = a.Location
         Dim folder As String = cfgFile
@@ -185,7 +185,7 @@ Public Class FiltroGarteRo
     ''' Texto sets captions and shows the optional fields before Configuraciones restores the saved
     ''' choice. Limpiar runs last so focus ends in the empty text box.
     ''' </summary>
-    Private Sub _Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+    Private Sub FiltroGarteRo_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         Me.Texto()
         Me.Configuraciones()
         Me.Limpiar()
@@ -241,7 +241,7 @@ Public Class FiltroGarteRo
         End If
     End Sub
 
-    Private Sub _Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles opCodigo.Click, opDescripcion.Click, optCampo4.Click, optCampo3.Click, optCampo2.Click, optCampo1.Click
+    Private Sub opCodigo_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles opCodigo.Click, opDescripcion.Click, optCampo4.Click, optCampo3.Click, optCampo2.Click, optCampo1.Click
         TxtBuscar.Focus()
     End Sub
 

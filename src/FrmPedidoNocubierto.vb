@@ -67,7 +67,7 @@ Public Class frmPedidoNoCubierto
     ''' Only existing add entries with keys equal to the form name, name &amp; "Color1" and name
     ''' &amp; "Color2" are updated; missing entries are not created.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub frmPedidoNoCubierto_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim ensamblado As Assembly = Assembly.GetExecutingAssembly()
         Dim usr As System.Xml.XmlNode
         Dim filename As String = ensamblado.Location
@@ -130,7 +130,7 @@ Public Class frmPedidoNoCubierto
         TextBox2.Visible = False
     End Sub
 
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmPedidoNoCubierto_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Texto()
         TextBox2.Visible = False
         cargardetalle2()

@@ -26,7 +26,7 @@ Public Class GastoCompra
 
     Private Sub ColorChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Me.Refresh()
-        ' The colour names kept here are what _Closing saves and what ColorGuardado reads back in
+        ' The colour names kept here are what GastoCompra_Closing saves and what ColorGuardado reads back in
         ' Configuraciones.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
@@ -49,12 +49,12 @@ Public Class GastoCompra
             If Not (lgBrush Is Nothing) Then lgBrush.Dispose()
         End Try
     End Sub
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub GastoCompra_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
     Private Sub Configuraciones()
         Dim miAsm As [Assembly] = [Assembly].GetExecutingAssembly
-        ' Configuraciones and _Closing use the same file next to the running assembly. It must
+        ' Configuraciones and GastoCompra_Closing use the same file next to the running assembly. It must
         ' exist and hold configuration/Usuario; otherwise Load or the For Each over a missing node
         ' throws.
         Dim info As New FileInfo(Path.GetDirectoryName(miAsm.Location) & "\ElriVo.xml")
@@ -85,7 +85,7 @@ Public Class GastoCompra
             End If
         Next
     End Sub
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub GastoCompra_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim miAsm As [Assembly] = [Assembly].GetExecutingAssembly
         Dim info As New FileInfo(Path.GetDirectoryName(miAsm.Location) & "\ElriVo.xml")
         Dim configXmlDocument As New XmlDocument()
@@ -192,7 +192,7 @@ Public Class GastoCompra
         ' can swallow it, and the window closes from any field.
         AddHandler Me.KeyPress, AddressOf Salir
     End Sub
-    Private Sub _Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub GastoCompra_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call Limpiar()
         Call AsignarEventos(Me)
         ' Texto must run before VerificarDatos, which calls dtCodigo.Rows.Clear and would fail on

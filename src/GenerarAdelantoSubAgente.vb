@@ -57,7 +57,7 @@ Partial Public Class GenerarAdelantoSubAgente
     ''' Repaints on every resize so the diagonal gradient is redrawn across the new client area
     ''' instead of leaving old strips.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Resize
+    Private Sub GenerarAdelantoSubAgente_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
 
@@ -94,7 +94,7 @@ Partial Public Class GenerarAdelantoSubAgente
         Next
     End Sub
 
-    Private Sub _Closing(ByVal sender As Object, ByVal e As CancelEventArgs) Handles MyBase.Closing
+    Private Sub GenerarAdelantoSubAgente_Closing(ByVal sender As Object, ByVal e As CancelEventArgs) Handles MyBase.Closing
         Dim Ruta_Actual As Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
         Dim Directorio As String = Ruta_Actual.Location
         Dim Ruta As String
@@ -156,7 +156,7 @@ Partial Public Class GenerarAdelantoSubAgente
         AddHandler Me.KeyPress, AddressOf Salir
     End Sub
 
-    Private Sub _Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+    Private Sub GenerarAdelantoSubAgente_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         Limpiar()
         AsignarEventos(Me)
         Configuraciones()
@@ -188,7 +188,7 @@ Partial Public Class GenerarAdelantoSubAgente
     Public Sub verificaDuplicadosProveedores()
         TextBox11.Text = ""
         ' Resetting cont here makes this check the start of the count. The client check adds to it
-        ' without resetting, so the order in _Load matters.
+        ' without resetting, so the order in GenerarAdelantoSubAgente_Load matters.
         cont = 0
         Dim dr As SqlDataReader
         dr = funcion.VerificaDuplicadosProveedores(EmpCodigo)

@@ -38,7 +38,7 @@ Handles TopLeftColor.ColorChanged, _
         End Try
     End Sub
 
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub GenerarPagoSubAgentes_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
     Private Sub Configuraciones()
@@ -65,7 +65,7 @@ Handles TopLeftColor.ColorChanged, _
             End If
         Next
     End Sub
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub GenerarPagoSubAgentes_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim dirApp As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
         Dim dirApplication As String = dirApp.Location()
         Dim dirApplication2 As String = dirApplication
@@ -118,7 +118,7 @@ Handles TopLeftColor.ColorChanged, _
         AddHandler Me.KeyPress, AddressOf Salir
     End Sub
 
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub GenerarPagoSubAgentes_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Limpiar()
         Principal.AsignarEventos(Me)
         Configuraciones()

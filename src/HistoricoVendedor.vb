@@ -53,7 +53,7 @@ Partial Class HistoricoVendedor
             End If
         End Try
     End Sub
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub HistoricoVendedor_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
         MakeStyleSalarios()
     End Sub
@@ -88,7 +88,7 @@ Partial Class HistoricoVendedor
     ''' Only existing "add" entries are updated. A key that is absent from the file is never
     ''' created, so that colour is not persisted.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub HistoricoVendedor_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim assem As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
         Dim ubicacion As String = assem.Location
         Dim info As IO.FileInfo
@@ -179,7 +179,7 @@ Partial Class HistoricoVendedor
     ''' Order matters. Texto creates dtCodigo and dtSalarios, Limpiar clears dtSalarios, and
     ''' VerificarDatos loads the list.
     ''' </summary>
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub HistoricoVendedor_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         AsignarEventos(Me)
         Texto()
         Limpiar()

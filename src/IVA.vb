@@ -44,7 +44,7 @@ Public Class IVA
             If Not lineargradientbrush Is Nothing Then lineargradientbrush.Dispose()
         End Try
     End Sub
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub IVA_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' Without a full repaint on resize only the newly exposed area would be redrawn, leaving
         ' the old gradient in place.
         Me.Refresh()
@@ -97,7 +97,7 @@ Public Class IVA
     ''' Writes back only keys already present in the file; missing keys are not added. Color1 and
     ''' Color2 are set only in ColorChanged, and those are the values written.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub IVA_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         ' Recuperar ensamblado.
         Dim myAssembly As [Assembly] = [Assembly].GetExecutingAssembly()
 
@@ -259,7 +259,7 @@ Public Class IVA
     ''' Texto must run before VerificarDatos because it creates the tables that VerificarDatos and
     ''' AsignarDataBinds clear. CargarDatos starts True, so the first load fills the list.
     ''' </summary>
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub IVA_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Limpiar()
         AsignarEventos(Me)
         Texto()

@@ -367,7 +367,7 @@ Partial Public Class Inventario
         If Asc(e.KeyChar) = 0 Then : e.Handled = True : End If
     End Sub
 
-    Private Sub _KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Fecha1.KeyPress
+    Private Sub Fecha1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Fecha1.KeyPress
         Select Case Asc(e.KeyChar)
             Case 13
                 TextBox9.Focus()

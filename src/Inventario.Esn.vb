@@ -199,7 +199,7 @@ Partial Public Class Inventario
         End Select
     End Sub
 
-    Private Sub _Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Fecha1.Validated
+    Private Sub Fecha1_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Fecha1.Validated
         Mensaje(Fecha1.Mensaje)
     End Sub
 

@@ -266,7 +266,7 @@ Partial Public Class Inventario
         End Try
     End Sub
 
-    Private Sub _MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgTarjeta.MouseUp
+    Private Sub dgTarjeta_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgTarjeta.MouseUp
         Try
             Dim myDataGrid As System.Windows.Forms.DataGrid
             myDataGrid = CType(sender, System.Windows.Forms.DataGrid)
@@ -513,7 +513,7 @@ Partial Public Class Inventario
         End If
     End Sub
 
-    Private Sub _KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
+    Private Sub Inventario_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
 
         ' F2 opens the Tpy panel, F3 the ESN panel and F4 the SimCard panel. Each one first
         ' disables the other panels.

@@ -54,7 +54,7 @@ Partial Public Class Inventario
         Next node
 
     End Sub
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub Inventario_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim Assembly As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
         Dim configfile As FileInfo
         Dim configdirectory As String = Assembly.Location

@@ -19,7 +19,7 @@ Partial Public Class Linea
     End Sub
 
     ''' <summary>
-    ''' Color1 and Color2 hold the colour names that _Closing writes back to the settings file.
+    ''' Color1 and Color2 hold the colour names that Linea_Closing writes back to the settings file.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Refresh()
@@ -45,7 +45,7 @@ Partial Public Class Linea
     ''' <summary>
     ''' Repainting on resize stretches the gradient over the new client area.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub Linea_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Refresh()
     End Sub
 
@@ -91,7 +91,7 @@ Partial Public Class Linea
     ''' Only entries already in the file are updated and no keys are added, so a form without
     ''' entries saves nothing.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub Linea_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim Ca As Reflection.Assembly
         Ca = Reflection.Assembly.GetExecutingAssembly()
         Dim Cs As String = Ca.Location
@@ -215,7 +215,7 @@ Partial Public Class Linea
         AddHandler Me.KeyPress, New System.Windows.Forms.KeyPressEventHandler(AddressOf Salir)
     End Sub
 
-    Private Sub _Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Linea_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Limpiar()
         AsignarEventos(Me)

@@ -50,7 +50,7 @@ Public Class LineaNegocio
     ''' The gradient spans the client rectangle, so the whole form must repaint whenever its size
     ''' changes.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub LineaNegocio_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         Me.Refresh()
     End Sub
 
@@ -98,7 +98,7 @@ Public Class LineaNegocio
     ''' Writes the window state and both colours back to ElriVo.xml on every close. Only add nodes
     ''' that already exist are updated; missing keys are never created.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub LineaNegocio_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
         Dim ensamblado As [Assembly]
         ensamblado = [Assembly].GetExecutingAssembly()
@@ -216,7 +216,7 @@ Public Class LineaNegocio
         AddHandler Me.KeyPress, AddressOf Salir
     End Sub
 
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub LineaNegocio_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Limpiar()
         AsignarEventos(Me)
         ' Texto must run before VerificarDatos because it creates dtCodigo and dtDescripcion,

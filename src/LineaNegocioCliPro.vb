@@ -36,7 +36,7 @@ Public Class LineaNegocioCliPro
             If Not backBrush Is Nothing Then backBrush.Dispose()
         End Try
     End Sub
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub LineaNegocioCliPro_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' A gradient depends on the whole client size, so the full form is repainted on every
         ' resize.
         Refresh()
@@ -73,7 +73,7 @@ Public Class LineaNegocioCliPro
             End If
         Next
     End Sub
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub LineaNegocioCliPro_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim EnsamblyActual As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
         Dim NameEns As String = EnsamblyActual.Location
         Dim oPath As String = NameEns
@@ -183,7 +183,7 @@ Public Class LineaNegocioCliPro
         Tool1.SetToolTip(cmdBuscar, "Busca registros")
         AddHandler Me.KeyPress, AddressOf Salir
     End Sub
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub LineaNegocioCliPro_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The order matters. Texto creates dtCodigo and dtDescripcion, and VerificarDatos clears
         ' dtCodigo's rows, which would fail if they did not exist yet.
         Limpiar()

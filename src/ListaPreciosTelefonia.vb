@@ -19,7 +19,7 @@ Public Class ListaPreciosTelefonia : Inherits System.Windows.Forms.Form
     Dim Color1, Color2 As String
 
     ''' <summary>
-    ''' Keeps the colour names that _Closing saves, and repaints so the gradient shows the new
+    ''' Keeps the colour names that ListaPreciosTelefonia_Closing saves, and repaints so the gradient shows the new
     ''' colours.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
@@ -57,12 +57,12 @@ Public Class ListaPreciosTelefonia : Inherits System.Windows.Forms.Form
     ''' The gradient spans the whole client area, so a resize must repaint all of it, not only the
     ''' newly exposed strip.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub ListaPreciosTelefonia_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub 'Resize
 
     ''' <summary>
-    ''' Applies the settings that _Closing saved. ElriVo.xml must sit in the assembly's folder and
+    ''' Applies the settings that ListaPreciosTelefonia_Closing saved. ElriVo.xml must sit in the assembly's folder and
     ''' contain configuration/Usuario. Load throws if the file is missing, and the loop fails if
     ''' either element is absent. Every "add" element needs both a key and a value attribute, since
     ''' their Value is read without a null check.
@@ -106,7 +106,7 @@ Public Class ListaPreciosTelefonia : Inherits System.Windows.Forms.Form
     ''' file are updated; nothing is added, so a key missing from the file is never saved. The whole
     ''' document is saved on every close, including a close by Escape.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub ListaPreciosTelefonia_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim Asm As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
         Dim Xmldoc As System.Xml.XmlDocument
         Dim Fichero As System.IO.FileInfo
@@ -217,7 +217,7 @@ Public Class ListaPreciosTelefonia : Inherits System.Windows.Forms.Form
     ''' Configuraciones runs last so that the saved window state and colours replace the designer
     ''' defaults.
     ''' </summary>
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ListaPreciosTelefonia_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Texto()
 
         Limpiar()

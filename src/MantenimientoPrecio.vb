@@ -67,7 +67,7 @@ Public Class MantenimientoPrecio
         End Try
     End Sub
 
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub MantenimientoPrecio_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         ' DGStyle rebuilds and reattaches the grid's table style. Errors are ignored so a resize
         ' never stops the form. The Refresh that follows repaints the gradient for the new client
         ' size.
@@ -103,7 +103,7 @@ Public Class MantenimientoPrecio
             End If
         Next
     End Sub
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub MantenimientoPrecio_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim exE As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
         Dim ruta As String = exE.Location
         Dim Dir As String = ruta
@@ -244,7 +244,7 @@ Public Class MantenimientoPrecio
         AddHandler KeyPress, AddressOf Salir
 
     End Sub
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub MantenimientoPrecio_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' texto creates the DataTables that VerificarDatos and AsignarDataBinds clear, so it has
         ' to run first.

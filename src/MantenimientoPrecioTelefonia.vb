@@ -25,7 +25,7 @@ Public Class MantenimientoPrecioTelefonia
     End Sub
 
     ''' <summary>
-    ''' Keeps the colour names that _Closing writes back to the settings file.
+    ''' Keeps the colour names that MantenimientoPrecioTelefonia_Closing writes back to the settings file.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Me.Refresh()
@@ -55,7 +55,7 @@ Public Class MantenimientoPrecioTelefonia
     ''' The description width depends on Me.Width, so the style is rebuilt; Refresh repaints the
     ''' gradient, which stretches over the full client area.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub MantenimientoPrecioTelefonia_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Try
             DGStyle()
         Catch ex As Exception
@@ -106,7 +106,7 @@ Public Class MantenimientoPrecioTelefonia
     ''' <summary>
     ''' Only updates add entries that already exist; keys missing from the file are not created.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub MantenimientoPrecioTelefonia_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim Assm As Assembly = Assembly.GetExecutingAssembly
         Dim archivo As String = Assm.Location
         Dim directorio As String = archivo
@@ -239,7 +239,7 @@ Public Class MantenimientoPrecioTelefonia
     ''' texto must run before VerificarDatos because it creates dtCodigo, dtDescripcion and dt,
     ''' which VerificarDatos and AsignarDataBinds use.
     ''' </summary>
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub MantenimientoPrecioTelefonia_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         AsignarEventos(Me)
         Limpiar()
         texto()

@@ -18,7 +18,7 @@ Public Class MantenimientoPromocion
 
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         ' Repaints so the gradient shows the new colours at once. The colour names are kept for
-        ' _Closing, which writes them back to ElriVo.xml.
+        ' MantenimientoPromocion_Closing, which writes them back to ElriVo.xml.
         Me.Refresh()
         color1 = TopLeftColor.Color.Name.ToString
         color2 = BottomRightColor.Color.Name.ToString
@@ -38,7 +38,7 @@ Public Class MantenimientoPromocion
         End Try
     End Sub
 
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub MantenimientoPromocion_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         Try
             DGStyle()
         Catch ex As Exception
@@ -93,7 +93,7 @@ Public Class MantenimientoPromocion
 
     End Sub
 
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub MantenimientoPromocion_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim mia As System.Reflection.Assembly
         mia = System.Reflection.Assembly.GetExecutingAssembly
         Dim RutaAssembly As String
@@ -217,7 +217,7 @@ Public Class MantenimientoPromocion
         AddHandler Me.KeyPress, AddressOf Salir
     End Sub
 
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub MantenimientoPromocion_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Principal.AsignarEventos(Me)
         Me.Limpiar()
         ' texto creates the DataTables that VerificarDatos and AsignarDataBinds clear, so it must

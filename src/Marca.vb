@@ -42,7 +42,7 @@ Public Class Marca
         End Try
     End Sub
 
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub Marca_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' The gradient spans the whole client area, so the full form is repainted on resize.
         ' Without this, only newly exposed strips would be redrawn.
         Me.Refresh()
@@ -76,7 +76,7 @@ Public Class Marca
     End Sub
 
 
-    Private Sub _Closing(ByVal sender As Object, _
+    Private Sub Marca_Closing(ByVal sender As Object, _
            ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim archivo As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
         Dim direccion_archivo As String = archivo.Location

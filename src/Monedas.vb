@@ -61,7 +61,7 @@ Public Class Monedas
     ''' The gradient is computed from ClientRectangle, so every resize must repaint the whole
     ''' background.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub Monedas_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
 
@@ -111,7 +111,7 @@ Public Class Monedas
         Next
 
     End Sub
-    Private Sub _Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub Monedas_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
         Dim Conf As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly()
         Dim Path As String = Conf.Location
@@ -208,7 +208,7 @@ Public Class Monedas
     Private Sub VerificarDatos()
         If CargarDatos Then
             ' dtCodigo must already exist here, so Texto has to run before the first
-            ' VerificarDatos, as it does in _Load.
+            ' VerificarDatos, as it does in Monedas_Load.
             Dim posicion As Integer = Me.BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = sentmoneda.DsRecorrerCodigo(EmpCodigo)
@@ -278,7 +278,7 @@ Public Class Monedas
     ''' Texto must precede VerificarDatos because it creates dtCodigo and dtDescripcion.
     ''' Configuraciones needs the designer pickers, which already exist.
     ''' </summary>
-    Private Sub _Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Monedas_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Limpiar()
         AsignarEventos(Me)
         Texto()

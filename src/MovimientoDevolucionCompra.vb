@@ -55,7 +55,7 @@ Public Class MovimientoDevolucionCompra
     ''' The gradient spans the full client size, so a resize must repaint everything. Otherwise only
     ''' the newly exposed strips would be drawn and the colour bands would not line up.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub MovimientoDevolucionCompra_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
 
         Me.Refresh()
     End Sub
@@ -106,7 +106,7 @@ Public Class MovimientoDevolucionCompra
     ''' file. Missing keys are not created, so a form without entries starts with its designer
     ''' colours next time.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub MovimientoDevolucionCompra_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim eConfig As System.Collections.IEnumerator
         Dim objEnsamblado As Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
         Dim ficheroXML As IO.FileInfo

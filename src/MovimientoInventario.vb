@@ -32,7 +32,7 @@ Public Class MovimientoInventario
 
     ''' <summary>
     ''' Refresh repaints the background with the new colours. The names are kept for saving in
-    ''' _Closing.
+    ''' MovimientoInventario_Closing.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Me.Refresh()
@@ -68,7 +68,7 @@ Public Class MovimientoInventario
     ''' The gradient is computed from ClientRectangle, so the whole form is repainted on every
     ''' resize. Otherwise only the newly exposed strips would show the new gradient.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub MovimientoInventario_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Refresh()
     End Sub
 
@@ -122,7 +122,7 @@ Public Class MovimientoInventario
     ''' Rewrites only the add entries that already exist for this form, then saves the whole file. A
     ''' key missing from the file is never created. Color1 and Color2 are set only in ColorChanged.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub MovimientoInventario_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim asm As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
         Dim aPath As String = asm.Location
         Dim aDir As String = aPath
@@ -248,7 +248,7 @@ Public Class MovimientoInventario
     ''' Limpiar runs before Configuraciones, so the stored window state and colours are applied
     ''' after the fields are reset and the default currency is loaded.
     ''' </summary>
-    Private Sub _Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub MovimientoInventario_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call AsignarEventos(Me) 'Textbox al quitar el foco solo quiere números
 
         Limpiar()

@@ -10,7 +10,7 @@ Public Class MovimientoVenta
     ''' </summary>
     Dim canDecimales As Integer
     ''' <summary>
-    ''' Gradient colour names, written to ElriVo.xml in _Closing.
+    ''' Gradient colour names, written to ElriVo.xml in MovimientoVenta_Closing.
     ''' </summary>
     Dim Color1, Color2 As String
 
@@ -50,7 +50,7 @@ Public Class MovimientoVenta
     ''' The gradient is stretched over the whole client area, so a resize has to repaint all of it,
     ''' not only the newly exposed strip.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub MovimientoVenta_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
     ''' <summary>
@@ -88,7 +88,7 @@ Public Class MovimientoVenta
                     End If
                 End If
                 If Seccion.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    ' Runs after Limpiar and Texto in _Load, so saved colours replace the designer
+                    ' Runs after Limpiar and Texto in MovimientoVenta_Load, so saved colours replace the designer
                     ' defaults.
                     Me.TopLeftColor.Color = ColorGuardado(Seccion.Attributes.GetNamedItem("value").Value.ToString)
                 End If
@@ -104,7 +104,7 @@ Public Class MovimientoVenta
     ''' already in the file and never adds one, so a key missing from the file is not saved. The
     ''' whole file is rewritten on each close.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub MovimientoVenta_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
         Dim path As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly()
         Dim strPath As String, strDirectory As String
@@ -141,7 +141,7 @@ Public Class MovimientoVenta
     End Sub
     ''' <summary>
     ''' Attached in Texto. KeyPreview lets the form see the key before the focused field does. Esc
-    ''' (27) closes the form, which runs _Closing and saves the settings.
+    ''' (27) closes the form, which runs MovimientoVenta_Closing and saves the settings.
     ''' </summary>
     Private Sub Salir(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
@@ -205,7 +205,7 @@ Public Class MovimientoVenta
     End Sub
 
     ''' <summary>
-    ''' Called once from _Load; a second call would attach Salir again, and Esc would call Close
+    ''' Called once from MovimientoVenta_Load; a second call would attach Salir again, and Esc would call Close
     ''' twice.
     ''' </summary>
     Public Sub Texto()
@@ -248,7 +248,7 @@ Public Class MovimientoVenta
     ''' handler. Configuraciones runs last and restores window state and colours over the designer
     ''' values.
     ''' </summary>
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub MovimientoVenta_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Principal.AsignarEventos(Me)
         Limpiar()
         Texto()

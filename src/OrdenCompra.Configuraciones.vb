@@ -28,7 +28,7 @@ Partial Public Class OrdenCompra
 
 	End Sub
 
-	Private Sub _KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Fecha1.KeyDown
+	Private Sub Fecha1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Fecha1.KeyDown
 
 		Select Case e.KeyCode
 			Case Keys.Up
@@ -254,7 +254,7 @@ Partial Public Class OrdenCompra
 	End Sub
 
 
-	Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+	Private Sub OrdenCompra_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
 
 		Dim RutaAplicacion As String
 		Dim AppXML As Assembly

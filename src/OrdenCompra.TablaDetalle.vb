@@ -295,10 +295,10 @@ Partial Public Class OrdenCompra
     End Sub
 
     '-----------------------------------------------
-    'NOMBRE: _Load
+    'NOMBRE: OrdenCompra_Load
     'FECHA: 13/02/2007
     '-----------------------------------------------
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub OrdenCompra_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Principal.AsignarEventos(Me)
         ' The form opens in browse mode with its texts set and its fields empty before the
         ' settings are loaded.
@@ -315,10 +315,10 @@ Partial Public Class OrdenCompra
 
 
     '-----------------------------------------------
-    'NOMBRE: _Resize
+    'NOMBRE: OrdenCompra_Resize
     'FECHA: 13/02/2007
     '-----------------------------------------------
-    Private Sub _Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub OrdenCompra_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
         Try
             ' The grid style depends on the form width, so it is rebuilt on every resize. Errors
             ' are ignored so that resizing never stops the form.

@@ -354,7 +354,7 @@ Partial Public Class OrdenCompra
         End If
     End Sub
 
-    Private Sub _KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Fecha1.KeyPress
+    Private Sub Fecha1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Fecha1.KeyPress
         Dim KeyAscii As Short
         KeyAscii = Asc(e.KeyChar)
         If KeyAscii = 13 Then TextBox18.Focus()

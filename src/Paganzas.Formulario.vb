@@ -41,7 +41,7 @@ Partial Public Class Paganzas
 
     End Sub
 
-    Private Sub _Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub Paganzas_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
         Try
 
         Catch ex As Exception
@@ -90,7 +90,7 @@ Partial Public Class Paganzas
         Next
     End Sub
 
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub Paganzas_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim Usuario As String
         Dim ExeAssembly As Reflection.Assembly
 

@@ -7,7 +7,7 @@ Partial Public Class PagoAutomaticoProveedor
 
 #Region "Procedimientos para Dibujar el Formulario"
     ''' <summary>
-    ''' The names are kept as strings because _Closing writes Color1 and Color2 back to the settings
+    ''' The names are kept as strings because PagoAutomaticoProveedor_Closing writes Color1 and Color2 back to the settings
     ''' file and Configuraciones reads them with ColorGuardado. Refresh repaints the whole
     ''' gradient.
     ''' </summary>
@@ -50,7 +50,7 @@ Partial Public Class PagoAutomaticoProveedor
     ''' The gradient spans the full ClientRectangle, so every resize needs a full repaint. Redrawing
     ''' only the newly exposed strip would leave visible seams in the gradient.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub PagoAutomaticoProveedor_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         Me.Refresh()
     End Sub
     ''' <summary>
@@ -101,7 +101,7 @@ Partial Public Class PagoAutomaticoProveedor
     ''' keys are updated and none are added, so a form with no entries in the file never saves its
     ''' colours.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub PagoAutomaticoProveedor_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
 
         Dim assemblyInfo As System.Reflection.Assembly
         Dim archivo_ini As System.IO.FileInfo

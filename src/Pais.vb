@@ -39,7 +39,7 @@ Public Class Pais
             If Not gBrush Is Nothing Then gBrush.Dispose()
         End Try
     End Sub
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub Pais_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         ' The gradient spans the whole client area, so it is repainted entirely on resize.
         ' Otherwise only the newly exposed strips would be redrawn and would show seams.
         Me.Refresh()
@@ -90,7 +90,7 @@ Public Class Pais
     ''' Writes the same three entries back and saves the whole file. Only entries already in the
     ''' file are updated, and missing keys are not added.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub Pais_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         'Configuraciones
         Dim p_assembly As Reflection.Assembly
         p_assembly = System.Reflection.Assembly.GetExecutingAssembly
@@ -214,7 +214,7 @@ Public Class Pais
         AddHandler Me.KeyPress, AddressOf Salir
     End Sub
 
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Pais_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Limpiar()
         AsignarEventos(Me)
         ' Texto creates dtCodigo and dtDescripcion, and it must run before VerificarDatos, whose

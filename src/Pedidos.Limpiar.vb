@@ -27,7 +27,7 @@ Partial Public Class Pedidos
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         ' Refresh repaints the background with the new colours straight away.
         Me.Refresh()
-        ' The colour names are stored because _Closing writes them to the settings file and
+        ' The colour names are stored because Pedidos_Closing writes them to the settings file and
         ' Configuraciones reads them back with ColorGuardado.
         Me.Color1 = TopLeftColor.Color.Name.ToString()
         Me.Color2 = BottomRightColor.Color.Name.ToString()
@@ -106,7 +106,7 @@ Partial Public Class Pedidos
         Next
     End Sub
 
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub Pedidos_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim ass As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
         Dim strLoc As String = ass.Location
         Dim strApp As String = strLoc
@@ -141,7 +141,7 @@ Partial Public Class Pedidos
 
     End Sub
 
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Pedidos_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Texto creates the DataTables and sets the field decimals before Nuevo clears the form
         ' and fills in the defaults.
         Call Texto()
@@ -350,7 +350,7 @@ Partial Public Class Pedidos
         TxtMoneda12.Font = New Font("Microsoft Sans Serif", 9, FontStyle.Bold)
         TxtMoneda26.Font = New Font("Microsoft Sans Serif", 9, FontStyle.Bold)
 
-        ' Texto is called once, from _Load. Calling it again would attach Salir a second time, and
+        ' Texto is called once, from Pedidos_Load. Calling it again would attach Salir a second time, and
         ' Escape would then run twice.
         AddHandler Me.KeyPress, AddressOf Salir
 

@@ -132,7 +132,7 @@ Public Class PlanillaAcopio
 #End Region
 
 #Region "ConciliacionDebitos"
-    Private Sub _Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub PlanillaAcopio_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         texto()
         Nuevo()
     End Sub
@@ -155,7 +155,7 @@ Public Class PlanillaAcopio
         Catch
         End Try
     End Sub
-    Private Sub _Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
+    Private Sub PlanillaAcopio_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
         Me.Dispose(True)
     End Sub
     Public Sub Mensaje(ByVal mensaje_desplegar As String)

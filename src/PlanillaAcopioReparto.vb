@@ -13,14 +13,14 @@ Public Class PlanillaAcopioReparto
     Dim canDecimales As Integer
     Dim senttransferencia As SentTransferencias.Transferencias
     ''' <summary>
-    ''' Set only in ColorChanged. _Closing writes these values as they stand.
+    ''' Set only in ColorChanged. PlanillaAcopioReparto_Closing writes these values as they stand.
     ''' </summary>
     Dim Color1 As String
     Dim Color2 As String
 
 #Region "Funciones y Procedimientos Miembros"
     ''' <summary>
-    ''' Repaints with the new colours and keeps their names. _Closing writes Color1 and Color2 back,
+    ''' Repaints with the new colours and keeps their names. PlanillaAcopioReparto_Closing writes Color1 and Color2 back,
     ''' and Configuraciones turns them into colours again with ColorGuardado.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
@@ -51,7 +51,7 @@ Public Class PlanillaAcopioReparto
     ''' The gradient is stretched over ClientRectangle, so the whole form must repaint on resize.
     ''' Otherwise only newly exposed strips would repaint and the rest would keep the old gradient.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub PlanillaAcopioReparto_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
 
@@ -97,7 +97,7 @@ Public Class PlanillaAcopioReparto
     ''' updated; a key absent from the file is never created, so its setting is not kept. Any state
     ''' other than Maximized, Minimized included, is stored as "0".
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub PlanillaAcopioReparto_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim AppPath As [Assembly] = [Assembly].GetExecutingAssembly()
         Dim xDoc As New System.Xml.XmlDocument()
         Dim xItem As System.Xml.XmlNode
@@ -226,7 +226,7 @@ Public Class PlanillaAcopioReparto
     ''' and the Escape handler. Configuraciones runs last and throws if the settings file cannot be
     ''' read.
     ''' </summary>
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub PlanillaAcopioReparto_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call AsignarEventos(Me)
         Call Limpiar()
         Call Texto()

@@ -26,7 +26,7 @@ Partial Public Class PlanillaAdelantosExcel
     ''' Errors from restyling the grid are ignored so that resizing never stops. Refresh repaints
     ''' the gradient for the new size.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub PlanillaAdelantosExcel_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         Try
             MakeStyleDetalle()
         Catch ex As Exception
@@ -73,7 +73,7 @@ Partial Public Class PlanillaAdelantosExcel
     ''' Only keys that already exist in the file are updated; missing entries are not added. Color1
     ''' and Color2 are written as they were last set by ColorChanged.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub PlanillaAdelantosExcel_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
 
         Dim currentAssembly As System.Reflection.Assembly
         currentAssembly = System.Reflection.Assembly.GetExecutingAssembly()

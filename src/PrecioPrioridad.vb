@@ -54,7 +54,7 @@ Public Class PrecioPrioridad
     ''' The gradient is computed from ClientRectangle, so any size change needs a full repaint or
     ''' stale strips remain.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub PrecioPrioridad_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Call Refresh()
     End Sub
 
@@ -96,7 +96,7 @@ Public Class PrecioPrioridad
     ''' Writes state back into the same file. It only updates entries that already exist; a missing
     ''' key is not added. Color1 and Color2 are filled only by ColorChanged.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub PrecioPrioridad_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim i As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly()
         Dim Archivo As IO.FileInfo = New System.IO.FileInfo(System.IO.Path.GetDirectoryName(i.Location) & "\ElriVo.xml")
         Dim Documento As Xml.XmlDocument = New Xml.XmlDocument()
@@ -218,7 +218,7 @@ Public Class PrecioPrioridad
     ''' Order matters: Texto creates the tables and the Escape handler before VerificarDatos loads
     ''' data into them.
     ''' </summary>
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub PrecioPrioridad_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call Limpiar()
 
         Call AsignarEventos(Me)

@@ -25,7 +25,7 @@ Public Class PrecioPrioridadNuevo
     End Sub
 
     ''' <summary>
-    ''' Color1 and Color2 are set only here, so they hold values for _Closing only after a colour
+    ''' Color1 and Color2 are set only here, so they hold values for PrecioPrioridadNuevo_Closing only after a colour
     ''' has been changed.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
@@ -58,7 +58,7 @@ Public Class PrecioPrioridadNuevo
     ''' <summary>
     ''' The gradient depends on ClientRectangle, so it must be repainted when the size changes.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub PrecioPrioridadNuevo_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
     ''' <summary>
@@ -101,7 +101,7 @@ Public Class PrecioPrioridadNuevo
     ''' <summary>
     ''' Writes back only the keys that already exist in the file. Missing entries are never added.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub PrecioPrioridadNuevo_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim asm As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
         Dim path As String = asm.Location
         Dim fileCinfiActual As System.IO.FileInfo = New System.IO.FileInfo(IO.Path.GetDirectoryName(path) & "\ElriVo.xml")
@@ -168,7 +168,7 @@ Public Class PrecioPrioridadNuevo
         ' dtCodigo is reloaded only when CargarDatos is set. Save, cancel and delete set it, so
         ' the next navigation sees the changed list.
         If CargarDatos Then
-            ' dtCodigo must already exist here. Texto creates it, which is why _Load calls Texto
+            ' dtCodigo must already exist here. Texto creates it, which is why PrecioPrioridadNuevo_Load calls Texto
             ' before VerificarDatos.
             Dim posicion As Integer = Me.BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
@@ -218,7 +218,7 @@ Public Class PrecioPrioridadNuevo
         Tool1.SetToolTip(cmdBuscar, "Busca registros")
         AddHandler Me.KeyPress, AddressOf Salir
     End Sub
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub PrecioPrioridadNuevo_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Limpiar()
         AsignarEventos(Me)
         ' Must run before VerificarDatos, because it creates dtCodigo and dtDescripcion.

@@ -56,7 +56,7 @@ Partial Public Class Producto
     ''' The gradient spans the whole ClientRectangle, so a resize must repaint everything. Otherwise
     ''' the old gradient stays in the areas that are not invalidated.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub Producto_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         Me.Refresh()
     End Sub
 
@@ -65,7 +65,7 @@ Partial Public Class Producto
     ''' configuration/Usuario. Keys are built from the form Name, so a form named Producto uses
     ''' Producto, ProductoColor1, ProductoColor2 and ProductoUltimo. A missing key leaves that
     ''' setting at its default, while a missing file or a missing key/value attribute throws out of
-    ''' _Load.
+    ''' Producto_Load.
     ''' </summary>
     Private Sub Configuraciones()
         Dim asm As Assembly = Assembly.GetExecutingAssembly()
@@ -108,7 +108,7 @@ Partial Public Class Producto
     ''' Only add nodes already in the file are updated, and no new ones are created. A setting whose
     ''' key is absent from ElriVo.xml is therefore never saved.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub Producto_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim asm As Assembly = Assembly.GetExecutingAssembly()
         Dim fi As New FileInfo(Path.GetDirectoryName(asm.Location) + "\ElriVo.xml")
         ' Creamos un documento XML
@@ -516,7 +516,7 @@ Partial Public Class Producto
     ''' that box from the file. CargarFiltro must run before VerificarDatos because the filter index
     ''' is passed on as a Byte, and an unselected index of -1 cannot convert to Byte.
     ''' </summary>
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Producto_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         AsignarEventos(Me)
         AsignarEventos(Panel0)
         AsignarEventos(Panel1)
@@ -675,7 +675,7 @@ Partial Public Class Producto
         Try
             If PictureBox1.Image IsNot Nothing Then
                 ' The temp file is named after the product code, so code A100 gives
-                ' A100.jpg in the user's temp folder. Recording it in direccionTemporal lets _Closing,
+                ' A100.jpg in the user's temp folder. Recording it in direccionTemporal lets Producto_Closing,
                 ' VerificarDatos and Limpiar delete it later.
                 direccionImagen = Path.Combine(Path.GetTempPath(), TextBox1.Text & ".jpg")
                 direccionTemporal = direccionImagen

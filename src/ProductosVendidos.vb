@@ -20,7 +20,7 @@ Public Class ProductosVendidos
 #End Region
 #Region "COLOR - InitializeComponent"
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
-        ' Records the colour names that _Closing writes back. Color1 and Color2 are set nowhere
+        ' Records the colour names that ProductosVendidos_Closing writes back. Color1 and Color2 are set nowhere
         ' else, so they stay Nothing until a picker raises ColorChanged.
         Me.Refresh()
         Color1 = TopLeftColor.Color.Name.ToString
@@ -42,7 +42,7 @@ Public Class ProductosVendidos
             End If
         End Try
     End Sub
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub ProductosVendidos_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' The gradient spans the whole client area, so a resize must repaint all of it. Otherwise
         ' only newly exposed strips would be drawn with the new geometry.
         Me.Refresh()
@@ -79,7 +79,7 @@ Public Class ProductosVendidos
     ''' Rewrites the same entries on closing. Only existing keys are updated, so a form with no
     ''' entries in the file saves nothing.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub ProductosVendidos_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim miThisAssembly As System.Reflection.Assembly = [Assembly].GetExecutingAssembly()
         Dim myXmlFile As IO.FileInfo = New IO.FileInfo(IO.Path.GetDirectoryName(miThisAssembly.Location) & "\ElriVo.xml")
         Dim myXmlDocument As XmlDocument = New XmlDocument
@@ -201,7 +201,7 @@ Public Class ProductosVendidos
         ' Texto must run once per instance; each call attaches Salir again.
         AddHandler Me.KeyPress, AddressOf Salir
     End Sub
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ProductosVendidos_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Texto()
         Limpiar()
         AsignarEventos(Me)

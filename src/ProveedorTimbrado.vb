@@ -62,7 +62,7 @@ Public Class ProveedorTimbrado
     End Sub
 
 
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub ProveedorTimbrado_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Try
             DGStyle()
         Catch ex As Exception
@@ -97,7 +97,7 @@ Public Class ProveedorTimbrado
         Next
     End Sub
 
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub ProveedorTimbrado_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim flInfo As FileInfo
         Dim asmbly As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
         Dim dirName As String = Path.GetDirectoryName(asmbly.Location)

@@ -18,7 +18,7 @@ Public Class RangoAdelantoSubAgente
     Private ds As New DataSet
 
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
-        ' _Closing writes these names back, and Configuraciones reads them with ColorGuardado.
+        ' RangoAdelantoSubAgente_Closing writes these names back, and Configuraciones reads them with ColorGuardado.
         Me.Refresh()
         Me.Color1 = TopLeftColor.Color.Name.ToString
         Me.Color2 = BottomRightColor.Color.Name.ToString
@@ -40,7 +40,7 @@ Public Class RangoAdelantoSubAgente
         End Try
     End Sub
 
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub RangoAdelantoSubAgente_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' The gradient depends on the client size, so every resize repaints the whole form.
         Me.Refresh()
     End Sub
@@ -80,7 +80,7 @@ Public Class RangoAdelantoSubAgente
         Next
     End Sub
 
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub RangoAdelantoSubAgente_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim Ensamblado As [Assembly] = [Assembly].GetExecutingAssembly()
         Dim Lugar As String
         Lugar = Ensamblado.Location()
@@ -171,7 +171,7 @@ Public Class RangoAdelantoSubAgente
         AddHandler Me.KeyPress, AddressOf Salir
 
     End Sub
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RangoAdelantoSubAgente_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Texto()
         Limpiar()

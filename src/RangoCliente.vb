@@ -52,7 +52,7 @@ Public Class RangoCliente
     Dim Color2 As String
 
     ''' <summary>
-    ''' Stores the colour names that _Closing writes back to the settings file.
+    ''' Stores the colour names that RangoCliente_Closing writes back to the settings file.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
@@ -82,7 +82,7 @@ Public Class RangoCliente
 #End Region
 
 #Region "Redimensionar el Formulario"
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub RangoCliente_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' Repaints so the gradient is recomputed for the new size.
         Me.Refresh()
     End Sub
@@ -137,7 +137,7 @@ Public Class RangoCliente
     ''' Writes the window state and colours back to ElriVo.xml. Only entries that already exist are
     ''' updated, and none are added. The whole document is saved again.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub RangoCliente_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim thisAssembly As Assembly
         thisAssembly = Assembly.GetExecutingAssembly()
         Dim xmlFile As FileInfo
@@ -238,7 +238,7 @@ Public Class RangoCliente
 
 #Region "Cargar Texto del Formulario"
     ''' <summary>
-    ''' Sets the captions and creates the zone tables. It runs once per form, from _Load.
+    ''' Sets the captions and creates the zone tables. It runs once per form, from RangoCliente_Load.
     ''' </summary>
     Private Sub Texto()
         dtZona = New DataTable("ZONA")
@@ -274,7 +274,7 @@ Public Class RangoCliente
     ''' Order matters: Texto creates the zone tables that Limpiar fills. Configuraciones runs last
     ''' so the saved window state and colours override the designer values.
     ''' </summary>
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RangoCliente_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Texto()
         Limpiar()
         Principal.AsignarEventos(Me)

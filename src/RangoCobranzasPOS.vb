@@ -39,7 +39,7 @@ Partial Public Class RangoCobranzasPOS
 
     End Sub
 
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub RangoCobranzasPOS_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Refresh()
     End Sub
 

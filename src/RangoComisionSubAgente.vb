@@ -24,7 +24,7 @@ Public Class RangoComisionSubAgente
     ''' </summary>
     Dim condicion, condicioncompra, condicioncobro As String
     ''' <summary>
-    ''' Set only in ColorChanged. _Closing writes them as they stand.
+    ''' Set only in ColorChanged. RangoComisionSubAgente_Closing writes them as they stand.
     ''' </summary>
     Dim Color1, Color2 As String
     Dim tipo As Long
@@ -36,7 +36,7 @@ Public Class RangoComisionSubAgente
 
         Me.Refresh()
 
-        ' Kept as names for _Closing to write to OndaNet.xml. Configuraciones reads them back with
+        ' Kept as names for RangoComisionSubAgente_Closing to write to OndaNet.xml. Configuraciones reads them back with
         ' ColorGuardado.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
@@ -63,7 +63,7 @@ Public Class RangoComisionSubAgente
     End Sub
 
 
-    Private Sub _Resize(ByVal sender As Object, _
+    Private Sub RangoComisionSubAgente_Resize(ByVal sender As Object, _
         ByVal e As System.EventArgs) Handles MyBase.Resize
         ' The gradient stretches over the whole client area, so a resize must repaint everything,
         ' not only the exposed strip.
@@ -115,7 +115,7 @@ Public Class RangoComisionSubAgente
     ''' Writes window state and colors back into the same file. Only add entries already present are
     ''' updated; missing keys are not created. Save rewrites the whole document.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, _
+    Private Sub RangoComisionSubAgente_Closing(ByVal sender As Object, _
         ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
         Dim objXML As New Xml.XmlDocument
@@ -248,7 +248,7 @@ Public Class RangoComisionSubAgente
     ''' Texto sets the amount decimals before Limpiar clears the boxes. Configuraciones runs last,
     ''' so saved window state and colors override the defaults.
     ''' </summary>
-    Private Sub _Load(ByVal sender As Object, _
+    Private Sub RangoComisionSubAgente_Load(ByVal sender As Object, _
         ByVal e As System.EventArgs) Handles MyBase.Load
 
         Texto()

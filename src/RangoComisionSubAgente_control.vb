@@ -22,7 +22,7 @@ Public Class RangoComisionSubAgente_control
     ''' </summary>
     Dim condicioncobro As String
     ''' <summary>
-    ''' Only ColorChanged assigns these, and _Closing writes them to the settings file as they
+    ''' Only ColorChanged assigns these, and RangoComisionSubAgente_control_Closing writes them to the settings file as they
     ''' stand.
     ''' </summary>
     Dim Color1, Color2 As String
@@ -74,7 +74,7 @@ Public Class RangoComisionSubAgente_control
     ''' The gradient is stretched over ClientRectangle, so a resize must repaint all of it, not just
     ''' the newly exposed strip.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub RangoComisionSubAgente_control_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         Me.Refresh()
     End Sub
 
@@ -120,7 +120,7 @@ Public Class RangoComisionSubAgente_control
     ''' Only updates add nodes that already exist; keys missing from the file are never created, so
     ''' those settings are not kept. The file is saved even when no key matched.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub RangoComisionSubAgente_control_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
 
         'Guarda las dimensiones y tamaño de la ventana al salir
         Dim ensamblado As Assembly = Assembly.GetExecutingAssembly
@@ -230,7 +230,7 @@ Public Class RangoComisionSubAgente_control
         AddHandler Me.KeyPress, AddressOf Salir
     End Sub
 
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RangoComisionSubAgente_control_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' Texto and Limpiar run before Configuraciones so the stored window state and colours are
         ' applied last and win over the designer values.

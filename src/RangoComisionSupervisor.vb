@@ -64,7 +64,7 @@ Public Class RangoComisionSupervisor
     ''' The gradient is computed from ClientRectangle, so the whole form is repainted whenever its
     ''' size changes.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub RangoComisionSupervisor_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
     ''' <summary>
@@ -112,7 +112,7 @@ Public Class RangoComisionSupervisor
     ''' Writes the window state and colours back into the same file. Only add entries that already
     ''' exist are updated; absent keys are never created.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub RangoComisionSupervisor_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim doc As XmlDocument
         Dim curNode As XmlNode
         Dim Miarchi As FileInfo
@@ -197,7 +197,7 @@ Public Class RangoComisionSupervisor
         AddHandler Me.KeyPress, AddressOf Salir
 
     End Sub
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RangoComisionSupervisor_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Texto()
         Me.Limpiar()
         AsignarEventos(Me)

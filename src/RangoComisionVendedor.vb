@@ -11,7 +11,7 @@ Public Class RangoComisionVendedor
     Dim tipo As Long
 
     ''' <summary>
-    ''' Color1 and Color2 keep the names that _Closing writes to ElriVo.xml; Color.Name is used so
+    ''' Color1 and Color2 keep the names that RangoComisionVendedor_Closing writes to ElriVo.xml; Color.Name is used so
     ''' Configuraciones can rebuild the colour with ColorGuardado. Refresh repaints the gradient
     ''' with the new colour.
     ''' </summary>
@@ -43,7 +43,7 @@ Public Class RangoComisionVendedor
     ''' The gradient spans the whole client rectangle, so a resize needs a full repaint, not just
     ''' the newly exposed area.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub RangoComisionVendedor_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         Refresh()
     End Sub
 
@@ -51,7 +51,7 @@ Public Class RangoComisionVendedor
     ''' Reads ElriVo.xml from the folder of the executing assembly. Each add element under
     ''' configuration/Usuario needs key and value attributes. The key equal to the form name holds
     ''' "1" for maximized, and the keys with the Color1 and Color2 suffixes hold colour names. An
-    ''' exception from a missing file or element propagates out of _Load.
+    ''' exception from a missing file or element propagates out of RangoComisionVendedor_Load.
     ''' </summary>
     Private Sub Configuraciones()
         Dim info As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly()
@@ -90,7 +90,7 @@ Public Class RangoComisionVendedor
     ''' Only keys already in the file are updated and none is added, so a form with no entry never
     ''' has its state saved. The whole document is written back.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub RangoComisionVendedor_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim info As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly()
         Dim CurrentDir As String = Path.GetDirectoryName(info.Location)
         Dim fi As New FileInfo(CurrentDir & "\ElriVo.xml")
@@ -188,7 +188,7 @@ Public Class RangoComisionVendedor
     ''' Configuraciones runs last so the saved window state and colours override the designer
     ''' values. Texto must run only once because it adds the Salir handler each time.
     ''' </summary>
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RangoComisionVendedor_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Texto()
         Limpiar()
         AsignarEventos(Me)

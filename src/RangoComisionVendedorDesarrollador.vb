@@ -30,7 +30,7 @@ Public Class RangoComisionVendedorDesarrollador
 #Region " Menu "
 
     ''' <summary>
-    ''' Repaints with the new gradient and keeps the colour names so _Closing can write them back.
+    ''' Repaints with the new gradient and keeps the colour names so RangoComisionVendedorDesarrollador_Closing can write them back.
     ''' ColorGuardado in Configuraciones reads them again.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
@@ -60,7 +60,7 @@ Public Class RangoComisionVendedorDesarrollador
     ''' <summary>
     ''' The gradient depends on the client size, so the whole form is repainted on every resize.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub RangoComisionVendedorDesarrollador_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
 
@@ -102,7 +102,7 @@ Public Class RangoComisionVendedorDesarrollador
     ''' Writes state back into the same file on every close. Only keys that already exist are
     ''' updated; a missing key is never added, so that setting is not kept.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub RangoComisionVendedorDesarrollador_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim Ensamblado As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
         Dim Applicacion As String = Ensamblado.Location
         Dim Directorio As String = Applicacion
@@ -166,7 +166,7 @@ Public Class RangoComisionVendedorDesarrollador
     End Sub
 
     ''' <summary>
-    ''' Sets captions and tooltips and hooks Escape handling. It is called once from _Load, so the
+    ''' Sets captions and tooltips and hooks Escape handling. It is called once from RangoComisionVendedorDesarrollador_Load, so the
     ''' handler is added only once.
     ''' </summary>
     Private Sub Texto()
@@ -189,7 +189,7 @@ Public Class RangoComisionVendedorDesarrollador
     ''' Order matters. Captions come first and clearing second, and the saved window state and
     ''' colours are applied last so they are not overwritten.
     ''' </summary>
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RangoComisionVendedorDesarrollador_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call Texto()
         Call Limpiar()
         Call AsignarEventos(Me)

@@ -15,7 +15,7 @@ Public Class RangoComisionVendedorTarjetas
     'Redimensión de formularios
     Private Sub ColorChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) _
     Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
-        ' Repaints with the new colours and keeps their names for _Closing to save.
+        ' Repaints with the new colours and keeps their names for RangoComisionVendedorTarjetas_Closing to save.
         Me.Refresh()
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
@@ -50,7 +50,7 @@ Public Class RangoComisionVendedorTarjetas
     ''' The gradient is stretched over the whole client area, so any size change needs a full
     ''' repaint.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub RangoComisionVendedorTarjetas_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
     ''' <summary>
@@ -100,7 +100,7 @@ Public Class RangoComisionVendedorTarjetas
     ''' the whole document back. Only existing add nodes with this form's keys are changed; missing
     ''' keys are never created.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub RangoComisionVendedorTarjetas_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim exePath As Assembly = Assembly.GetExecutingAssembly
         Dim ruta As String
         Dim configFile As FileInfo
@@ -209,7 +209,7 @@ Public Class RangoComisionVendedorTarjetas
     ''' Order matters: captions and decimals first, then default values, then events. Saved settings
     ''' load last so they override the designer's window state and colours.
     ''' </summary>
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RangoComisionVendedorTarjetas_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Texto()
         Me.Limpiar()

@@ -24,8 +24,8 @@ Public Class RangoComprobantesVendedores
     'Funciones para el Color de fondo
     Private Sub ColorChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
 
-        ' Refresh repaints the gradient with the new colour. The names kept here are what _Closing
-        ' writes to the settings file; _Closing also sets them from the current colours.
+        ' Refresh repaints the gradient with the new colour. The names kept here are what RangoComprobantesVendedores_Closing
+        ' writes to the settings file; RangoComprobantesVendedores_Closing also sets them from the current colours.
         Me.Refresh()
         Color1 = TopLeftColor.Color.Name.ToString()
         Color2 = BottomRightColor.Color.Name.ToString()
@@ -122,7 +122,7 @@ Public Class RangoComprobantesVendedores
     ''' updated; missing keys are not added. A minimized form is saved as "0" and reopens in the
     ''' normal state.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub RangoComprobantesVendedores_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         'Bloque al cerrar.
         Color1 = TopLeftColor.Color.Name.ToString()
         Color2 = BottomRightColor.Color.Name.ToString()

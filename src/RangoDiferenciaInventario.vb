@@ -26,13 +26,13 @@ Public Class RangoDiferenciaInventario
 
 #End Region
     ''' <summary>
-    ''' Set only in ColorChanged and written to ElriVo.xml by _Closing.
+    ''' Set only in ColorChanged and written to ElriVo.xml by RangoDiferenciaInventario_Closing.
     ''' </summary>
     Private Color1 As String
     Private Color2 As String
 
     ''' <summary>
-    ''' Repaints with the new colours and keeps their names. _Closing saves these names, and
+    ''' Repaints with the new colours and keeps their names. RangoDiferenciaInventario_Closing saves these names, and
     ''' Configuraciones reads them back with ColorGuardado.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
@@ -63,7 +63,7 @@ Public Class RangoDiferenciaInventario
     ''' The gradient is stretched over the whole client area, so any size change needs a full
     ''' repaint. Without it, only the newly exposed strip would be painted.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub RangoDiferenciaInventario_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         Me.Refresh()
     End Sub
 
@@ -106,7 +106,7 @@ Public Class RangoDiferenciaInventario
     ''' Writes the window state and colours back into the same add entries, then saves the whole
     ''' file. Keys that are not already in the file are not added.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub RangoDiferenciaInventario_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim ArchivoXML As Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
         Dim FileInfo As System.IO.FileInfo = New System.IO.FileInfo((System.IO.Path.GetDirectoryName(ArchivoXML.Location)) + "\ElriVo.xml")
         Dim XmlDoc As XmlDocument = New XmlDocument
@@ -227,7 +227,7 @@ Public Class RangoDiferenciaInventario
     ''' override the designer values. Focus ends on cmdMostrar, not on TextBox1 where Limpiar put
     ''' it.
     ''' </summary>
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub RangoDiferenciaInventario_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         AsignarEventos(Me)
         Limpiar()
         texto()

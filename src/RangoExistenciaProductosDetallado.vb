@@ -21,7 +21,7 @@ Public Class RangoExistenciaProductosDetallado
         ' Refrescamos el Control para contener al último color seleccionado...
         Refresh()
 
-        ' The names are kept so _Closing can store them and ColorGuardado can restore them in
+        ' The names are kept so RangoExistenciaProductosDetallado_Closing can store them and ColorGuardado can restore them in
         ' Configuraciones.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
@@ -54,7 +54,7 @@ Public Class RangoExistenciaProductosDetallado
         End Try
     End Sub
 
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub RangoExistenciaProductosDetallado_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' A full repaint redraws the gradient for the new size instead of only the newly exposed
         ' strip.
         Me.Refresh()
@@ -112,7 +112,7 @@ Public Class RangoExistenciaProductosDetallado
     ''' The same entries are written back on close. Only keys already in the file are updated and no
     ''' new entries are added, so a form without entries saves nothing.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub RangoExistenciaProductosDetallado_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim Configuraciones As Assembly = _
                 Assembly.GetExecutingAssembly()
         Dim CurrentPath As String = Configuraciones.Location
@@ -253,7 +253,7 @@ Public Class RangoExistenciaProductosDetallado
     ''' defaults. Configuraciones runs last so the saved window state and colours override the
     ''' designer values.
     ''' </summary>
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RangoExistenciaProductosDetallado_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Texto()
         Limpiar()
         Call AsignarEventos(Me)

@@ -16,7 +16,7 @@ Public Class RangoExistenciaProductosDetallado2
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         ' The gradient spans the whole client area, so a color change needs a full repaint.
         Me.Refresh()
-        ' The names are kept as text so that _Closing can save them and Configuraciones can read
+        ' The names are kept as text so that RangoExistenciaProductosDetallado2_Closing can save them and Configuraciones can read
         ' them back with ColorGuardado.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
@@ -49,7 +49,7 @@ Public Class RangoExistenciaProductosDetallado2
         End Try
 
     End Sub
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub RangoExistenciaProductosDetallado2_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' The gradient is computed from ClientRectangle, so a resize must repaint everything, not
         ' just the newly exposed strip.
         Me.Refresh()
@@ -78,7 +78,7 @@ Public Class RangoExistenciaProductosDetallado2
                     End If
                 End If
                 If _node.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    ' Color1 and Color2, which _Closing saves, are filled only in ColorChanged,
+                    ' Color1 and Color2, which RangoExistenciaProductosDetallado2_Closing saves, are filled only in ColorChanged,
                     ' not here.
                     Me.TopLeftColor.Color = ColorGuardado(_node.Attributes.GetNamedItem("value").Value.ToString)
                 End If
@@ -88,7 +88,7 @@ Public Class RangoExistenciaProductosDetallado2
             End If
         Next
     End Sub
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub RangoExistenciaProductosDetallado2_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim _Assembly As Assembly = Assembly.GetExecutingAssembly()
         Dim Direccion As String = _Assembly.Location
         Dim RutaCarpeta As String
@@ -221,7 +221,7 @@ Public Class RangoExistenciaProductosDetallado2
     ''' Texto sets the captions before Limpiar fills the defaults. Configuraciones runs last so the
     ''' saved window state and colors override the designer values.
     ''' </summary>
-    Private Sub _Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RangoExistenciaProductosDetallado2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Texto()
         Limpiar()
         Principal.AsignarEventos(Me)

@@ -11,7 +11,7 @@ Public Class RangoExistenciaProductosDetalladoReconstruido
     Dim Color1, Color2 As String
     Dim ds As New DataSet
     Private Sub ColorChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
-        ' Repaints at once with the new colors. The names stored below are what _Closing saves.
+        ' Repaints at once with the new colors. The names stored below are what RangoExistenciaProductosDetalladoReconstruido_Closing saves.
         Me.Refresh()
 
         Color1 = TopLeftColor.Color.Name.ToString
@@ -56,7 +56,7 @@ Public Class RangoExistenciaProductosDetalladoReconstruido
     ''' The gradient is stretched over the whole client area. A resize therefore has to repaint
     ''' everything, not just the newly exposed edges.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub RangoExistenciaProductosDetalladoReconstruido_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
 
@@ -107,7 +107,7 @@ Public Class RangoExistenciaProductosDetalladoReconstruido
     ''' <summary>
     ''' Writes back only keys that already exist in the file. Missing keys are not created.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub RangoExistenciaProductosDetalladoReconstruido_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim archivo As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
         Dim direccion As String = archivo.Location
         direccion = IO.Path.GetDirectoryName(direccion)
@@ -256,7 +256,7 @@ Public Class RangoExistenciaProductosDetalladoReconstruido
     ''' and defaults. Configuraciones runs last so the saved window state and colors override the
     ''' designer values.
     ''' </summary>
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RangoExistenciaProductosDetalladoReconstruido_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Texto()
         Limpiar()
         AsignarEventos(Me)

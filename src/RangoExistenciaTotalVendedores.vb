@@ -10,7 +10,7 @@ Public Class RangoExistenciaTotalVendedores
 
     Private Sub ColorChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Me.Refresh()
-        ' These strings are what _Closing writes back. They are set only when a picker raises
+        ' These strings are what RangoExistenciaTotalVendedores_Closing writes back. They are set only when a picker raises
         ' ColorChanged.
         Me.Color1 = Me.TopLeftColor.Color.Name.ToString
         Me.Color2 = Me.BottomRightColor.Color.Name.ToString
@@ -38,7 +38,7 @@ Public Class RangoExistenciaTotalVendedores
     ''' The gradient is sized to ClientRectangle, so it is repainted on every resize to stretch over
     ''' the new area.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub RangoExistenciaTotalVendedores_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
         Refresh()
     End Sub
     ''' <summary>
@@ -89,7 +89,7 @@ Public Class RangoExistenciaTotalVendedores
     ''' This writes back only keys that already exist in the file. A missing key is not added, so
     ''' that setting is never saved.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub RangoExistenciaTotalVendedores_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim sysObj As System.Reflection.Assembly
         Dim MyPath As String
         Dim ArchivoConfiguracion As System.IO.FileInfo
@@ -199,7 +199,7 @@ Public Class RangoExistenciaTotalVendedores
     ''' Configuraciones runs last so the saved window state and colours override the designer
     ''' defaults and anything set earlier. Limpiar needs Texto's labels in place first.
     ''' </summary>
-    Private Sub _Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RangoExistenciaTotalVendedores_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Texto()
         Limpiar()
         AsignarEventos(Me)

@@ -56,7 +56,7 @@ Public Class RangoFacturasAnuladas
             End If
         Next
     End Sub
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub RangoFacturasAnuladas_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim asm As System.Reflection.Assembly
         asm = System.Reflection.Assembly.GetExecutingAssembly
         Dim fi As IO.FileInfo
@@ -174,7 +174,7 @@ Public Class RangoFacturasAnuladas
         Return FechaSistema
     End Function
 
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RangoFacturasAnuladas_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         AsignarEventos(Me)  'Funcion tiene que poner en Load de cada formulario
 
         Limpiar()

@@ -72,7 +72,7 @@ Public Class RangoFacturasEmitidas
         Next
     End Sub
 
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub RangoFacturasEmitidas_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim FI As FileInfo
         Dim archivo As String = System.Reflection.Assembly.GetExecutingAssembly.Location
         Dim carpeta As String = archivo
@@ -195,7 +195,7 @@ Public Class RangoFacturasEmitidas
         Return Fecha
     End Function
 
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RangoFacturasEmitidas_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         AsignarEventos(Me)
         Limpiar()
         Texto()

@@ -61,7 +61,7 @@ Public Class RangoImpresionFacturas
     ''' <summary>
     ''' The gradient spans ClientRectangle, so a resize must repaint the whole background.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub RangoImpresionFacturas_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
 #End Region
@@ -92,7 +92,7 @@ Public Class RangoImpresionFacturas
                 End If
                 If x.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
                     ' Setting the color raises ColorChanged, which copies the name into Color1 or
-                    ' Color2. _Closing later writes back those fields.
+                    ' Color2. RangoImpresionFacturas_Closing later writes back those fields.
                     TopLeftColor.Color = ColorGuardado(x.Attributes.GetNamedItem("value").Value.ToString())
                 End If
                 If x.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
@@ -101,7 +101,7 @@ Public Class RangoImpresionFacturas
             End If
         Next
     End Sub
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub RangoImpresionFacturas_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim aplicacion As Reflection.Assembly, directorio, configuracion As String
         aplicacion = System.Reflection.Assembly.GetExecutingAssembly()
         configuracion = aplicacion.Location
@@ -176,7 +176,7 @@ Public Class RangoImpresionFacturas
 #End Region
 
 #Region "Aspecto del form"
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RangoImpresionFacturas_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Texto()
         Me.Limpiar()
         Principal.AsignarEventos(Me)
@@ -312,7 +312,7 @@ Public Class RangoImpresionFacturas
                 TextBox11.Focus()
         End Select
     End Sub
-    Private Sub _KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox4.KeyDown
+    Private Sub TextBox4_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox4.KeyDown
         Select Case e.KeyCode
             Case Keys.Up
                 TextBox1.Focus()

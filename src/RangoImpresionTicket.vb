@@ -26,7 +26,7 @@ Public Class RangoImpresionTicket
     Private Sub ColorChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         ' Se dibuja el formulario
         Me.Refresh()
-        ' The colour names are kept so that _Closing can write them back to the configuration
+        ' The colour names are kept so that RangoImpresionTicket_Closing can write them back to the configuration
         ' file.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
@@ -51,7 +51,7 @@ Public Class RangoImpresionTicket
     ''' <summary>
     ''' Repaints so the gradient spans the new client area.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub RangoImpresionTicket_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
         Me.Refresh()
 
     End Sub
@@ -99,7 +99,7 @@ Public Class RangoImpresionTicket
     ''' Writes the window state and colours back to the same file. Only keys that already exist are
     ''' updated; none are added.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub RangoImpresionTicket_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim Conf As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
         Dim filePath As String
         Dim fi As System.IO.FileInfo
@@ -186,7 +186,7 @@ Public Class RangoImpresionTicket
     ''' Limpiar runs first so the designer placeholder texts (TEXTBOX1 and so on) never show. Texto
     ''' then sets the captions.
     ''' </summary>
-    Private Sub _Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RangoImpresionTicket_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Limpiar()
         AsignarEventos(Me)
         Configuraciones()
@@ -326,7 +326,7 @@ Public Class RangoImpresionTicket
         End Select
     End Sub
 
-    Private Sub _KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox4.KeyDown
+    Private Sub TextBox4_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox4.KeyDown
         Select Case e.KeyCode
             Case Keys.Down
                 TextBox2.Focus()

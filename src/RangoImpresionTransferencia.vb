@@ -46,7 +46,7 @@ Public Class RangoImpresionTransferencia
         End Try
     End Sub
 
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub RangoImpresionTransferencia_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Refresh()
     End Sub
 
@@ -79,7 +79,7 @@ Public Class RangoImpresionTransferencia
         Next
     End Sub
 
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub RangoImpresionTransferencia_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
         Dim assem As System.Reflection.Assembly = _
                         System.Reflection.Assembly.GetExecutingAssembly()
@@ -162,7 +162,7 @@ Public Class RangoImpresionTransferencia
 
 #Region " Manejadores de Eventos "
 
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RangoImpresionTransferencia_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Limpiar()
         AsignarEventos(Me)
@@ -326,7 +326,7 @@ Public Class RangoImpresionTransferencia
 
     End Sub
 
-    Private Sub _KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox4.KeyDown
+    Private Sub TextBox4_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox4.KeyDown
         Select Case e.KeyCode
             Case Keys.Up
                 TextBox1.Focus()

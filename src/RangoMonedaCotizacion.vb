@@ -11,7 +11,7 @@ Public Class RangoMonedaCotizacion
     Private i As Integer
     Private condicion As String
     ''' <summary>
-    ''' Set only by ColorChanged; _Closing writes them under the form name plus "Color1" and
+    ''' Set only by ColorChanged; RangoMonedaCotizacion_Closing writes them under the form name plus "Color1" and
     ''' "Color2".
     ''' </summary>
     Private Color1, Color2 As String
@@ -29,7 +29,7 @@ Public Class RangoMonedaCotizacion
         Dim br As Brush
         Try
 
-            ' The gradient depends on ClientRectangle, which is why _Resize repaints the whole
+            ' The gradient depends on ClientRectangle, which is why RangoMonedaCotizacion_Resize repaints the whole
             ' form.
             br = New LinearGradientBrush(Me.ClientRectangle, _
                 TopLeftColor.Color, BottomRightColor.Color, _
@@ -42,7 +42,7 @@ Public Class RangoMonedaCotizacion
         End Try
     End Sub
 
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub RangoMonedaCotizacion_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
 
@@ -84,7 +84,7 @@ Public Class RangoMonedaCotizacion
     ''' Only existing "add" nodes are updated and none are created, so a key missing from the file
     ''' is never saved. The whole file is rewritten on every close.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub RangoMonedaCotizacion_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim a As Assembly = Assembly.GetExecutingAssembly ' setting to a variable
         Dim stPath As String = a.Location
         Dim flArchivodeConfiguracion As New FileInfo(System.IO.Path.GetDirectoryName(stPath) & "\ElriVo.xml")
@@ -170,7 +170,7 @@ Public Class RangoMonedaCotizacion
         AddHandler KeyPress, AddressOf Salir
     End Sub
 
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RangoMonedaCotizacion_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call AsignarEventos(Me)
         Call Limpiar()
         Call Texto()

@@ -46,7 +46,7 @@ Partial Public Class RangoProveedor
 
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
-        ' Names are stored so that _Closing can save them and Configuraciones can restore them
+        ' Names are stored so that RangoProveedor_Closing can save them and Configuraciones can restore them
         ' with ColorGuardado.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
@@ -65,7 +65,7 @@ Partial Public Class RangoProveedor
             End If
         End Try
     End Sub
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub RangoProveedor_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' The whole surface is repainted on resize; otherwise only the newly exposed part would
         ' get the stretched gradient.
         Me.Refresh()
@@ -97,7 +97,7 @@ Partial Public Class RangoProveedor
             End If
         Next
     End Sub
-    Private Sub _Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub RangoProveedor_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         'OBTIENE EL ARCHIVO CONFIG
         Dim Asm As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
         Dim DirInfo As System.IO.FileInfo = New System.IO.FileInfo(System.IO.Path.GetDirectoryName(Asm.Location) & "\ElriVo.xml")
@@ -172,7 +172,7 @@ Partial Public Class RangoProveedor
         Tool1.SetToolTip(Me.cmdLimpiar, "Limpia la pantalla")
         AddHandler Me.KeyPress, New System.Windows.Forms.KeyPressEventHandler(AddressOf Salir)
     End Sub
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RangoProveedor_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Texto creates the zone tables and the Esc handler before Limpiar fills the combos.
         ' Configuraciones runs last so the saved state and colours replace the designer defaults.
         Texto()

@@ -22,7 +22,7 @@ Public Class RangoResumenCompraCliente
     End Sub
 
     ''' <summary>
-    ''' Refreshing repaints the gradient with the new colour. The stored names are what _Closing
+    ''' Refreshing repaints the gradient with the new colour. The stored names are what RangoResumenCompraCliente_Closing
     ''' writes back to the configuration file.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
@@ -53,7 +53,7 @@ Public Class RangoResumenCompraCliente
     ''' The gradient depends on ClientRectangle, so a full repaint is needed. Otherwise only the
     ''' newly exposed strip would be redrawn.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub RangoResumenCompraCliente_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
 
@@ -118,7 +118,7 @@ Public Class RangoResumenCompraCliente
     ''' Only keys already present in the file are updated, and missing keys are never added. The
     ''' file is saved on every close, even when nothing changed.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub RangoResumenCompraCliente_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
         Dim SentB As Reflection.Assembly
         SentB = Reflection.Assembly.GetExecutingAssembly()
@@ -230,7 +230,7 @@ Public Class RangoResumenCompraCliente
     ''' Captions first, then defaults including currency and rate, then the saved window state and
     ''' colours. These are applied last so they replace the designer defaults.
     ''' </summary>
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RangoResumenCompraCliente_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Texto()
         Me.Limpiar()
         AsignarEventos(Me)

@@ -56,7 +56,7 @@ Public Class RangodeComprobantes
 
     End Sub
 
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub RangodeComprobantes_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Try
             ' DGStyle is reapplied here, and its errors are ignored so a resize never fails.
             DGStyle()
@@ -103,7 +103,7 @@ Public Class RangodeComprobantes
         Next
     End Sub
 
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub RangodeComprobantes_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim ejecutandoEnsamblado As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly()
         Dim archivo As IO.FileInfo
         Dim rutaCompletaArchivo As String = ejecutandoEnsamblado.Location
@@ -243,11 +243,11 @@ Public Class RangodeComprobantes
         Tool.SetToolTip(cmdbuscar, "Busca registros")
         dGCotizacion.CaptionText = "Rango de Comprobantes"
         ' KeyPreview is on, so Escape pressed in any control reaches Salir and closes the form.
-        ' texto runs once, from _Load; a second call would attach the handler again.
+        ' texto runs once, from RangodeComprobantes_Load; a second call would attach the handler again.
         AddHandler Me.KeyPress, AddressOf Me.Salir
     End Sub
 
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RangodeComprobantes_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Principal.AsignarEventos(Me)
         Limpiar()
         ' texto creates dtCodigo and dtDescripcion, so it must run before VerificarDatos and any
@@ -304,7 +304,7 @@ Public Class RangodeComprobantes
             Dim documento As New PrintDocument
             Dim strDefault As String, prn As String
             strDefault = documento.PrinterSettings.PrinterName
-            ' Items are added without clearing the list, which is why this runs once, from _Load.
+            ' Items are added without clearing the list, which is why this runs once, from RangodeComprobantes_Load.
             For Each prn In PrinterSettings.InstalledPrinters
                 .Items.Add(prn)
             Next

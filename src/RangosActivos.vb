@@ -47,7 +47,7 @@ Partial Public Class RangosActivos
 
 #Region "Codigo para la modificacion del color del formulario"
     ''' <summary>
-    ''' Keeps the colour names so that _Closing can write them back to the settings file.
+    ''' Keeps the colour names so that RangosActivos_Closing can write them back to the settings file.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Me.Refresh()
@@ -77,7 +77,7 @@ Partial Public Class RangosActivos
     ''' <summary>
     ''' The gradient depends on ClientRectangle, so the form is repainted after every resize.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub RangosActivos_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Try
             DGStyle()
         Catch ex As Exception
@@ -124,7 +124,7 @@ Partial Public Class RangosActivos
     ''' Writes the current window state and colours back to the same keys. Keys that are missing
     ''' from the file are never added.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub RangosActivos_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim fic As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
         Dim path As String = fic.Location
         path = IO.Path.GetDirectoryName(path)
@@ -227,7 +227,7 @@ Partial Public Class RangosActivos
     End Sub
     Public Sub texto()
         ' These empty tables must exist before VerificarDatos and the AsignarDataBinds routines
-        ' call Rows.Clear on them. That is why texto runs before VerificarDatos in _Load.
+        ' call Rows.Clear on them. That is why texto runs before VerificarDatos in RangosActivos_Load.
         dtCodigo = New DataTable("CODIGO")
         dtDescripcion = New DataTable("DESCRIPCION")
         Label4.Text = "Sucursal*"
@@ -253,7 +253,7 @@ Partial Public Class RangosActivos
     ''' The order matters: Limpiar and texto prepare the boxes and tables, Configuraciones sets the
     ''' window state, and only then is data loaded.
     ''' </summary>
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RangosActivos_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         AsignarEventos(Me)
         Limpiar()
         texto()

@@ -30,7 +30,7 @@ Public Class ReImpresiónTicket
     End Sub
 
 #Region "Procedimiento del Formullario"
-    Private Sub _Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub ReImpresi_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
     Private Sub Configuraciones()
@@ -60,7 +60,7 @@ Public Class ReImpresiónTicket
             End If
         Next
     End Sub
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub ReImpresi_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim ArchivoXML As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
         Dim Directorio As String = ArchivoXML.Location
         Dim DirectorioPadre As String = Directorio
@@ -204,7 +204,7 @@ Public Class ReImpresiónTicket
         End If
     End Sub
 
-    Private Sub _KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox1.KeyPress
+    Private Sub ComboBox1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox1.KeyPress
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
         If KeyAscii = 13 Then
             Me.cmdImprimir.Focus()

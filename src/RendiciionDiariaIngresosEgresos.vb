@@ -15,7 +15,7 @@ Partial Public Class RendiciionDiariaIngresosEgresos
     'Para Colores del Form
     Dim Color1 As String
     ''' <summary>
-    ''' Colour names written back by _Closing. ColorChanged and _Closing assign them.
+    ''' Colour names written back by RendiciionDiariaIngresosEgresos_Closing. ColorChanged and RendiciionDiariaIngresosEgresos_Closing assign them.
     ''' </summary>
     Dim Color2 As String
 
@@ -60,7 +60,7 @@ Partial Public Class RendiciionDiariaIngresosEgresos
 
 #Region "Eventos"
 
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub RendiciionDiariaIngresosEgresos_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' Repaint so the gradient stretches over the new client size.
         Me.Refresh()
     End Sub
@@ -117,7 +117,7 @@ Partial Public Class RendiciionDiariaIngresosEgresos
     ''' Writes the same keys back into ElriVo.xml. Only entries already in the file are updated;
     ''' missing keys are never added.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub RendiciionDiariaIngresosEgresos_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim Ensamblado As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
         Dim archivoXML As String = Ensamblado.Location
         Dim CarpetadelXML As String = archivoXML

@@ -26,7 +26,7 @@ Public Class ResponsableCompra
 
     Private Sub ColorChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
 
-        ' Repaints with the new colours and keeps their names so _Closing can write them to the
+        ' Repaints with the new colours and keeps their names so ResponsableCompra_Closing can write them to the
         ' settings file.
         Refresh()
         Color1 = TopLeftColor.Color.Name.ToString
@@ -55,7 +55,7 @@ Public Class ResponsableCompra
 
 #Region "funciones del lector de la cfg"
 
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub ResponsableCompra_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
 
         ' The gradient is stretched over the whole client area, so every resize has to repaint the
         ' full form.
@@ -107,7 +107,7 @@ Public Class ResponsableCompra
     ''' Only keys already present in the file are updated; no new nodes are added, so a missing key
     ''' is simply not saved.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub ResponsableCompra_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim asm As System.Reflection.Assembly
         asm = System.Reflection.Assembly.GetExecutingAssembly()
         Dim I As IO.FileInfo
@@ -180,7 +180,7 @@ Public Class ResponsableCompra
     ''' </summary>
     Private Sub VerificarDatos()
         If CargarDatos = True Then
-            ' dtCodigo must already exist, which is why _Load calls Texto before VerificarDatos.
+            ' dtCodigo must already exist, which is why ResponsableCompra_Load calls Texto before VerificarDatos.
             Dim posicion As Integer = BindingContext.Item(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = SentResponsable.DsRecorrerCodigo(EmpCodigo)
@@ -226,7 +226,7 @@ Public Class ResponsableCompra
         AddHandler KeyPress, AddressOf Salir
     End Sub
 
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ResponsableCompra_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Limpiar()
         Call AsignarEventos(Me)
         Texto()

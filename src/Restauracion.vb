@@ -11,7 +11,7 @@ Public Class Restauracion
         End Select
     End Sub
 
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub Restauracion_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         limpiar()
         Call Texto()
 
@@ -77,7 +77,7 @@ Public Class Restauracion
 
     End Sub
 
-    Private Sub _Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdRestaurar.Click
+    Private Sub cmdRestaurar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdRestaurar.Click
         ' Direccion is taken from TextBox3, which holds either a typed path or the file picked in
         ' the dialog. An empty path fails this check. It also catches a file removed after it was
         ' picked.

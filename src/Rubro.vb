@@ -43,7 +43,7 @@ Public Class Rubro
     ''' <summary>
     ''' The gradient depends on the client size, so the whole form is repainted.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub Rubro_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
 
@@ -90,7 +90,7 @@ Public Class Rubro
     ''' Only existing add nodes are updated. A missing key is not created, so that setting is simply
     ''' not kept.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub Rubro_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim asm As Reflection.Assembly
         Dim fic As IO.FileInfo
         Dim str As String
@@ -172,7 +172,7 @@ Public Class Rubro
         ' CargarDatos is set True after every save, cancel or delete, so the next navigation
         ' reloads the list from the store.
         If CargarDatos = True Then
-            ' dtCodigo must already exist, which is why Texto runs before VerificarDatos in _Load.
+            ' dtCodigo must already exist, which is why Texto runs before VerificarDatos in Rubro_Load.
             Dim posicion As Integer = Me.BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
             dtCodigo = sentRubro.DsRecorrerCodigo(EmpCodigo)
@@ -222,7 +222,7 @@ Public Class Rubro
     ''' Texto must come before VerificarDatos because it creates the tables, and Configuraciones
     ''' sets the window state before the first data load.
     ''' </summary>
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Rubro_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Limpiar()
         AsignarEventos(Me)
         Texto()

@@ -16,7 +16,7 @@ Public Class Segmento
     Private Color1, Color2 As String
 
     ''' <summary>
-    ''' Refresh repaints the gradient with the new colours. The colour names are kept for _Closing
+    ''' Refresh repaints the gradient with the new colours. The colour names are kept for Segmento_Closing
     ''' to save.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
@@ -46,7 +46,7 @@ Public Class Segmento
     ''' <summary>
     ''' Repaints so the gradient stretches across the new client size.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub Segmento_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Refresh()
 
     End Sub
@@ -89,7 +89,7 @@ Public Class Segmento
     ''' <summary>
     ''' Only keys already present in the file are rewritten; missing keys are never added.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub Segmento_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim reflexion As System.Reflection.Assembly
         reflexion = System.Reflection.Assembly.GetExecutingAssembly()
         Dim dir As String = reflexion.Location
@@ -213,7 +213,7 @@ Public Class Segmento
 
 
     End Sub
-    Private Sub _Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Segmento_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Limpiar()
         AsignarEventos(Me)
         ' Texto must run before VerificarDatos, because it creates dtCodigo and dtDescripcion and

@@ -9,7 +9,7 @@ Partial Public Class StockValorizado
         '// Update the form colors
         Refresh()
 
-        ' The colour names are kept for _Closing, which writes them as the Color1 and Color2
+        ' The colour names are kept for StockValorizado_Closing, which writes them as the Color1 and Color2
         ' values. Configuraciones reads them back with ColorGuardado.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
@@ -49,7 +49,7 @@ Partial Public Class StockValorizado
     ''' The gradient is stretched over the whole client rectangle, so any size change alters every
     ''' pixel, not only the newly exposed strip.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub StockValorizado_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
 
         '// Repaint the form as soon as it is resized.
         Refresh()
@@ -59,7 +59,7 @@ Partial Public Class StockValorizado
     ''' <summary>
     ''' Restores this form's window state and gradient colours from ElriVo.xml, keyed by the form's
     ''' Name. Nothing here catches a missing file or a missing configuration/Usuario section, so the
-    ''' exception reaches _Load.
+    ''' exception reaches StockValorizado_Load.
     ''' </summary>
     Private Sub Configuraciones()
 
@@ -117,7 +117,7 @@ Partial Public Class StockValorizado
     ''' Writes the current state back into the same entries. Only keys already present are updated
     ''' and no entry is created, so a form whose keys are absent keeps its defaults next time.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub StockValorizado_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
 
         Dim ThisDllFileInfo As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
 
@@ -292,7 +292,7 @@ Partial Public Class StockValorizado
 
 		Tool1.SetToolTip(cmdLimpiar, "Limpia la pantalla")
 
-		' Texto runs once from _Load. Calling it again would attach Salir a second time.
+		' Texto runs once from StockValorizado_Load. Calling it again would attach Salir a second time.
 		AddHandler Me.KeyPress, AddressOf Salir
 	End Sub
 
@@ -362,7 +362,7 @@ Partial Public Class StockValorizado
 	''' Configuraciones runs last, so the saved window state and colours are applied after the
 	''' fields are labelled and reset.
 	''' </summary>
-	Private Sub _Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+	Private Sub StockValorizado_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 		Call Texto()
 		Call Limpiar()
 		Call AsignarEventos(Me)

@@ -51,7 +51,7 @@ Public Class SubCategoria
         End Try
     End Sub
 
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub SubCategoria_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' Forces a full repaint so the gradient is stretched over the new client size.
         Refresh()
     End Sub
@@ -96,7 +96,7 @@ Public Class SubCategoria
         Next
     End Sub
 
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub SubCategoria_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         'grabar el ultimo estado y tamaño de la ventana
         Dim Asm As System.Reflection.Assembly
         Dim XMLFileName As FileInfo

@@ -37,7 +37,7 @@ Public Class SubzonaCliente
     ''' Refresh repaints the entire gradient on every resize. Without it, only the newly exposed
     ''' strip would be painted and the gradient would show seams.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub SubzonaCliente_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
     ''' <summary>
@@ -80,7 +80,7 @@ Public Class SubzonaCliente
     ''' Writes the window state and colour names back into the same file. Only existing keys are
     ''' updated and no nodes are added, so a key absent from the file is never saved.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub SubzonaCliente_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim Ensamblado As [Assembly] = [Assembly].GetExecutingAssembly()
         Dim ruta As FileInfo
         Dim PathAppConfig As [String] = Ensamblado.Location
@@ -188,7 +188,7 @@ Public Class SubzonaCliente
     ''' Order matters. Texto creates dtCodigo and dtDescripcion, and VerificarDatos needs them.
     ''' CargarDatos starts True, so the first call loads the data.
     ''' </summary>
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub SubzonaCliente_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Limpiar()
         AsignarEventos(Me)
         Texto()

@@ -37,7 +37,7 @@ Public Class Sucursal
 
 #Region "  diseño  "
     ''' <summary>
-    ''' The names are kept so _Closing can write them back. Configuraciones reads them back with
+    ''' The names are kept so Sucursal_Closing can write them back. Configuraciones reads them back with
     ''' ColorGuardado.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) _
@@ -77,7 +77,7 @@ Public Class Sucursal
     ''' <summary>
     ''' Repaints on every resize so the gradient stretches to the new size.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub Sucursal_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
     ''' <summary>
@@ -120,7 +120,7 @@ Public Class Sucursal
     ''' Only rewrites entries that already exist in ElriVo.xml; it never adds missing keys. The
     ''' file is saved on every close.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub Sucursal_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim ubicacionAplicacion As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly()
         Dim sAppPath As String = ubicacionAplicacion.Location
         Dim carpetaAplicacion As String = sAppPath
@@ -275,7 +275,7 @@ Public Class Sucursal
     ''' Order matters. Texto creates the tables before Limpiar loads zones, Configuraciones
     ''' overrides the designer colours, and VerificarDatos runs last to show the first branch.
     ''' </summary>
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Sucursal_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Texto()
         Limpiar()

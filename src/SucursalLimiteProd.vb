@@ -47,7 +47,7 @@ Public Class SucursalLimiteProd
     ''' <summary>
     ''' The gradient spans the whole client area, so it has to be redrawn whenever the size changes.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub SucursalLimiteProd_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
 
         Me.Refresh()
     End Sub
@@ -88,7 +88,7 @@ Public Class SucursalLimiteProd
     ''' Only entries that already exist in the file are updated; missing keys are never added. The
     ''' file is rewritten on every close.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub SucursalLimiteProd_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim A As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly()
         Dim configFile As IO.FileInfo = New IO.FileInfo(IO.Path.GetDirectoryName(A.Location) & "\ElriVo.xml")
         Dim XmlDoc As System.Xml.XmlDocument = New System.Xml.XmlDocument()
@@ -214,7 +214,7 @@ Public Class SucursalLimiteProd
 
     End Sub
 
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub SucursalLimiteProd_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Limpiar()
         AsignarEventos(Me)
         ' Texto creates dtCodigo and dtDescripcion and adds the Esc handler. It must run before

@@ -18,7 +18,7 @@ Public Class Supervisor
     Dim Color2 As String
 
     ''' <summary>
-    ''' Repaints the gradient and stores each colour by Name for _Closing to save. Color1 and Color2
+    ''' Repaints the gradient and stores each colour by Name for Supervisor_Closing to save. Color1 and Color2
     ''' are assigned only here, so whatever they hold at close is what gets written.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
@@ -44,7 +44,7 @@ Public Class Supervisor
     ''' <summary>
     ''' The gradient depends on ClientRectangle, so any size change needs a full repaint.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub Supervisor_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
         Me.Refresh()
     End Sub
 
@@ -61,7 +61,7 @@ Public Class Supervisor
         ' Reads ElriVo.xml next to the executing assembly. Under configuration/Usuario, "add"
         ' entries keyed by the form Name hold "1" for maximized, and Name+"Color1"/"Color2" hold
         ' the gradient colours. Load throws if the file or section is missing, and this is not
-        ' caught in _Load.
+        ' caught in Supervisor_Load.
         For Each nodo As XmlNode In xmlDoc("configuration")("Usuario")
             If nodo.Name = "add" Then
                 If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString Then
@@ -82,7 +82,7 @@ Public Class Supervisor
             End If
         Next
     End Sub
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub Supervisor_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim asm As Assembly = Assembly.GetExecutingAssembly()
         Dim NombreAssembly As String = asm.Location
         Dim direccionAssembly As String = Path.GetDirectoryName(NombreAssembly)
@@ -229,7 +229,7 @@ Public Class Supervisor
     ''' 0, a selection it skips if the zone list is empty. Configuraciones restores colours and
     ''' window state before the first record is loaded.
     ''' </summary>
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Supervisor_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         AsignarEventos(Me)
         Texto()
         Limpiar()

@@ -45,7 +45,7 @@ Partial Public Class Talle
     ''' The gradient covers the whole client area, so a resize repaints everything. Repainting only
     ''' the exposed strip would leave seams.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub Talle_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         Call Refresh()
     End Sub
     Private Sub Configuraciones()
@@ -77,7 +77,7 @@ Partial Public Class Talle
             End If
         Next
     End Sub
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub Talle_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim MiConf As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly()
         Dim m_File As New IO.FileInfo(IO.Path.GetDirectoryName(MiConf.Location) + "\" + "ElriVo.xml")
         Dim m_Document As New Xml.XmlDocument
@@ -144,7 +144,7 @@ Partial Public Class Talle
     Private Sub VerificarDatos()
         If CargarDatos = True Then
             ' This expects dtCodigo to be non-null, so Texto must run before the first
-            ' VerificarDatos in _Load. Each reload replaces the table instance, which gets a new
+            ' VerificarDatos in Talle_Load. Each reload replaces the table instance, which gets a new
             ' binding manager starting at row 0, so the earlier position is carried over to it.
             Dim posicion As Integer = Me.BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
@@ -192,7 +192,7 @@ Partial Public Class Talle
 #End Region
 
 #Region "Eventos"
-    Private Sub _Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Talle_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call Limpiar()
         AsignarEventos(Me)
         Call Texto()

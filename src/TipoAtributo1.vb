@@ -29,7 +29,7 @@ Public Class TipoAtributo1
     Private Sub ColorChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         ' Repaints the form background with the new gradient colours.
         Refresh()
-        ' These names are what _Closing saves, and Configuraciones reads them back with
+        ' These names are what TipoAtributo1_Closing saves, and Configuraciones reads them back with
         ' ColorGuardado.
         Me.Color1 = Me.TopLeftColor.Color.Name.ToString
         Me.Color2 = Me.BottomRightColor.Color.Name.ToString
@@ -51,7 +51,7 @@ Public Class TipoAtributo1
         End Try
     End Sub
 
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub TipoAtributo1_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' The gradient spans the whole client area, so a resize repaints it all instead of only
         ' the newly exposed strip.
         Refresh()
@@ -100,7 +100,7 @@ Public Class TipoAtributo1
         Next
     End Sub
 
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub TipoAtributo1_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
         Dim archivo As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
 
@@ -192,7 +192,7 @@ Public Class TipoAtributo1
         ' CargarDatos marks the list as stale. It starts True and is set again after save, cancel
         ' and delete, so only the next navigation hits the database.
         If CargarDatos Then
-            ' dtCodigo must already exist, so Texto must run before the first call. _Load keeps
+            ' dtCodigo must already exist, so Texto must run before the first call. TipoAtributo1_Load keeps
             ' that order.
             Dim posicion As Integer = Me.BindingContext.Item(dtCodigo).Position
             dtCodigo.Rows.Clear()
@@ -237,7 +237,7 @@ Public Class TipoAtributo1
         AddHandler KeyPress, AddressOf Salir
     End Sub
 
-    Private Sub _Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub TipoAtributo1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         '*** Abertursa del Formulario ***'
         Limpiar()
         Principal.AsignarEventos(Me)

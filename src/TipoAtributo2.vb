@@ -35,7 +35,7 @@ Partial Public Class TipoAtributo2
 
     End Sub
 
-    Private Sub _Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub TipoAtributo2_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
         ' The gradient depends on ClientRectangle, so the whole form is repainted on every resize.
         Me.Refresh()
     End Sub
@@ -98,7 +98,7 @@ Partial Public Class TipoAtributo2
         Next
     End Sub
 
-    Private Sub _Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub TipoAtributo2_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim applicationDirectory As String = System.Reflection.Assembly.GetExecutingAssembly.Location
         Dim file As String = applicationDirectory
         file = System.IO.Path.GetDirectoryName(applicationDirectory)
@@ -218,7 +218,7 @@ Partial Public Class TipoAtributo2
         Tool1.SetToolTip(Me.cmdUltimo, "Se ubica en el último registro")
         Tool1.SetToolTip(Me.cmdBuscar, "Busca registros")
 
-        ' Attached once per Load, since Texto runs only from _Load.
+        ' Attached once per Load, since Texto runs only from TipoAtributo2_Load.
         AddHandler KeyPress, AddressOf Salir
     End Sub
 
@@ -227,7 +227,7 @@ Partial Public Class TipoAtributo2
 
 #Region "RUTINAS DE EVENTOS DEL FORMULARIO"
 
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub TipoAtributo2_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Limpiar()
         Principal.AsignarEventos(Me) ' Asigna los eventos Enter y Leave
         ' Texto creates dtCodigo and dtDescripcion, so it must run before VerificarDatos, which

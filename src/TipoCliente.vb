@@ -43,7 +43,7 @@ Public Class TipoCliente
         End Try
     End Sub
     'Cuando se redimenciona la ventana se refresca
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub TipoCliente_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' The gradient is stretched over the client area, so it has to be repainted at the new
         ' size.
         Refresh()
@@ -85,7 +85,7 @@ Public Class TipoCliente
         Next
     End Sub
     'Guardar Preferencias del Usuario
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub TipoCliente_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim PathApp As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
         Dim PathCompleto As String = PathApp.Location
         Dim PathNom As String = PathCompleto
@@ -209,7 +209,7 @@ Public Class TipoCliente
     End Sub
 
     'Cargar Formulario
-    Private Sub _Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub TipoCliente_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Order matters here. Texto creates the DataTables that VerificarDatos clears, and the
         ' buttons are set before the first record is loaded.
         Limpiar()

@@ -65,7 +65,7 @@ Public Class TipoComprobante
     ''' The gradient is sized to ClientRectangle, so the whole background has to be redrawn after a
     ''' resize.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub TipoComprobante_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
 
@@ -110,7 +110,7 @@ Public Class TipoComprobante
 
     End Sub
 
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub TipoComprobante_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim asm As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly()
         Dim configpath As String = asm.Location
         Dim newPath As String = configpath
@@ -187,7 +187,7 @@ Public Class TipoComprobante
         ' dtCodigo is fetched again only when CargarDatos is True. Navigation otherwise reuses the
         ' cached rows, so any code that changes the data must set the flag before calling this.
         If CargarDatos = True Then
-            ' dtCodigo must already exist here. Texto creates it, so _Load has to run Texto before
+            ' dtCodigo must already exist here. Texto creates it, so TipoComprobante_Load has to run Texto before
             ' VerificarDatos.
             Dim posicion As Integer = Me.BindingContext(dtCodigo).Position
             dtCodigo.Rows.Clear()
@@ -264,7 +264,7 @@ Public Class TipoComprobante
         AddHandler Me.KeyPress, AddressOf Salir
     End Sub
 
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub TipoComprobante_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Limpiar()
         AsignarEventos(Me)
         Texto()

@@ -55,7 +55,7 @@ Public Class TipoGasto
         End Try
     End Sub
 
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub TipoGasto_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         Try
             MakeDataStyle()
         Catch ex As Exception
@@ -98,7 +98,7 @@ Public Class TipoGasto
         Next
     End Sub
 
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub TipoGasto_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim exeConfig As Reflection.Assembly
         Dim configfilepath, strcad As String
         Dim fileconf As FileInfo

@@ -67,7 +67,7 @@ Public Class TipoListaPrecio
     ''' The gradient is stretched over ClientRectangle, so the whole form must repaint on resize.
     ''' Otherwise only newly exposed strips are painted and the old gradient shows as bands.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub TipoListaPrecio_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
 
@@ -114,7 +114,7 @@ Public Class TipoListaPrecio
     ''' Writes the same keys back on close. Only "add" entries already in the file are updated; none
     ''' are created, so a key absent from the file is never saved.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub TipoListaPrecio_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim Ensamblado As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
         Dim Ruta As String = Ensamblado.Location
         Dim Archivo As System.IO.FileInfo
@@ -257,7 +257,7 @@ Public Class TipoListaPrecio
     ''' <summary>
     ''' Texto must run before VerificarDatos, because the tables it creates are used there.
     ''' </summary>
-    Private Sub _Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+    Private Sub TipoListaPrecio_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         Limpiar()
         AsignarEventos(Me)
         Texto()

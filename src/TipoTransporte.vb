@@ -51,7 +51,7 @@ Public Class TipoTransporte
             End If
         End Try
     End Sub
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub TipoTransporte_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' The gradient depends on ClientRectangle, so it has to be repainted at every new size.
         Refresh()
     End Sub
@@ -93,7 +93,7 @@ Public Class TipoTransporte
     End Sub
 
 
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub TipoTransporte_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
         Dim executingAssembly As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
         Dim sLocation As String
@@ -227,13 +227,13 @@ Public Class TipoTransporte
     End Sub
 
 #Region "Eventos Form"
-    Private Sub _Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub TipoTransporte_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Texto must run before VerificarDatos, because it creates dtCodigo and dtDescripcion,
         ' which VerificarDatos clears.
         Limpiar()
         Principal.AsignarEventos(Me)
         Me.Texto()
-        ' Setting the colours here raises ColorChanged, which fills Color1 and Color2 for _Closing
+        ' Setting the colours here raises ColorChanged, which fills Color1 and Color2 for TipoTransporte_Closing
         ' to write back.
         Configuraciones()
         HabilitarBotones()

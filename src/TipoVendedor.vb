@@ -25,7 +25,7 @@ Public Class TipoVendedor
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
 
         Me.Refresh()
-        ' Names are kept because Configuraciones restores them with ColorGuardado, and _Closing
+        ' Names are kept because Configuraciones restores them with ColorGuardado, and TipoVendedor_Closing
         ' writes them back on close.
         Color1 = TopLeftColor.Color.Name.tostring
         Color2 = BottomRightColor.Color.Name.tostring
@@ -47,7 +47,7 @@ Public Class TipoVendedor
             End If
         End Try
     End Sub
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub TipoVendedor_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' The gradient spans the whole client area, so a resize must repaint everything, not just
         ' the newly exposed strip.
         Me.Refresh()
@@ -88,7 +88,7 @@ Public Class TipoVendedor
         Next
 
     End Sub
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub TipoVendedor_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim _Assembly As Assembly = Assembly.GetExecutingAssembly()
         Dim _rutaCompleta As String = _Assembly.Location
         Dim _Ruta As String = _rutaCompleta
@@ -210,7 +210,7 @@ Public Class TipoVendedor
         AddHandler Me.KeyPress, AddressOf Salir
     End Sub
 
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub TipoVendedor_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Limpiar()
         AsignarEventos(Me)
         ' Texto must run before VerificarDatos because it creates dtCodigo and dtDescripcion,

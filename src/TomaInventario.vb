@@ -20,7 +20,7 @@ Partial Public Class TomaInventario
     End Sub
 
     ''' <summary>
-    ''' _Closing saves these two fields, not the pickers, so they must be refreshed on every colour
+    ''' TomaInventario_Closing saves these two fields, not the pickers, so they must be refreshed on every colour
     ''' change. Color names are stored because Configuraciones reads them back with ColorGuardado.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
@@ -63,7 +63,7 @@ Partial Public Class TomaInventario
     ''' The gradient depends on the client size, so the whole form is repainted. Otherwise only the
     ''' newly exposed strip would be painted, with a mismatched gradient.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub TomaInventario_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
     ''' <summary>
@@ -99,7 +99,7 @@ Partial Public Class TomaInventario
     ''' The same file is rewritten on close. Only entries that already exist are updated, and none
     ''' are added. A form with no entries keeps nothing between sessions.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub TomaInventario_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim asm As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
         Dim ruta As String
         ruta = Path.GetDirectoryName(asm.Location)
@@ -206,14 +206,14 @@ Partial Public Class TomaInventario
         cmdLimpiar.Text = "Li&mpiar"
         Tool1.SetToolTip(cmdMostrar, "Muestra el Informe en Formato de Impresion")
         Tool1.SetToolTip(cmdLimpiar, "Limpia la pantalla")
-        ' Texto runs once, from _Load. Calling it again would attach Salir a second time.
+        ' Texto runs once, from TomaInventario_Load. Calling it again would attach Salir a second time.
         AddHandler KeyPress, AddressOf Me.Salir
     End Sub
     ''' <summary>
     ''' Configuraciones runs after Limpiar, so saved window state and colours override the cleared
     ''' defaults.
     ''' </summary>
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub TomaInventario_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Texto()
         Limpiar()
         AsignarEventos(Me)

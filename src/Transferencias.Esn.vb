@@ -117,7 +117,7 @@ Partial Public Class Transferencias
         End Select
     End Sub
 
-    Private Sub _MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgTarjeta.MouseUp
+    Private Sub dgTarjeta_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgTarjeta.MouseUp
         Try
             Dim GridEx As DataGrid
             Dim HTI As DataGrid.HitTestInfo

@@ -282,7 +282,7 @@ Partial Public Class Transferencias
     ''' Texto must run before limpiar, since limpiar clears detTarjeta rows and only Texto creates
     ''' that table.
     ''' </summary>
-    Private Sub _Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Transferencias_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         AsignarEventos(Me)
         HabilitarBotones()
         Texto()
@@ -302,7 +302,7 @@ Partial Public Class Transferencias
     ''' Keeps the window state ("1" maximised, else "0") and the two gradient colours in
     ''' ElriVo.xml beside the executable.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub Transferencias_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim Ensamblado As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
         Dim Fichero As New IO.FileInfo(System.IO.Path.GetDirectoryName(Ensamblado.Location) & "\ElriVo.xml")
         Dim Documento As New Xml.XmlDocument
@@ -333,7 +333,7 @@ Partial Public Class Transferencias
     ''' Rebuilds every grid style on each resize. Exceptions are swallowed, so the styles built
     ''' before a failing one stay applied and the rest are skipped.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub Transferencias_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
         Try
             MakeDataStyle()
             MakeStyleRangosGenerados()

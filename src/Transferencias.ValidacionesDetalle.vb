@@ -8,7 +8,7 @@ Partial Public Class Transferencias
 
 #Region "Programacion UI"
 
-    Private Sub _Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Fecha1.Validated
+    Private Sub Fecha1_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Fecha1.Validated
         
         Dim textoFecha As String = Fecha1.Text
         Dim longitud As Integer = textoFecha.Length

@@ -65,7 +65,7 @@ Partial Public Class Transferencias
             e.Handled = True
         End If
     End Sub
-    Private Sub _KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Fecha1.KeyPress
+    Private Sub Fecha1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Fecha1.KeyPress
         Dim KeyAscii As Int16 = CShort(Asc(e.KeyChar))
         If KeyAscii = 13 Then
             TextBox5.Focus()

@@ -272,7 +272,7 @@ Partial Public Class TransferenciasModificacion
     ''' Texto must run before limpiar. limpiar clears detTarjeta, which only Texto creates through
     ''' MakeTableTarjeta.
     ''' </summary>
-    Private Sub _Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub TransferenciasModificacion_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         AsignarEventos(Me)
         HabilitarBotones()
         Texto()
@@ -287,7 +287,7 @@ Partial Public Class TransferenciasModificacion
     ''' Grid styles are rebuilt on every resize. Errors here are ignored so the resize still
     ''' completes.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub TransferenciasModificacion_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         Try
             MakeDataStyle()
             MakeStyleRangosGenerados()

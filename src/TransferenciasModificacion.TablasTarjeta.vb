@@ -530,7 +530,7 @@ Partial Public Class TransferenciasModificacion
         End Select
     End Sub
 
-    Private Sub _MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgTarjeta.MouseUp
+    Private Sub dgTarjeta_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgTarjeta.MouseUp
         Try
             Dim GridEx As DataGrid = CType(sender, DataGrid)
             Dim myHitTestInfo As DataGrid.HitTestInfo = GridEx.HitTest(e.X, e.Y)

@@ -11,7 +11,7 @@ Partial Public Class TransferenciasModificacion
     ''' Rewrites ElriVo.xml next to the running assembly. If that file is missing or is not
     ''' well-formed XML, Load throws out of this Closing handler.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub TransferenciasModificacion_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
         Dim Ensamblado As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
         Dim Fichero As IO.FileInfo

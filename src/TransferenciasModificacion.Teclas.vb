@@ -117,7 +117,7 @@ Partial Public Class TransferenciasModificacion
 #End Region
 
 
-    Private Sub _KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Fecha1.KeyDown
+    Private Sub Fecha1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Fecha1.KeyDown
 
         Select Case e.KeyCode
             Case Keys.Up

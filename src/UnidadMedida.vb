@@ -34,7 +34,7 @@ Public Class UnidadMedida
     End Sub
 
     'redibujar
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub UnidadMedida_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' The gradient spans the whole client area, so all of it must repaint, not only the newly
         ' exposed strip.
         Me.Refresh()
@@ -75,7 +75,7 @@ Public Class UnidadMedida
 
     End Sub
 
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub UnidadMedida_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
         Dim ensamblado As [Assembly] = [Assembly].GetExecutingAssembly()
         Dim appPath As String = ensamblado.Location
@@ -205,7 +205,7 @@ Public Class UnidadMedida
     ''' Texto creates the tables before VerificarDatos uses them, and Configuraciones must follow so
     ''' the saved colours override the designer ones.
     ''' </summary>
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub UnidadMedida_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Limpiar()
         AsignarEventos(Me)
         Me.Texto()

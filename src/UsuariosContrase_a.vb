@@ -53,7 +53,7 @@ Public Class UsuariosContraseña
 
     End Sub
 
-    Private Sub _Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub UsuariosContrase_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize
 
         Me.Refresh()
 
@@ -86,7 +86,7 @@ Public Class UsuariosContraseña
         Next
     End Sub
 
-    Private Sub _Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub UsuariosContrase_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim XmlAssembly As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
         Dim strPath As String = XmlAssembly.Location
         strPath = IO.Path.GetDirectoryName(strPath)
@@ -176,7 +176,7 @@ Public Class UsuariosContraseña
             AddressOf Salir)
     End Sub
 
-    Private Sub _Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub UsuariosContrase_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Limpiar()
         AsignarEventos(Me)

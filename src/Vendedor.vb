@@ -10,7 +10,7 @@ Partial Public Class Vendedor
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' The colour names are kept in fields so that _Closing can write them back to the settings
+    ''' The colour names are kept in fields so that Vendedor_Closing can write them back to the settings
     ''' file.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
@@ -41,7 +41,7 @@ Partial Public Class Vendedor
         End Try
     End Sub
 
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub Vendedor_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         ' The gradient is stretched over the client rectangle, so a new size needs a full repaint.
         Me.Refresh()
     End Sub
@@ -85,7 +85,7 @@ Partial Public Class Vendedor
     ''' Writes the window state and colours back into the same add elements. Keys that are not
     ''' already in the file are not created.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub Vendedor_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim asm As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly()
         Dim strPath As String = asm.Location
         Dim dir As String = strPath
@@ -303,7 +303,7 @@ Partial Public Class Vendedor
 
     End Sub
 
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Vendedor_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Limpiar()
 

@@ -15,7 +15,7 @@ Public Class VendedoresUtilidad
     Dim condicion As String
     Dim orden As String
     ''' <summary>
-    ''' Color1 and Color2 hold the gradient colour names that _Closing saves. Only ColorChanged
+    ''' Color1 and Color2 hold the gradient colour names that VendedoresUtilidad_Closing saves. Only ColorChanged
     ''' fills them.
     ''' </summary>
     Dim Color1 As String
@@ -70,7 +70,7 @@ Public Class VendedoresUtilidad
     ''' The gradient stretches across ClientRectangle, so any size change needs a full repaint, not
     ''' just the newly exposed strip.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub VendedoresUtilidad_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
 
@@ -133,7 +133,7 @@ Public Class VendedoresUtilidad
     ''' Writes window state and colours back into ElriVo.xml. Only keys already in the file are
     ''' updated and none are added, so a form with no entries saves nothing.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub VendedoresUtilidad_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         'Obtengo el nombre del Assembly (EXE) en ejecución
         Dim assembly As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
 
@@ -293,7 +293,7 @@ Public Class VendedoresUtilidad
     ''' sets. Configuraciones runs last so the saved window state and colours override the designer
     ''' values.
     ''' </summary>
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub VendedoresUtilidad_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Texto()
         Limpiar()
         Call AsignarEventos(Me)

@@ -250,7 +250,7 @@ Partial Public Class Ventas
     ''' Writes back only keys already present in the file; missing keys are not added. The whole
     ''' file is saved on every close.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub Ventas_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim Conf As [Assembly] = [Assembly].GetExecutingAssembly()
         Dim InfoConf As System.IO.FileInfo
         Dim ArchConf As String = Conf.Location

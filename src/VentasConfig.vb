@@ -26,7 +26,7 @@ Public Class VentasConfig
     End Sub
 
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
-        ' Color1 and Color2 keep the colour names that _Closing writes back to ElriVo.xml.
+        ' Color1 and Color2 keep the colour names that VentasConfig_Closing writes back to ElriVo.xml.
         Me.Refresh()
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
@@ -56,7 +56,7 @@ Public Class VentasConfig
         End Try
     End Sub
 
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub VentasConfig_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' The gradient is sized to the client area, so it must be repainted after every resize.
         Me.Refresh()
 
@@ -119,7 +119,7 @@ Public Class VentasConfig
     ''' Writes the same keys back on close. Only entries already in the file are updated, and
     ''' missing keys are not created.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub VentasConfig_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
 
         Dim assembly As System.Reflection.Assembly

@@ -94,7 +94,7 @@ Public Class VentasTipoIngreso
             If LinearGradientBrush IsNot Nothing Then LinearGradientBrush.Dispose()
         End Try
     End Sub
-	Private Sub _Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+	Private Sub VentasTipoIngreso_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize
 		' Repaints the whole client area so the diagonal gradient is redrawn to the new size.
 		Me.Refresh()
 	End Sub
@@ -121,7 +121,7 @@ Public Class VentasTipoIngreso
             End If
         Next
 	End Sub
-	Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+	Private Sub VentasTipoIngreso_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 		Dim AssemblyFileSource As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
 		Dim F As New FileInfo(Path.GetDirectoryName(AssemblyFileSource.Location) & "\ElriVo.xml")
         Dim doc As New XmlDocument
@@ -210,7 +210,7 @@ Public Class VentasTipoIngreso
 		AddHandler Me.KeyPress, AddressOf Salir
 	End Sub
 
-    Private Sub _Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub VentasTipoIngreso_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         AsignarEventos(Me)
 		Configuraciones()
         ' These three boxes lie inside the grid's area; SendToBack keeps them behind it.
@@ -635,7 +635,7 @@ Public Class VentasTipoIngreso
         Dim CODSUCURSAL As New DataColumn("CODSUCURSAL", GetType(System.Int64))
         Dim NUMSUCURSAL As New DataColumn("NUMSUCURSAL", GetType(System.String))
 
-        ' dtDetalleAux gets the same columns as dtDetalle. _Load reads NUMTIPOGASTO, NUMCENTRO,
+        ' dtDetalleAux gets the same columns as dtDetalle. VentasTipoIngreso_Load reads NUMTIPOGASTO, NUMCENTRO,
         ' IMPORTEEXENTA and IMPORTEGRAVADA from each of its rows.
         dtDetalleAux.Columns.Add(LIN)
         dtDetalleAux.Columns.Add(CODVENTA)

@@ -465,7 +465,7 @@ Partial Public Class Ventas_modifica
     End Sub
 
 
-    Private Sub _KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub Ventas_modifica_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
 
         ' Calculadora.
         If e.Control = True And e.Alt = True And e.KeyCode = Keys.C Then

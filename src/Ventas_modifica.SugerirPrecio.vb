@@ -245,7 +245,7 @@ Partial Public Class Ventas_modifica
         Next
     End Sub
 
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub Ventas_modifica_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim ass As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
         Dim fi As System.IO.FileInfo
         Dim elem As Xml.XmlNode

@@ -19,7 +19,7 @@ Public Class Zona
     Private Color2 As String
 
     ''' <summary>
-    ''' The colour names are kept so that _Closing can write them back. Refresh repaints the
+    ''' The colour names are kept so that Zona_Closing can write them back. Refresh repaints the
     ''' gradient with the new colours.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
@@ -53,7 +53,7 @@ Public Class Zona
     ''' <summary>
     ''' The gradient depends on ClientRectangle, so the whole form is repainted after every resize.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub Zona_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
 
@@ -96,7 +96,7 @@ Public Class Zona
         Next
     End Sub
 
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub Zona_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim directory As String = System.Reflection.Assembly.GetExecutingAssembly.Location
         Dim fInfo As System.IO.FileInfo
         Dim xmlnod As Xml.XmlNode
@@ -241,7 +241,7 @@ Public Class Zona
     ''' Texto must run first because it creates the DataTables that Limpiar (through CargarCiudad)
     ''' and VerificarDatos use.
     ''' </summary>
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Zona_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Texto()
         Limpiar()
         AsignarEventos(Me)

@@ -30,7 +30,7 @@ Public Class Categoria
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         ' Force complete repaint of form when the ColorPicker colors change
         Me.Refresh()
-        ' The colour names are kept so _Closing can write them to the settings file.
+        ' The colour names are kept so Categoria_Closing can write them to the settings file.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
     End Sub
@@ -52,7 +52,7 @@ Public Class Categoria
 
     End Sub
 
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub Categoria_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' The gradient spans the whole client area. A full repaint is needed on resize, otherwise
         ' only the newly exposed strip would be painted.
         Me.Refresh()
@@ -95,7 +95,7 @@ Public Class Categoria
 
     End Sub
 
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub Categoria_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim s As Assembly = Assembly.GetExecutingAssembly
         Dim configFile As IO.FileInfo
         Dim strFullAppPath As String = s.Location

@@ -12,7 +12,7 @@ Public Class ConsultaSimcard
     End Sub
 #Region " Variables Privadas "
     ''' <summary>
-    ''' Set only in ColorChanged. _Closing writes whatever they hold to the Color1 and Color2 keys.
+    ''' Set only in ColorChanged. ConsultaSimcard_Closing writes whatever they hold to the Color1 and Color2 keys.
     ''' </summary>
     Private color1 As String
     Private color2 As String
@@ -52,7 +52,7 @@ Public Class ConsultaSimcard
     ''' <summary>
     ''' The gradient depends on ClientRectangle, so the form is repainted on every resize.
     ''' </summary>
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub ConsultaSimcard_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Me.Refresh()
     End Sub
     ''' <summary>
@@ -104,7 +104,7 @@ Public Class ConsultaSimcard
     ''' Rewrites only keys that already exist in ElriVo.xml and never adds one, so a key missing
     ''' from the file is never saved. The whole document is written back afterwards.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub ConsultaSimcard_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         'Para guardar los valores por maquina
         Dim myAssembly As System.Reflection.Assembly
         Dim myFileInfo As System.IO.FileInfo
@@ -208,7 +208,7 @@ Public Class ConsultaSimcard
     ''' texto runs first so captions and the Esc handler exist. limpiar then clears the designer
     ''' placeholder texts such as "TEXTBOX1".
     ''' </summary>
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ConsultaSimcard_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         texto()
         limpiar()
         AsignarEventos(Me)

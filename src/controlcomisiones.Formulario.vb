@@ -15,7 +15,7 @@ Partial Public Class controlcomisiones
 
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         ' The gradient spans the whole client area, so a colour change needs a full repaint.
-        ' Color1/Color2 keep the colour names that _Closing writes back to the settings file.
+        ' Color1/Color2 keep the colour names that controlcomisiones_Closing writes back to the settings file.
         Me.Refresh()
         Color1 = Me.TopLeftColor.Color.Name.ToString()
         Color2 = Me.BottomRightColor.Color.Name.ToString()
@@ -44,7 +44,7 @@ Partial Public Class controlcomisiones
 
     End Sub
 
-    Private Sub _Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub controlcomisiones_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         Try
             ' Errors while rebuilding the grid style are ignored so a resize never stops the form.
             ' Refresh then repaints the gradient at the new size.
@@ -71,7 +71,7 @@ Partial Public Class controlcomisiones
         Dim xd As XmlNode
         ' The file must have configuration/Usuario with add entries keyed by this form's Name,
         ' plus Name & "Color1" and Name & "Color2". Missing entries are ignored here and are never
-        ' created by _Closing.
+        ' created by controlcomisiones_Closing.
         For Each xd In ArchivoXML.Item("configuration").Item("Usuario")
             If xd.Name = "add" Then
                 If xd.Attributes.GetNamedItem("key").Value = Me.Name.ToString Then
@@ -92,7 +92,7 @@ Partial Public Class controlcomisiones
             End If
         Next
     End Sub
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub controlcomisiones_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim archivolocacion As Assembly = GetExecutingAssembly()
         Dim archivo As String = archivolocacion.Location
         Dim carpeta As String = archivo

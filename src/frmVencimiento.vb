@@ -61,7 +61,7 @@ Public Class frmVencimiento
     ''' <summary>
     ''' Writes the same keys back and saves the whole file; keys absent from the file are not added.
     ''' </summary>
-    Private Sub _Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub frmVencimiento_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim oFile As System.Reflection.Assembly
         oFile = System.Reflection.Assembly.GetExecutingAssembly
 
@@ -127,7 +127,7 @@ Public Class frmVencimiento
     Public Sub Limpiar()
         TextBox19.Text = ""
     End Sub
-    Private Sub _Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmVencimiento_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Principal.AsignarEventos(Me)
 
         ' Clears the designer placeholder text so the empty-entry check on Aceptar applies.
@@ -161,7 +161,7 @@ Public Class frmVencimiento
             Call Principal.Mensaje("Debe ingresar la cantidad de días para el vencimiento del comprobante", Nothing)
             TextBox19.Focus()
         Else
-            ' Closing raises _Closing, which saves the settings.
+            ' Closing raises frmVencimiento_Closing, which saves the settings.
             Me.Close()
         End If
     End Sub

@@ -144,7 +144,7 @@ Public Class AdministracionTests
         Poner(b, "Direccion", carpeta)
         b.CheckBox1.Checked = True
         b.CheckBox2.Checked = True
-        Llamar(b, "_Click")
+        Llamar(b, "cmdBackup_Click")
         Assert.Contains(Sesion.Mensajes, Function(m) m.Contains("Copia de Seguridad realizada exitosamente"))
         Dim copias = IO.Directory.GetFiles(carpeta)
         Assert.Single(copias)
@@ -156,7 +156,7 @@ Public Class AdministracionTests
         r.TextBox3.Text = copias(0)
         Poner(r, "Direccion", copias(0))
         Sesion.Responder(DialogResult.OK)
-        Llamar(r, "_Click")
+        Llamar(r, "cmdRestaurar_Click")
         Assert.Contains(Sesion.Mensajes, Function(m) m.Contains("Restauración  realizada exitosamente"))
         Assert.Equal(1, CInt(Sesion.Consultar("SELECT COUNT(*) FROM USUARIO WHERE DESUSUARIO = '" & nombre & "'")))
         r.Close()
@@ -170,7 +170,7 @@ Public Class AdministracionTests
         IO.Directory.CreateDirectory(carpeta)
         Dim b = Sesion.Abrir(Of Stock.Backup)()
         b.TextBox3.Text = carpeta
-        Llamar(b, "_Click")
+        Llamar(b, "cmdBackup_Click")
         Assert.Single(IO.Directory.GetFiles(carpeta))
         b.Close()
         IO.Directory.Delete(carpeta, True)
@@ -179,7 +179,7 @@ Public Class AdministracionTests
     <Fact>
     Public Sub Backup_SinCarpetaNoCopia()
         Dim b = Sesion.Abrir(Of Stock.Backup)()
-        Llamar(b, "_Click")
+        Llamar(b, "cmdBackup_Click")
         Assert.Equal("No existe el directorio del backup", Popup())
         Assert.DoesNotContain(Sesion.Mensajes, Function(m) m.Contains("exitosamente"))
         b.Close()
