@@ -185,6 +185,7 @@ Public Class Verificacion
         End If
         If KeyAscii = 42 Then
             MdBuscador.Buscar_Tabla("SUCURSAL", "DESSUCURSAL", "CODSUCURSAL", "NUMSUCURSAL", "Buscar Sucursales", "", "", "", "", "", "", "", "", "", "", "", "")
+            campo_clave_tablas = MdBuscador.Campo_clave_tablas
             ' Tag, text and description change only when campo_clave_tablas is not 0.
             If Not campo_clave_tablas = 0 Then
                 TextBox2.Tag = campo_clave_tablas

@@ -244,6 +244,28 @@ Public Class AdministracionTests
         f.Close()
     End Sub
 
+    ' '*' in the branch box opens the search; the branch picked there goes into the box.
+    <Fact>
+    Public Sub Verificacion_AsteriscoPoneLaSucursalElegida()
+        Dim conSerie, sinSerie As Long
+        Dim suc = SucursalConStock(conSerie, sinSerie)
+        Dim f = Sesion.Abrir(Of Stock.Verificacion)()
+        Sesion.AlAbrir("BuscadoresGrilla",
+            Sub(b)
+                Dim buscador = CType(b, Stock.BuscadoresGrilla)
+                buscador.opDescripcion.Checked = True
+                buscador.TxtBuscar.Text = "DEPOSITO " & suc
+                Sesion.Esperar(1500)
+                Dim celda = buscador.dgResultado.GetCellBounds(0, 1)
+                Sesion.Llamar(buscador, "dgResultado_MouseUp", buscador.dgResultado, New MouseEventArgs(MouseButtons.Left, 1, celda.X + 2, celda.Y + 2, 0))
+                Sesion.Llamar(buscador, "dgResultado_DoubleClick")
+            End Sub)
+        Sesion.Llamar(f, "TextBox2_KeyPress", f.TextBox2, New KeyPressEventArgs("*"c))
+        Assert.Equal(suc, f.TextBox2.Text)
+        Assert.Equal("DEPOSITO " & suc, f.Label5.Text)
+        f.Close()
+    End Sub
+
     Private Shared Function EntrarAdministrador(ByVal nombre As String, ByVal clave As String) As Stock.AccesoAdministrador
         Sesion.Iniciar()
         Dim f As New Stock.AccesoAdministrador
