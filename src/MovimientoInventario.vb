@@ -672,11 +672,11 @@ Public Class MovimientoInventario
         End If
 
         If TextBox3.Text.Trim.Length <> 0 And TextBox4.Text.Trim.Length <> 0 Then
-            condiciones = condiciones & "AND P.CODIGOBARRA >= '" & TextBox3.Text.Trim.Replace("'", "''") & "' AND P.CODIGOBARRA <= '" & TextBox4.Text.Trim.Replace("'", "''") & "' "
+            condiciones = condiciones & "AND LN.NUMLINEANEGOCIO >= '" & TextBox3.Text.Trim.Replace("'", "''") & "' AND LN.NUMLINEANEGOCIO <= '" & TextBox4.Text.Trim.Replace("'", "''") & "' "
         ElseIf TextBox3.Text.Trim.Length <> 0 And TextBox4.Text.Trim.Length = 0 Then
-            condiciones = condiciones & "AND P.CODIGOBARRA >= '" & TextBox3.Text.Trim.Replace("'", "''") & "' "
+            condiciones = condiciones & "AND LN.NUMLINEANEGOCIO >= '" & TextBox3.Text.Trim.Replace("'", "''") & "' "
         ElseIf TextBox3.Text.Trim.Length = 0 And TextBox4.Text.Trim.Length <> 0 Then
-            condiciones = condiciones & "AND P.CODIGOBARRA <= '" & TextBox4.Text.Trim.Replace("'", "''") & "' "
+            condiciones = condiciones & "AND LN.NUMLINEANEGOCIO <= '" & TextBox4.Text.Trim.Replace("'", "''") & "' "
         End If
 
         If TextBox7.Text.Trim.Length <> 0 And TextBox8.Text.Trim.Length <> 0 Then

@@ -9,6 +9,13 @@ Public Class InformesExistenciasTests
         Sql("INSERT INTO SUCURSAL (CODSUCURSAL, NUMSUCURSAL, DESSUCURSAL, CODSUCURSALPERTENECE, ESTADO2, CODEMPRESA) VALUES (" & _
             cod & ", '" & cod & "', '" & nombre & "', " & If(perteneceA = 0, "NULL", CStr(perteneceA)) & ", " & If(perteneceA = 0, 0, 1) & ", 1)")
     End Sub
+    ''' <summary>A business line numbered cod, given to the products listed.</summary>
+    Private Shared Sub LineaNegocio(ByVal cod As Integer, ByVal ParamArray productos() As Integer)
+        Sql("INSERT INTO LINEANEGOCIO (CODLINEANEGOCIO, NUMLINEANEGOCIO, DESLINEANEGOCIO, CODEMPRESA) VALUES (" & cod & ", '" & cod & "', 'LINEA " & cod & "', 1)")
+        For Each p As Integer In productos
+            Sql("UPDATE PRODUCTOS SET CODLINEANEGOCIO = " & cod & " WHERE CODPRODUCTO = " & p)
+        Next
+    End Sub
     Private Shared Sub Existencia(ByVal producto As Integer, ByVal deposito As Integer, ByVal cantidad As Decimal, Optional ByVal costo As Decimal = 0)
         Sql("INSERT INTO PRODUCTOSUCURSAL (CODPRODUCTO, CODSUCURSAL, CANTIDAD, ULTIMOCOSTO, COSTOPROMEDIO, CODEMPRESA) VALUES (" & _
             producto & ", " & deposito & ", " & N(cantidad) & ", " & N(costo) & ", " & N(costo) & ", 1)")
@@ -212,6 +219,25 @@ Public Class InformesExistenciasTests
         Assert.Equal("GENERAL", d.Rows(0)("TIPO"))
         Assert.Equal(600D, CDec(d.Rows(0)("IMPORTE")))
         Assert.Equal(100D, CDec(d.Rows(1)("IMPORTE")))
+        Cerrar(f)
+    End Sub
+
+    ' The business-line range (third and fourth boxes) keeps the lines of that line's products.
+    <Fact>
+    Public Sub MovimientoInventario_RangoDeLineaDeNegocio()
+        Sesion.Iniciar()
+        Dim n As Integer = Unico() * 10
+        Sucursal(n, "CENTRAL") : Producto(n + 1, "ALFA") : Producto(n + 2, "BETA") : LineaNegocio(n, n + 1)
+        Sql("INSERT INTO INVENTARIO (CODINVENTARIO, NUMINVENTARIO, CODSUCURSAL, FECHAINVENTARIO, TIPOINVENTARIO, CODEMPRESA) VALUES (" & n & ", '" & n & "', " & n & ", CONVERT(DATETIME, '03/04/2024', 103), 1, 1)", _
+            "INSERT INTO INVENTARIODETALLE (CODINVENTARIO, LINEA, CODPRODUCTO, CANTIDAD, COSTOPROMEDIO, CODEMPRESA) VALUES (" & n & ", 1, " & n + 1 & ", 6, 100, 1)", _
+            "INSERT INTO INVENTARIODETALLE (CODINVENTARIO, LINEA, CODPRODUCTO, CANTIDAD, COSTOPROMEDIO, CODEMPRESA) VALUES (" & n & ", 2, " & n + 2 & ", 2, 50, 1)")
+        Dim f = Sesion.Abrir(Of Stock.MovimientoInventario)()
+        f.TextBox3.Text = CStr(n) : f.TextBox4.Text = CStr(n)
+        f.Fecha1.Text = "01/04/2024" : f.Fecha2.Text = "30/04/2024" : f.TxtMoneda1.Text = "1"
+        f.cmdMostrar.PerformClick()
+        Dim d = Detalle()
+        Assert.Equal(1, d.Rows.Count)
+        Assert.Equal(CStr(n + 1), d.Rows(0)("CODIGO"))
         Cerrar(f)
     End Sub
 

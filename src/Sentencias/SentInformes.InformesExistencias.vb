@@ -144,7 +144,7 @@ Namespace Global.SentInformes
                 " CASE I.TIPOINVENTARIO WHEN 1 THEN 'GENERAL' ELSE 'PARCIAL' END AS TIPO, P.CODIGOBARRA AS CODIGO, P.DESPRODUCTO AS DESCRIPCION, D.CANTIDAD," & _
                 " ROUND(D.COSTOPROMEDIO / " & InfTasa(Importe3) & ", " & canDecimales & ") AS COSTO, ROUND(D.CANTIDAD * D.COSTOPROMEDIO / " & InfTasa(Importe3) & ", " & canDecimales & ") AS IMPORTE" & _
                 " FROM INVENTARIO I INNER JOIN INVENTARIODETALLE D ON D.CODINVENTARIO = I.CODINVENTARIO INNER JOIN SUCURSAL S ON S.CODSUCURSAL = I.CODSUCURSAL" & _
-                " INNER JOIN PRODUCTOS P ON P.CODPRODUCTO = D.CODPRODUCTO WHERE I.CODEMPRESA = " & empCodigo & " " & condiciones & _
+                " INNER JOIN PRODUCTOS P ON P.CODPRODUCTO = D.CODPRODUCTO" & InfJoinProducto & "WHERE I.CODEMPRESA = " & empCodigo & " " & condiciones & _
                 " ORDER BY I.FECHAINVENTARIO, I.NUMINVENTARIO, D.LINEA", _
                 "Sucursal", InfRango(p6, p8), "LineaNegocio", InfRango(p10, p12), "Producto", InfRango(p14, p16), "Fecha", InfRango(Fecha17, Fecha18), _
                 "Moneda", p2, "Cotizacion", Importe3, "TituloTodasPaginas", OpcTitulo)
