@@ -870,13 +870,13 @@ Public Class MovimientoVenta
 
         'Línea de Negocio
         If TextBox9.Text.Trim.Length <> 0 And TextBox10.Text.Trim.Length <> 0 Then
-            condiciones = condiciones & "AND CL.NUMCLIENTE >= '" & EscaparSql(Me.TextBox9.Text.Trim) & "' AND CL.NUMCLIENTE <= '" & EscaparSql(Me.TextBox10.Text.Trim) & "' "
+            condiciones = condiciones & "AND LN.NUMLINEANEGOCIO >= '" & EscaparSql(Me.TextBox9.Text.Trim) & "' AND LN.NUMLINEANEGOCIO <= '" & EscaparSql(Me.TextBox10.Text.Trim) & "' "
         End If
         If TextBox9.Text.Trim.Length <> 0 And TextBox10.Text.Trim.Length = 0 Then
-            condiciones = condiciones & "AND CL.NUMCLIENTE >= '" & EscaparSql(Me.TextBox9.Text.Trim) & "' "
+            condiciones = condiciones & "AND LN.NUMLINEANEGOCIO >= '" & EscaparSql(Me.TextBox9.Text.Trim) & "' "
         End If
         If TextBox9.Text.Trim.Length = 0 And TextBox10.Text.Trim.Length <> 0 Then
-            condiciones = condiciones & "AND CL.NUMCLIENTE <= '" & EscaparSql(Me.TextBox10.Text.Trim) & "' "
+            condiciones = condiciones & "AND LN.NUMLINEANEGOCIO <= '" & EscaparSql(Me.TextBox10.Text.Trim) & "' "
         End If
 
         'Productos

@@ -241,6 +241,23 @@ Public Class InformesExistenciasTests
         Cerrar(f)
     End Sub
 
+    ' The business-line range keeps the sale lines of that line's products, whatever the customer's number.
+    <Fact>
+    Public Sub MovimientoVenta_RangoDeLineaDeNegocio()
+        Sesion.Iniciar()
+        Dim n As Integer = Unico() * 10
+        Producto(n + 1, "ALFA") : Producto(n + 2, "BETA") : Cliente(n, "CLIENTE") : Vendedor(n, "VENDEDOR") : LineaNegocio(n, n + 1)
+        Venta(n, "05/02/2024", n, n, {n + 1, 2, 22000, 0}, {n + 2, 1, 5000, 0})
+        Dim f = Sesion.Abrir(Of Stock.MovimientoVenta)()
+        f.TextBox9.Text = CStr(n) : f.TextBox10.Text = CStr(n)
+        f.Fecha1.Text = "01/02/2024" : f.Fecha2.Text = "29/02/2024" : f.TxtMoneda1.Text = "1"
+        f.cmdMostrar.PerformClick()
+        Dim d = Detalle()
+        Assert.Equal(1, d.Rows.Count)
+        Assert.Equal(CStr(n + 1), d.Rows(0)("CODIGO"))
+        Cerrar(f)
+    End Sub
+
     <Fact>
     Public Sub ControlCargaAjustes_TotalesYDetalle()
         Sesion.Iniciar()
