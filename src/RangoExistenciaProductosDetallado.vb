@@ -1010,6 +1010,7 @@ Public Class RangoExistenciaProductosDetallado
                 orden = ", ORDENFECHAINGRESO"
 
         End Select
+        If Me.RadioButton2.Checked Then tipo = 1 Else tipo = 0
 
 
     End Sub

@@ -866,6 +866,7 @@ Public Class RangoExistenciaProductosDetallado2
             Case "DESCRIPCION" : orden = ", DESCRIPCION"
             Case "FECHA DE INGRESO" : orden = ", ORDENFECHAINGRESO"
         End Select
+        If RadioButton2.Checked Then tipo = 1 Else tipo = 0
     End Sub
     Private Sub infRangoExistenciaDetallado()
         ' Each checkbox becomes a 0/1 Byte: cant for the title on every page, and c2 to c4 for

@@ -1072,6 +1072,7 @@ Public Class RangoExistenciaProductosDetalladoReconstruido
             Case "FECHA DE INGRESO"
                 orden = ", ORDENFECHAINGRESO"
         End Select
+        If Me.RadioButton2.Checked Then tipo = 1 Else tipo = 0
     End Sub
 
     ''' <summary>
@@ -1091,7 +1092,7 @@ Public Class RangoExistenciaProductosDetalladoReconstruido
 
         Ver = New VerInformes
         reporte = New Reportes.infExistenciaDetalladoReconstruido
-        ' tipo is passed with its default value 0, because nothing in this class assigns it.
+        ' tipo is 1 for numeric order (RadioButton2), as ArmarOrden set it.
         reporte.SetDataSource(informe.infRangoExistenciaDetalladoReconstruido(Label18.Text, Label20.Text, Label2.Text, Label4.Text, PRODUCTO1, Label6.Text, Label8.Text, Label25.Text, Label26.Text, PRODUCTO2, Label10.Text, Label12.Text, PRODUCTO3, Label14.Text, Label16.Text, Fecha1.FechaCadena, Fecha2.FechaCadena, sum, condicion, orden, tipo, cat, linn, fecCorte, Me.FlatCheckBox5.Checked, Fecha3.FechaCadena, corte))
         Ver.MyCrystalReportViewer1.DisplayGroupTree = False
         Ver.MyCrystalReportViewer1.ReportSource = reporte

@@ -111,6 +111,36 @@ Public Class InformesExistenciasTests
         Cerrar(f)
     End Sub
 
+    ' Orden Numerico sorts the codes as numbers (9n before 1n0), Orden Alfabético as text, in the
+    ' detailed stock report and its twins.
+    <Fact>
+    Public Sub ExistenciaDetallado_OrdenNumerico()
+        Sesion.Iniciar()
+        Dim n As Integer = Unico() * 10
+        Dim nueve As String = "9" & n, diez As String = "1" & n & "0"
+        Sucursal(n, "CENTRAL") : Sucursal(n + 1, "DEPOSITO", n)
+        For Each p As Integer In New Integer() {n + 1, n + 2}
+            Producto(p, "PRODUCTO") : Existencia(p, n + 1, 1)
+            Sql("UPDATE PRODUCTOS SET CODIGOBARRA = '" & If(p = n + 1, nueve, diez) & "' WHERE CODPRODUCTO = " & p, _
+                "INSERT INTO TPYSTOCK (CODTPY, NUMPTY, CODPRODUCTO, CODSUCURSAL, ESTADO, FECGRA, CODEMPRESA) VALUES (" & p & ", 'TPY" & p & "', " & p & ", " & n + 1 & ", 0, CONVERT(DATETIME, '01/01/2024', 103), 1)")
+        Next
+        LineaNegocio(n, n + 1, n + 2)
+        For Each abrir As Func(Of Form) In New Func(Of Form)() {Function() Sesion.Abrir(Of Stock.RangoExistenciaProductosDetallado)(), _
+                Function() Sesion.Abrir(Of Stock.RangoExistenciaProductosDetallado2)(), Function() Sesion.Abrir(Of Stock.RangoExistenciaProductosDetalladoReconstruido)()}
+            Dim f As Form = abrir()
+            Dim c = Function(nombre As String) f.Controls.Find(nombre, True)(0)
+            c("TextBox11").Text = CStr(n) : c("Fecha1").Text = "" : c("Fecha2").Text = ""
+            c(If(TypeOf f Is Stock.RangoExistenciaProductosDetalladoReconstruido, "TextBox12", "TextBox14")).Text = CStr(n)
+            CType(c("FlatComboBox3"), ComboBox).SelectedItem = "CODIGO" : CType(c("RadioButton2"), RadioButton).Checked = True
+            CType(c("cmdMostrar"), Button).PerformClick()
+            Assert.Equal({nueve, diez}, Detalle().Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("Campo1"))).Distinct().ToArray())
+            CType(c("RadioButton1"), RadioButton).Checked = True
+            CType(c("cmdMostrar"), Button).PerformClick()
+            Assert.Equal({diez, nueve}, Detalle().Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("Campo1"))).Distinct().ToArray())
+            Cerrar(f)
+        Next
+    End Sub
+
     ' Per branch: the stock of its central depots added up; a product without stock shows 0.
     <Fact>
     Public Sub ExistenciaDetallado2_SumaLosDepositosDeLaSucursal()

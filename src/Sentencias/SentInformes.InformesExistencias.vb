@@ -54,13 +54,15 @@ Namespace Global.SentInformes
 
         ' The columns of the detailed stock reports: depot (Campo9/10 and Campo12/13), its branch
         ' (Campo15), product (Campo1/2 and Campo7/8), groups, supplier, serial number (Campo16);
-        ' CODIGO, DESCRIPCION and ORDENFECHAINGRESO are the keys the screens' order names.
+        ' CODIGO, DESCRIPCION and ORDENFECHAINGRESO are the keys the screens' order names, ORDENCODIGO
+        ' the code in numeric order (tipo 1).
         Private Shared Function CamposExistencia(ByVal serie As String) As String
             Return "S.NUMSUCURSAL AS Campo9, S.DESSUCURSAL AS Campo10, S.NUMSUCURSAL AS Campo12," & _
                 " S.DESSUCURSAL AS Campo13, ISNULL(SP.DESSUCURSAL, S.DESSUCURSAL) AS Campo15, P.CODIGOBARRA AS Campo1," & _
                 " P.DESPRODUCTO AS Campo2, F.NUMFAMILIA AS Campo3, F.DESFAMILIA AS Campo4, L.DESLINEA AS Campo5, R.DESRUBRO AS Campo6," & _
                 " P.CODIGOBARRA AS Campo7, P.DESPRODUCTO AS Campo8, RTRIM(PR.APELLIDO) AS Campo11, LN.DESLINEANEGOCIO AS Campo14," & _
-                " " & serie & " AS Campo16, P.CODIGOBARRA AS CODIGO, P.DESPRODUCTO AS DESCRIPCION, P.FECHAINGRESO AS ORDENFECHAINGRESO"
+                " " & serie & " AS Campo16, P.CODIGOBARRA AS CODIGO, P.DESPRODUCTO AS DESCRIPCION, P.FECHAINGRESO AS ORDENFECHAINGRESO," & _
+                " RIGHT('00000000000000000000' + RTRIM(P.CODIGOBARRA), 20) AS ORDENCODIGO"
         End Function
 
         Private Const DesdeExistencia As String = " FROM PRODUCTOSUCURSAL PS INNER JOIN PRODUCTOS P ON P.CODPRODUCTO = PS.CODPRODUCTO" & _
@@ -78,7 +80,7 @@ Namespace Global.SentInformes
             " LEFT JOIN PRODUCTOSUCURSAL PS ON PS.CODPRODUCTO = SE.CODPRODUCTO AND PS.CODSUCURSAL = SE.CODSUCURSAL" & InfJoinProducto
 
         ' A detailed stock query added up per depot and product (the serial numbers left out).
-        Private Const PorProducto As String = "Campo9, Campo10, Campo12, Campo13, Campo15, Campo1, Campo2, Campo3, Campo4, Campo5, Campo6, Campo7, Campo8, Campo11, Campo14, CODIGO, DESCRIPCION, ORDENFECHAINGRESO"
+        Private Const PorProducto As String = "Campo9, Campo10, Campo12, Campo13, Campo15, Campo1, Campo2, Campo3, Campo4, Campo5, Campo6, Campo7, Campo8, Campo11, Campo14, CODIGO, DESCRIPCION, ORDENFECHAINGRESO, ORDENCODIGO"
         Private Shared Function Sumar(ByVal sql As String) As String
             Return "SELECT " & PorProducto & ", '' AS Campo16, SUM(Numero1) AS Numero1 FROM (" & sql & ") X GROUP BY " & PorProducto
         End Function
@@ -210,7 +212,7 @@ Namespace Global.SentInformes
         Public Function infRangoExistenciaDetallado(ByVal p1 As String, ByVal p2 As String, ByVal p3 As String, ByVal p4 As String, ByVal p5 As String, ByVal p6 As String, ByVal PRODUCTO1 As String, ByVal p8 As String, ByVal p9 As String, ByVal p10 As String, ByVal p11 As String, ByVal PRODUCTO2 As String, ByVal p13 As String, ByVal p14 As String, ByVal PRODUCTO3 As String, ByVal p16 As String, ByVal p17 As String, ByVal Fecha18 As String, ByVal Fecha19 As String, ByVal Text1 As Byte, ByVal condicion As String, ByVal orden As String, ByVal tipo As Integer, ByVal Text2 As Byte, ByVal Text3 As Byte, ByVal Text4 As Byte, ByVal Opcion27 As Boolean) As DataSet
             Return InfDatos(If(Opcion27, "SELECT " & CamposExistencia("SE.SERIE") & ", 1 AS Numero1 FROM " & Series & DesdeSeries & " WHERE SE.ESTADO = 0 AND ", _
                 "SELECT " & CamposExistencia("''") & ", PS.CANTIDAD AS Numero1" & DesdeExistencia & " WHERE ") & "P.CODEMPRESA = " & empCodigo & " " & condicion & _
-                " ORDER BY Campo15, Campo9" & Cortes(Text2, Text3, Text4, orden) & ", Campo16", _
+                " ORDER BY Campo15, Campo9" & Cortes(Text2, Text3, Text4, If(tipo = 1, orden.Replace(", CODIGO", ", ORDENCODIGO"), orden)) & ", Campo16", _
                 "Sucursal", InfRango(p1, p2), "Proveedor", InfRango(p3, p4), "Producto", InfRango(p5, p6), "Familia", InfRango(p8, p9), _
                 "LineaNegocio", InfRango(p10, p11), "Linea", InfRango(p13, p14), "Rubro", InfRango(p16, p17), "FechaIngreso", InfRango(Fecha18, Fecha19), _
                 "TituloTodasPaginas", Text1, "SoloConSerie", Opcion27)
@@ -226,7 +228,7 @@ Namespace Global.SentInformes
                 "SELECT " & CamposExistencia("''") & ", ISNULL((SELECT SUM(PSS.CANTIDAD) FROM PRODUCTOSUCURSAL PSS INNER JOIN SUCURSAL SUC ON SUC.CODSUCURSAL = PSS.CODSUCURSAL" & _
                 " WHERE SUC.CODSUCURSALPERTENECE = S.CODSUCURSAL AND SUC.ESTADO2 = 1 AND PSS.CODPRODUCTO = P.CODPRODUCTO), 0) AS Numero1" & _
                 " FROM PRODUCTOS P INNER JOIN SUCURSAL S ON S.CODEMPRESA = P.CODEMPRESA AND S.ESTADO2 = 0" & resto) & _
-                "P.CODEMPRESA = " & empCodigo & " " & condicion & " ORDER BY Campo15, Campo9" & Cortes(c2, c3, c4, orden) & ", Campo16", _
+                "P.CODEMPRESA = " & empCodigo & " " & condicion & " ORDER BY Campo15, Campo9" & Cortes(c2, c3, c4, If(tipo = 1, orden.Replace(", CODIGO", ", ORDENCODIGO"), orden)) & ", Campo16", _
                 "Sucursal", InfRango(p1, p2), "Proveedor", InfRango(p3, p4), "Producto", InfRango(p5, p6), "Familia", InfRango(p8, p9), _
                 "LineaNegocio", InfRango(p10, p11), "Linea", InfRango(p13, p14), "Rubro", InfRango(p16, p17), "FechaIngreso", InfRango(Fecha18, Fecha19), _
                 "TituloTodasPaginas", cant, "SoloConSerie", Opcion27)
@@ -243,7 +245,7 @@ Namespace Global.SentInformes
                 " LEFT JOIN INVENTARIO II ON II.CODINVENTARIO = SE.CODINVENTARIO LEFT JOIN COMPRAS CC ON CC.CODCOMPRA = SE.CODCOMPRA" & _
                 " WHERE P.CODEMPRESA = " & empCodigo & " AND ISNULL(CC.FECHACOMPRA, ISNULL(II.FECHAINVENTARIO, SE.FECGRA)) <= " & fin & _
                 " AND (SE.ESTADO = 0 OR ISNULL(VV.FECHAVENTA, AA.FECHAAJUSTE) > " & fin & ") " & condicion
-            Return InfDatos(If(Opcion25, sql, Sumar(sql)) & " ORDER BY Campo15, Campo12" & Cortes(cat, linn, fecCorte, orden) & ", Campo16", _
+            Return InfDatos(If(Opcion25, sql, Sumar(sql)) & " ORDER BY Campo15, Campo12" & Cortes(cat, linn, fecCorte, If(tipo = 1, orden.Replace(", CODIGO", ", ORDENCODIGO"), orden)) & ", Campo16", _
                 "Sucursal", InfRango(p1, p2), "Producto", InfRango(p3, p4), "Familia", InfRango(p6, p7), "LineaNegocio", InfRango(p8, p9), _
                 "Linea", InfRango(p11, p12), "Rubro", InfRango(p14, p15), "FechaIngreso", InfRango(Fecha16, Fecha17), "Fecha", Fecha26, _
                 "TipoProducto", If(corte = 0, "TPY", "Equipos"), "TituloTodasPaginas", sum, "SoloConSerie", Opcion25)
