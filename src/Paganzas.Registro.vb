@@ -150,9 +150,9 @@ Partial Public Class Paganzas
                     End If
                 End If
 
-                ' Validar_Tabla is compared with the current code. When the lookup returns that
-                ' same code, the receipt counts as existing and nothing is saved.
-                If TextBox1.Text.Length <> 0 Then
+                ' In new mode Validar_Tabla is compared with the current code. When the lookup returns
+                ' that same code, the receipt counts as existing and nothing is saved.
+                If TextBox1.Text.Length <> 0 AndAlso Me.cmdGrabar.Text = "&Grabar" Then
                     If sentFuncion.Validar_Tabla("CODPAGANZAS", "PAGANZAS", "CODPAGANZAS", TextBox1.Text, Principal.EmpCodigo) = CDbl(TextBox1.Text) Then
                         Mensaje("Comprobante ya Existe")
                         Exit Sub

@@ -140,6 +140,27 @@ Public Class PagosTests
         f.Dispose()
     End Sub
 
+    ' A saved payment shown again, Modificar and Grabar: it is not refused as existing, the form goes back to browsing.
+    <Fact>
+    Public Sub Paganzas_ModificarNoLoRechazaComoExistente()
+        Dim codProv, codCompro As Long, numCompra As String = ""
+        Compra(codProv, codCompro, numCompra)
+        Dim f = Pantalla(codProv, codCompro, "100000")
+        Cuota(f, codCompro, numCompra, "1", "100000")
+        f.TextBox51.Text = "EFE" : f.TextBox51.Tag = 1
+        f.TextBox50.Text = "1" : f.TextBox50.Tag = 1
+        f.TxtMoneda5.Text = "1" : f.TxtMoneda6.Text = "1"
+        f.TxtMoneda4.Text = "100000"
+        f.AgregarFP()
+        f.Grabar()
+        f.Ultimo()
+        f.Modificar()
+        f.Grabar()
+        Assert.NotEqual("Comprobante ya Existe", f.WinPopup1.WinPopupMensaje)
+        Assert.False(f.cmdGrabar.Enabled)
+        f.Dispose()
+    End Sub
+
     ' A line clicked and saved again keeps its own purchase: each instalment paid is the one entered.
     <Fact>
     Public Sub Paganzas_LineaEditadaConservaSuCompra()
