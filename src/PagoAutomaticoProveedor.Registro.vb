@@ -143,9 +143,9 @@ Partial Public Class PagoAutomaticoProveedor
             Exit Sub
         End If
 
-        ' A nonzero length counts as True here. Validar_Tabla returns the code when it finds it,
-        ' so a match means the receipt code already exists.
-        If TextBox1.Text.Length Then
+        ' A nonzero length counts as True here, and the check runs only in new mode. Validar_Tabla
+        ' returns the code when it finds it, so a match means the receipt code already exists.
+        If TextBox1.Text.Length AndAlso Me.cmdGrabar.Text = "&Grabar" Then
             If sentFuncion.Validar_Tabla("CODPAGANZAS", "PAGANZAS", "CODPAGANZAS", TextBox1.Text, EmpCodigo) = TextBox1.Text Then
                 Mensaje("Comprobante ya Existe")
                 Exit Sub

@@ -116,6 +116,35 @@ Public Class PagosTests
         Assert.Equal(50000D, CDec(Sesion.Consultar("SELECT SALDOCUOTA FROM FACTURAPAGAR WHERE CODCOMPRA = " & cc & " AND NUMEROCUOTA = 2")))
         f.Dispose()
     End Sub
+    ' An automatic payment shown again, Modificar and Grabar: it is not refused as existing, the form goes back to browsing.
+    <Fact>
+    Public Sub PagoAutomatico_ModificarNoLoRechazaComoExistente()
+        Dim codProv, codCompro As Long, numCompra As String = ""
+        Compra(codProv, codCompro, numCompra)
+        Dim f = Sesion.Abrir(Of Stock.PagoAutomaticoProveedor)()
+        f.Nuevo()
+        f.TextBox2.Text = "1" : f.TextBox2.Tag = 1
+        f.TextBox3.Text = "PR" & codProv : f.TextBox3.Tag = codProv
+        f.TextBox4.Text = "P" & codCompro : f.TextBox4.Tag = codCompro
+        f.TextBox5.Text = "OA" & codProv
+        f.TextBox6.Text = "1" : f.TextBox6.Tag = 1
+        f.TxtMoneda25.Text = "1" : f.TxtMoneda26.Text = "1"
+        f.TextBox9.Text = Date.Today.ToString("dd/MM/yyyy")
+        f.TxtMoneda1.Text = "100000"
+        Llamar(f, "TxtMoneda1_Validated")
+        f.TextBox51.Text = "EFE" : f.TextBox51.Tag = 1
+        f.TextBox50.Text = "1" : f.TextBox50.Tag = 1
+        f.TxtMoneda5.Text = "1" : f.TxtMoneda6.Text = "1"
+        f.TxtMoneda4.Text = "100000"
+        f.AgregarFP()
+        f.Grabar()
+        f.Ultimo()
+        f.Modificar()
+        f.Grabar()
+        Assert.NotEqual("Comprobante ya Existe", f.WinPopup1.WinPopupMensaje)
+        Assert.False(f.cmdGrabar.Enabled)
+        f.Dispose()
+    End Sub
     ' A saved payment shown again (Ultimo) brings back its supplier, amount, instalments and payment form.
     <Fact>
     Public Sub Paganzas_UltimoMuestraElPagoGuardado()
