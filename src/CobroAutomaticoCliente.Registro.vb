@@ -143,9 +143,9 @@ Partial Public Class CobroAutomaticoCliente
         End If
 
 
-        ' Checks for a duplicate code only when a receipt code is already shown. A new receipt
-        ' gets its code from Insertar_Recibo.
-        If Me.TextBox1.Text.Length <> 0 Then
+        ' Checks for a duplicate code only in new mode when a receipt code is already shown. A new
+        ' receipt gets its code from Insertar_Recibo.
+        If Me.TextBox1.Text.Length <> 0 AndAlso Me.cmdGrabar.Text = "&Grabar" Then
             If Me.sentFuncion.Validar_Tabla("CODCOBRANZA", "COBRANZAS", "CODCOBRANZA", Me.TextBox1.Text, Principal.EmpCodigo) = Me.TextBox1.Text Then
                 Mensaje("Comprobante ya Existe")
                 Exit Sub

@@ -137,6 +137,38 @@ Public Class CobrosTests
         Assert.Equal(50000D, CDec(Sesion.Consultar("SELECT SALDOCUOTA FROM FACTURACOBRAR WHERE CODVENTA = " & cv & " AND NUMEROCUOTA = 2")))
         f.Dispose()
     End Sub
+    ' An automatic receipt shown again, Modificar and Grabar: it is not refused as existing, the form goes back to browsing.
+    <Fact>
+    Public Sub CobroAutomatico_ModificarNoLoRechazaComoExistente()
+        Dim codCli, codCompro As Long, numVenta As String = ""
+        Venta(codCli, codCompro, numVenta)
+        Dim f = Sesion.Abrir(Of Stock.CobroAutomaticoCliente)()
+        f.Nuevo()
+        Dim hoy As String = Date.Today.ToString("dd/MM/yyyy")
+        f.TextBox2.Text = "1" : f.TextBox2.Tag = 1
+        f.TextBox3.Text = "C" & codCli : f.TextBox3.Tag = codCli
+        f.TextBox4.Text = "F" & codCompro : f.TextBox4.Tag = codCompro
+        f.TextBox5.Text = "RA" & codCli
+        f.TextBox6.Text = "1" : f.TextBox6.Tag = 1
+        f.TxtMoneda25.Text = "1" : f.TxtMoneda26.Text = "1"
+        f.TextBox9.Text = hoy : f.TextBox30.Text = hoy
+        f.TextBox10.Text = "1"
+        f.TxtMoneda1.Text = "150000"
+        Llamar(f, "TxtMoneda1_Validated")
+        f.TextBox51.Text = "EFE" : f.TextBox51.Tag = 1
+        f.TextBox50.Text = "1" : f.TextBox50.Tag = 1
+        f.TxtMoneda5.Text = "1" : f.TxtMoneda6.Text = "1"
+        f.TxtMoneda4.Text = "150000"
+        f.AgregarFP()
+        f.Grabar()
+        f.Ultimo()
+        f.Modificar()
+        f.TextBox10.Text = "1"
+        f.Grabar()
+        Assert.NotEqual("Comprobante ya Existe", f.WinPopup1.WinPopupMensaje)
+        Assert.False(f.cmdGrabar.Enabled)
+        f.Dispose()
+    End Sub
     ' Deleting a receipt gives its amount back to the instalments it paid.
     <Fact>
     Public Sub CobroCliente_EliminarDevuelveSaldo()
