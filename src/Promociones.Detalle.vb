@@ -120,7 +120,7 @@ Partial Public Class Promociones
 
         ColumnaEstilo = New DataGridTextBoxColumn
         ' Width 0 hides the promotion code but keeps it as column 15. dGdetalle_MouseUp copies
-        ' that column into TextBox7, which is used for updates and deletes.
+        ' that column into TextBox7, which is used for deletes.
         ColumnaEstilo.MappingName = "Codpromocion"
         ColumnaEstilo.HeaderText = "Codpromocion"
         ColumnaEstilo.Width = 0
@@ -435,12 +435,12 @@ Partial Public Class Promociones
             If TextBox11.Text = 0 Then
 
                 ' A match on branch, client type, dates, promotion quantity, product and
-                ' subcategory updates the row whose code is in TextBox7; no match inserts a new
-                ' row. Val turns an empty TextBox7 into 0.
+                ' subcategory updates the matching row (code 0: found by that same key, not by
+                ' the row clicked into TextBox7); no match inserts a new row.
                 If sentPromociones.ExisteDetallePROMOCIONES(TextBox1.Tag, TextBox2.Text, TextBox6.Text, TextBox5.Tag, TextBox9.Tag, TxtMoneda2.TxtMonedaBase, TextBox3.Tag, TextBox8.Tag) Then
                     'si existe
                     Dim sw As Boolean
-                    sw = sentPromociones.Modificar(Val(TextBox7.text), Principal.EmpCodigo, TextBox1.Tag, TextBox4.Tag, TxtMoneda1.TxtMonedaBase, Principal.UsuCodigo, TextBox2.Text, TextBox6.Text, TextBox3.Tag, TxtMoneda2.TxtMonedaBase, TxtMoneda3.TxtMonedaBase, Me.TxtMoneda4.TxtMonedaBase, TextBox5.Tag, TxtMoneda5.TxtMonedaBase, Me.TextBox8.Tag, Me.TextBox9.Tag)
+                    sw = sentPromociones.Modificar(0, Principal.EmpCodigo, TextBox1.Tag, TextBox4.Tag, TxtMoneda1.TxtMonedaBase, Principal.UsuCodigo, TextBox2.Text, TextBox6.Text, TextBox3.Tag, TxtMoneda2.TxtMonedaBase, TxtMoneda3.TxtMonedaBase, Me.TxtMoneda4.TxtMonedaBase, TextBox5.Tag, TxtMoneda5.TxtMonedaBase, Me.TextBox8.Tag, Me.TextBox9.Tag)
 
                     ' The grid is reloaded and the form cleared only on success; on failure the
                     ' entered values stay for another try.
@@ -472,7 +472,7 @@ Partial Public Class Promociones
                 If sentPromociones.ExisteDetallePROMOCIONES_subCat(TextBox1.Tag, TextBox2.Text, TextBox6.Text, TextBox5.Tag, TextBox9.Tag, TxtMoneda2.TxtMonedaBase, TextBox3.Tag, TextBox8.Tag) Then
                     'si existe
                     Dim sw As Boolean
-                    sw = sentPromociones.Modificar_SubCat(Val(TextBox7.text), Principal.EmpCodigo, TextBox1.Tag, TextBox4.Tag, TxtMoneda1.TxtMonedaBase, Principal.UsuCodigo, TextBox2.Text, TextBox6.Text, TextBox3.Tag, TxtMoneda2.TxtMonedaBase, TxtMoneda3.TxtMonedaBase, Me.TxtMoneda4.TxtMonedaBase, TextBox5.Tag, TxtMoneda5.TxtMonedaBase, Me.TextBox8.Tag, Me.TextBox9.Tag)
+                    sw = sentPromociones.Modificar_SubCat(0, Principal.EmpCodigo, TextBox1.Tag, TextBox4.Tag, TxtMoneda1.TxtMonedaBase, Principal.UsuCodigo, TextBox2.Text, TextBox6.Text, TextBox3.Tag, TxtMoneda2.TxtMonedaBase, TxtMoneda3.TxtMonedaBase, Me.TxtMoneda4.TxtMonedaBase, TextBox5.Tag, TxtMoneda5.TxtMonedaBase, Me.TextBox8.Tag, Me.TextBox9.Tag)
 
                     If sw Then
                         Mensaje("Se ha modificado correctamente ")

@@ -256,6 +256,30 @@ Public Class PreciosTests
         f.Close()
     End Sub
 
+    ' The May row clicked, then June's period typed: the June promotion is changed, not the May one.
+    <Fact>
+    Public Sub Promociones_ModificaLaPromocionDelPeriodoNoLaFilaElegida()
+        Dim p = Producto()
+        Dim f = Sesion.Abrir(Of Stock.Promociones)()
+        Escribir(f, f.TextBox1, p(1))
+        f.TextBox5.Text = "1" : f.TextBox5.Tag = 1
+        For Each mes In New String() {"05", "06"}
+            f.TextBox2.Text = "01/" & mes & "/2031" : f.TextBox6.Text = "28/" & mes & "/2031"
+            Escribir(f, f.TextBox4, "1")
+            f.TxtMoneda2.Text = "3" : f.TxtMoneda4.Text = mes
+            f.GrabarPROMOCIONES()
+        Next
+        Dim r = f.dGdetalle.GetCellBounds(0, 0)
+        Llamar(f, "dGdetalle_MouseUp", f.dGdetalle, New MouseEventArgs(MouseButtons.Left, 1, r.X + 5, r.Y + 5, 0))
+        Assert.Equal("01/05/2031", f.TextBox2.Text)
+        f.TextBox2.Text = "01/06/2031" : f.TextBox6.Text = "28/06/2031"
+        f.TxtMoneda4.Text = "25"
+        f.GrabarPROMOCIONES()
+        Assert.Equal(5D, CDec(Valor("SELECT PORCENTAJEDESCUENTO FROM PROMOCIONES WHERE FECHADESDE = CONVERT(DATETIME, '01/05/2031', 103) AND CODPRODUCTO = " & p(0))))
+        Assert.Equal(25D, CDec(Valor("SELECT PORCENTAJEDESCUENTO FROM PROMOCIONES WHERE FECHADESDE = CONVERT(DATETIME, '01/06/2031', 103) AND CODPRODUCTO = " & p(0))))
+        f.Close()
+    End Sub
+
     ' Prioridad de Precio: a new priority put first moves the others one place down.
     <Fact>
     Public Sub PrecioPrioridad_NuevaPrimeraCorreLasDemas()
