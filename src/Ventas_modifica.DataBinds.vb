@@ -294,11 +294,14 @@ Partial Public Class Ventas_modifica
 
     Private Sub CargarRangoGenerados()
         If TextBox1.Text.Trim.Length > 0 Then
-            ' The grid source and style are set only when ranges exist.
+            ' The grid source and style are set only when ranges exist; with none the grid is
+            ' emptied rather than left showing another sale's rows.
             detRango = sentVentas.CargarRangosGenerados(Val(TextBox1.Text))
             If detRango.Rows.Count > 0 Then
                 dgRangosGenerados.DataSource = detRango
                 MakeStyleRangosGenerados()
+            Else
+                dgRangosGenerados.DataSource = Nothing
             End If
         End If
     End Sub

@@ -124,6 +124,26 @@ Public Class ModificacionVentasTests
         Assert.NotEqual("03/01/2021", CStr(Sesion.Consultar("SELECT CONVERT(VARCHAR(10), FECHAVENTA, 103) FROM VENTAS WHERE CODVENTA = " & buscada)))
         f.Close()
     End Sub
+    ' A sale given a row of one grid (fila: sale, product), then a sale without: the rows the grid shows for the second.
+    Private Shared Function FilasDeLaVentaSiguiente(ByVal grilla As Func(Of Stock.Ventas_modifica, DataGrid), ByVal fila As Func(Of Long, Long, String)) As Integer
+        Dim d As New Venta.Datos
+        Dim con = Venta.Grabada(d), sin = Venta.Grabada(d)
+        Sql(fila(con, d.CodProductos(0)))
+        Dim f = Sesion.Abrir(Of Stock.Ventas_modifica)()
+        For Each v As Long In New Long() {con, sin}
+            f.TextBox1.Text = v.ToString
+            Llamar(f, "AsignarDataBindsBuscar", v)
+        Next
+        Dim tabla = CType(grilla(f).DataSource, DataTable)
+        f.Close()
+        Return If(tabla Is Nothing, 0, tabla.Rows.Count)
+    End Function
+
+    <Fact>
+    Public Sub VentasModifica_VentaSinRangosNoMuestraLosDeLaAnterior()
+        Assert.Equal(0, FilasDeLaVentaSiguiente(Function(f) f.dgRangosGenerados, Function(v, p) "INSERT INTO VENTASTARJETAS (CODVENTA, LIN, CODPRODUCTO, CODSUCURSAL, RANGO1, RANGO2, CANTIDAD, CODEMPRESA) VALUES (" & v & ", 1, " & p & ", 1, '1000', '1009', 10, 1)"))
+    End Sub
+
     <Fact>
     Public Sub VentasModifica_CambiaLaFormaDeCobroDeUnaVentaContado()
         Dim d As New Venta.Datos
