@@ -334,6 +334,8 @@ Partial Public Class Ventas_modifica
             If detSimcard.Rows.Count > 0 Then
                 dgSimcard.DataSource = detSimcard
                 MakeStyleSimcard()
+            Else
+                dgSimcard.DataSource = Nothing
             End If
         End If
     End Sub

@@ -145,6 +145,11 @@ Public Class ModificacionVentasTests
     End Sub
 
     <Fact>
+    Public Sub VentasModifica_VentaSinSimcardsNoMuestraLasDeLaAnterior()
+        Assert.Equal(0, FilasDeLaVentaSiguiente(Function(f) f.dgSimcard, Function(v, p) "INSERT INTO SIMCCARDSTOCK (CODSIMCARD, NUMSINCARD, CODPRODUCTO, CODSUCURSAL, ESTADO, CODVENTA, CODEMPRESA) VALUES (" & Cod("SIMCCARDSTOCK", "CODSIMCARD") & ", 'S" & v & "', " & p & ", 1, 1, " & v & ", 1)"))
+    End Sub
+
+    <Fact>
     Public Sub VentasModifica_CambiaLaFormaDeCobroDeUnaVentaContado()
         Dim d As New Venta.Datos
         Dim cod = Venta.Grabada(d)
