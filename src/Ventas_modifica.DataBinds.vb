@@ -324,6 +324,8 @@ Partial Public Class Ventas_modifica
                 Next
                 dgDsn.DataSource = detDsn
                 MakeStyleDSN()
+            Else
+                dgDsn.DataSource = Nothing
             End If
         End If
     End Sub

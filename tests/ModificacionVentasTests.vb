@@ -150,6 +150,11 @@ Public Class ModificacionVentasTests
     End Sub
 
     <Fact>
+    Public Sub VentasModifica_VentaSinEsnNoMuestraLosDeLaAnterior()
+        Assert.Equal(0, FilasDeLaVentaSiguiente(Function(f) f.dgDsn, Function(v, p) "INSERT INTO EQUIPOSSTOCK (CODEQUIPO, ESN, CODPRODUCTO, CODSUCURSAL, ESTADO, CODVENTA, CODEMPRESA) VALUES (" & Cod("EQUIPOSSTOCK", "CODEQUIPO") & ", 'E" & v & "', " & p & ", 1, 1, " & v & ", 1)"))
+    End Sub
+
+    <Fact>
     Public Sub VentasModifica_CambiaLaFormaDeCobroDeUnaVentaContado()
         Dim d As New Venta.Datos
         Dim cod = Venta.Grabada(d)
