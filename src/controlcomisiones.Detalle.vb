@@ -215,14 +215,14 @@ Partial Public Class controlcomisiones
                     ' estadoDetalle is set to 2 while a row is being edited and back to 0 after a
                     ' line is removed.
                     estadoDetalle = 2
-                    TxtMoneda1.Text = dgdetalle(myHitInfo.Row, 13)
-                    TxtMoneda2.Text = dgdetalle(myHitInfo.Row, 14)
-                    TxtMoneda3.Text = dgdetalle(myHitInfo.Row, 15)
-                    TxtMoneda4.Text = dgdetalle(myHitInfo.Row, 16)
-                    TxtMoneda5.Text = dgdetalle(myHitInfo.Row, 17)
-                    TxtMoneda6.Text = dgdetalle(myHitInfo.Row, 19)
-                    TxtMoneda7.Text = dgdetalle(myHitInfo.Row, 21)
-                    TxtMoneda8.Text = dgdetalle(myHitInfo.Row, 27)
+                    TxtMoneda1.Text = dtDetalle.Rows(myHitInfo.Row)("facant")
+                    TxtMoneda2.Text = dtDetalle.Rows(myHitInfo.Row)("descant")
+                    TxtMoneda3.Text = dtDetalle.Rows(myHitInfo.Row)("saldoant")
+                    TxtMoneda4.Text = dtDetalle.Rows(myHitInfo.Row)("comision")
+                    TxtMoneda5.Text = dtDetalle.Rows(myHitInfo.Row)("factura")
+                    TxtMoneda6.Text = dtDetalle.Rows(myHitInfo.Row)("descuento")
+                    TxtMoneda7.Text = dtDetalle.Rows(myHitInfo.Row)("pago")
+                    TxtMoneda8.Text = dtDetalle.Rows(myHitInfo.Row)("retencion")
                     dgdetalle.Select(myHitInfo.Row)
                     TxtMoneda1.Focus()
                 Else

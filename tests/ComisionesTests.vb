@@ -130,6 +130,24 @@ Public Class ComisionesTests
         f.Close()
     End Sub
 
+    ' In modify mode a click on a line loads its amounts into the eight boxes that Enter writes back.
+    <Fact>
+    Public Sub ControlComisiones_ClicEnLineaCargaSusImportes()
+        Dim a = Agente("RHO")
+        Factura(a, "10/03/2024", 500000)
+        Dim op = Planilla(New Object() {a, False, 500000})
+        Sql("UPDATE COMIBANDETALLE SET ACTIVO = 1, FACANT = 1100, RETENCION = 1800 WHERE CODOPERACION = " & op)
+        Dim f = Sesion.Abrir(Of Stock.controlcomisiones)()
+        f.cmdUltimo.PerformClick()
+        Sesion.Responder(DialogResult.Yes)
+        f.cmdModificar.PerformClick()
+        Dim celda = f.dgdetalle.GetCellBounds(0, 3)
+        Llamar(f, "dgDetalle_MouseUp", f.dgdetalle, New MouseEventArgs(MouseButtons.Left, 1, celda.X + celda.Width \ 2, celda.Y + celda.Height \ 2, 0))
+        Assert.Equal(1100D, CDec(f.TxtMoneda1.Text))
+        Assert.Equal(1800D, CDec(f.TxtMoneda8.Text))
+        f.Close()
+    End Sub
+
     <Fact>
     Public Sub ComisionesSubAgentes_AutorizadosNoPagadosConSuNeto()
         Dim a = Agente("GAMMA"), b = Agente("DELTA")
