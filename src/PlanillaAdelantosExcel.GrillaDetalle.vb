@@ -155,7 +155,7 @@ Partial Public Class PlanillaAdelantosExcel
     End Sub
 
     ''' <summary>
-    ''' Clicking a row in DgDetalle2 selects the detail row whose Comprobante equals that row's
+    ''' Clicking a row in DgDetalle2 selects the detail row whose agecod equals that row's
     ''' column 2 value, compared after trimming. The first match wins, and with no match linea keeps
     ''' its previous value.
     ''' </summary>
@@ -171,7 +171,7 @@ Partial Public Class PlanillaAdelantosExcel
                 DgDetalle2.Select(myHitTest.Row)
                 ' Counting from 1 lets linea take i directly as the 1-based line.
                 For i = 1 To dtDetalle.Rows.Count
-                    If LTrim(Codigo.Trim()) = LTrim(dtDetalle.Rows(i - 1)("Comprobante")).Trim() Then
+                    If LTrim(Codigo.Trim()) = LTrim(dtDetalle.Rows(i - 1)("agecod")).Trim() Then
                         dgdetalle.Select(i - 1)
                         linea = i
                         Exit Sub

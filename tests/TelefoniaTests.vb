@@ -346,6 +346,32 @@ Public Class TelefoniaTests
         End Try
     End Sub
 
+    ' Modificar, Verificar: a click on a duplicated agent in the second grid picks that agent's
+    ' first line of the detail (the line Borrar removes).
+    <Fact>
+    Public Sub PlanillaAdelantos_DuplicadoEligeLaLineaDelAgente()
+        Dim agente = "D" & Marca
+        Dim f = NuevaPlanilla(Adelantos(agente))
+        Try
+            Dim cod = CLng(f.TextBox3.Text)
+            Ctl(f, "cmdGrabar").PerformClick()
+            Sesion.Esperar()
+            Ejecutar("INSERT INTO ADELANTOSDETALLE (CODOPERACION, CODSECUENCIA, AGECOD, AGENTE, ADELANTO, FECHAADELANTO, ANHO, MES, ACTIVO, ESTADO, ESTADOMINI, ESTADOGIRO, CODEMPRESA) VALUES (" & _
+                cod & ", 3, '" & agente & "2', 'AGENTE DOS', 5000, CONVERT(DATETIME, '16/05/2024', 103), 2024, 5, 1, 0, 0, 0, 1)")
+            Ctl(f, "cmdUltimo").PerformClick()
+            Ctl(f, "cmdModificar").PerformClick()
+            Ctl(f, "cmdverificar").PerformClick()
+            Dim privado = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            Dim duplicados = CType(f.GetType().GetField("dtDuplicado", privado).GetValue(f), DataTable)
+            Dim celda = f.DgDetalle2.GetCellBounds(duplicados.Rows.IndexOf(duplicados.Select("comprobante = '" & agente & "2'")(0)), 2)
+            f.GetType().GetMethod("dgDetalle2_MouseUp", privado).Invoke(f, New Object() {f.DgDetalle2, New MouseEventArgs(MouseButtons.Left, 1, celda.X + 2, celda.Y + 2, 0)})
+            Assert.Equal(2, CInt(f.GetType().GetField("linea", privado).GetValue(f)))
+        Finally
+            f.Close()
+            f.Dispose()
+        End Try
+    End Sub
+
     ' An operation with a payment already authorized can't be deleted; one without can.
     <Fact>
     Public Sub PlanillaAdelantos_EliminarSoloSinPagosAutorizados()
