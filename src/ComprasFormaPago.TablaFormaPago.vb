@@ -448,7 +448,7 @@ Partial Public Class ComprasFormaPago
     Private Sub CargarLineaFormaPago()
         TextBox5.Tag = detFormaPago.Rows(linea_6 - 1)("CODTIPOPAGO")
         TextBox5.Text = CStr(detFormaPago.Rows(linea_6 - 1)("NUMTIPOPAGO"))
-        Label60.Text = CStr(detFormaPago.Rows(linea_6 - 1)("DESTIPOPAGO"))
+        Label60.Text = funcion.Descripcion_Tabla("DESTIPOPAGO", "TIPOPAGO", "CODTIPOPAGO", TextBox5.Tag, EmpCodigo)
         TxtMoneda32.Text = CStr(detFormaPago.Rows(linea_6 - 1)("IMPORTE"))
         TextBox1.Tag = detFormaPago.Rows(linea_6 - 1)("NUMCAJA")
         TextBox1.Text = CStr(detFormaPago.Rows(linea_6 - 1)("NUMEROCAJA"))

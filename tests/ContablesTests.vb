@@ -417,6 +417,32 @@ Public Class ContablesTests
         Assert.True(f.DialogResult = DialogResult.OK, f.WinPopup1.WinPopupMensaje & " " & f.Label74.Text & "/" & f.Label75.Text)
     End Sub
 
+    ' A payment line loaded back into the entry boxes (CargarLineaFormaPago) shows its form of payment's name.
+    <Fact>
+    Public Sub ComprasFormaPago_LineaCargadaMuestraLaFormaDePago()
+        Sesion.Iniciar()
+        Dim n As String = H.Unico()
+        Fila("TIPOEGRESO", "CODTIPOEGRESO", "NUMTIPOEGRESO, DESTIPOEGRESO", "'" & n & "', 'EGRESO " & n & "'")
+        BD.ABD.Ejecutar("INSERT INTO COTIZACION (CODCOTIZACION, CODMONEDA, FECHAMOVIMIENTO, VENTA, COBRO, CODEMPRESA) SELECT ISNULL(MAX(CODCOTIZACION), 0) + 1, 2, CONVERT(DATETIME, '31/12/2099', 103), 7000, 7000, 1 FROM COTIZACION")
+        Dim f As New Stock.ComprasFormaPago
+        f.modificar = 1
+        f.NumMoneda = "1"
+        f.importeTotal = 100000
+        f.Fecha3.Text = "31/12/2099"
+        f.Show()
+        Sesion.Esperar()
+        Pago(f, "EFE", "100.000", Sub()
+                                     f.TextBox1.Text = "1"
+                                     H.Evento(f, "TextBox1_Validated")
+                                     f.TextBox2.Text = n
+                                     H.Evento(f, "TextBox2_Validated")
+                                 End Sub)
+        f.GetType().GetField("linea_6", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(f, 1L)
+        Llamar(f, "CargarLineaFormaPago")
+        Assert.Equal(CStr(Sesion.Consultar("SELECT DESTIPOPAGO FROM TIPOPAGO WHERE NUMTIPOPAGO = 'EFE' AND CODEMPRESA = 1")).Trim, f.Label60.Text.Trim)
+        f.Close()
+    End Sub
+
     ' A form of payment typed in the Tipo box, the main currency, the amount, Aceptar of the line.
     Private Shared Sub Pago(ByVal f As Stock.ComprasFormaPago, ByVal tipo As String, ByVal importe As String, ByVal llenar As Action)
         f.TextBox5.Text = tipo
