@@ -165,6 +165,7 @@ Partial Public Class controlcomisiones
 
                 ' select the cell at the click location
                 dgdetalle.Select(myHitInfo.Row)
+                Dim fila As DataRow = CType(CType(dgdetalle.BindingContext(dgdetalle.DataSource, dgdetalle.DataMember), CurrencyManager).List(myHitInfo.Row), DataRowView).Row
 
                 des = 0
                 fac = 0
@@ -174,23 +175,23 @@ Partial Public Class controlcomisiones
                 ' order) is still "0" can be toggled. Rows that already have a sequence are
                 ' refused.
                 If dgdetalle(myHitInfo.Row, 2) = "0" Then
-                    ' The HitTest row is used directly as an index into dtDetalle, so grid row
-                    ' order and table row order must match.
-                    fac = dtDetalle.Rows(myHitInfo.Row)("facsistema")
-                    des = dtDetalle.Rows(myHitInfo.Row)("dessistema")
-                    ret = dtDetalle.Rows(myHitInfo.Row)("retsistema")
-                    apa = dtDetalle.Rows(myHitInfo.Row)("apagar")
+                    ' fila is the dtDetalle row shown on the clicked grid row, so a sorted grid
+                    ' still reads and toggles the line the user sees.
+                    fac = fila("facsistema")
+                    des = fila("dessistema")
+                    ret = fila("retsistema")
+                    apa = fila("apagar")
                     ' The net is facsistema - descuento - retención, and it must be above zero and
                     ' no more than apagar. Example: 1000 - 100 - 50 = 850, so the row toggles only
                     ' if apagar is at least 850. These columns hold strings, so a non-numeric
                     ' value fails on conversion and the Catch below reports it.
                     If ((fac - des) - ret) <= apa Then
                         If (((fac - des) - ret) > 0) Then
-                            If dtDetalle.Rows(myHitInfo.Row)("CONCILIAR") = False Then
-                                dtDetalle.Rows(myHitInfo.Row)("CONCILIAR") = True
+                            If fila("CONCILIAR") = False Then
+                                fila("CONCILIAR") = True
 
                             Else
-                                dtDetalle.Rows(myHitInfo.Row)("CONCILIAR") = False
+                                fila("CONCILIAR") = False
                             End If
                         Else
                             Mensajes("NO PUEDE AUTORIZAR... NETO A PAGAR ES IGUAL A 0 (cero)!!!")
@@ -210,19 +211,20 @@ Partial Public Class controlcomisiones
 
                         End If
                     Next
-                    ' linea is stored 1-based; EliminarLinea subtracts 1 before deleting.
-                    linea = myHitInfo.Row + 1
+                    ' linea is the 1-based line of fila in dtDetalle; EliminarLinea subtracts 1
+                    ' before deleting.
+                    linea = dtDetalle.Rows.IndexOf(fila) + 1
                     ' estadoDetalle is set to 2 while a row is being edited and back to 0 after a
                     ' line is removed.
                     estadoDetalle = 2
-                    TxtMoneda1.Text = dtDetalle.Rows(myHitInfo.Row)("facant")
-                    TxtMoneda2.Text = dtDetalle.Rows(myHitInfo.Row)("descant")
-                    TxtMoneda3.Text = dtDetalle.Rows(myHitInfo.Row)("saldoant")
-                    TxtMoneda4.Text = dtDetalle.Rows(myHitInfo.Row)("comision")
-                    TxtMoneda5.Text = dtDetalle.Rows(myHitInfo.Row)("factura")
-                    TxtMoneda6.Text = dtDetalle.Rows(myHitInfo.Row)("descuento")
-                    TxtMoneda7.Text = dtDetalle.Rows(myHitInfo.Row)("pago")
-                    TxtMoneda8.Text = dtDetalle.Rows(myHitInfo.Row)("retencion")
+                    TxtMoneda1.Text = fila("facant")
+                    TxtMoneda2.Text = fila("descant")
+                    TxtMoneda3.Text = fila("saldoant")
+                    TxtMoneda4.Text = fila("comision")
+                    TxtMoneda5.Text = fila("factura")
+                    TxtMoneda6.Text = fila("descuento")
+                    TxtMoneda7.Text = fila("pago")
+                    TxtMoneda8.Text = fila("retencion")
                     dgdetalle.Select(myHitInfo.Row)
                     TxtMoneda1.Focus()
                 Else

@@ -148,6 +148,28 @@ Public Class ComisionesTests
         f.Close()
     End Sub
 
+    ' Modificar with the detail grid sorted by the user (last line first): the click authorizes the
+    ' agent on the clicked row, not the table's first line.
+    <Fact>
+    Public Sub ControlComisiones_GrillaOrdenadaAutorizaLaFilaVista()
+        Dim a = Agente("SIGMA"), b = Agente("TAU")
+        Factura(a, "12/03/2024", 100000)
+        Factura(b, "12/03/2024", 200000)
+        Dim op = Planilla(New Object() {a, False, 100000}, New Object() {b, False, 200000})
+        Sql("UPDATE COMIBANDETALLE SET ACTIVO = 1 WHERE CODOPERACION = " & op)
+        Dim f = Sesion.Abrir(Of Stock.controlcomisiones)()
+        f.cmdUltimo.PerformClick()
+        Sesion.Responder(DialogResult.Yes)
+        f.cmdModificar.PerformClick()
+        CType(CType(f.dgdetalle.BindingContext(f.dgdetalle.DataSource, f.dgdetalle.DataMember), CurrencyManager).List, DataView).Sort = "Lin DESC"
+        Dim celda = f.dgdetalle.GetCellBounds(0, 3)
+        Llamar(f, "dgDetalle_MouseUp", f.dgdetalle, New MouseEventArgs(MouseButtons.Left, 1, celda.X + celda.Width \ 2, celda.Y + celda.Height \ 2, 0))
+        Dim dt = CType(Campo(f, "dtDetalle").GetValue(f), DataTable)
+        Assert.True(CBool(dt.Select("agecod = 'AG" & b & "'")(0)("CONCILIAR")))
+        Assert.False(CBool(dt.Select("agecod = 'AG" & a & "'")(0)("CONCILIAR")))
+        f.Close()
+    End Sub
+
     <Fact>
     Public Sub ComisionesSubAgentes_AutorizadosNoPagadosConSuNeto()
         Dim a = Agente("GAMMA"), b = Agente("DELTA")
