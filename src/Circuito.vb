@@ -291,8 +291,8 @@ Public Class Circuito
         ' The caption decides the mode. "&Grabar" inserts and "&Grabar Mod." updates, so renaming
         ' either caption here, in Modificar or in Texto changes what gets saved.
         If Me.cmdGrabar.Text = "&Grabar" Then
-            ' The route is sent by its key in TextBox3.Tag, set by record binding or the '*'
-            ' search, not by the number typed in the box.
+            ' The route is sent by its key in TextBox3.Tag, set by record binding, the '*' search
+            ' or TextBox3_Validated from the number typed in the box.
             If sentCircuito.Insertar(TextBox1.Text, TextBox2.Text, CLng(Val(TextBox3.Tag)), UsuCodigo, EmpCodigo) Then
                 Mensaje("Registro guardado correctamente")
             Else
