@@ -280,11 +280,13 @@ Public Class InformesExistenciasTests
         Venta(n, "05/02/2024", n, n, {n + 1, 2, 22000, 0}, {n + 2, 1, 5000, 0})
         Dim f = Sesion.Abrir(Of Stock.MovimientoVenta)()
         f.TextBox9.Text = CStr(n) : f.TextBox10.Text = CStr(n)
+        f.Label19.Text = "LINEA " & n : f.Label20.Text = "LINEA " & n
         f.Fecha1.Text = "01/02/2024" : f.Fecha2.Text = "29/02/2024" : f.TxtMoneda1.Text = "1"
         f.cmdMostrar.PerformClick()
         Dim d = Detalle()
         Assert.Equal(1, d.Rows.Count)
         Assert.Equal(CStr(n + 1), d.Rows(0)("CODIGO"))
+        Assert.Equal("LINEA " & n & " - LINEA " & n, Datos().Tables("Cabecera").Rows(0)("LineaNegocio"))
         Cerrar(f)
     End Sub
 

@@ -136,7 +136,7 @@ Namespace Global.SentInformes
                 " RTRIM(CL.APELLIDO) + ISNULL(' ' + RTRIM(CL.NOMBRE), '') AS CLIENTE, VE.DESVENDEDOR AS VENDEDOR, P.CODIGOBARRA AS CODIGO, P.DESPRODUCTO AS DESCRIPCION," & _
                 " VD.CANTIDADVENTA AS CANTIDAD, CASE WHEN VD.CANTIDADVENTA = 0 THEN 0 ELSE " & importe & " / VD.CANTIDADVENTA END AS PRECIO, " & importe & " AS IMPORTE" & _
                 InfDesdeVentas & " WHERE V.CODEMPRESA = " & empCodigo & " AND V.ESTADO = 0 " & condiciones & " ORDER BY V.FECHAVENTA, V.NUMVENTA, VD.LINEA", _
-                "Sucursal", InfRango(p6, p8), "LineaNegocio", InfRango(p10, p12), "Vendedor", InfRango(p14, p16), "Cliente", InfRango(p18, p20), _
+                "Sucursal", InfRango(p6, p8), "LineaNegocio", InfRango(p18, p20), "Vendedor", InfRango(p14, p16), "Cliente", InfRango(p10, p12), _
                 "Producto", InfRango(p22, p24), "Proveedor", InfRango(p26, p28), "Fecha", InfRango(Fecha29, Fecha30), "Moneda", p2, "Cotizacion", Importe3, "TituloTodasPaginas", mostrar)
         End Function
 
