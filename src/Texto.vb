@@ -70,8 +70,8 @@ Public Class Texto
         SaveFileDialog1.CheckPathExists = True
         SaveFileDialog1.Title = "Exportar como..."
         SaveFileDialog1.Filter = "Archivos de Texto Enriquecido(*.rtf)|*.rtf|Archivos de Microsoft Word(*.doc)|*.doc|Archivos de Texto(*.txt)|*.txt"
-        ' The content is always written as RTF, whatever filter or extension is chosen.
-        If SaveFileDialog1.ShowDialog() = DialogResult.OK Then RichTextBox1.SaveFile(SaveFileDialog1.FileName, RichTextBoxStreamType.RichText)
+        ' A .txt name (typed, or added by the text filter) is written as plain text, any other as RTF.
+        If SaveFileDialog1.ShowDialog() = DialogResult.OK Then RichTextBox1.SaveFile(SaveFileDialog1.FileName, If(String.Equals(Path.GetExtension(SaveFileDialog1.FileName), ".txt", StringComparison.OrdinalIgnoreCase), RichTextBoxStreamType.PlainText, RichTextBoxStreamType.RichText))
     End Sub
 
     Private Sub MenuItem3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem3.Click

@@ -345,6 +345,23 @@ Public Class AdministracionTests
         IO.File.Delete(archivo)
     End Sub
 
+    <Fact>
+    Public Sub Texto_ExportaUnTxtComoTextoPlano()
+        Dim archivo = IO.Path.Combine(IO.Path.GetTempPath(), Unico("texto") & ".txt"), copia = archivo.Replace(".txt", "-copia.txt")
+        IO.File.WriteAllText(archivo, "PRIMERA LINEA" & vbLf & "SEGUNDA LINEA")
+        Sesion.Iniciar()
+        Dim f As New Stock.Texto
+        f.direccion = archivo
+        f.Show()
+        Sesion.Esperar()
+        f.SaveFileDialog1.FileName = copia
+        Sesion.AlAbrir("DialogForm", Sub(d) d.Controls.OfType(Of Button)().First(Function(b) b.Text = "Save").PerformClick())
+        f.MenuItem6.PerformClick()
+        Assert.StartsWith("PRIMERA LINEA" & vbLf & "SEGUNDA LINEA", IO.File.ReadAllText(copia))
+        f.Close()
+        IO.File.Delete(archivo) : IO.File.Delete(copia)
+    End Sub
+
     Private Shared Function Filtrar(ByVal texto As String) As Stock.FiltroGarteRo
         Sesion.Iniciar()
         Dim f As New Stock.FiltroGarteRo
