@@ -17,6 +17,7 @@ Public Class RangoImpresionTransferencia
     Dim Cont As Long = 0
     Dim candecimales As Integer
     Dim sentVentas As New SentVentas.Ventas
+    Dim codVentaActual As Long = 0
 #End Region
 
     Private sentTransferencia As New SentTransferencias.Transferencias
@@ -630,6 +631,7 @@ Public Class RangoImpresionTransferencia
     End Sub
 
     Public Sub Impfactura(ByVal nomImpresora As String, ByVal codventa As Long, ByVal numventa As String)
+        codVentaActual = codventa
         Dim Cobrador As String = ""
         Cobrador = funcion.Descripcion_Tabla("CO.DESCOBRADOR", "COBRADOR CO, CAJA CA, CAJAINGRESOS CI, CAJAFACTURASCOBRADAS CB, VENTAS V", "V.CODVENTA = " & codventa & " AND CA.CODCOBRADOR = CO.CODCOBRADOR AND CI.NUMCAJA = CA.NUMCAJA AND CI.CODINGRESO = CB.CODINGRESO AND CB.CODVENTA = V.CODVENTA AND V.CODEMPRESA = " & EmpCodigo & " -----", "PEDRO RAMOS VERA", "" & EmpCodigo)
         Dim impuesto As Decimal = 0
@@ -736,7 +738,7 @@ Public Class RangoImpresionTransferencia
         If tecla = 0 Then e.Handled = True
     End Sub
     Private Sub Deshabilitar_Reimpresion()
-        sentVentas.Deshabilitar_Reimpresion(Val(TextBox1.Text), SucCodigo, TextBox4.Tag, EmpCodigo, UsuCodigo)
+        sentVentas.Deshabilitar_Reimpresion(codVentaActual, SucCodigo, TextBox4.Tag, EmpCodigo, UsuCodigo)
     End Sub
 
     Private Sub cmdimpgiros_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdimpgiros.Click
