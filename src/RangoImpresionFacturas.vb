@@ -557,8 +557,7 @@ Public Class RangoImpresionFacturas
         If respuesta = DialogResult.Yes Then
             Mensaje("Seleccione una impresora")
             PrintImpresora = New Drawing.Printing.PrintDocument
-            PrintDialog1.ShowDialog()
-            nomImpresora = PrintDialog1.PrinterSettings.PrinterName
+            If PrintDialog1.ShowDialog() = DialogResult.OK Then nomImpresora = PrintDialog1.PrinterSettings.PrinterName Else nomImpresora = ""
             PrintDialog1.Dispose()
             PrintImpresora.PrinterSettings.PrinterName = nomImpresora ''direction para imprimir
             If Not PrintImpresora.PrinterSettings.IsValid Then
@@ -567,8 +566,9 @@ Public Class RangoImpresionFacturas
             End If
 
             PrintImpresora.Dispose()
-            ' If the chosen printer is invalid, the machine's configured printer for this branch
-            ' and type is tried. OK retries; Cancel leaves nomImpresora empty and nothing prints.
+            ' If the dialog is cancelled or the chosen printer is invalid, the machine's configured
+            ' printer for this branch and type is tried. OK retries; Cancel leaves nomImpresora
+            ' empty and nothing prints.
             While nomImpresora = ""
                 Mensaje("No ha seleccionado una impresora")
                 If MsgBox("Ingrese un nombre de impresora... Seleccione OK para imprimir", MsgBoxStyle.OkCancel + MsgBoxStyle.Critical, "Impresión de Comprobante") = MsgBoxResult.Ok Then

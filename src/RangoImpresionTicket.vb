@@ -761,8 +761,7 @@ Public Class RangoImpresionTicket
         If mens.DialogResult = Windows.Forms.DialogResult.Yes Then
             Mensaje("Seleccione una impresora")
             Dim Impresora As New System.Drawing.Printing.PrintDocument()
-            PrintDialog1.ShowDialog()
-            nomImpresora = PrintDialog1.PrinterSettings.PrinterName
+            If PrintDialog1.ShowDialog() = DialogResult.OK Then nomImpresora = PrintDialog1.PrinterSettings.PrinterName Else nomImpresora = ""
             PrintDialog1.Dispose()
 
             Impresora.PrinterSettings.PrinterName = nomImpresora
@@ -771,8 +770,8 @@ Public Class RangoImpresionTicket
                 nomImpresora = ""
             End If
             Impresora.Dispose()
-            ' The same retry loop as in ImprimirComprobante, used after the dialog choice proves
-            ' invalid.
+            ' The same retry loop as in ImprimirComprobante, used after the dialog is cancelled or its
+            ' choice proves invalid.
             Do While nomImpresora = ""
                 Mensaje("No ha seleccionado una impresora")
                 If MsgBox("Ingrese un nombre de impresora... Seleccione OK para imprimir", MsgBoxStyle.OkCancel + MsgBoxStyle.Critical, "Impresión de Comprobante") = MsgBoxResult.Ok Then

@@ -64,6 +64,50 @@ Public Class ImpresionTests
         f.Close()
     End Sub
 
+    ''' <summary>Clicks the print button, confirms, and cancels the print dialog and the printer question after it.</summary>
+    Private Shared Sub ImprimirCancelando(ByVal boton As Button)
+        Venta.Impresora = DialogResult.Cancel
+        ' Yes confirms the print; the OK/Cancel printer question then does not get OK.
+        Sesion.Responder(DialogResult.Yes)
+        Try
+            boton.PerformClick()
+        Finally
+            Venta.Impresora = DialogResult.OK
+            Sesion.Responder(DialogResult.OK)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub RangoImpresionFacturas_ImpresoraCanceladaNoImprime()
+        Dim d As New Venta.Datos
+        Dim v1 = Venta.Grabada(d)
+        Dim f = Sesion.Abrir(Of Stock.RangoImpresionFacturas)()
+        Venta.Escuchar(f)
+        f.TextBox1.Text = "1" : Venta.Validar(f, "TextBox1")
+        f.TextBox4.Text = d.Comprobante : Venta.Validar(f, "TextBox4")
+        f.TextBox2.Text = Numero(v1) : f.TextBox3.Text = Numero(v1)
+        ImprimirCancelando(f.cmdImprimirFactura)
+        Assert.Contains("Comprobante no impreso", Venta.Popups)
+        Assert.Equal(0L, CLng(Sesion.Consultar("SELECT ESTADOIMPRESION FROM VENTAS WHERE CODVENTA = " & v1)))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub RangoImpresionTicket_ImpresoraCanceladaNoImprime()
+        Dim d As New Venta.Datos
+        Dim v1 = Venta.Grabada(d)
+        Dim f = Sesion.Abrir(Of Stock.RangoImpresionTicket)()
+        Venta.Escuchar(f)
+        f.TextBox1.Text = "1" : Venta.Validar(f, "TextBox1")
+        f.TextBox4.Text = d.Comprobante : Venta.Validar(f, "TextBox4")
+        f.TextBox11.Text = d.Vendedor : f.TextBox12.Text = d.Vendedor
+        f.TextBox2.Text = Numero(v1) : f.TextBox3.Text = Numero(v1)
+        ImprimirCancelando(f.cmdImprimirFactura)
+        Assert.Contains("Comprobante no impreso", Venta.Popups)
+        Assert.Equal(0L, CLng(Sesion.Consultar("SELECT ESTADOIMPRESION FROM VENTAS WHERE CODVENTA = " & v1)))
+        f.Close()
+    End Sub
+
     <Fact>
     Public Sub CierreTicket_CierraLosTicketsDelDiaYReImpresionLoMuestra()
         Dim d As New Venta.Datos

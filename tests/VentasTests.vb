@@ -16,6 +16,8 @@ Public Module Venta
     Public Dias As String = "45"
     ''' <summary>When set, the remitter's data typed into ClienteGirosR (TextBox2, 4, 6, 5).</summary>
     Public Remitente As String()
+    ''' <summary>The answer the print dialog gets.</summary>
+    Public Impresora As DialogResult = DialogResult.OK
     Private WithEvents reloj As Timer
 
     ''' <summary>A unique short text for the numbers users type.</summary>
@@ -90,7 +92,7 @@ Public Module Venta
                     CType(f, Stock.frmVencimiento).btAceptarVe.PerformClick()
                 Case Else
                     ' Only the print dialog: this timer outlives the sale tests, and the save dialogs of later tests are theirs.
-                    If f.GetType().FullName.Contains("Dialog") AndAlso Not f.Controls.OfType(Of Button)().Any(Function(b) b.Text = "Save" OrElse b.Text = "Open") Then f.DialogResult = DialogResult.OK
+                    If f.GetType().FullName.Contains("Dialog") AndAlso Not f.Controls.OfType(Of Button)().Any(Function(b) b.Text = "Save" OrElse b.Text = "Open") Then f.DialogResult = Impresora
             End Select
             Exit For
         Next
