@@ -524,6 +524,8 @@ Public Class RangoImpresionTransferencia
 
             If (dlg.ShowDialog() = DialogResult.OK) Then
                 nomImpresora = dlg.PrinterSettings.PrinterName
+            Else
+                nomImpresora = ""
             End If
             If nomImpresora = "" Then
                 Mensaje("Transferencia no impresa", Nothing)

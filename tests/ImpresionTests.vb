@@ -185,6 +185,20 @@ Public Class ImpresionTests
     End Sub
 
     <Fact>
+    Public Sub RangoImpresionTransferencia_ImpresoraCanceladaNoImprime()
+        Dim t = Venta.Nuevo("R"), num = t & "-"
+        Transferencias(t, num, 0)
+        Sql("INSERT INTO DETPC (CODEMPRESA, CODSUCURSAL, IP, CODCOMPROBANTE, IMPRESORA) SELECT 1, 1, '" & Stock.Principal.IpMaquina & "', CODCOMPROBANTE, 'PDF' FROM TIPOCOMPROBANTE WHERE NUMTIPOCOMPRO = '" & t & "'")
+        Dim f = Abrir(t)
+        f.TextBox2.Text = num & "1" : f.TextBox3.Text = num & "1"
+        Stock.Principal.reporte = Nothing
+        ImprimirCancelando(f.cmdImprimir)
+        Assert.Contains("Transferencia no impresa", Venta.Popups)
+        Assert.Null(Stock.Principal.reporte)
+        f.Close()
+    End Sub
+
+    <Fact>
     Public Sub RangoImpresionTransferencia_SinRangoNiFecha_NoImprime()
         Dim t = Venta.Nuevo("R")
         Transferencias(t, t & "-", 0)
