@@ -142,7 +142,8 @@ Partial Public Class Pedidos
                     End If
 
 
-                    If dtDetalle.Rows(x)("CodSubCat") = codsubcatpromocion Then
+                    ' A bonus line has no CodSubCat (DBNull), so it is skipped rather than compared.
+                    If Not IsDBNull(dtDetalle.Rows(x)("CodSubCat")) AndAlso dtDetalle.Rows(x)("CodSubCat") = codsubcatpromocion Then
 
                         'HALLO EL DEFINITIVO DEL DESCUENTO
                         bruto_unitario = Me.dtDetalle.Rows(x)("precioventabruto")
@@ -202,7 +203,7 @@ Partial Public Class Pedidos
 
 
         Catch ex As Exception
-            Mensaje("Seleccione una linea!")
+            Mensaje(ex.Message)
         End Try
 
         ' Line numbers are rebuilt after every deletion attempt, even if it failed, so Lin stays

@@ -470,4 +470,36 @@ Public Class PedidosTests
             f.Dispose()
         End Try
     End Sub
+
+    ' The first product brings a bonus line; the next two reach their subcategory's 10% on 2 units.
+    ' Deleting the last drops that promotion: the one left loses its discount past the bonus line.
+    <Fact>
+    Public Sub CargarPedido_BorrarDejaSinPromocionAunConUnaLineaBonificada()
+        Sesion.Iniciar()
+        Dim d = Datos()
+        Dim p = Sesion.Cod("PRODUCTOS", "CODPRODUCTO"), pr = Sesion.Cod("PROMOCIONES", "CODPROMOCION")
+        For i = p To p + 1
+            BD.ABD.Ejecutar("INSERT INTO PRODUCTOS (CODPRODUCTO, CODIGOBARRA, DESPRODUCTO, CODMONEDA, CODSUBCATEGORIA, CODEMPRESA) VALUES (" & i & ", 'PB" & i & "', 'SAL " & i & "', 1, " & 900000 + p & ", 1)")
+        Next
+        BD.ABD.Ejecutar("UPDATE PRODUCTOS SET CODSUBCATEGORIA = " & 900000 + d(3) & " WHERE CODPRODUCTO = " & d(3))
+        BD.ABD.Ejecutar("INSERT INTO PROMOCIONES (CODPROMOCION, CODPRODUCTO, CODSUCURSAL, FECHADESDE, FECHAHASTA, CODPRODUCTOREF, CANTIDADPRO, CANTIDADBON, CANTIDADLIMITE, CODEMPRESA) VALUES (" & pr & ", " & d(3) & ", 1, CONVERT(DATETIME, '01/01/2000', 103), CONVERT(DATETIME, '31/12/2099', 103), " & d(4) & ", 1, 1, 100, 1)")
+        BD.ABD.Ejecutar("INSERT INTO PROMOCIONES (CODPROMOCION, CODSUBCATEGORIA, CODSUCURSAL, FECHADESDE, FECHAHASTA, CANTIDADPRO, PORCENTAJEDESCUENTO, CODEMPRESA) VALUES (" & pr + 1 & ", " & 900000 + p & ", 1, CONVERT(DATETIME, '01/01/2000', 103), CONVERT(DATETIME, '31/12/2099', 103), 2, 10, 1)")
+        Dim f = Sesion.Abrir(Of Stock.Pedidos)()
+        Try
+            f.cmdNuevo.PerformClick()
+            Cabecera(f, d)
+            Agregar(f, d(2), d(3), p, p + 1)
+            Dim dt = CType(f.dgDetalle.DataSource, DataTable)
+            Assert.Equal(New String() {"PB" & d(3) & " 0", "PB" & d(4) & " 100", "PB" & p & " 10", "PB" & p + 1 & " 10"}, dt.Rows.Cast(Of DataRow).Select(Function(r) r("Codigo") & " " & CDbl(r("PorDesc"))))
+            Clic(f, 3)
+            Sesion.Responder(DialogResult.Yes)
+            Llamar(f, "Borrar2_Click")
+            dt = CType(f.dgDetalle.DataSource, DataTable)
+            Assert.Equal(New Long() {d(3), d(4), p}, dt.Rows.Cast(Of DataRow).Select(Function(r) CLng(r("CodProducto"))))
+            Assert.Equal(New Decimal() {0, 0}, New Decimal() {CDec(dt.Rows(2)("PorDesc")), CDec(dt.Rows(2)("Descuento"))})
+        Finally
+            f.Close()
+            f.Dispose()
+        End Try
+    End Sub
 End Class
