@@ -57,7 +57,9 @@ Partial Public Class Pedidos
             'si la cantidad actual es la que reditua un nuevo descuento para el mismo producto
 
 
-            Me.dtDetalle.DefaultView.RowFilter = "CodProductopromocion = " & Me.TextBox9.Tag & " "
+            ' A bonus line clicked leaves TextBox9.Tag at 0 (limpiarDetalle), and every ordinary line
+            ' carries CodProductopromocion 0: those are not bonus lines, so 0 matches none.
+            Me.dtDetalle.DefaultView.RowFilter = "CodProductopromocion = " & Me.TextBox9.Tag & " AND CodProductopromocion <> 0 "
 
             ultimaFila = Me.dtDetalle.DefaultView.Count - 1
             ' Deleting a row drops it from the filtered view, so the index and the upper bound

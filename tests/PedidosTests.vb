@@ -502,4 +502,31 @@ Public Class PedidosTests
             f.Dispose()
         End Try
     End Sub
+
+    ' The first product brings a bonus line: that line clicked (it cannot be changed, the boxes are
+    ' cleared) and deleted goes alone, the first and third lines stay.
+    <Fact>
+    Public Sub CargarPedido_BorrarLaLineaBonificadaDejaLasDemas()
+        Sesion.Iniciar()
+        Dim d = Datos()
+        Dim p = Sesion.Cod("PRODUCTOS", "CODPRODUCTO"), pr = Sesion.Cod("PROMOCIONES", "CODPROMOCION")
+        BD.ABD.Ejecutar("INSERT INTO PRODUCTOS (CODPRODUCTO, CODIGOBARRA, DESPRODUCTO, CODMONEDA, CODEMPRESA) VALUES (" & p & ", 'PB" & p & "', 'SAL " & p & "', 1, 1)")
+        BD.ABD.Ejecutar("UPDATE PRODUCTOS SET CODSUBCATEGORIA = " & 900000 + d(3) & " WHERE CODPRODUCTO = " & d(3))
+        BD.ABD.Ejecutar("INSERT INTO PROMOCIONES (CODPROMOCION, CODPRODUCTO, CODSUCURSAL, FECHADESDE, FECHAHASTA, CODPRODUCTOREF, CANTIDADPRO, CANTIDADBON, CANTIDADLIMITE, CODEMPRESA) VALUES (" & pr & ", " & d(3) & ", 1, CONVERT(DATETIME, '01/01/2000', 103), CONVERT(DATETIME, '31/12/2099', 103), " & d(4) & ", 1, 1, 100, 1)")
+        Dim f = Sesion.Abrir(Of Stock.Pedidos)()
+        Try
+            f.cmdNuevo.PerformClick()
+            Cabecera(f, d)
+            Agregar(f, d(2), d(3), p)
+            Assert.Equal(New Long() {d(3), d(4), p}, CType(f.dgDetalle.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) CLng(r("CodProducto"))))
+            Clic(f, 1)
+            Sesion.Responder(DialogResult.Yes)
+            Llamar(f, "Borrar2_Click")
+            Dim dt = CType(f.GetType().GetField("dtDetalle", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), DataTable)
+            Assert.Equal(New Long() {d(3), p}, dt.Rows.Cast(Of DataRow).Select(Function(r) CLng(r("CodProducto"))))
+        Finally
+            f.Close()
+            f.Dispose()
+        End Try
+    End Sub
 End Class
