@@ -34,14 +34,17 @@ Partial Public Class Ventas
                             txtPrecio.Text = detPrecio.Rows(I)("precioventa")
                             retornaPrecio = txtPrecio.Text
                             ' Setting prec to 5 makes the increment below push it to 6, so no
-                            ' later pass runs once this pass ends.
+                            ' later pass runs; Exit For keeps the rows after this one from being
+                            ' read under Case 5 in this same pass.
                             prec = 5
+                            Exit For
                         End If
                     Case 2
                         If detPrecio.Rows(I)("CODLISTA") = CODIGO_LISTA And detPrecio.Rows(I)("codmoneda") = TextBox6.Tag Then
                             txtPrecio.Text = detPrecio.Rows(I)("precioventa")
                             retornaPrecio = txtPrecio.Text
                             prec = 5
+                            Exit For
                         End If
                     Case 3
                         If detPrecio.Rows(I)("CODLISTA") = CODIGO_LISTA And detPrecio.Rows(I)("codmoneda") = TextBox15.Tag Then
@@ -54,6 +57,7 @@ Partial Public Class Ventas
                             txtPrecio.Text = Principal.funcion.Ajuste(precioSugerido * tCambio / tasacambio, canDecimales)
                             retornaPrecio = txtPrecio.Text
                             prec = 5
+                            Exit For
                         End If
                     Case 4
                         If detPrecio.Rows(I)("CODLISTA") = CODIGO_LISTA And detPrecio.Rows(I)("codmoneda") = TextBox16.Tag Then
@@ -62,6 +66,7 @@ Partial Public Class Ventas
                             txtPrecio.Text = Principal.funcion.Ajuste(precioSugerido * tCambio / tasacambio, canDecimales)
                             retornaPrecio = txtPrecio.Text
                             prec = 5
+                            Exit For
                         End If
                     Case 5
                         If detPrecio.Rows(I)("CODLISTA") = CODIGO_LISTA Then

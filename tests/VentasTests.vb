@@ -248,6 +248,22 @@ Public Class VentasTests
         End Try
     End Sub
 
+    ' The list's price in the sale's currency and priority (10.000) is followed by one in dollars:
+    ' the current list price stays the first, not the dollar row converted.
+    <Fact>
+    Public Sub Venta_PrecioActualDeLaListaEsElDeLaPrimeraPrioridad()
+        Dim d As New Venta.Datos(New Decimal() {10000})
+        Sql("INSERT INTO PRECIO (CODPRECIO, CODPRODUCTO, CODLISTA, CODMONEDA, CODPRIORIDAD, CODSUCURSAL, PRECIOVENTA, CODEMPRESA) SELECT " & Cod("PRECIO", "CODPRECIO") & ", CODPRODUCTO, CODLISTA, 2, CODPRIORIDAD, 1, 2, 1 FROM PRECIO WHERE CODPRODUCTO = " & d.CodProductos(0))
+        Dim f = Venta.Empezar(d)
+        Try
+            f.SugerirPrecioActual(d.CodProductos(0), d.CodLista)
+            Assert.Equal(10000D, CDec(f.GetType().GetField("precioventalistaActual", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+        Finally
+            f.Close()
+            f.Dispose()
+        End Try
+    End Sub
+
     ' A line with a promotion that gives a bonus product is changed to another product: the bonus line
     ' left without its main product goes, and the line after it stays.
     <Fact>
