@@ -26,10 +26,9 @@ Partial Public Class Ventas
             End If
             objImpresion.Document = pd
             objImpresion.UseEXDialog = True
-            objImpresion.ShowDialog()
-            ' The printer chosen in the dialog replaces the stored name. The loop below runs only
-            ' if this name is empty.
-            nomImpresora = objImpresion.PrinterSettings.PrinterName
+            ' The printer chosen in the dialog replaces the stored name; a cancelled dialog leaves it
+            ' empty. The loop below runs only if this name is empty.
+            If objImpresion.ShowDialog() = DialogResult.OK Then nomImpresora = objImpresion.PrinterSettings.PrinterName Else nomImpresora = ""
             pd.Dispose()
             ' Repeats until the lookup gives a valid printer or the user picks Cancel. Cancel
             ' leaves the name empty, so the voucher is not printed.
@@ -280,8 +279,7 @@ Partial Public Class Ventas
             Dim objImpresion As New PrintDialog
             Dim pd As New Printing.PrintDocument
             objImpresion.Document = pd
-            objImpresion.ShowDialog()
-            nomImpresora = objImpresion.PrinterSettings.PrinterName
+            If objImpresion.ShowDialog() = DialogResult.OK Then nomImpresora = objImpresion.PrinterSettings.PrinterName Else nomImpresora = ""
             pd.Dispose()
             Do While nomImpresora = ""
                 Mensaje("No ha seleccionado una impresora")

@@ -217,6 +217,27 @@ Public Class VentasTests
         f.Close()
     End Sub
 
+    ' The print dialog cancelled after the sale is saved, and the printer question not answered OK:
+    ' the sale is not printed.
+    <Fact>
+    Public Sub Venta_ImpresoraCanceladaNoImprime()
+        Dim d As New Venta.Datos
+        Dim f = Venta.Empezar(d)
+        Try
+            Venta.Linea(f, d.Productos(0), 1)
+            Venta.Impresora = DialogResult.Cancel
+            Sesion.Responder(DialogResult.Yes)
+            Venta.Cobrar(f)
+            Assert.Contains("Comprobante no impreso", Venta.Popups)
+            Assert.DoesNotContain("Imprimiendo Comprobante", Venta.Popups)
+        Finally
+            Venta.Impresora = DialogResult.OK
+            Sesion.Responder(DialogResult.OK)
+            f.Close()
+            f.Dispose()
+        End Try
+    End Sub
+
     ' A promotion of 3 units of a subcategory at 10 % holds on 2 + 1 units; deleting the 1 drops it:
     ' the line left and the third product's keep their VAT, and the sale is saved with it.
     <Fact>
