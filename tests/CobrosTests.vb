@@ -108,11 +108,10 @@ Public Class CobrosTests
         Assert.Equal(100000D, CDec(filas(filas.Length - 1)("IMPORTEMONEDA")))
         r.Dispose()
     End Sub
-    ' The automatic receipt spreads 150000 over the oldest instalments: the first is paid, the second keeps 50000.
-    <Fact>
-    Public Sub CobroAutomatico_RepartePorVencimiento()
+    ''' <summary>A new automatic receipt of 150000 in cash from a new sale's client, saved; the form stays open.</summary>
+    Private Shared Function CobroAutomaticoGrabado(ByRef cv As Long) As Stock.CobroAutomaticoCliente
         Dim codCli, codCompro As Long, numVenta As String = ""
-        Dim cv = Venta(codCli, codCompro, numVenta)
+        cv = Venta(codCli, codCompro, numVenta)
         Dim f = Sesion.Abrir(Of Stock.CobroAutomaticoCliente)()
         f.Nuevo()
         Dim hoy As String = Date.Today.ToString("dd/MM/yyyy")
@@ -132,6 +131,13 @@ Public Class CobrosTests
         f.TxtMoneda4.Text = "150000"
         f.AgregarFP()
         f.Grabar()
+        Return f
+    End Function
+    ' The automatic receipt spreads 150000 over the oldest instalments: the first is paid, the second keeps 50000.
+    <Fact>
+    Public Sub CobroAutomatico_RepartePorVencimiento()
+        Dim cv As Long
+        Dim f = CobroAutomaticoGrabado(cv)
         Assert.Equal("Registro guardado correctamente", f.WinPopup1.WinPopupMensaje)
         Assert.Equal(0D, CDec(Sesion.Consultar("SELECT SALDOCUOTA FROM FACTURACOBRAR WHERE CODVENTA = " & cv & " AND NUMEROCUOTA = 1")))
         Assert.Equal(50000D, CDec(Sesion.Consultar("SELECT SALDOCUOTA FROM FACTURACOBRAR WHERE CODVENTA = " & cv & " AND NUMEROCUOTA = 2")))
@@ -140,27 +146,7 @@ Public Class CobrosTests
     ' An automatic receipt shown again, Modificar and Grabar: it is not refused as existing, the form goes back to browsing.
     <Fact>
     Public Sub CobroAutomatico_ModificarNoLoRechazaComoExistente()
-        Dim codCli, codCompro As Long, numVenta As String = ""
-        Venta(codCli, codCompro, numVenta)
-        Dim f = Sesion.Abrir(Of Stock.CobroAutomaticoCliente)()
-        f.Nuevo()
-        Dim hoy As String = Date.Today.ToString("dd/MM/yyyy")
-        f.TextBox2.Text = "1" : f.TextBox2.Tag = 1
-        f.TextBox3.Text = "C" & codCli : f.TextBox3.Tag = codCli
-        f.TextBox4.Text = "F" & codCompro : f.TextBox4.Tag = codCompro
-        f.TextBox5.Text = "RA" & codCli
-        f.TextBox6.Text = "1" : f.TextBox6.Tag = 1
-        f.TxtMoneda25.Text = "1" : f.TxtMoneda26.Text = "1"
-        f.TextBox9.Text = hoy : f.TextBox30.Text = hoy
-        f.TextBox10.Text = "1"
-        f.TxtMoneda1.Text = "150000"
-        Llamar(f, "TxtMoneda1_Validated")
-        f.TextBox51.Text = "EFE" : f.TextBox51.Tag = 1
-        f.TextBox50.Text = "1" : f.TextBox50.Tag = 1
-        f.TxtMoneda5.Text = "1" : f.TxtMoneda6.Text = "1"
-        f.TxtMoneda4.Text = "150000"
-        f.AgregarFP()
-        f.Grabar()
+        Dim f = CobroAutomaticoGrabado(0)
         f.Ultimo()
         f.Modificar()
         f.TextBox10.Text = "1"

@@ -373,22 +373,28 @@ Public Class ContablesTests
 #End Region
 
 #Region "Formas de pago"
-    ' A purchase paid in cash and with a credit note: each form with its currency and amount (cash
-    ' with its cash desk and concept, taken once); Aceptar once the payments add up to the invoice.
-    <Fact>
-    Public Sub ComprasFormaPago_EfectivoYNotaDeCredito()
+    ''' <summary>The payment screen of a purchase of importe, shown, with a new cost concept (n) and a dollar rate.</summary>
+    Private Shared Function FormaPagoAbierta(ByVal importe As Decimal, ByRef n As String) As Stock.ComprasFormaPago
         Sesion.Iniciar()
-        Dim n As String = H.Unico()
+        n = H.Unico()
         Fila("TIPOEGRESO", "CODTIPOEGRESO", "NUMTIPOEGRESO, DESTIPOEGRESO", "'" & n & "', 'EGRESO " & n & "'")
         BD.ABD.Ejecutar("INSERT INTO COTIZACION (CODCOTIZACION, CODMONEDA, FECHAMOVIMIENTO, VENTA, COBRO, CODEMPRESA) SELECT ISNULL(MAX(CODCOTIZACION), 0) + 1, 2, CONVERT(DATETIME, '31/12/2099', 103), 7000, 7000, 1 FROM COTIZACION")
         Dim f As New Stock.ComprasFormaPago
         f.modificar = 1
-        f.canDecimales = 0
         f.NumMoneda = "1"
-        f.importeTotal = 150000
+        f.importeTotal = importe
         f.Fecha3.Text = "31/12/2099"
         f.Show()
         Sesion.Esperar()
+        Return f
+    End Function
+
+    ' A purchase paid in cash and with a credit note: each form with its currency and amount (cash
+    ' with its cash desk and concept, taken once); Aceptar once the payments add up to the invoice.
+    <Fact>
+    Public Sub ComprasFormaPago_EfectivoYNotaDeCredito()
+        Dim n As String = ""
+        Dim f = FormaPagoAbierta(150000, n)
         Pago(f, "EFE", "100.000", Sub()
                                      f.TextBox1.Text = "1"
                                      H.Evento(f, "TextBox1_Validated")
@@ -420,17 +426,8 @@ Public Class ContablesTests
     ' A payment line loaded back into the entry boxes (CargarLineaFormaPago) shows its form of payment's name.
     <Fact>
     Public Sub ComprasFormaPago_LineaCargadaMuestraLaFormaDePago()
-        Sesion.Iniciar()
-        Dim n As String = H.Unico()
-        Fila("TIPOEGRESO", "CODTIPOEGRESO", "NUMTIPOEGRESO, DESTIPOEGRESO", "'" & n & "', 'EGRESO " & n & "'")
-        BD.ABD.Ejecutar("INSERT INTO COTIZACION (CODCOTIZACION, CODMONEDA, FECHAMOVIMIENTO, VENTA, COBRO, CODEMPRESA) SELECT ISNULL(MAX(CODCOTIZACION), 0) + 1, 2, CONVERT(DATETIME, '31/12/2099', 103), 7000, 7000, 1 FROM COTIZACION")
-        Dim f As New Stock.ComprasFormaPago
-        f.modificar = 1
-        f.NumMoneda = "1"
-        f.importeTotal = 100000
-        f.Fecha3.Text = "31/12/2099"
-        f.Show()
-        Sesion.Esperar()
+        Dim n As String = ""
+        Dim f = FormaPagoAbierta(100000, n)
         Pago(f, "EFE", "100.000", Sub()
                                      f.TextBox1.Text = "1"
                                      H.Evento(f, "TextBox1_Validated")

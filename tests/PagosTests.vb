@@ -89,11 +89,10 @@ Public Class PagosTests
         Assert.Equal(200000D, CDec(Sesion.Consultar("SELECT SUM(SALDOCUOTA) FROM FACTURAPAGAR WHERE CODCOMPRA = " & cc)))
         f.Dispose()
     End Sub
-    ' The automatic payment spreads 150000 over the oldest instalments: the first is paid, the second keeps 50000.
-    <Fact>
-    Public Sub PagoAutomatico_RepartePorVencimiento()
+    ''' <summary>A new automatic payment of 150000 in cash to a new purchase's supplier, saved; the form stays open.</summary>
+    Private Shared Function PagoAutomaticoGrabado(ByRef cc As Long) As Stock.PagoAutomaticoProveedor
         Dim codProv, codCompro As Long, numCompra As String = ""
-        Dim cc = Compra(codProv, codCompro, numCompra)
+        cc = Compra(codProv, codCompro, numCompra)
         Dim f = Sesion.Abrir(Of Stock.PagoAutomaticoProveedor)()
         f.Nuevo()
         f.TextBox2.Text = "1" : f.TextBox2.Tag = 1
@@ -111,6 +110,13 @@ Public Class PagosTests
         f.TxtMoneda4.Text = "150000"
         f.AgregarFP()
         f.Grabar()
+        Return f
+    End Function
+    ' The automatic payment spreads 150000 over the oldest instalments: the first is paid, the second keeps 50000.
+    <Fact>
+    Public Sub PagoAutomatico_RepartePorVencimiento()
+        Dim cc As Long
+        Dim f = PagoAutomaticoGrabado(cc)
         Assert.Equal("Registro guardado correctamente", f.WinPopup1.WinPopupMensaje)
         Assert.Equal(0D, CDec(Sesion.Consultar("SELECT SALDOCUOTA FROM FACTURAPAGAR WHERE CODCOMPRA = " & cc & " AND NUMEROCUOTA = 1")))
         Assert.Equal(50000D, CDec(Sesion.Consultar("SELECT SALDOCUOTA FROM FACTURAPAGAR WHERE CODCOMPRA = " & cc & " AND NUMEROCUOTA = 2")))
@@ -119,25 +125,7 @@ Public Class PagosTests
     ' An automatic payment shown again, Modificar and Grabar: it is not refused as existing, the form goes back to browsing.
     <Fact>
     Public Sub PagoAutomatico_ModificarNoLoRechazaComoExistente()
-        Dim codProv, codCompro As Long, numCompra As String = ""
-        Compra(codProv, codCompro, numCompra)
-        Dim f = Sesion.Abrir(Of Stock.PagoAutomaticoProveedor)()
-        f.Nuevo()
-        f.TextBox2.Text = "1" : f.TextBox2.Tag = 1
-        f.TextBox3.Text = "PR" & codProv : f.TextBox3.Tag = codProv
-        f.TextBox4.Text = "P" & codCompro : f.TextBox4.Tag = codCompro
-        f.TextBox5.Text = "OA" & codProv
-        f.TextBox6.Text = "1" : f.TextBox6.Tag = 1
-        f.TxtMoneda25.Text = "1" : f.TxtMoneda26.Text = "1"
-        f.TextBox9.Text = Date.Today.ToString("dd/MM/yyyy")
-        f.TxtMoneda1.Text = "100000"
-        Llamar(f, "TxtMoneda1_Validated")
-        f.TextBox51.Text = "EFE" : f.TextBox51.Tag = 1
-        f.TextBox50.Text = "1" : f.TextBox50.Tag = 1
-        f.TxtMoneda5.Text = "1" : f.TxtMoneda6.Text = "1"
-        f.TxtMoneda4.Text = "100000"
-        f.AgregarFP()
-        f.Grabar()
+        Dim f = PagoAutomaticoGrabado(0)
         f.Ultimo()
         f.Modificar()
         f.Grabar()
