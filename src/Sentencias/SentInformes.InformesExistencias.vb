@@ -85,9 +85,10 @@ Namespace Global.SentInformes
             Return "SELECT " & PorProducto & ", '' AS Campo16, SUM(Numero1) AS Numero1 FROM (" & sql & ") X GROUP BY " & PorProducto
         End Function
 
-        ' The breaks the screen ticked (PRODUCTO1..3: family, line, group) go before its order.
-        Private Shared Function Cortes(ByVal familia As Byte, ByVal linea As Byte, ByVal rubro As Byte, ByVal orden As String) As String
-            Return If(familia = 1, ", Campo4", "") & If(linea = 1, ", Campo5", "") & If(rubro = 1, ", Campo6", "") & orden
+        ' The breaks the screen ticked (PRODUCTO1..3: family, line, group) go before its order; with
+        ' tipo 1 (numeric order) the code is ordered by ORDENCODIGO.
+        Private Shared Function Cortes(ByVal familia As Byte, ByVal linea As Byte, ByVal rubro As Byte, ByVal orden As String, Optional ByVal tipo As Integer = 0) As String
+            Return If(familia = 1, ", Campo4", "") & If(linea = 1, ", Campo5", "") & If(rubro = 1, ", Campo6", "") & If(tipo = 1, orden.Replace(", CODIGO", ", ORDENCODIGO"), orden)
         End Function
 #End Region
 
@@ -212,7 +213,7 @@ Namespace Global.SentInformes
         Public Function infRangoExistenciaDetallado(ByVal p1 As String, ByVal p2 As String, ByVal p3 As String, ByVal p4 As String, ByVal p5 As String, ByVal p6 As String, ByVal PRODUCTO1 As String, ByVal p8 As String, ByVal p9 As String, ByVal p10 As String, ByVal p11 As String, ByVal PRODUCTO2 As String, ByVal p13 As String, ByVal p14 As String, ByVal PRODUCTO3 As String, ByVal p16 As String, ByVal p17 As String, ByVal Fecha18 As String, ByVal Fecha19 As String, ByVal Text1 As Byte, ByVal condicion As String, ByVal orden As String, ByVal tipo As Integer, ByVal Text2 As Byte, ByVal Text3 As Byte, ByVal Text4 As Byte, ByVal Opcion27 As Boolean) As DataSet
             Return InfDatos(If(Opcion27, "SELECT " & CamposExistencia("SE.SERIE") & ", 1 AS Numero1 FROM " & Series & DesdeSeries & " WHERE SE.ESTADO = 0 AND ", _
                 "SELECT " & CamposExistencia("''") & ", PS.CANTIDAD AS Numero1" & DesdeExistencia & " WHERE ") & "P.CODEMPRESA = " & empCodigo & " " & condicion & _
-                " ORDER BY Campo15, Campo9" & Cortes(Text2, Text3, Text4, If(tipo = 1, orden.Replace(", CODIGO", ", ORDENCODIGO"), orden)) & ", Campo16", _
+                " ORDER BY Campo15, Campo9" & Cortes(Text2, Text3, Text4, orden, tipo) & ", Campo16", _
                 "Sucursal", InfRango(p1, p2), "Proveedor", InfRango(p3, p4), "Producto", InfRango(p5, p6), "Familia", InfRango(p8, p9), _
                 "LineaNegocio", InfRango(p10, p11), "Linea", InfRango(p13, p14), "Rubro", InfRango(p16, p17), "FechaIngreso", InfRango(Fecha18, Fecha19), _
                 "TituloTodasPaginas", Text1, "SoloConSerie", Opcion27)
@@ -228,7 +229,7 @@ Namespace Global.SentInformes
                 "SELECT " & CamposExistencia("''") & ", ISNULL((SELECT SUM(PSS.CANTIDAD) FROM PRODUCTOSUCURSAL PSS INNER JOIN SUCURSAL SUC ON SUC.CODSUCURSAL = PSS.CODSUCURSAL" & _
                 " WHERE SUC.CODSUCURSALPERTENECE = S.CODSUCURSAL AND SUC.ESTADO2 = 1 AND PSS.CODPRODUCTO = P.CODPRODUCTO), 0) AS Numero1" & _
                 " FROM PRODUCTOS P INNER JOIN SUCURSAL S ON S.CODEMPRESA = P.CODEMPRESA AND S.ESTADO2 = 0" & resto) & _
-                "P.CODEMPRESA = " & empCodigo & " " & condicion & " ORDER BY Campo15, Campo9" & Cortes(c2, c3, c4, If(tipo = 1, orden.Replace(", CODIGO", ", ORDENCODIGO"), orden)) & ", Campo16", _
+                "P.CODEMPRESA = " & empCodigo & " " & condicion & " ORDER BY Campo15, Campo9" & Cortes(c2, c3, c4, orden, tipo) & ", Campo16", _
                 "Sucursal", InfRango(p1, p2), "Proveedor", InfRango(p3, p4), "Producto", InfRango(p5, p6), "Familia", InfRango(p8, p9), _
                 "LineaNegocio", InfRango(p10, p11), "Linea", InfRango(p13, p14), "Rubro", InfRango(p16, p17), "FechaIngreso", InfRango(Fecha18, Fecha19), _
                 "TituloTodasPaginas", cant, "SoloConSerie", Opcion27)
@@ -245,7 +246,7 @@ Namespace Global.SentInformes
                 " LEFT JOIN INVENTARIO II ON II.CODINVENTARIO = SE.CODINVENTARIO LEFT JOIN COMPRAS CC ON CC.CODCOMPRA = SE.CODCOMPRA" & _
                 " WHERE P.CODEMPRESA = " & empCodigo & " AND ISNULL(CC.FECHACOMPRA, ISNULL(II.FECHAINVENTARIO, SE.FECGRA)) <= " & fin & _
                 " AND (SE.ESTADO = 0 OR ISNULL(VV.FECHAVENTA, AA.FECHAAJUSTE) > " & fin & ") " & condicion
-            Return InfDatos(If(Opcion25, sql, Sumar(sql)) & " ORDER BY Campo15, Campo12" & Cortes(cat, linn, fecCorte, If(tipo = 1, orden.Replace(", CODIGO", ", ORDENCODIGO"), orden)) & ", Campo16", _
+            Return InfDatos(If(Opcion25, sql, Sumar(sql)) & " ORDER BY Campo15, Campo12" & Cortes(cat, linn, fecCorte, orden, tipo) & ", Campo16", _
                 "Sucursal", InfRango(p1, p2), "Producto", InfRango(p3, p4), "Familia", InfRango(p6, p7), "LineaNegocio", InfRango(p8, p9), _
                 "Linea", InfRango(p11, p12), "Rubro", InfRango(p14, p15), "FechaIngreso", InfRango(Fecha16, Fecha17), "Fecha", Fecha26, _
                 "TipoProducto", If(corte = 0, "TPY", "Equipos"), "TituloTodasPaginas", sum, "SoloConSerie", Opcion25)
