@@ -688,6 +688,13 @@ Public Class ControlRentabilidad
             valor = New Reportes.infControlRentabilidadDetalladisimo
             valor.SetDataSource(SentInformes.infControlRentabilidadDetalladisimo(AppPath, EmpCodigo, EmpDescripcion, TextBox19.Tag, Label12.Text, TxtMoneda1.Text, canDecimales, TextBox1.Text, Label18.Text, TextBox2.Text, Label30.Text, Label10.Text, Label14.Text, Fecha1.FechaCadena, Fecha2.FechaCadena, condiciones, condicionesVentas, ckFechaTitulo, IVentas, TipoFormato, _
                                   TipoDetalleGasto, condicionesDebitos, Fecha3.FechaCadena, Fecha4.FechaCadena, TipoDiv, Total))
+            ' Guardar Datos saves the summary too, so it is fetched here for these filters.
+            If GuardaDw <> 0 Then
+                dsPrincipal = SentInformes.infControlRentabilidadUltimoComparativo_unico(AppPath, EmpCodigo, EmpDescripcion, _
+                                     TextBox19.Tag, Label12.Text, TxtMoneda1.Text, canDecimales, _
+                                     TextBox1.Text, Label18.Text, TextBox2.Text, Label30.Text, _
+                                     Label10.Text, Label14.Text, Fecha1.FechaCadena, Fecha2.FechaCadena, condiciones, condicionesVentas, ckFechaTitulo, IVentas, TipoFormato, TipoDetalleGasto, condicionesDebitos, Fecha3.FechaCadena, Fecha4.FechaCadena, TipoDiv, Total)
+            End If
         End If
 
         ' Viewing path. The group tree is hidden and the viewer opens maximized.
@@ -697,8 +704,8 @@ Public Class ControlRentabilidad
             Informe.WindowState = FormWindowState.Maximized
             Informe.Show()
         Else
-            ' Saves dsPrincipal as it stands. With FlatCheckBox2 unchecked, this call did not
-            ' refill it.
+            ' Saves the summary in dsPrincipal. With FlatCheckBox2 unchecked, the branch above
+            ' fetched it for this save.
             If SentInformes.InsertaDwRenta(dsPrincipal, UsuCodigo, EmpCodigo) = True Then
                 dsPrincipal.Clear()
                 dsPrincipal.Dispose()

@@ -447,4 +447,28 @@ Public Class InformesVentasTests
         Assert.Equal(20000D, CDec(d.Rows(0)("IMPORTE")))
         Cerrar(f)
     End Sub
+
+    ' Guardar Datos with Sin Detalle de Gasto unchecked saves the summary of the filters it is run
+    ' with, not the one an earlier Mostrar left behind.
+    <Fact>
+    Public Sub ControlRentabilidad_GuardarConDetalleGuardaElResumenActual()
+        Sesion.Iniciar()
+        Dim n As Integer = Unico() * 10
+        Sql("INSERT INTO SUCURSAL (CODSUCURSAL, NUMSUCURSAL, DESSUCURSAL, CODEMPRESA) VALUES (" & n & ", '" & n & "', 'RENTA', 1)")
+        Producto(n + 1, "ALFA") : Cliente(n, "CLIENTE") : Vendedor(n, "VENDEDOR")
+        Venta(n, "10/05/2024", n, n, {n + 1, 2, 22000, 6000})
+        Venta(n + 1, "20/05/2024", n, n, {n + 1, 1, 11000, 6000})
+        Sql("UPDATE VENTAS SET CODSUCURSAL = " & n & " WHERE CODVENTA IN (" & n & ", " & n + 1 & ")")
+        Dim f = Sesion.Abrir(Of Stock.ControlRentabilidad)()
+        f.TextBox1.Text = CStr(n) : f.TextBox2.Text = CStr(n)
+        f.Fecha1.Text = "01/05/2024" : f.Fecha2.Text = "31/05/2024" : f.TxtMoneda1.Text = "1"
+        f.RadioButton9.Checked = True : f.RadioButton21.Checked = True : f.FlatCheckBox2.Checked = True
+        f.cmdMostrar.PerformClick()
+        f.FlatCheckBox2.Checked = False : f.Fecha2.Text = "15/05/2024"
+        Sesion.Responder(DialogResult.OK)
+        f.Button2.PerformClick()
+        Sesion.Esperar()
+        Assert.Equal(20000D, CDec(Consultar("SELECT SUM(IMPORTE) FROM DWRENTA WHERE CODUSUARIO = 1 AND GRUPO = '1 VENTAS'")))
+        Cerrar(f)
+    End Sub
 End Class
