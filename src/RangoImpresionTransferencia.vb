@@ -559,7 +559,7 @@ Public Class RangoImpresionTransferencia
                         Else
                             candecimales = CANDECIMALESIMPORTE
                         End If
-                        Impfactura(nomImpresora, drPedidos.Item("CODVENTA"), drPedidos.Item("NUMVENTA"))
+                        If Not Impfactura(nomImpresora, drPedidos.Item("CODVENTA"), drPedidos.Item("NUMVENTA")) Then Continue While
                         Cont = Cont + 1
                         If funcion.Validar_Tabla("ESTADOIMPRESION", "VENTAS", "CODVENTA", drPedidos.Item("CODVENTA"), "" & EmpCodigo) = 0 Then
                             sentVentas.Insertar_reimpresion_venta(drPedidos.Item("CODVENTA"), UsuCodigo, EmpCodigo, SucCodigo, TextBox4.Tag, drPedidos.Item("NUMVENTA"))
@@ -599,7 +599,7 @@ Public Class RangoImpresionTransferencia
                             Else
                                 candecimales = CANDECIMALESIMPORTE
                             End If
-                            Impfactura(nomImpresora, drPedidos.Item("CODVENTA"), drPedidos.Item("NUMVENTA"))
+                            If Not Impfactura(nomImpresora, drPedidos.Item("CODVENTA"), drPedidos.Item("NUMVENTA")) Then Continue While
                             Cont = Cont + 1
                             If funcion.Validar_Tabla("ESTADOIMPRESION", "VENTAS", "CODVENTA", drPedidos.Item("CODVENTA"), "" & EmpCodigo) = 0 Then
                                 sentVentas.Insertar_reimpresion_venta(drPedidos.Item("CODVENTA"), UsuCodigo, EmpCodigo, SucCodigo, TextBox4.Tag, drPedidos.Item("NUMVENTA"))
@@ -632,7 +632,7 @@ Public Class RangoImpresionTransferencia
 
     End Sub
 
-    Public Sub Impfactura(ByVal nomImpresora As String, ByVal codventa As Long, ByVal numventa As String)
+    Public Function Impfactura(ByVal nomImpresora As String, ByVal codventa As Long, ByVal numventa As String) As Boolean
         codVentaActual = codventa
         Dim Cobrador As String = ""
         Cobrador = funcion.Descripcion_Tabla("CO.DESCOBRADOR", "COBRADOR CO, CAJA CA, CAJAINGRESOS CI, CAJAFACTURASCOBRADAS CB, VENTAS V", "V.CODVENTA = " & codventa & " AND CA.CODCOBRADOR = CO.CODCOBRADOR AND CI.NUMCAJA = CA.NUMCAJA AND CI.CODINGRESO = CB.CODINGRESO AND CB.CODVENTA = V.CODVENTA AND V.CODEMPRESA = " & EmpCodigo & " -----", "PEDRO RAMOS VERA", "" & EmpCodigo)
@@ -640,6 +640,7 @@ Public Class RangoImpresionTransferencia
         impuesto = CDec(funcion.Descripcion_Tabla("'') AS NADA, SUM((CFC.IMPORTE*CFC.COTIZACION1)/CI.COTIZACION1", "CAJAINGRESOS CI, CAJAFORMACOBRO CFC, VENTAS V, CAJAFACTURASCOBRADAS CF ", "V.CODVENTA = " & codventa & " AND V.CODEMPRESA = " & EmpCodigo & " AND CFC.CODINGRESO = CI.CODINGRESO AND CI.CODINGRESO = CF.CODINGRESO AND CF.CODVENTA = V.CODVENTA ------------", "PEDRO RAMOS VERA", "" & EmpCodigo))
         If Cobrador.Trim = String.Empty Then
             MsgBox("Cobrador no esta definido o fue eliminado...Verifique!!!", MsgBoxStyle.Critical, "Cobrador")
+            Return False
         Else
             If TextBox4.Text = "GIRC" Then
                 informe.ImprimirBoletaGiros(nomImpresora, codventa, SucCodigo, DesCobrador, CANDECIMALESIMPORTE, EmpCodigo, "0", PuertoTicket, NroTimbrado, FechaValidez, "", "", "", "", "", "", "", "", "", "", "")
@@ -654,8 +655,9 @@ Public Class RangoImpresionTransferencia
             Label7.Text = "Cargando Factura Nº " & numventa & " "
             Label7.Refresh()
         End If
+        Return True
 
-    End Sub
+    End Function
 
     Private Sub TextBox11_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox11.Validated
         Mensaje(funcion.descripcion_rango(TextBox11, Label13, "NUMVENDEDOR", "VENDEDOR", "DESVENDEDOR", EmpCodigo))
