@@ -898,6 +898,8 @@ Public Class RangoImpresionTransferencia
             reporte.SetDataSource(ImpTransferencia(numtransferencia))
             reporte.PrintOptions.PrinterName = nomImpresora
             reporte.PrintToPrinter(1, False, 0, 0)
+            reporte.Dispose()
+            Ver.Dispose()
         ElseIf Me.Text = "Transferencia con Impresión de Nota de Remisión" Or Me.Tag = 1 Then
             reporte = New Reportes.impRangoNotaRemisión()
             Dim Margenes As PageMargins = Nothing
@@ -910,6 +912,8 @@ Public Class RangoImpresionTransferencia
             reporte.SetDataSource(Impcomprobante1(numtransferencia))
             reporte.PrintOptions.PrinterName = nomImpresora
             reporte.PrintToPrinter(1, False, 0, 0)
+            reporte.Dispose()
+            Ver.Dispose()
 
         End If
         Label7.Text = "Cargando Transferencia Nº " & numtransferencia & " "

@@ -181,6 +181,7 @@ Public Class ImpresionTests
         Assert.Equal("DESTINO", nota.Tables("Remision").Rows(0)("DESTINO"))
         Assert.Equal(5D, CDec(nota.Tables("Detalle").Rows(0)("CANTIDAD")))
         Assert.Contains("PRODUCTO " & t, Venta.TextoPdf(pdfs + 2))
+        Assert.True(Stock.Principal.Ver.IsDisposed)
         f.Close()
     End Sub
 
