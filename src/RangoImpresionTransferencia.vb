@@ -571,6 +571,7 @@ Public Class RangoImpresionTransferencia
             Catch ex As Exception
                 Throw New Exception(Err.Description)
             Finally
+                drPedidos.Close()
                 If Cont = 0 Then
                     Mensaje("No existen rangos de Facturas para la impresión", Nothing)
                     Label7.Text = ""
@@ -616,6 +617,7 @@ Public Class RangoImpresionTransferencia
             Catch ex As Exception
                 Throw New Exception(Err.Description)
             Finally
+                drPedidos.Close()
                 If Cont = 0 Then
                     Mensaje("No existen rangos de Facturas para la impresión", Nothing)
                     Label7.Text = ""
