@@ -925,6 +925,9 @@ Public Class RangodeComprobantes
         ElseIf Not IsNumeric(TextBox7.Text) Then
             Principal.Mensaje("No se ha cargado un Valor de Comprovante valido", Nothing)
             TextBox7.Focus()
+        ElseIf Not IsNumeric(TextBox9.Text) Then
+            Principal.Mensaje("No se ha cargado un Valor de Comprobante valido", Nothing)
+            TextBox9.Focus()
         Else
             Dim bien As Boolean
             ' An existing row for this IP, branch, company and voucher type is updated, otherwise

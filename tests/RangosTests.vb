@@ -94,6 +94,20 @@ Public Class RangosTests
         f.Close()
     End Sub
 
+    ' The last-number box lets '*' through as the other number boxes do: such a number is refused, not saved.
+    <Fact>
+    Public Sub RangodeComprobantes_UltimoConAsteriscoNoGraba()
+        Dim f = Sesion.Abrir(Of Stock.RangodeComprobantes)()
+        f.TextBox1.Text = "127.0.0.1"
+        f.TextBox4.Text = "1"
+        f.TextBox4.Tag = 1
+        Dim fac = NuevoComprobante()
+        GrabarDetalle(f, fac, "1", "500", "1*0")
+        Assert.Equal("No se ha cargado un Valor de Comprobante valido", Popup())
+        Assert.Equal(0, Contar("DETPC WHERE CODCOMPROBANTE = " & CodComprobante(fac)))
+        f.Close()
+    End Sub
+
     Private Shared Function NuevoProveedor() As String
         Sesion.Iniciar()
         Dim cod = CLng(Sesion.Consultar("SELECT ISNULL(MAX(CODPROVEEDOR), 0) + 1 FROM PROVEEDOR"))
