@@ -593,9 +593,8 @@ ErrLeer:
                                                     ProductoSucursal.Insertar(codigo_producto, codigo_sucursal, "", "", "", "", "getdate()", "", "", once, doce, UsuCodigo, EmpCodigo)
                                                     persona_txt = persona_txt & ">>> En fila: " + (i + 1).ToString + ">>> INSERTADO REGISTRO EN PRODUCTOSUCURSAL! CON PRODUCTO [" + tres + "] Y SUCURSAL [" + hoja + "]<<<" & Environment.NewLine
                                                 ElseIf codigo_producto <> 0 Then
-                                                    ' Both prices are rounded to whole numbers here by
-                                                    ' CLng, while Insertar above receives them as text.
-                                                    ProductoSucursal.Actualizar(codigo_producto, codigo_sucursal, CLng(once), CLng(doce), UsuCodigo, EmpCodigo)
+                                                    ' Both prices are passed as text, as to Insertar above.
+                                                    ProductoSucursal.Actualizar(codigo_producto, codigo_sucursal, once, doce, UsuCodigo, EmpCodigo)
                                                     persona_txt = persona_txt & ">>> En fila: " + (i + 1).ToString + ">>> MODIFICADO REGISTRO EN PRODUCTOSUCURSAL! CON PRODUCTO [" + tres + "] Y SUCURSAL [" + hoja + "]<<<" & Environment.NewLine
                                                 End If
                                             Else

@@ -94,6 +94,28 @@ Public Class TelefoniaTests
         Assert.Equal(2500.5D, CDec(Sesion.Consultar("SELECT S.ULTIMOCOSTO FROM PRODUCTOSUCURSAL S INNER JOIN PRODUCTOS P ON P.CODPRODUCTO = S.CODPRODUCTO WHERE P.CODIGOBARRA = '" & b & "2' AND S.CODSUCURSAL = 1")))
     End Sub
 
+    ' A new product whose code already has a row at the branch gets there the cost a new row would
+    ' get: a decimal net price kept, an empty one as 0, and the import goes on.
+    <Fact>
+    Public Sub ImportarProductos_FilaDeSucursalExistenteTomaElCostoDeLaPlanilla()
+        Sesion.Iniciar()
+        Dim a = "F" & Marca, b = "G" & Marca
+        Dim cod = CInt(Sesion.Consultar("SELECT ISNULL(MAX(CODPRODUCTO), 0) + 1 FROM PRODUCTOS"))
+        Ejecutar("INSERT INTO PRODUCTOSUCURSAL (CODPRODUCTO, CODSUCURSAL, ULTIMOCOSTO, COSTOPROMEDIO, CODEMPRESA) VALUES (" & cod & ", 1, 999, 999, 1)")
+        Ejecutar("INSERT INTO PRODUCTOSUCURSAL (CODPRODUCTO, CODSUCURSAL, ULTIMOCOSTO, COSTOPROMEDIO, CODEMPRESA) VALUES (" & cod + 1 & ", 1, 999, 999, 1)")
+        Dim ruta = Libro(Sucursal, False, Fila(30),
+            Fila(30, a & "1", b & "1", "TELEFONO DECIMAL", Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, 2500.5, 2750),
+            Fila(30, a & "2", b & "2", "TELEFONO SIN NETO", Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, 1650))
+        Dim f = Sesion.Abrir(Of Stock.productosplanilla)()
+        Elegir(f, ruta)
+        Sesion.Responder(DialogResult.Yes)
+        f.cmdAceptar.PerformClick()
+        Sesion.Esperar()
+        Assert.Contains(Sesion.Mensajes, Function(m) m.Contains("Fueron cargados 2 registros"))
+        Assert.Equal(2500.5D, CDec(Sesion.Consultar("SELECT ULTIMOCOSTO FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = " & cod & " AND CODSUCURSAL = 1")))
+        Assert.Equal(0D, CDec(Sesion.Consultar("SELECT ULTIMOCOSTO FROM PRODUCTOSUCURSAL WHERE CODPRODUCTO = " & cod + 1 & " AND CODSUCURSAL = 1")))
+    End Sub
+
     ' A sheet whose name is no branch is refused before any row is read.
     <Fact>
     Public Sub ImportarProductos_HojaQueNoEsSucursalNoCargaNada()

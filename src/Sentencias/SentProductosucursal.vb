@@ -1,8 +1,9 @@
 Namespace Global.SentProductosucursal
     Public Class Productosucursal
         ' The branch's cost of the product: once the net price (doce, with IVA, follows from it).
-        Public Sub Actualizar(ByVal codigo_producto As String, ByVal codigo_sucursal As String, ByVal once As Long, ByVal doce As Long, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long)
-            BD.ABD.Ejecutar("UPDATE PRODUCTOSUCURSAL SET ULTIMOCOSTO = " & once & ", COSTOPROMEDIO = " & once & ", CODUSUARIO = " & UsuCodigo & ", FECGRA = GETDATE()" & _
+        Public Sub Actualizar(ByVal codigo_producto As String, ByVal codigo_sucursal As String, ByVal once As String, ByVal doce As String, ByVal UsuCodigo As Long, ByVal EmpCodigo As Long)
+            Dim costo = Val(once).ToString(Globalization.CultureInfo.InvariantCulture)
+            BD.ABD.Ejecutar("UPDATE PRODUCTOSUCURSAL SET ULTIMOCOSTO = " & costo & ", COSTOPROMEDIO = " & costo & ", CODUSUARIO = " & UsuCodigo & ", FECGRA = GETDATE()" & _
                 " WHERE CODPRODUCTO = " & Val(codigo_producto) & " AND CODSUCURSAL = " & Val(codigo_sucursal) & " AND CODEMPRESA = " & EmpCodigo)
         End Sub
         ' Column p1 of table p2 where p3 is the product and CODSUCURSAL the branch; 0 when there is no row.
