@@ -597,7 +597,8 @@ Public Class RangoImpresionTicket
     ''' <summary>
     ''' Prints every document that matches condicion. Receipt types (GIRC, RC, RCS) need a usable
     ''' DIRENVIO value. Every other type must not be blocked for reprint and must have a TIMBRADO.
-    ''' Skipped documents are counted in Cont1 and listed in fact, e.g. "0012 - 0015".
+    ''' Documents skipped for these reasons are counted in Cont1 and listed in fact, e.g. "0012 -
+    ''' 0015"; one that Impfactura does not print is skipped without being counted.
     ''' </summary>
     Private Sub Imprimir()
         Cont = 0
@@ -627,7 +628,7 @@ Public Class RangoImpresionTicket
                         Else
                             candecimales = CANDECIMALESIMPORTE
                         End If
-                        Impfactura(nomImpresora, dr.Item("CODVENTA"), dr.Item("NUMVENTA"))
+                        If Not Impfactura(nomImpresora, dr.Item("CODVENTA"), dr.Item("NUMVENTA")) Then Continue Do
                         Cont += 1
                         ' A reprint record is inserted only when ESTADOIMPRESION is still 0. The
                         ' print itself happens first, so the record follows the attempt.
@@ -682,7 +683,7 @@ Public Class RangoImpresionTicket
                             Else
                                 candecimales = CANDECIMALESIMPORTE
                             End If
-                            Impfactura(nomImpresora, dr.Item("CODVENTA"), dr.Item("NUMVENTA"))
+                            If Not Impfactura(nomImpresora, dr.Item("CODVENTA"), dr.Item("NUMVENTA")) Then Continue Do
                             Cont = Cont + 1
                             If funcion.Validar_Tabla("ESTADOIMPRESION", "VENTAS", "CODVENTA", dr.Item("CODVENTA"), EmpCodigo) = 0 Then
                                 sentVentas.Insertar_reimpresion_venta(dr.Item("CODVENTA"), UsuCodigo, EmpCodigo, CInt(SucCodigo), CInt(TextBox4.Tag), dr.Item("NUMVENTA"))
@@ -722,19 +723,20 @@ Public Class RangoImpresionTicket
 
     ''' <summary>
     ''' Chooses the report by document type. GIRC and RC/RCS use the fixed CANDECIMALESIMPORTE.
-    ''' Other types use candecimales, which the caller sets per invoice.
+    ''' Other types use candecimales, which the caller sets per invoice. Returns False when nothing
+    ''' was printed.
     ''' </summary>
-    Sub Impfactura(ByVal nomImpresora As String, ByVal codventa As Long, ByVal numventa As String)
+    Function Impfactura(ByVal nomImpresora As String, ByVal codventa As Long, ByVal numventa As String) As Boolean
         codVentaActual = codventa
         Dim co As String = ""
         co = funcion.Descripcion_Tabla("CO.DESCOBRADOR", "COBRADOR CO, CAJA CA, CAJAINGRESOS CI, CAJAFACTURASCOBRADAS CB, VENTAS V", "V.CODVENTA = " & codventa & " AND CA.CODCOBRADOR = CO.CODCOBRADOR AND CI.NUMCAJA = CA.NUMCAJA AND CI.CODINGRESO = CB.CODINGRESO AND CB.CODVENTA = V.CODVENTA AND V.CODEMPRESA = " & EmpCodigo & " -----", "PEDRO GARCIA RUIZ", EmpCodigo)
         Dim impo As Decimal = 0
         impo = funcion.Descripcion_Tabla("'') AS NADA, SUM((CFC.IMPORTE*CFC.COTIZACION1)/CI.COTIZACION1", "CAJAINGRESOS CI, CAJAFORMACOBRO CFC, VENTAS V, CAJAFACTURASCOBRADAS CF ", "V.CODVENTA = " & codventa & " AND V.CODEMPRESA = " & EmpCodigo & " AND CFC.CODINGRESO = CI.CODINGRESO AND CI.CODINGRESO = CF.CODINGRESO AND CF.CODVENTA = V.CODVENTA ------------", "PEDRO GARCIA RUIZ", EmpCodigo)
-        ' When no collector is linked to the sale, nothing is printed and the method returns. The
-        ' caller's counter still advances for that document.
+        ' When the collector's name comes back empty, nothing is printed and False is returned, so
+        ' the caller skips that document.
         If co.Trim = String.Empty Then
             MsgBox("Cobrador no esta definido o fue eliminado...Verifique!!!", MsgBoxStyle.Critical, "Cobrador")
-            Exit Sub
+            Return False
         Else
             If TextBox4.Text = "GIRC" Then
                 informe.ImprimirBoletaGiros(nomImpresora, codventa, SucCodigo, DesCobrador, CANDECIMALESIMPORTE, EmpCodigo, "0", PuertoTicket, NroTimbrado, FechaValidez, "", "", "", "", "", "", "", "", "", "", "")
@@ -748,7 +750,8 @@ Public Class RangoImpresionTicket
             ' without pumping messages.
             Label7.Refresh()
         End If
-    End Sub
+        Return True
+    End Function
 
     ''' <summary>
     ''' Prints the range with a printer the user picks in the print dialog, producing the three-copy
