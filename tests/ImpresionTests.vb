@@ -102,6 +102,10 @@ Public Class ImpresionTests
         f.TextBox4.Text = d.Comprobante : Venta.Validar(f, "TextBox4")
         f.TextBox11.Text = d.Vendedor : f.TextBox12.Text = d.Vendedor
         f.TextBox2.Text = Numero(v1) : f.TextBox3.Text = Numero(v1)
+        ' The export's folder dialog cancelled: nothing is exported.
+        ImprimirCancelando(f.cmdExportar)
+        Assert.Contains("No ha Seleccionado directorio para exportar", Venta.Popups)
+        Assert.Equal(0L, CLng(Sesion.Consultar("SELECT ESTADOIMPRESION FROM VENTAS WHERE CODVENTA = " & v1)))
         ImprimirCancelando(f.cmdImprimirFactura)
         Assert.Contains("Comprobante no impreso", Venta.Popups)
         Assert.Equal(0L, CLng(Sesion.Consultar("SELECT ESTADOIMPRESION FROM VENTAS WHERE CODVENTA = " & v1)))
