@@ -20,7 +20,7 @@ Partial Public Class Pedidos
         Dim fila, ultimaFila As Long
 
         ' Deletion only proceeds on a selected row, not just the current one.
-        If Not dgDetalle.IsSelected(dgDetalle.CurrentRowIndex) Then
+        If dgDetalle.CurrentRowIndex < 0 OrElse Not dgDetalle.IsSelected(dgDetalle.CurrentRowIndex) Then
             Exit Sub 'si no esta seleccionada una linea retorna...
         End If
 

@@ -426,6 +426,20 @@ Public Class PedidosTests
         End Try
     End Sub
 
+    ' A new order with no lines yet: the line delete button does nothing (it used to throw).
+    <Fact>
+    Public Sub CargarPedido_BorrarSinLineasNoHaceNada()
+        Dim f = Sesion.Abrir(Of Stock.Pedidos)()
+        Try
+            f.cmdNuevo.PerformClick()
+            Llamar(f, "Borrar2_Click")
+            Assert.Equal(0, CType(f.GetType().GetField("dtDetalle", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), DataTable).Rows.Count)
+        Finally
+            f.Close()
+            f.Dispose()
+        End Try
+    End Sub
+
     ' Products without subcategory: line 1 clicked, quantity 3, Enter changes that line only.
     <Fact>
     Public Sub CargarPedido_CambiarUnaLineaSinSubcategoriaDejaLasDemas()
