@@ -222,10 +222,12 @@ Partial Public Class Ventas
                 Mensajes("El timbrado del comprobante ya vencio")
                 Label61.Text = ""
                 TextBox3.Focus()
+                Exit Sub
             End If
         Else
             Mensajes("El comprobante de este vendedor no tiene fecha de validez")
             TextBox3.Focus()
+            Exit Sub
         End If
 
 

@@ -437,6 +437,30 @@ Public Class VentasTests
         f.Close()
     End Sub
 
+    ' The seller's stamp ended before the sale's date, then the seller changed to one without a range
+    ' for the voucher type: each save is refused and nothing is saved.
+    <Fact>
+    Public Sub Venta_TimbradoVencidoOVendedorSinRangoNoSeGraba()
+        Dim d As New Venta.Datos
+        Dim f = Venta.Empezar(d)
+        Try
+            Venta.Linea(f, d.Productos(0), 1)
+            Sql("UPDATE RANGOVENDEDOR SET FECHAVALIDEZ = CONVERT(DATETIME, '01/01/2021', 103) WHERE CODVENDEDOR = " & d.CodVendedor)
+            Venta.Cobrar(f)
+            Assert.Contains("El timbrado del comprobante ya vencio", Venta.Popups)
+            Assert.Equal(0L, CLng(Sesion.Consultar("SELECT COUNT(*) FROM VENTAS WHERE CODCLIENTE = " & d.CodCliente)))
+            Dim otro As Long = Cod("VENDEDOR", "CODVENDEDOR")
+            Sql("INSERT INTO VENDEDOR (CODVENDEDOR, NUMVENDEDOR, DESVENDEDOR, CODSUCURSALPERTENECE, CODSUCURSALPRODUCTO, CODEMPRESA) VALUES (" & otro & ", 'W" & otro & "', 'SIN RANGO', 1, 1, 1)")
+            f.TextBox7.Text = "W" & otro : Venta.Validar(f, "TextBox7")
+            f.cmdGrabar.PerformClick()
+            Assert.Contains("El comprobante de este vendedor no tiene fecha de validez", Venta.Popups)
+            Assert.Equal(0L, CLng(Sesion.Consultar("SELECT COUNT(*) FROM VENTAS WHERE CODCLIENTE = " & d.CodCliente)))
+        Finally
+            f.Close()
+            f.Dispose()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub Venta_SinStockAvisaYNoAgregaLaLinea()
         Dim d As New Venta.Datos(New Decimal() {1000}, 2)
