@@ -229,6 +229,11 @@ Partial Public Class Ventas
             TextBox3.Focus()
             Exit Sub
         End If
+        If Label61.Text = "" Then
+            Mensajes("Debe ingresar el numero")
+            TextBox3.Focus()
+            Exit Sub
+        End If
 
 
         validez = funcion.Descripcion_Tabla("ISNULL(FECHAINICIOVALIDEZ,'')", "RANGOVENDEDOR", " CODCOMPROBANTE = " & Val(TextBox3.Tag) & " AND CODVENDEDOR", TextBox7.Tag, EmpCodigo)

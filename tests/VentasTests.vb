@@ -461,6 +461,28 @@ Public Class VentasTests
         End Try
     End Sub
 
+    ' The sale's date moved past the end of the seller's stamp voids its number; put back inside the
+    ' stamp, the sale is not saved without one.
+    <Fact>
+    Public Sub Venta_FechaDevueltaAlTimbradoSinNumeroNoSeGraba()
+        Dim d As New Venta.Datos
+        Dim f = Venta.Empezar(d)
+        Try
+            Venta.Linea(f, d.Productos(0), 1)
+            Dim ayer As String = Today.AddDays(-1).ToString("dd/MM/yyyy")
+            Sql("UPDATE RANGOVENDEDOR SET FECHAVALIDEZ = CONVERT(DATETIME, '" & ayer & "', 103) WHERE CODVENDEDOR = " & d.CodVendedor)
+            Venta.Validar(f, "Fecha1")
+            Assert.Equal("", f.Label61.Text)
+            f.Fecha1.Text = ayer : Venta.Validar(f, "Fecha1")
+            Venta.Cobrar(f)
+            Assert.Contains("Debe ingresar el numero", Venta.Popups)
+            Assert.Equal(0L, CLng(Sesion.Consultar("SELECT COUNT(*) FROM VENTAS WHERE CODCLIENTE = " & d.CodCliente)))
+        Finally
+            f.Close()
+            f.Dispose()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub Venta_SinStockAvisaYNoAgregaLaLinea()
         Dim d As New Venta.Datos(New Decimal() {1000}, 2)
